@@ -1,0 +1,51 @@
+Partial Class Extra1
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnulist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearSelection As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearProdwisesale As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearHeadqtrprod As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearProductMonthly As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearSaleCollCredit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearCollectionHqrParty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearCollectionStateParty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYearSelectionPurchaseCompnayProductWise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptMYear As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalereportbillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuallsopc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusaler As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurchaser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusaleregisterprty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurchaseregistersupplier As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnumultihead As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucardlist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucardtypewise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuloyaltiprogram As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebVehicleMaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebFactoryMaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebMaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuImportWebOrder As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuOrderToSaleInvoice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebReporting As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuWebOrder As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupartybill As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuhqtrbill As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalereport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurchasereport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnustockreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnulisting As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugraphicalreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuwindowsbased As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstsalereport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstpurchasereport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstotherreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstinputoutput As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnugstreports As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuwindow As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupMenuOpenNewExtra1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupMenuUnfreezeExtra1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupMenuChangeDateExtra1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PopupMenuCurrentReportPeriodExtra1 As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,52 @@
+Partial Class Form11
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnurptpurprodcompsuppprodpur As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurchallanbillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurchallanproductwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurchallan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurchaseorder As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuorderandchalan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurrpt As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpur As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalesstockstatement As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalesstockstatementcompany As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalesstockstatementall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalesstockstatementfree As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnudatewisestockstatement As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalesstockstat As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockledger As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockledgersinglebatchwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockgroup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockcomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockallbatch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockallonlybatch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockcompbatch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockallbankreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockcompbatchwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockcompwithbatch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockevalcomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockallbatchwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockallwithoutbatchwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockevalall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockeval As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockrack As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstockdetailB As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptstock As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menurptprice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menurptpricelatest As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptprice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdumplist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdumpdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdump As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshortall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalesstockstatdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshortbyminmax As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshort As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptnear As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryparty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryreconall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryreconcompany As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,49 @@
+Partial Class Form11
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnurptheadproductcompanywise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisheadquarter As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsaleareabill As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsaleareaprod As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptareaproductcompanywisesummary As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptareaproductcompanywisedetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptareaproductcompanywise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisarea As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsaleprod As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalecomppartyprod As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanbillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanheadqtrproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallansalebillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallansaleproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanvanloading As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallansaleproductbychallanhead As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanbill As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanprodwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanbillpack As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanbillquotation As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanproductquotation As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuvanload As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallanbillquot As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillcopypackchallan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnureversecharge As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsale As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptoutbillwiseparty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptoutbillwisehead As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptoutbillwiseallpartyDueDate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptoutbillwiseseries As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuoutstandingpaymentdate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurrptcomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurrptall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbill As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybycompany As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproductdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproductsingle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopydebit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurprodall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurprodcomp As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,51 @@
+Partial Class Form1101
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Text58 As System.Windows.Forms.TextBox
+    Public WithEvents Text60 As System.Windows.Forms.TextBox
+    Public WithEvents Text61 As System.Windows.Forms.TextBox
+    Public WithEvents List24 As System.Windows.Forms.ListBox
+    Public WithEvents Text62 As System.Windows.Forms.TextBox
+    Public WithEvents Text63 As System.Windows.Forms.TextBox
+    Public WithEvents Text65 As System.Windows.Forms.TextBox
+    Public WithEvents Text66 As System.Windows.Forms.TextBox
+    Public WithEvents Command9 As System.Windows.Forms.Button
+    Public WithEvents Text67 As System.Windows.Forms.TextBox
+    Public WithEvents Combo14 As System.Windows.Forms.ComboBox
+    Public WithEvents List25 As System.Windows.Forms.ListBox
+    Public WithEvents List26 As System.Windows.Forms.ListBox
+    Public WithEvents List27 As System.Windows.Forms.ListBox
+    Public WithEvents Text69 As System.Windows.Forms.TextBox
+    Public WithEvents List28 As System.Windows.Forms.ListBox
+    Public WithEvents List29 As System.Windows.Forms.ListBox
+    Public WithEvents List31 As System.Windows.Forms.ListBox
+    Public WithEvents Text71 As System.Windows.Forms.TextBox
+    Public WithEvents Text72 As System.Windows.Forms.TextBox
+    Public WithEvents Text73 As System.Windows.Forms.TextBox
+    Public WithEvents Text74 As System.Windows.Forms.TextBox
+    Public WithEvents List32 As System.Windows.Forms.ListBox
+    Public WithEvents Text75 As System.Windows.Forms.TextBox
+    Public WithEvents List33 As System.Windows.Forms.ListBox
+    Public WithEvents Text76 As System.Windows.Forms.TextBox
+    Public WithEvents List34 As System.Windows.Forms.ListBox
+    Public WithEvents List35 As System.Windows.Forms.ListBox
+    Public WithEvents Text77 As System.Windows.Forms.TextBox
+    Public WithEvents Combo8 As System.Windows.Forms.ComboBox
+    Public WithEvents List36 As System.Windows.Forms.ListBox
+    Public WithEvents List37 As System.Windows.Forms.ListBox
+    Public WithEvents Combo13 As System.Windows.Forms.ComboBox
+    Public WithEvents List38 As System.Windows.Forms.ListBox
+    Public WithEvents List39 As System.Windows.Forms.ListBox
+    Public WithEvents List40 As System.Windows.Forms.ListBox
+    Public WithEvents Text64 As System.Windows.Forms.TextBox
+    Public WithEvents _Label64_3 As System.Windows.Forms.Label
+    Public WithEvents _Label64_2 As System.Windows.Forms.Label
+    Public WithEvents _Label64_1 As System.Windows.Forms.Label
+    Public WithEvents lblSalesPerson As System.Windows.Forms.Label
+    Public WithEvents _Label32_11 As System.Windows.Forms.Label
+    Public WithEvents _Label32_9 As System.Windows.Forms.Label
+    Public WithEvents _Label32_8 As System.Windows.Forms.Label
+    Public WithEvents _Label32_7 As System.Windows.Forms.Label
+    Public WithEvents _Label32_6 As System.Windows.Forms.Label
+    Public WithEvents _Label32_4 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,50 @@
+Partial Class Form11New
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents GraphicalReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents SalesAnalysisMonthlyToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents IncomeExpenceAnalysisToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PriceListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents LedgerToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CashBookToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents LossToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitlossproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ReceiptRegisterToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents VoucherRegisterToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents JournalRegisterToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MultiVoucherRegisterToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents TrailBalanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTodaysBusinessResultAccountBook As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DailySaleSummaryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MonthlySummaryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents BlockedProductListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents AdditionalReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ImportantMeetingDateReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PartyBirthdayIMPDayReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents InvoicePrintReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MultiTypeVoucherRegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MasterLedgerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MasterOutstandingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CheckReconclieToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents SaleReportCompanyHqtrPartySummaryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CompanyHqtrPartyProductDetailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents BillWiseToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ProductWiseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents OrderReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,49 @@
+Partial Class Form11New
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MonthlySummaryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DetailToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MonthlySaleOutstandingReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents SaleRegisterBillWiseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuaccountbookssales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuaccountbookssalesdatewise As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuaccountbookssalesaccount As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuaccountbookssalecreditregister As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuaccountbookssaleparty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AdjustToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnAdjustToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AdjustToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnAdjustToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator31 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator32 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents GSTLedgerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ElectronicCashLedgerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ElectronicCreditLedgerOfRegisteredPersonToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ElectronicLiabilityRegisterOfRegisteredPersonToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GSTReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlMenuArrangement As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblCallHelp As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountbookssales2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountbookssalesdatewise2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountbookssalesaccount2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountbookssalecreditregister2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountbookssaleparty2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents SaleRegisterBillWiseToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllPartyPendingReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FinalStatementToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CompanyWiseBillWiseReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaleWithoutOrderQuotationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReverseChargeReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DailyProductReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MonthlySaleOutstandingReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PurchaseSaleReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExtractRegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

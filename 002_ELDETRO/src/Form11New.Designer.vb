@@ -1,0 +1,51 @@
+Partial Class Form11New
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnusalecomppartyprod As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsale As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurrptall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybycompany As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproductdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopybyproductsingle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurbillcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurprodall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurprodcomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurprodcompsuppprodpur As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpurproduct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurrpt As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptpur As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menurptprice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menurptpricelatest As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptprice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdumplist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdumpdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptdump As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshortall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalesstockstatdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshortbyminmax As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptshort As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptnear1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryparty As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryreconall As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpreconrpl As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexpiryprodcomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurptsalebreakexp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurpt As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisrate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitdatewise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitbillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitcustomerdatewise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitcustomerbillwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitcustomerwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitproductdatewise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitproductwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitcompanywise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitgroupwise As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofitbillwisedetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucollectionwiseprofitreport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisprofit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysispartyprodinv As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuanalysisgroupbysalepur As System.Windows.Forms.ToolStripMenuItem
+End Class

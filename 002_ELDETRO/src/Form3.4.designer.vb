@@ -1,0 +1,52 @@
+Partial Class Form3
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Text21 As System.Windows.Forms.TextBox
+    Public WithEvents Combo18 As System.Windows.Forms.ComboBox
+    Public WithEvents Text42 As System.Windows.Forms.TextBox
+    Public WithEvents Text18 As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Combo14 As System.Windows.Forms.ComboBox
+    Public WithEvents Text41 As System.Windows.Forms.TextBox
+    Public WithEvents Text57 As System.Windows.Forms.TextBox
+    Public WithEvents Text37 As System.Windows.Forms.TextBox
+    Public WithEvents Combo9 As System.Windows.Forms.ComboBox
+    Public WithEvents _LabelShow_31 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_30 As System.Windows.Forms.Label
+    Public WithEvents _Label80_7 As System.Windows.Forms.Label
+    Public WithEvents _Label80_6 As System.Windows.Forms.Label
+    Public WithEvents Label32 As System.Windows.Forms.Label
+    Public WithEvents _Label80_5 As System.Windows.Forms.Label
+    Public WithEvents _Label80_4 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_20 As System.Windows.Forms.Label
+    Public WithEvents _Label1_0 As System.Windows.Forms.Label
+    Public WithEvents ListBox1 As System.Windows.Forms.PictureBox
+    Public WithEvents Command5 As System.Windows.Forms.Button
+    Public WithEvents Text78 As System.Windows.Forms.TextBox
+    Public WithEvents Text707 As System.Windows.Forms.TextBox
+    Public WithEvents Combo17 As System.Windows.Forms.ComboBox
+    Public WithEvents Text5 As System.Windows.Forms.TextBox
+    Public WithEvents Text6 As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Text56 As System.Windows.Forms.TextBox
+    Public WithEvents txtTime As System.Windows.Forms.MaskedTextBox
+    Public WithEvents lblSno As System.Windows.Forms.Label
+    Public WithEvents lblTime As System.Windows.Forms.Label
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Frame9 As System.Windows.Forms.GroupBox
+    Public WithEvents _FLX1_6 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents _FLX1_7 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents _LabelShow_49 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_38 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_39 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_37 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_29 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_27 As System.Windows.Forms.Label
+    Public WithEvents _LabelShow_19 As System.Windows.Forms.Label
+    Public WithEvents lblPackConversion As System.Windows.Forms.Label
+    Public WithEvents Label333 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents _lblCurRate_19 As System.Windows.Forms.Label
+    Public WithEvents lblScheme1 As System.Windows.Forms.Label
+    Public WithEvents lblGeneralDiscount As System.Windows.Forms.Label
+End Class

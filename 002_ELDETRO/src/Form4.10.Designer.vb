@@ -1,0 +1,55 @@
+Partial Class Form4
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Label77 As System.Windows.Forms.Label
+    Public WithEvents Picture1 As System.Windows.Forms.Panel
+    Public WithEvents Image3 As System.Windows.Forms.PictureBox
+    Public WithEvents Frame8 As System.Windows.Forms.Panel
+    Public WithEvents Text50 As System.Windows.Forms.TextBox
+    Public WithEvents Combo10 As System.Windows.Forms.ComboBox
+    Public WithEvents Combo8 As System.Windows.Forms.ComboBox
+    Public WithEvents Combo9 As System.Windows.Forms.ComboBox
+    Public WithEvents Text49 As System.Windows.Forms.TextBox
+    Public WithEvents Text48 As System.Windows.Forms.TextBox
+    Public WithEvents Combo12 As System.Windows.Forms.ComboBox
+    Public WithEvents Combo13 As System.Windows.Forms.ComboBox
+    Public WithEvents _Label56_4 As System.Windows.Forms.Label
+    Public WithEvents _Label56_3 As System.Windows.Forms.Label
+    Public WithEvents _Label56_2 As System.Windows.Forms.Label
+    Public WithEvents _Label56_0 As System.Windows.Forms.Label
+    Public WithEvents _Label56_1 As System.Windows.Forms.Label
+    Public WithEvents Label79 As System.Windows.Forms.Label
+    Public WithEvents Label81 As System.Windows.Forms.Label
+    Public WithEvents Label83 As System.Windows.Forms.Label
+    Public WithEvents dg As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewComboBoxColumn
+    Public WithEvents FrmShowPicture As System.Windows.Forms.GroupBox
+    Public WithEvents Picture2 As System.Windows.Forms.Panel
+    Public WithEvents DGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents DFrame2 As System.Windows.Forms.GroupBox
+    Public WithEvents Image1 As System.Windows.Forms.PictureBox
+    Public WithEvents DGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents DText2 As System.Windows.Forms.TextBox
+    Public WithEvents _Label77_0 As System.Windows.Forms.Label
+    Public WithEvents Label84 As System.Windows.Forms.Label
+    Public WithEvents Line1 As System.Windows.Forms.Label
+    Public WithEvents Shape9 As System.Windows.Forms.Label
+    Public WithEvents Frame9 As System.Windows.Forms.GroupBox
+    Public WithEvents Command19 As System.Windows.Forms.Button
+    Public WithEvents cd1Font As System.Windows.Forms.FontDialog
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents LabelArray1 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents LabelArray2 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents LabelArray3 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents LabelArray4 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents LabelArray5 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents LabelArray6 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Txtstatus As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtchargeValue As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtsubgroup As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents txtcspoint As System.Windows.Forms.TextBox
+    Public WithEvents Label87 As System.Windows.Forms.Label
+    Public WithEvents Combo6 As System.Windows.Forms.ComboBox
+End Class

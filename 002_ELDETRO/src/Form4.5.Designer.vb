@@ -1,0 +1,51 @@
+Partial Class Form4
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Text25 As System.Windows.Forms.TextBox
+    Public WithEvents Text26 As System.Windows.Forms.TextBox
+    Public WithEvents Text28 As System.Windows.Forms.TextBox
+    Public WithEvents MaskEdBox1 As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Text29 As System.Windows.Forms.MaskedTextBox
+    Public WithEvents LblToutTax As System.Windows.Forms.Label
+    Public WithEvents LblSaleTax As System.Windows.Forms.Label
+    Public WithEvents Label71 As System.Windows.Forms.Label
+    Public WithEvents Label67 As System.Windows.Forms.Label
+    Public WithEvents Label50 As System.Windows.Forms.Label
+    Public WithEvents Label45 As System.Windows.Forms.Label
+    Public WithEvents Label20 As System.Windows.Forms.Label
+    Public WithEvents Label26 As System.Windows.Forms.Label
+    Public WithEvents Label27 As System.Windows.Forms.Label
+    Public WithEvents Label28 As System.Windows.Forms.Label
+    Public WithEvents Label29 As System.Windows.Forms.Label
+    Public WithEvents Label30 As System.Windows.Forms.Label
+    Public WithEvents Label31 As System.Windows.Forms.Label
+    Public WithEvents Label32 As System.Windows.Forms.Label
+    Public WithEvents Label33 As System.Windows.Forms.Label
+    Public WithEvents Label34 As System.Windows.Forms.Label
+    Public WithEvents Label35 As System.Windows.Forms.Label
+    Public WithEvents Label36 As System.Windows.Forms.Label
+    Public WithEvents Label51 As System.Windows.Forms.Label
+    Public WithEvents List2 As System.Windows.Forms.ListBox
+    Public WithEvents TxtRemoveFileName As System.Windows.Forms.TextBox
+    Public WithEvents Text53 As System.Windows.Forms.TextBox
+    Public WithEvents Frame5 As System.Windows.Forms.Panel
+    Public WithEvents BtnDelete As System.Windows.Forms.Button
+    Public WithEvents Command1 As System.Windows.Forms.Button
+    Public WithEvents Command2 As System.Windows.Forms.Button
+    Public WithEvents Label72 As System.Windows.Forms.Label
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Text7 As System.Windows.Forms.TextBox
+    Public WithEvents Txtpno1 As System.Windows.Forms.TextBox
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents Text1 As System.Windows.Forms.TextBox
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Text2 As System.Windows.Forms.TextBox
+    Public WithEvents txtGroupName As System.Windows.Forms.TextBox
+    Public WithEvents txtgno As System.Windows.Forms.TextBox
+    Public WithEvents Command7 As System.Windows.Forms.Button
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Command18 As System.Windows.Forms.Button
+    Public WithEvents Text31 As System.Windows.Forms.TextBox
+    Public WithEvents Label37 As System.Windows.Forms.Label
+    Public WithEvents TextBox1 As System.Windows.Forms.TextBox
+End Class

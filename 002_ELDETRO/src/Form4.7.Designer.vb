@@ -1,0 +1,56 @@
+Partial Class Form4
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Combo16 As System.Windows.Forms.TextBox
+    Public WithEvents Combo19 As System.Windows.Forms.TextBox
+    Public WithEvents Command22 As System.Windows.Forms.Button
+    Public WithEvents Command21 As System.Windows.Forms.Button
+    Public WithEvents Command20 As System.Windows.Forms.Button
+    Public WithEvents Command12 As System.Windows.Forms.Button
+    Public WithEvents _Label64_1 As System.Windows.Forms.Label
+    Public WithEvents _Label63_1 As System.Windows.Forms.Label
+    Public WithEvents _Label16_1 As System.Windows.Forms.Label
+    Public WithEvents Label40 As System.Windows.Forms.Label
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents _txtchargeValue_3 As System.Windows.Forms.TextBox
+    Public WithEvents _txtchargeValue_2 As System.Windows.Forms.TextBox
+    Public WithEvents _txtchargeValue_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtchargeValue_0 As System.Windows.Forms.TextBox
+    Public WithEvents _Label77_4 As System.Windows.Forms.Label
+    Public WithEvents _Label77_3 As System.Windows.Forms.Label
+    Public WithEvents _Label77_2 As System.Windows.Forms.Label
+    Public WithEvents _Label77_1 As System.Windows.Forms.Label
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents txtTaxSample As System.Windows.Forms.TextBox
+    Public WithEvents Label44 As System.Windows.Forms.Label
+    Public WithEvents Label14 As System.Windows.Forms.Label
+    Public WithEvents txtProdCategory As System.Windows.Forms.TextBox
+    Public WithEvents Label82 As System.Windows.Forms.Label
+    Public WithEvents txtproducttype As System.Windows.Forms.TextBox
+    Public WithEvents Label80 As System.Windows.Forms.Label
+    Public WithEvents Label15 As System.Windows.Forms.Label
+    Public WithEvents txtITC As System.Windows.Forms.TextBox
+    Public WithEvents _Label78_1 As System.Windows.Forms.Label
+    Public WithEvents _Txtstatus_0 As System.Windows.Forms.TextBox
+    Public WithEvents _Label56_5 As System.Windows.Forms.Label
+    Public WithEvents _txtsubgroup_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtsubgroup_0 As System.Windows.Forms.TextBox
+    Public WithEvents _Label56_7 As System.Windows.Forms.Label
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Text35 As System.Windows.Forms.TextBox
+    Public WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Public WithEvents Command32 As System.Windows.Forms.Button
+    Public WithEvents Label39 As System.Windows.Forms.Label
+    Public WithEvents Text33 As System.Windows.Forms.TextBox
+    Public WithEvents _txtsubgroup_2 As System.Windows.Forms.TextBox
+    Public WithEvents _Label78_2 As System.Windows.Forms.Label
+    Public WithEvents Label73 As System.Windows.Forms.Label
+    Public WithEvents Command9 As System.Windows.Forms.Button
+    Public WithEvents TextPPlan As System.Windows.Forms.TextBox
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents Label43_ As System.Windows.Forms.Label
+    Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+    Public WithEvents TxtOldBatch As System.Windows.Forms.TextBox
+    Public WithEvents txtBatch As System.Windows.Forms.TextBox
+    Public WithEvents Combo18 As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmPurchaseInvoiceImport
+    Inherits Form
+
+End Class

@@ -1,0 +1,5 @@
+Partial Class FrmTodaysBusinessAnnouncement
+    Inherits Form
+
+    Private DontShowAgainCheckBox As CheckBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class JK_FormEmailSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button3 As Button
+    Public WithEvents Label8 As Label
+    Friend WithEvents mnuActivation As ToolStripMenuItem
+    Public WithEvents Label11 As Label
+    Friend WithEvents pnlContainer As GroupBox
+    Friend WithEvents DataGridView4 As DataGridView
+    Friend WithEvents MenuStrip2 As MenuStrip
+    Friend WithEvents e1 As ToolStripMenuItem
+    Friend WithEvents e2 As ToolStripMenuItem
+    Friend WithEvents e3 As ToolStripMenuItem
+    Friend WithEvents mnuRefreshMenuItem As ToolStripMenuItem
+    Friend WithEvents mnusendMenuItem As ToolStripMenuItem
+    Friend WithEvents mnudeleteMenuItem As ToolStripMenuItem
+    Public WithEvents Label17 As Label
+    Friend WithEvents pnlHistory As GroupBox
+    Friend WithEvents DataGridView2 As DataGridView
+    Friend WithEvents pnlSMSHistoryDetails As Panel
+    Friend WithEvents btnShow As Button
+    Friend WithEvents dtToDate As DateTimePicker
+    Friend WithEvents Label19 As Label
+    Friend WithEvents dtFromDate As DateTimePicker
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents cbOrderBy As ComboBox
+    Friend WithEvents flp2 As FlowLayoutPanel
+    Friend WithEvents DgSelTemplate As DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn17 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn18 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn1 As DataGridViewCheckBoxColumn
+    Friend WithEvents Column19 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn9 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn10 As DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn2 As DataGridViewTextBoxColumn
+    Friend WithEvents chkdgv4 As CheckBox
+    Public WithEvents SSTab1 As TabControl
+    Public WithEvents _SSTab1_TabPage3 As TabPage
+    Public WithEvents Picture5 As Panel
+    Public WithEvents Check4 As CheckBox
+    Public WithEvents Frame8 As GroupBox
+    Public WithEvents defaultfooterRichTextBox As RichTextBox
+    Public WithEvents defaultmailRichTextBox As RichTextBox
+    Public WithEvents defaultsubjectRichTextBox As RichTextBox
+    Public WithEvents Label60 As Label
+    Public WithEvents Label61 As Label
+    Public WithEvents Label62 As Label
+    Public WithEvents Frame10 As GroupBox
+    Public WithEvents Check2 As CheckBox
+    Public WithEvents Text2 As TextBox
+    Public WithEvents Text27 As TextBox
+End Class

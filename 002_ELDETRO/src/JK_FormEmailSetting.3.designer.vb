@@ -1,0 +1,51 @@
+Partial Class JK_FormEmailSetting
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Text28 As System.Windows.Forms.TextBox
+    Public WithEvents Text26 As System.Windows.Forms.TextBox
+    Public WithEvents Text25 As System.Windows.Forms.TextBox
+    Public WithEvents Frame11 As System.Windows.Forms.GroupBox
+    Public WithEvents Option6 As System.Windows.Forms.RadioButton
+    Public WithEvents Option5 As System.Windows.Forms.RadioButton
+    Public WithEvents Label63 As System.Windows.Forms.Label
+    Public WithEvents Label64 As System.Windows.Forms.Label
+    Public WithEvents Label65 As System.Windows.Forms.Label
+    Public WithEvents Label66 As System.Windows.Forms.Label
+    Public WithEvents Label67 As System.Windows.Forms.Label
+    Public WithEvents AxLabel1 As AxMicrosoft.Vbe.Interop.Forms.AxLabel
+    Public WithEvents _SSTab1_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Public WithEvents recordNameCombo As System.Windows.Forms.ComboBox
+    Public WithEvents footerRichTextBox As System.Windows.Forms.TextBox
+    Public WithEvents matterRichTextBox As System.Windows.Forms.TextBox
+    Public WithEvents subjectRichTextBox As System.Windows.Forms.TextBox
+    Public WithEvents footerCheck As System.Windows.Forms.CheckBox
+    Public WithEvents activeCheck As System.Windows.Forms.CheckBox
+    Public WithEvents footerRichTextBox1 As System.Windows.Forms.RichTextBox
+    Public WithEvents matterRichTextBox1 As System.Windows.Forms.RichTextBox
+    Public WithEvents subjectRichTextBox1 As System.Windows.Forms.RichTextBox
+    Public WithEvents mailoptionComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents invoicetypeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents Label68 As System.Windows.Forms.Label
+    Public WithEvents Label71 As System.Windows.Forms.Label
+    Public WithEvents Label72 As System.Windows.Forms.Label
+    Public WithEvents Label73 As System.Windows.Forms.Label
+    Public WithEvents Label74 As System.Windows.Forms.Label
+    Public WithEvents Label75 As System.Windows.Forms.Label
+    Public WithEvents Command7 As System.Windows.Forms.Button
+    Public WithEvents Text1 As System.Windows.Forms.TextBox
+    Public WithEvents Check1 As System.Windows.Forms.CheckBox
+    Public WithEvents Command8 As System.Windows.Forms.Button
+    Public WithEvents Text12 As System.Windows.Forms.TextBox
+    Public WithEvents Text4 As System.Windows.Forms.TextBox
+    Public WithEvents Text3 As System.Windows.Forms.TextBox
+    Public WithEvents Text19 As System.Windows.Forms.TextBox
+    Public WithEvents Text5 As System.Windows.Forms.TextBox
+    Public WithEvents Text10 As System.Windows.Forms.TextBox
+    Public WithEvents Text9 As System.Windows.Forms.TextBox
+    Public WithEvents Text6 As System.Windows.Forms.TextBox
+    Public WithEvents Text20 As System.Windows.Forms.TextBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Label15 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,62 @@
+Partial Class JK_FormSmsSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents mnuActivation As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents pnlContainer As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGridView4 As System.Windows.Forms.DataGridView
+    Friend WithEvents MenuStrip2 As System.Windows.Forms.MenuStrip
+    Friend WithEvents e1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents e2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents e3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRefreshMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnusendMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnudeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents pnlHistory As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents pnlSMSHistoryDetails As System.Windows.Forms.Panel
+    Friend WithEvents btnShow As System.Windows.Forms.Button
+    Friend WithEvents dtToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents dtFromDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents cbOrderBy As System.Windows.Forms.ComboBox
+    Friend WithEvents DataGridViewCheckBoxColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Column20 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn11 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn12 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn13 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn14 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column21 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column23 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents flp2 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents DgSelTemplate As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn17 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn18 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewCheckBoxColumn1 As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Column19 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn10 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Sender As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Entity As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Template As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents chkdgv4 As System.Windows.Forms.CheckBox
+    Friend WithEvents fl3 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents DataGridView6 As System.Windows.Forms.DataGridView
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents ChecPhone2 As System.Windows.Forms.CheckBox
+    Friend WithEvents ChecPhone1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents ChecPhone3 As System.Windows.Forms.CheckBox
+    Friend WithEvents Column27 As System.Windows.Forms.DataGridViewTextBoxColumn
+
+    Friend WithEvents Column22 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,54 @@
+Partial Class MDIFormNew
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuacct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackupfull As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackupdate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicedatamaint1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollpout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollsout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollshortlist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurefresh As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscroll As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlFullScreen As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlmessrema As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlcalc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlclaim As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrptanacommittment As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlfyear As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlcommissionent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlOther As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlusernew As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlchacomp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutl As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrptana As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrptanareportff As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGSTService As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnureport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuemployeemanagement As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuempservice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceopentable As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicespara As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicesdpara As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceImport As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceimportcust As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceImportMaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceImportPlan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceimportdata As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceFromAny As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuImports As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceclear As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceselectedclear As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceclose As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicestockverification As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicestockverificationsingle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuStockGodownVerification As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuStockVerification As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicechangetaxplan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicechangemasterrate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceresequence As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuserviceselectedsql As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicechangeprodcode As System.Windows.Forms.ToolStripMenuItem
+End Class

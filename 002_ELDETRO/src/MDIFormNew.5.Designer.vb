@@ -1,0 +1,49 @@
+Partial Class MDIFormNew
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ConvertFromChallanToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ConvertFromQuotationToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuprdent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucreaprodveri As ToolStripMenuItem
+    Public WithEvents productsetting As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlBatchSelectionBrowser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupmsstockentry As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents BrandToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Level1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Level2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Level3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Level4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GodownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GodownToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents GodownStructureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucretax As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupmstaxstructure As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusalebillwisecoll As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlmreceiptissue As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrestorefull As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrestoredate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuAutoBackupService As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuimpdate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollexp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents IEInvoice As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutluser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlchange As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlchangeuser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurestart As ToolStripMenuItem
+    Public WithEvents mnucredis As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ComboDiscountToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucrescheme As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PartyProductRatePlanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutldbcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents InvoiceReArrange As ToolStripMenuItem
+    Public WithEvents mnuservicedatamaint As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicerecyclebin As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMoresettings As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuQuickAccessSetting As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnubarmoresetting As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents MnuMailSetting As System.Windows.Forms.ToolStripMenuItem
+End Class

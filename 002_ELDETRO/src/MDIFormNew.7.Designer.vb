@@ -1,0 +1,57 @@
+Partial Class MDIFormNew
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuaccountaccgroup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlmasterledger As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pmslrentry As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents BankingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbankrecon As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbankint As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlBankChequeReceive As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlChequeIssue As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusaleent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccmoneyent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents TaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents SaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PurchaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator32 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents VoucherClearDateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents BarcodePrintingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupurprintlabel As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuprdprintlabel As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CompositionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TerritoryHierarchyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlBankcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucredissupplier As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuprodconv As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator35 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator36 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator37 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents TaxVerificationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents DiscountVerificationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyMasterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyProductFromMasterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyOnlyProductWiseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyRecordsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CopyDataFromAllBranchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator39 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator38 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator40 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator41 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator42 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator43 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator45 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator49 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator46 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator50 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator52 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator53 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,51 @@
+Partial Class MDIFormOld
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnucretax As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucredis As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucredissupplier As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucrescheme As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucregodown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucrebillseries As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupartyent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountaccgroup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccountacc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucreaprodveri As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuconmaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuprodgtype As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuconversion As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupmsstockentry As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnupmstaxstructure As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccmaster As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnucrea As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuvocmainent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccjouent As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuaccmultivoucher As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuacct As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackupfull As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackupdate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlbackup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrestorefull As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrestoredate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrestore As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlrepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutldbcopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicedatamaint As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnusystemdetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlchangeuser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlchange As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuservicerecyclebin As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollpout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollexp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollsout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscrollshortlist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuimpdate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnurefresh As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlscroll As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlFullScreen As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlSSaver As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents settingdevider1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuutlPartySelectionBrowser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuutlBatchSelectionBrowser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents productsetting As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class PmsFrmDistributionPara
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class PmsFrmDistributionPara
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ChkboxProductMultiLine As System.Windows.Forms.CheckBox
+    Public WithEvents ChkboxNetTotal As System.Windows.Forms.CheckBox
+    Public WithEvents ChkboxNetRateWithoutRupeesDiscount As System.Windows.Forms.CheckBox
+    Public WithEvents ChkboxDiscountAddLessPrint As System.Windows.Forms.CheckBox
+    Public WithEvents ChkboxMultiMRP As System.Windows.Forms.CheckBox
+    Public WithEvents ChkboxAmountOnTax As System.Windows.Forms.CheckBox
+    Public WithEvents Label14 As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents Frame6 As System.Windows.Forms.Panel
+    Public WithEvents Label21 As System.Windows.Forms.Label
+    Public WithEvents Image1 As System.Windows.Forms.PictureBox
+    Public WithEvents OLE1 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents Frame4 As System.Windows.Forms.Panel
+    Public WithEvents default_checkbox As System.Windows.Forms.CheckBox
+    Public WithEvents billseriese_combo As System.Windows.Forms.ComboBox
+    Public WithEvents _Label1_102 As System.Windows.Forms.Label
+    Public WithEvents BtnP1 As System.Windows.Forms.Button
+    Public WithEvents BtnN2 As System.Windows.Forms.Button
+    Public WithEvents BtnP2 As System.Windows.Forms.Button
+    Public WithEvents BtnN3 As System.Windows.Forms.Button
+    Public WithEvents BtnP3 As System.Windows.Forms.Button
+    Public WithEvents BtnN4 As System.Windows.Forms.Button
+    Public WithEvents BtnP4 As System.Windows.Forms.Button
+    Public WithEvents BtnN5 As System.Windows.Forms.Button
+    Public WithEvents BtnP5 As System.Windows.Forms.Button
+    Public WithEvents BtnN6 As System.Windows.Forms.Button
+    Public WithEvents BtnP6 As System.Windows.Forms.Button
+    Public WithEvents BtnN7 As System.Windows.Forms.Button
+    Public WithEvents BtnNext1 As System.Windows.Forms.Button
+    Public WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Public WithEvents Panel4 As Panel
+    Public WithEvents PicCopyPrintRecord As PictureBox
+    Public WithEvents Label29 As Label
+    Public WithEvents BtnCloseNewRecord As Button
+    Public WithEvents Label28 As Label
+    Public WithEvents BtnSave As Button
+    Public WithEvents TxtNewRecordName As TextBox
+    Public WithEvents PicWinRecName As PictureBox
+    Public WithEvents Label26 As Label
+    Public WithEvents Label25 As Label
+    Public WithEvents Label24 As Label
+    Public WithEvents CmbInvoceType As TextBox
+    Public WithEvents GroupBox2 As Panel
+End Class

@@ -1,0 +1,50 @@
+Partial Class PmsFrmDistributionPara
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents TxtProdGroupCol As System.Windows.Forms.TextBox
+    Public WithEvents Label134 As System.Windows.Forms.Label
+    Public WithEvents ChkProdGroup As System.Windows.Forms.CheckBox
+    Public WithEvents Label135 As System.Windows.Forms.Label
+    Public WithEvents Label136 As System.Windows.Forms.Label
+    Public WithEvents ChkRack As System.Windows.Forms.CheckBox
+    Public WithEvents TxtRackCol As System.Windows.Forms.TextBox
+    Public WithEvents TxtRackPrintName As System.Windows.Forms.TextBox
+    Public WithEvents Frame16 As System.Windows.Forms.Panel
+    Public WithEvents Label138 As System.Windows.Forms.Label
+    Public WithEvents Shape1 As System.Windows.Forms.Label
+    Public WithEvents Label137 As System.Windows.Forms.Label
+    Public WithEvents Panel20 As System.Windows.Forms.Panel
+    Public WithEvents Panel21 As System.Windows.Forms.Panel
+    Public WithEvents ChkWinRptCustomFooter As System.Windows.Forms.CheckBox
+    Public WithEvents Panel24 As System.Windows.Forms.Panel
+    Public WithEvents BtnWinRptClose As System.Windows.Forms.Button
+    Public WithEvents BtnWinRptDelete As System.Windows.Forms.Button
+    Public WithEvents BtnWinRptAccept As System.Windows.Forms.Button
+    Public WithEvents Label140 As System.Windows.Forms.Label
+    Public WithEvents Label141 As System.Windows.Forms.Label
+    Public WithEvents Label144 As System.Windows.Forms.Label
+    Public WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Public WithEvents TxtWinRptRecordName As System.Windows.Forms.TextBox
+    Public WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Public WithEvents Label145 As System.Windows.Forms.Label
+    Public WithEvents Label146 As System.Windows.Forms.Label
+    Public WithEvents TxtWinRptFileName As System.Windows.Forms.TextBox
+    Public WithEvents Label148 As System.Windows.Forms.Label
+    Public WithEvents Label149 As System.Windows.Forms.Label
+    Public WithEvents TxtWinRptInvoiceType As System.Windows.Forms.TextBox
+    Public WithEvents Panel28 As System.Windows.Forms.Panel
+    Public WithEvents TxtWinRptWidth As System.Windows.Forms.TextBox
+    Public WithEvents TxtWinRptHeight As System.Windows.Forms.TextBox
+    Public WithEvents Label152 As System.Windows.Forms.Label
+    Public WithEvents Label153 As System.Windows.Forms.Label
+    Public WithEvents Panel29 As System.Windows.Forms.Panel
+    Public WithEvents Label154 As System.Windows.Forms.Label
+    Public WithEvents TxtWinRptRight As System.Windows.Forms.TextBox
+    Public WithEvents TxtWinRptLeft As System.Windows.Forms.TextBox
+    Public WithEvents TxtWinRptBottom As System.Windows.Forms.TextBox
+    Public WithEvents TxtWinRptTop As System.Windows.Forms.TextBox
+    Public WithEvents Label155 As System.Windows.Forms.Label
+    Public WithEvents Label156 As System.Windows.Forms.Label
+    Public WithEvents Label157 As System.Windows.Forms.Label
+    Public WithEvents Label158 As System.Windows.Forms.Label
+End Class

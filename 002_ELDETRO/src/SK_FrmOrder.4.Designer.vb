@@ -1,0 +1,49 @@
+Partial Class SK_FrmOrder
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Public WithEvents txtFooter As System.Windows.Forms.TextBox
+    Public WithEvents Label47 As System.Windows.Forms.Label
+    Public WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents txtHeader As System.Windows.Forms.TextBox
+    Public WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents c1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents c2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents c3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents c4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents c5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents c6 As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents c7 As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Public WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents DataGridView3 As System.Windows.Forms.DataGridView
+    Public WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Public WithEvents Label49 As System.Windows.Forms.Label
+    Public WithEvents Button1 As System.Windows.Forms.Button
+    Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Public WithEvents Label43 As System.Windows.Forms.Label
+    Public WithEvents Label42 As System.Windows.Forms.Label
+    Public WithEvents Command5 As System.Windows.Forms.Button
+    Public WithEvents chkBySale As System.Windows.Forms.CheckBox
+    Public WithEvents Text15 As System.Windows.Forms.TextBox
+    Public WithEvents Check8 As System.Windows.Forms.CheckBox
+    Public WithEvents Text14 As System.Windows.Forms.TextBox
+    Public WithEvents Check6 As System.Windows.Forms.CheckBox
+    Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Public WithEvents lblOrderLevel As System.Windows.Forms.Label
+    Public WithEvents TextOrderLevel As System.Windows.Forms.TextBox
+    Public WithEvents TextOrderLevelNo As System.Windows.Forms.TextBox
+    Public WithEvents ListOrderLevel As System.Windows.Forms.ListBox
+    Public WithEvents Command9 As System.Windows.Forms.Button
+    Public WithEvents Text11 As System.Windows.Forms.TextBox
+    Public WithEvents List1 As System.Windows.Forms.ListBox
+    Public WithEvents Text10 As System.Windows.Forms.TextBox
+    Public WithEvents Check5 As System.Windows.Forms.CheckBox
+    Public WithEvents Check4 As System.Windows.Forms.CheckBox
+    Public WithEvents Check3 As System.Windows.Forms.CheckBox
+    Public WithEvents Picture1 As System.Windows.Forms.Panel
+    Public WithEvents Text4 As System.Windows.Forms.TextBox
+    Public WithEvents Text3 As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class Sk_FrmPara
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents chkbookmultidiscount As System.Windows.Forms.CheckBox
+    Public WithEvents chkdiststoponscheme As System.Windows.Forms.CheckBox
+    Public WithEvents chkpartytaxretailconv As System.Windows.Forms.CheckBox
+    Public WithEvents chkproductprintname As System.Windows.Forms.CheckBox
+    Public WithEvents chkstoponsaleaddress As System.Windows.Forms.CheckBox
+    Public WithEvents chkvvisalefalsescheme As System.Windows.Forms.CheckBox
+    Public WithEvents txtnonpharma As System.Windows.Forms.TextBox
+    Public WithEvents txtbillseriessize As System.Windows.Forms.TextBox
+    Public WithEvents txtcentraltaxname As System.Windows.Forms.TextBox
+    Public WithEvents txtlocaltaxname As System.Windows.Forms.TextBox
+    Public WithEvents txtvat As System.Windows.Forms.TextBox
+    Public WithEvents _Label87_5 As System.Windows.Forms.Label
+    Public WithEvents _Label88_4 As System.Windows.Forms.Label
+    Public WithEvents _Label88_3 As System.Windows.Forms.Label
+    Public WithEvents _Label88_2 As System.Windows.Forms.Label
+    Public WithEvents _Label88_1 As System.Windows.Forms.Label
+    Public WithEvents _Label90_3 As System.Windows.Forms.Label
+    Public WithEvents _Label90_2 As System.Windows.Forms.Label
+    Public WithEvents _Label90_0 As System.Windows.Forms.Label
+    Public WithEvents _Label86_0 As System.Windows.Forms.Label
+    Public WithEvents _Label90_1 As System.Windows.Forms.Label
+    Public WithEvents _Label87_0 As System.Windows.Forms.Label
+    Public WithEvents _Label88_0 As System.Windows.Forms.Label
+    Public WithEvents Frame11 As System.Windows.Forms.GroupBox
+    Public WithEvents Picture9 As System.Windows.Forms.Panel
+    Public WithEvents _SSTab1_TabPage10 As System.Windows.Forms.TabPage
+    Public WithEvents ComboMover As System.Windows.Forms.ComboBox
+    Public WithEvents txtMover As System.Windows.Forms.TextBox
+    Public WithEvents Rk_FlexGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents Frame15 As System.Windows.Forms.GroupBox
+    Public WithEvents _SSTab1_TabPage11 As System.Windows.Forms.TabPage
+    Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Public WithEvents _Label87_3 As System.Windows.Forms.Label
+    Public WithEvents _Label87_2 As System.Windows.Forms.Label
+    Public WithEvents ChkPartyPrintName As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents Label1 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label2 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label20 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label22 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label28 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label29 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label30 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label38 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label39 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+End Class

@@ -1,0 +1,40 @@
+Partial Class Sk_FrmParaNew
+    Inherits System.Windows.Forms.Form
+    Public WithEvents ChkToutMrpStop As System.Windows.Forms.CheckBox
+    Public WithEvents cmbToutMrpLock As System.Windows.Forms.ComboBox
+    Public WithEvents Label71 As System.Windows.Forms.Label
+    Public WithEvents ChkTStopOnRate As System.Windows.Forms.CheckBox
+    Public WithEvents ChkExpToPrint As System.Windows.Forms.CheckBox
+    Public WithEvents ChkStopOnRsDisInTout As System.Windows.Forms.CheckBox
+    Public WithEvents Label72 As System.Windows.Forms.Label
+    Public WithEvents ChkPurShowPartyMessage As System.Windows.Forms.CheckBox
+    Public WithEvents CmbLockInvnoPur As System.Windows.Forms.ComboBox
+    Public WithEvents Label73 As System.Windows.Forms.Label
+    Public WithEvents TxtShowAdj As System.Windows.Forms.TextBox
+    Public WithEvents ChkShowAdj As System.Windows.Forms.CheckBox
+    Public WithEvents Label74 As System.Windows.Forms.Label
+    Public WithEvents CmbStopOnPurExcise As System.Windows.Forms.ComboBox
+    Public WithEvents CmbPurRateStyle As System.Windows.Forms.ComboBox
+    Public WithEvents ChkPurRateDiff As System.Windows.Forms.CheckBox
+    Public WithEvents TxtPurDisFormat As System.Windows.Forms.TextBox
+    Public WithEvents ChkPurDisFormat As System.Windows.Forms.CheckBox
+    Public WithEvents Label75 As System.Windows.Forms.Label
+    Public WithEvents ChkDisStock As System.Windows.Forms.CheckBox
+    Public WithEvents Label76 As System.Windows.Forms.Label
+    Public WithEvents Label77 As System.Windows.Forms.Label
+    Public WithEvents txtInDirectLabourCharge As System.Windows.Forms.TextBox
+    Public WithEvents txtDirectLabourCharge As System.Windows.Forms.TextBox
+    Public WithEvents Label78 As System.Windows.Forms.Label
+    Public WithEvents CmbDefaultCashCreditTin As System.Windows.Forms.ComboBox
+    Public WithEvents Label80 As System.Windows.Forms.Label
+    Public WithEvents ChkTinShowPartyMessage As System.Windows.Forms.CheckBox
+    Public WithEvents Label79 As System.Windows.Forms.Label
+    Public WithEvents TxtTinDisFormat As System.Windows.Forms.TextBox
+    Public WithEvents ChkTinDisFormat As System.Windows.Forms.CheckBox
+    Public WithEvents Label81 As System.Windows.Forms.Label
+    Public WithEvents ChkExportToExcelWithCompanyInfo As System.Windows.Forms.CheckBox
+    Public WithEvents Label83 As System.Windows.Forms.Label
+    Public WithEvents Label84 As System.Windows.Forms.Label
+    Public WithEvents CmbVatReportState As System.Windows.Forms.ComboBox
+    Public WithEvents Label89 As System.Windows.Forms.Label
+End Class

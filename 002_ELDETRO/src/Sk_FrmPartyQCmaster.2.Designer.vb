@@ -1,0 +1,60 @@
+Partial Class Sk_FrmPartyQCmaster
+	Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents Command14 As System.Windows.Forms.Button
+	Public WithEvents Text22 As System.Windows.Forms.TextBox
+	Public WithEvents Command13 As System.Windows.Forms.Button
+	Public WithEvents Command12 As System.Windows.Forms.Button
+	Public WithEvents Command4 As System.Windows.Forms.Button
+	Public WithEvents Command16 As System.Windows.Forms.Button
+	Public WithEvents Command15 As System.Windows.Forms.Button
+	Public WithEvents Command11 As System.Windows.Forms.Button
+	Public WithEvents Command10 As System.Windows.Forms.Button
+	Public WithEvents Command9 As System.Windows.Forms.Button
+	Public WithEvents Command8 As System.Windows.Forms.Button
+	Public WithEvents Command7 As System.Windows.Forms.Button
+	Public WithEvents Command6 As System.Windows.Forms.Button
+	Public WithEvents Picture1 As System.Windows.Forms.Panel
+	Public WithEvents Text4 As System.Windows.Forms.TextBox
+	Public WithEvents Text3 As System.Windows.Forms.TextBox
+	Public WithEvents Text2 As System.Windows.Forms.TextBox
+	Public WithEvents Text1 As System.Windows.Forms.TextBox
+	Public WithEvents Label24 As System.Windows.Forms.Label
+	Public WithEvents Label4 As System.Windows.Forms.Label
+	Public WithEvents Label3 As System.Windows.Forms.Label
+	Public WithEvents Label2 As System.Windows.Forms.Label
+	Public WithEvents Label1 As System.Windows.Forms.Label
+	Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+	Public WithEvents VScroll1 As System.Windows.Forms.VScrollBar
+	Public WithEvents HScroll1 As System.Windows.Forms.HScrollBar
+	Public WithEvents List18 As System.Windows.Forms.ListBox
+	Public WithEvents List15 As System.Windows.Forms.ListBox
+	Public WithEvents List14 As System.Windows.Forms.ListBox
+	Public WithEvents List13 As System.Windows.Forms.ListBox
+	Public WithEvents List12 As System.Windows.Forms.ListBox
+	Public WithEvents Frame9 As System.Windows.Forms.GroupBox
+	Public WithEvents _Text24_0 As System.Windows.Forms.TextBox
+	Public WithEvents Text23 As System.Windows.Forms.TextBox
+	Public WithEvents Picture5 As System.Windows.Forms.PictureBox
+	Public WithEvents Picture7 As System.Windows.Forms.Panel
+	Public WithEvents Picture6 As System.Windows.Forms.Panel
+	Public WithEvents Text7 As System.Windows.Forms.TextBox
+	Public WithEvents Check1 As System.Windows.Forms.CheckBox
+	Public WithEvents _Command5_0 As System.Windows.Forms.Button
+	Public WithEvents _Combo1_0 As System.Windows.Forms.ComboBox
+	Public WithEvents _Text5_0 As System.Windows.Forms.TextBox
+	Public WithEvents _MaskEdBox1_0 As System.Windows.Forms.MaskedTextBox
+	Public WithEvents _MSHFlexGrid1_0 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+	Public WithEvents _Label5_0 As System.Windows.Forms.Label
+	Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+	Public WithEvents Text13 As System.Windows.Forms.TextBox
+	Public WithEvents Label11 As System.Windows.Forms.Label
+	Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+	Public WithEvents Command3 As System.Windows.Forms.Button
+	Public WithEvents Command1 As System.Windows.Forms.Button
+	Public WithEvents Command2 As System.Windows.Forms.Button
+	Public WithEvents Text6 As System.Windows.Forms.TextBox
+	Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+	Public WithEvents Combo1 As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+#End Region
+End Class

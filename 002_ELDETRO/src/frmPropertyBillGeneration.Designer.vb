@@ -1,0 +1,56 @@
+Partial Class frmPropertyBillGeneration
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents txtSno As System.Windows.Forms.TextBox
+    Public WithEvents txtBlock As System.Windows.Forms.TextBox
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents lblInvdate As System.Windows.Forms.Label
+    Friend WithEvents txtDate As System.Windows.Forms.MaskedTextBox
+    Public WithEvents lblSno As System.Windows.Forms.Label
+    Public WithEvents DGrid1 As System.Windows.Forms.DataGridView
+    Public WithEvents btnGeneratebill As System.Windows.Forms.Button
+    Public WithEvents btnClose As System.Windows.Forms.Button
+    Public WithEvents btnshowrecord As System.Windows.Forms.Button
+    Public WithEvents lblBlock As System.Windows.Forms.Label
+    Public WithEvents btnsavebill As System.Windows.Forms.Button
+    Public WithEvents lblblocktype As System.Windows.Forms.Label
+    Public WithEvents Frame1 As System.Windows.Forms.Panel
+    Public WithEvents btnOk As System.Windows.Forms.Button
+    Public WithEvents DGrid2 As System.Windows.Forms.DataGridView
+    Public WithEvents txtbillingon As System.Windows.Forms.TextBox
+    Public WithEvents txtQty As System.Windows.Forms.TextBox
+    Public WithEvents txtitem As System.Windows.Forms.TextBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents txtflattype As System.Windows.Forms.TextBox
+    Public WithEvents txtSno1 As System.Windows.Forms.TextBox
+    Public WithEvents txtFlatno As System.Windows.Forms.TextBox
+    Public WithEvents txtBlockno As System.Windows.Forms.TextBox
+    Public WithEvents txtInvdate As System.Windows.Forms.MaskedTextBox
+    Public WithEvents txtpno1 As System.Windows.Forms.TextBox
+    Public WithEvents txtgridindex As System.Windows.Forms.TextBox
+    Public WithEvents txtQtyValue As System.Windows.Forms.TextBox
+    Public WithEvents txtRate As System.Windows.Forms.TextBox
+    Public WithEvents Label4 As Label
+    Friend WithEvents CheckBox1 As CheckBox
+    Public WithEvents ToolTip1 As ToolTip
+    Public WithEvents txtTax As TextBox
+    Public WithEvents lblTax As Label
+    Public WithEvents txtTaxno As TextBox
+    Friend WithEvents pnlPropertyName As Panel
+    Friend WithEvents TxtPropertyName As TextBox
+    Friend WithEvents Panel1 As Panel
+    Public WithEvents TextBox1 As TextBox
+    Friend WithEvents pnlBlock As Panel
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents pnlSno As Panel
+    Friend WithEvents TxtNo As TextBox
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents Column9 As DataGridViewTextBoxColumn
+    Friend WithEvents Column10 As DataGridViewTextBoxColumn
+    Friend WithEvents Column11 As DataGridViewTextBoxColumn
+    Friend WithEvents QtyValue As DataGridViewTextBoxColumn
+End Class

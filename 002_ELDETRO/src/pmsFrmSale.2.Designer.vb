@@ -1,0 +1,50 @@
+Partial Class pmsFrmSale
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents txtBillingOn As TextBox
+    Public WithEvents lblWindowID As Label
+    Public WithEvents dg As System.Windows.Forms.DataGridView
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents TxtChallanno As System.Windows.Forms.TextBox
+    Public WithEvents MskChallandate As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents TxtThrough As System.Windows.Forms.TextBox
+    Public WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents pnNewParty As PictureBox
+    Friend WithEvents pbNewProduct As PictureBox
+    Public WithEvents LblIItems As Label
+    Public WithEvents Label16 As Label
+    Public WithEvents cmsSettings As ContextMenuStrip
+    Public WithEvents tsm_Main_ProductRelatedSetting As ToolStripMenuItem
+    Public WithEvents tsmi_P_MRP As ToolStripMenuItem
+    Public WithEvents tsmi_P_FREE As ToolStripMenuItem
+    Public WithEvents tsmi_P_DISPER As ToolStripMenuItem
+    Public WithEvents tsmi_P_DISRS As ToolStripMenuItem
+    Public WithEvents tsmi_P_TAXPLAN As ToolStripMenuItem
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents pnlTotal As Panel
+    Public WithEvents Label39 As Label
+    Public WithEvents TxtTot As TextBox
+    Friend WithEvents pnlTax As Panel
+    Public WithEvents Label9 As Label
+    Public WithEvents TxtProdTax As TextBox
+    Friend WithEvents pnlProdDisc As Panel
+    Public WithEvents Label10 As Label
+    Public WithEvents TxtProdDis As TextBox
+    Friend WithEvents pnlCashDis As Panel
+    Public WithEvents Label33 As Label
+    Public WithEvents TxtCashDis As TextBox
+    Public WithEvents Label35 As Label
+    Public WithEvents TxtCashDisper As TextBox
+    Public WithEvents Label37 As Label
+    Public WithEvents TxtCashDison As TextBox
+    Friend WithEvents pnlOtherAdj As Panel
+    Public WithEvents Label30 As Label
+    Public WithEvents TxtOtherAdj As TextBox
+    Friend WithEvents pnlROff As Panel
+    Public WithEvents Label24 As Label
+    Public WithEvents TxtRoundedoff As TextBox
+    Friend WithEvents OtherSettingsToolStripMenuItem As ToolStripMenuItem
+End Class
