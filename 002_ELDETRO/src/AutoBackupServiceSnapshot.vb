@@ -251,9 +251,9 @@ Friend NotInheritable Class AutoBackupServiceSnapshot
         snapshot.ReadServiceExecutableVersion(Path.Combine(applicationPath, "AutoBackupServiceNet4.exe"))
         snapshot.ReadConfiguration(Path.Combine(applicationPath, "AutoBackupServiceLocation.txt"))
         snapshot.ReadStructuredStatus(Path.Combine(applicationPath,
-            "operation", "AutoBackupServiceLog", "AutoBackupServiceStatus.txt"))
+            "Operation", "AutoBackupServiceLog", "AutoBackupServiceStatus.txt"))
         snapshot.ReadServiceLog(Path.Combine(applicationPath,
-            "operation", "AutoBackupServiceLog", "AutoBackupServiceLogFile.txt"))
+            "Operation", "AutoBackupServiceLog", "AutoBackupServiceLogFile.txt"))
         Return snapshot
     End Function
 

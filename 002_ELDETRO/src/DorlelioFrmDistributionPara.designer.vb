@@ -1,4 +1,4 @@
-Partial Class DorlelioFrmDistributionPara
+Partial Class PmsFrmDistributionPara
     Inherits System.Windows.Forms.Form
 
     'NOTE: The following procedure is required by the Windows Form Designer

@@ -1,10 +1,10 @@
-Partial Friend Class DorlelioFrmMailSms
+Partial Friend Class PmsFrmMailSms
     Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(DorlelioFrmMailSms))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PmsFrmMailSms))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Image3 = New System.Windows.Forms.PictureBox()
         Me.Image2 = New System.Windows.Forms.PictureBox()
@@ -2956,4 +2956,6 @@ Partial Friend Class DorlelioFrmMailSms
 
     End Sub
 #End Region
+    Friend WithEvents dgSMSTag As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Friend WithEvents dgSmsMgtPhNoSetting As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 End Class

@@ -5,30 +5,9 @@ Imports Microsoft.VisualBasic.PowerPacks
 Imports VB = Microsoft.VisualBasic
 Imports ADODB
 Imports DateFormatDll.Module1
-Partial Friend Class DorlelioFrmMailSms
+Partial Friend Class PmsFrmMailSms
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' The last dgSMSMsgSetting cell the txtMover editor left the cursor on.
-    ''' </summary>
-    Dim curRow, curCol As Integer
-    Public WithEvents TxtInvoiceType As System.Windows.Forms.TextBox
-    Public WithEvents TxtMessageType As System.Windows.Forms.TextBox
-    Public WithEvents txtPAcGroup As System.Windows.Forms.TextBox
-    Public WithEvents txtPMessage As System.Windows.Forms.TextBox
-    Public WithEvents txtPAcGroupNo As System.Windows.Forms.TextBox
-    Public WithEvents Label49 As System.Windows.Forms.Label
-    Public WithEvents Check3 As System.Windows.Forms.CheckBox
-    Public WithEvents Text23 As System.Windows.Forms.TextBox
-    Public WithEvents dg As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
-    Public WithEvents Image6 As System.Windows.Forms.PictureBox
-    Public WithEvents Image7 As System.Windows.Forms.PictureBox
-    Public WithEvents dgSMSMsgSetting As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
-    Public WithEvents txtMover As System.Windows.Forms.TextBox
-    Public WithEvents Check2 As System.Windows.Forms.CheckBox
-    Public WithEvents Text2 As System.Windows.Forms.TextBox
-    Public WithEvents Text28 As System.Windows.Forms.TextBox
-    Public WithEvents Text26 As System.Windows.Forms.TextBox
     Public WithEvents MSHFlexGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 
     Private Sub txtMover_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMover.KeyDown
@@ -150,10 +129,10 @@ Partial Friend Class DorlelioFrmMailSms
         If TxtMessageType.Text.Trim = "ACCOUNT GROUP WISE" Then
 
             MSql = "Select groupname As B From [groupaccount] Order By groupname"
-            Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("ACCOUNT GROUP LIST"), dorlelio.G_Con, txtPAcGroupNo, Nothing)
+            Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("ACCOUNT GROUP LIST"), pms.G_Con, txtPAcGroupNo, Nothing)
             ' Validation runs after the pick and before the party list loads, because the list is
             ' built from txtPAcGroupNo. That box must match the names finally left in txtPAcGroup.
-            Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("groupaccno"), ("groupname"), ("[groupACCOUNT]"), dorlelio.G_Con)
+            Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("groupaccno"), ("groupname"), ("[groupACCOUNT]"), pms.G_Con)
 
             ' The IIf only passes Check3.Checked through as an Object.
             asShowPartyListForMessage(dg, Image6, IIf(Check3.Checked = True, True, False), txtPAcGroupNo.Text)
@@ -161,8 +140,8 @@ Partial Friend Class DorlelioFrmMailSms
         ElseIf Trim(TxtMessageType.Text) = "HQTR WISE" Then
 
             MSql = "Select districtname As B From district Order By districtname"
-            Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("HEAD QUATER LIST"), dorlelio.G_Con, txtPAcGroupNo, Nothing)
-            Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("districtno"), ("districtname"), ("district"), dorlelio.G_Con)
+            Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("HEAD QUATER LIST"), pms.G_Con, txtPAcGroupNo, Nothing)
+            Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("districtno"), ("districtname"), ("district"), pms.G_Con)
             rkShowPartyHqtrListForMessage(dg, Image6, IIf(Check3.Checked = True, True, False), txtPAcGroupNo.Text)
 
         End If
@@ -184,16 +163,16 @@ Partial Friend Class DorlelioFrmMailSms
         If Asc(eventArgs.KeyChar) = 13 Then
             If TxtMessageType.Text.Trim = "ACCOUNT GROUP WISE" Then
                 MSql = "Select groupname As B From [groupaccount] Order By groupname"
-                Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("ACCOUNT GROUP LIST"), dorlelio.G_Con, txtPAcGroupNo, Nothing)
-                Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("groupaccno"), ("groupname"), ("[groupACCOUNT]"), dorlelio.G_Con)
+                Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("ACCOUNT GROUP LIST"), pms.G_Con, txtPAcGroupNo, Nothing)
+                Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("groupaccno"), ("groupname"), ("[groupACCOUNT]"), pms.G_Con)
 
                 asShowPartyListForMessage(dg, Image6, IIf(Check3.Checked = True, True, False), txtPAcGroupNo.Text)
 
             ElseIf TxtMessageType.Text.Trim = "HQTR WISE" Then
 
                 MSql = "Select districtname As B From district Order By districtname"
-                Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("HEAD QUATER LIST"), dorlelio.G_Con, txtPAcGroupNo, Nothing)
-                Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("districtno"), ("districtname"), ("district"), dorlelio.G_Con)
+                Sk_ModSelection.Sk_MultiSelectionwindow(txtPAcGroup, MSql, ("HEAD QUATER LIST"), pms.G_Con, txtPAcGroupNo, Nothing)
+                Sk_ModSelection.SK_MultiStrvalidate(txtPAcGroup, txtPAcGroupNo, ("districtno"), ("districtname"), ("district"), pms.G_Con)
 
                 rkShowPartyHqtrListForMessage(dg, Image6, IIf(Check3.Checked = True, True, False), txtPAcGroupNo.Text)
             End If

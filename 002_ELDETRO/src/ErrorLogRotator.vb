@@ -83,7 +83,7 @@ Friend NotInheritable Class ErrorLogRotator
         ' Uppercasing the full path gives every spelling of the same file one mutex. Hashing keeps
         ' the name a fixed length and free of backslashes.
         Dim fullPath As String = Path.GetFullPath(logPath).ToUpperInvariant()
-        Using sha256 = SHA256.Create()
+        Using sha256 As SHA256 = SHA256.Create()
             Dim hash = sha256.ComputeHash(Utf8WithoutBom.GetBytes(fullPath))
             Return "Local\ELDETRO_ErrorLog_" & BitConverter.ToString(hash).Replace("-", String.Empty)
         End Using

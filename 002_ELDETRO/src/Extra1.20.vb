@@ -16,8 +16,8 @@ Partial Friend Class Extra1
         Dim i As Object
         Dim j As Object
         Dim TDPDate, TDPDate1 As Date
-        TDPDate = pmswNET.cdt1
-        TDPDate1 = pmswNET.cdt2
+        TDPDate = ELDETRO.cdt1
+        TDPDate1 = ELDETRO.cdt2
         Dim objesaleman As New PmsSmEssNet.PmsSmEssNet
 
         Dim ReportFrm As New Extra1
@@ -29,13 +29,13 @@ Partial Friend Class Extra1
         If NewWinFlag > 0 Then
             ' After this both names point to ReportFrm1, which receives the report and the focus.
             ReportFrm = ReportFrm1
-            pmswNET.retval2 = objesaleman.Sk_SalesmanCompLevelProdSale_280510_MAIN(ReportFrm, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanCompLevelProdSale_280510_MAIN(ReportFrm, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             ' Bounds come from the returned array, so DispRecord must cover at least that range in
             ' both dimensions; an index outside it is skipped by Resume Next.
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             ReportFrm1.MSHFlexGrid1.Focus()
@@ -43,33 +43,33 @@ Partial Friend Class Extra1
             Extra1Clear()
             Combo1.Visible = False
             Combo2.Visible = False
-            pmswNET.retval2 = objesaleman.Sk_SalesmanCompLevelProdSale_280510_MAIN(Me, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanCompLevelProdSale_280510_MAIN(Me, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             MSHFlexGrid1.Focus()
         End If
         ' Item "1" is both the new top of the display stack and the DispRecord row whose column 0
         ' says where the dates are kept.
-        pmswNET.DispStack = pmswNET.retval2.Item("1")
-        Pos = pmswNET.retval2.Item("1")
+        ELDETRO.DispStack = ELDETRO.retval2.Item("1")
+        Pos = ELDETRO.retval2.Item("1")
         ' Column 0 holds fields joined by "|PMS|": field 1 is the column of the start date, field
         ' 2 the row. With "a|PMS|4|PMS|7", the dates are read from row 7, columns 4 and 5.
-        Position = Split(pmswNET.DispRecord(Pos, 0), "|PMS|")
+        Position = Split(ELDETRO.DispRecord(Pos, 0), "|PMS|")
         ' Val reads the leading digits and gives 0 for text without them, so a field with no
         ' number selects row 0.
         Pos = Val(Position(2))
-        TDPDate = pmswNET.DispRecord(Pos, Position(1))
+        TDPDate = ELDETRO.DispRecord(Pos, Position(1))
         ' With Option Strict Off the string field is converted to a number here, so "4" + 1 gives
         ' 5, not "41".
-        TDPDate1 = pmswNET.DispRecord(Pos, Position(1) + 1)
+        TDPDate1 = ELDETRO.DispRecord(Pos, Position(1) + 1)
         ' Writing the range back makes the next report start from the dates kept with this stack
         ' entry.
-        pmswNET.cdt1 = TDPDate
-        pmswNET.cdt2 = TDPDate1
+        ELDETRO.cdt1 = TDPDate
+        ELDETRO.cdt2 = TDPDate1
         ' The board is refreshed for this form in both branches, even when the report opened in a
         ' new window.
         Call JK_SettingDisplayBoard(Me, 0)
@@ -83,8 +83,8 @@ Partial Friend Class Extra1
         Dim i As Object
         Dim j As Object
         Dim TDPDate, TDPDate1 As Date
-        TDPDate = pmswNET.cdt1
-        TDPDate1 = pmswNET.cdt2
+        TDPDate = ELDETRO.cdt1
+        TDPDate1 = ELDETRO.cdt2
 
         Dim objesaleman As New PmsSmEssNet.PmsSmEssNet
         Dim ReportFrm As New Extra1
@@ -93,11 +93,11 @@ Partial Friend Class Extra1
         Dim Pos As Integer
         If NewWinFlag > 0 Then
             ReportFrm = ReportFrm1
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelProdSaleParty_280510_Main(ReportFrm, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelProdSaleParty_280510_Main(ReportFrm, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             ReportFrm1.MSHFlexGrid1.Focus()
@@ -105,24 +105,24 @@ Partial Friend Class Extra1
             Extra1Clear()
             Combo1.Visible = False
             Combo2.Visible = False
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelProdSaleParty_280510_Main(Me, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelProdSaleParty_280510_Main(Me, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             MSHFlexGrid1.Focus()
 
         End If
-        pmswNET.DispStack = pmswNET.retval2.Item("1")
-        Pos = pmswNET.retval2.Item("1")
-        Position = Split(pmswNET.DispRecord(Pos, 0), "|PMS|")
+        ELDETRO.DispStack = ELDETRO.retval2.Item("1")
+        Pos = ELDETRO.retval2.Item("1")
+        Position = Split(ELDETRO.DispRecord(Pos, 0), "|PMS|")
         Pos = Val(Position(2))
-        TDPDate = pmswNET.DispRecord(Pos, Position(1))
-        TDPDate1 = pmswNET.DispRecord(Pos, Position(1) + 1)
-        pmswNET.cdt1 = TDPDate
-        pmswNET.cdt2 = TDPDate1
+        TDPDate = ELDETRO.DispRecord(Pos, Position(1))
+        TDPDate1 = ELDETRO.DispRecord(Pos, Position(1) + 1)
+        ELDETRO.cdt1 = TDPDate
+        ELDETRO.cdt2 = TDPDate1
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
     ''' <summary>
@@ -134,8 +134,8 @@ Partial Friend Class Extra1
         Dim i As Object
         Dim j As Object
         Dim TDPDate, TDPDate1 As Date
-        TDPDate = pmswNET.cdt1
-        TDPDate1 = pmswNET.cdt2
+        TDPDate = ELDETRO.cdt1
+        TDPDate1 = ELDETRO.cdt2
         Dim objesaleman As New PmsSmEssNet.PmsSmEssNet
 
         Dim ReportFrm As New Extra1
@@ -144,11 +144,11 @@ Partial Friend Class Extra1
         Dim Pos As Integer
         If NewWinFlag > 0 Then
             ReportFrm = ReportFrm1
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelProdSale_280510_Main(ReportFrm, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelProdSale_280510_Main(ReportFrm, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             ReportFrm1.MSHFlexGrid1.Focus()
@@ -156,23 +156,23 @@ Partial Friend Class Extra1
             Extra1Clear()
             Combo1.Visible = False
             Combo2.Visible = False
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelProdSale_280510_Main(Me, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelProdSale_280510_Main(Me, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             MSHFlexGrid1.Focus()
         End If
-        pmswNET.DispStack = pmswNET.retval2.Item("1")
-        Pos = pmswNET.retval2.Item("1")
-        Position = Split(pmswNET.DispRecord(Pos, 0), "|PMS|")
+        ELDETRO.DispStack = ELDETRO.retval2.Item("1")
+        Pos = ELDETRO.retval2.Item("1")
+        Position = Split(ELDETRO.DispRecord(Pos, 0), "|PMS|")
         Pos = Val(Position(2))
-        TDPDate = pmswNET.DispRecord(Pos, Position(1))
-        TDPDate1 = pmswNET.DispRecord(Pos, Position(1) + 1)
-        pmswNET.cdt1 = TDPDate
-        pmswNET.cdt2 = TDPDate1
+        TDPDate = ELDETRO.DispRecord(Pos, Position(1))
+        TDPDate1 = ELDETRO.DispRecord(Pos, Position(1) + 1)
+        ELDETRO.cdt1 = TDPDate
+        ELDETRO.cdt2 = TDPDate1
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
     ''' <summary>
@@ -184,8 +184,8 @@ Partial Friend Class Extra1
         Dim i As Object
         Dim j As Object
         Dim TDPDate, TDPDate1 As Date
-        TDPDate = pmswNET.cdt1
-        TDPDate1 = pmswNET.cdt2
+        TDPDate = ELDETRO.cdt1
+        TDPDate1 = ELDETRO.cdt2
         Dim objesaleman As New PmsSmEssNet.PmsSmEssNet
 
         Dim ReportFrm As New Extra1
@@ -194,11 +194,11 @@ Partial Friend Class Extra1
         Dim Pos As Integer
         If NewWinFlag > 0 Then
             ReportFrm = ReportFrm1
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelPartySale_280510_main(ReportFrm, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelPartySale_280510_main(ReportFrm, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             ReportFrm1.MSHFlexGrid1.Focus()
@@ -206,23 +206,23 @@ Partial Friend Class Extra1
             Extra1Clear()
             Combo1.Visible = False
             Combo2.Visible = False
-            pmswNET.retval2 = objesaleman.Sk_SalesmanLevelPartySale_280510_main(Me, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, "", "", 0)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.Sk_SalesmanLevelPartySale_280510_main(Me, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, "", "", 0)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             MSHFlexGrid1.Focus()
         End If
-        pmswNET.DispStack = pmswNET.retval2.Item("1")
-        Pos = pmswNET.retval2.Item("1")
-        Position = Split(pmswNET.DispRecord(Pos, 0), "|PMS|")
+        ELDETRO.DispStack = ELDETRO.retval2.Item("1")
+        Pos = ELDETRO.retval2.Item("1")
+        Position = Split(ELDETRO.DispRecord(Pos, 0), "|PMS|")
         Pos = Val(Position(2))
-        TDPDate = pmswNET.DispRecord(Pos, Position(1))
-        TDPDate1 = pmswNET.DispRecord(Pos, Position(1) + 1)
-        pmswNET.cdt1 = TDPDate
-        pmswNET.cdt2 = TDPDate1
+        TDPDate = ELDETRO.DispRecord(Pos, Position(1))
+        TDPDate1 = ELDETRO.DispRecord(Pos, Position(1) + 1)
+        ELDETRO.cdt1 = TDPDate
+        ELDETRO.cdt2 = TDPDate1
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
     ''' <summary>
@@ -234,8 +234,8 @@ Partial Friend Class Extra1
         Dim i As Object
         Dim j As Object
         Dim TDPDate, TDPDate1 As Date
-        TDPDate = pmswNET.cdt1
-        TDPDate1 = pmswNET.cdt2
+        TDPDate = ELDETRO.cdt1
+        TDPDate1 = ELDETRO.cdt2
 
         Dim objesaleman As New PmsSmEssNet.PmsSmEssNet
         Dim ReportFrm As New Extra1
@@ -246,11 +246,11 @@ Partial Friend Class Extra1
             ReportFrm = ReportFrm1
             ' Unlike the salesman reports, this builder gets pmswNET.D_pwd and WArea in place of
             ' the two empty strings and the zero.
-            pmswNET.retval2 = objesaleman.SK_MultipleYearCollectionHqr_090210_Main(ReportFrm, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, pmswNET.D_pwd, WArea)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.SK_MultipleYearCollectionHqr_090210_Main(ReportFrm, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, ELDETRO.D_pwd, WArea)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             ReportFrm1.MSHFlexGrid1.Focus()
@@ -258,24 +258,24 @@ Partial Friend Class Extra1
             Extra1Clear()
             Combo1.Visible = False
             Combo2.Visible = False
-            pmswNET.retval2 = objesaleman.SK_MultipleYearCollectionHqr_090210_Main(Me, pmswNET.ADOStrcnn, pmswNET.UseReportDateUniv, TDPDate, TDPDate1, pmswNET.DispStack, pmswNET.DispRecord, pmswNET.LoginOperator, pmswNET.D_pwd, WArea)
-            Retrecord = pmswNET.retval2.Item("2")
+            ELDETRO.retval2 = objesaleman.SK_MultipleYearCollectionHqr_090210_Main(Me, ELDETRO.ADOStrcnn, ELDETRO.UseReportDateUniv, TDPDate, TDPDate1, ELDETRO.DispStack, ELDETRO.DispRecord, ELDETRO.LoginOperator, ELDETRO.D_pwd, WArea)
+            Retrecord = ELDETRO.retval2.Item("2")
             For i = LBound(Retrecord, 1) To UBound(Retrecord, 1)
                 For j = LBound(Retrecord, 2) To UBound(Retrecord, 2)
-                    pmswNET.DispRecord(i, j) = Retrecord(i, j)
+                    ELDETRO.DispRecord(i, j) = Retrecord(i, j)
                 Next
             Next
             MSHFlexGrid1.Focus()
 
         End If
-        pmswNET.DispStack = pmswNET.retval2.Item("1")
-        Pos = pmswNET.retval2.Item("1")
-        Position = Split(pmswNET.DispRecord(Pos, 0), "|PMS|")
+        ELDETRO.DispStack = ELDETRO.retval2.Item("1")
+        Pos = ELDETRO.retval2.Item("1")
+        Position = Split(ELDETRO.DispRecord(Pos, 0), "|PMS|")
         Pos = Val(Position(2))
-        TDPDate = pmswNET.DispRecord(Pos, Position(1))
-        TDPDate1 = pmswNET.DispRecord(Pos, Position(1) + 1)
-        pmswNET.cdt1 = TDPDate
-        pmswNET.cdt2 = TDPDate1
+        TDPDate = ELDETRO.DispRecord(Pos, Position(1))
+        TDPDate1 = ELDETRO.DispRecord(Pos, Position(1) + 1)
+        ELDETRO.cdt1 = TDPDate
+        ELDETRO.cdt2 = TDPDate1
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
 End Class

@@ -81,7 +81,7 @@ Partial Friend Class Extra1New
         End Get
     End Property
 
-    Private ReadOnly Property IAnalyticsReportHost_AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Private ReadOnly Property IAnalyticsReportHost_AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid Implements IAnalyticsReportHost.AnalyticsGrid
         Get
             Return MSHFlexGrid1
         End Get

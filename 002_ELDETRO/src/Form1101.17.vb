@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports ADODB
 
-Imports Interop
 Imports Microsoft.VisualBasic.Compatibility
 Imports Microsoft.VisualBasic.Compatibility.VB6
 

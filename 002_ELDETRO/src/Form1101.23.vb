@@ -39,7 +39,7 @@ Partial Class Form1101
         Dim partyCodeFind As Integer
         Dim partyname As String = String.Empty
         Dim partyLocatLock As Integer
-        Dim myrs As ADODB.Recordset
+        Dim myrs As Object
         Dim lastname As String
         Dim usepartyrefcode As Boolean
         Dim accountType As Integer

@@ -23,7 +23,7 @@ Partial Friend Class Form1101
         Dim SW_RetKey As String = String.Empty
         Dim Asql As String = String.Empty
         Dim Arec As Microsoft.Office.Interop.Access.Dao.Recordset
-        SW_RetKey = dorlelio.ProductShowPno1PNameFindTxt(TextPrd, False)
+        SW_RetKey = pms.ProductShowPno1PNameFindTxt(TextPrd, False)
         ' This Sub Is For Products TOut
         A = (TextPrd.Text).Trim
         If (A = "") Then
@@ -32,9 +32,9 @@ Partial Friend Class Form1101
             ' The product number comes from AccessibleDescription, not from the typed text. Val
             ' turns a missing or non-numeric value into 0, which then goes through the same seek.
             pcode = Val(TextPrd.AccessibleDescription)
-            dorlelio.Mytable8.Index = "product1"
-            dorlelio.Mytable8.Seek("=", pcode)
-            If dorlelio.Mytable8.NoMatch Then
+            pms.Mytable8.Index = "product1"
+            pms.Mytable8.Seek("=", pcode)
+            If pms.Mytable8.NoMatch Then
                 ' A barcode setting of 0 compares equal to False, so with barcodes off an
                 ' unmatched number is rejected at once.
                 If (GetParameterDataTable("barcodeactive", False, 0) = False) Then
@@ -52,7 +52,7 @@ Partial Friend Class Form1101
                 ' Only the first row's stopbilling is read. If no group row joins, RecordCount is
                 ' 0 and billing stays allowed.
                 Asql = "select stopbilling from [group] inner join product on [group].groupname = product.groupname where product.pno1 = " & pcode
-                Arec = dorlelio.Db.OpenRecordset(Asql, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+                Arec = pms.Db.OpenRecordset(Asql, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
                 StopCount = 0 : stopsale = 0
                 StopCount = Arec.RecordCount
                 If StopCount > 0 Then stopsale = Arec.Fields("stopbilling").Value
@@ -107,11 +107,11 @@ Partial Friend Class Form1101
         ' found, the party's stored state is overwritten at once, before the bill is saved.
         If Index = 4 Then
             ASQL = "select Distinct Statename from  StateMaster order by statename"
-            Call Sk_Selectionwindow(txtCommon.Item(4), ASQL, "LIST OF STATE", dorlelio.G_Con, Combo9, 0)
-            Call SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", dorlelio.G_Con, "")
+            Call Sk_Selectionwindow(txtCommon.Item(4), ASQL, "LIST OF STATE", pms.G_Con, Combo9, 0)
+            Call SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", pms.G_Con, "")
             If txtCommon.Item(5).Text <> "" Then
                 Dim Cmd As New ADODB.Command
-                Cmd.ActiveConnection = dorlelio.G_Con
+                Cmd.ActiveConnection = pms.G_Con
                 Cmd.CommandText = "Update Party Set Statecode=? , [state]=? where pcode=?"
                 Cmd.Parameters.Append(Cmd.CreateParameter("Statecode", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, txtCommon.Item(5).Text.Trim))
                 Cmd.Parameters.Append(Cmd.CreateParameter("state", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, txtCommon.Item(4).Text.Trim))
@@ -122,7 +122,7 @@ Partial Friend Class Form1101
                 ' A state code equal to the one in Mytable1000 makes the supply intra-state. Any
                 ' other code makes it inter-state. A non-empty Label65 marks the buyer as
                 ' registered.
-                If dorlelio.Mytable1000.Fields("statecode").Value = txtCommon.Item(5).Text Then
+                If pms.Mytable1000.Fields("statecode").Value = txtCommon.Item(5).Text Then
                     Label3.Item(27).Text = "Intra-State Supply"
                     If Label65.Text <> "" Then
                         Label3.Item(13).Text = "Registered State Supply"
@@ -161,14 +161,14 @@ Partial Friend Class Form1101
         On Error Resume Next
         Dim Index As Integer = txtCommon.GetIndex(eventSender)
         If Index = 4 Then
-            If Not (SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", dorlelio.G_Con, "")) Then eventArgs.Cancel = True
+            If Not (SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", pms.G_Con, "")) Then eventArgs.Cancel = True
         End If
         Index = Nothing
     End Sub
     Private Sub txtDisAmt_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         On Error Resume Next
         Call TextSelect(txtDisAmt)
-        Call dorlelioStopRepeatedExecutionDoubleType(txtDisAmt, True, False)
+        Call pmsStopRepeatedExecutionDoubleType(txtDisAmt, True, False)
         txtDisAmt.BackColor = System.Drawing.Color.Lime
     End Sub
     Private Sub txtDisAmt_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
@@ -220,7 +220,7 @@ Partial Friend Class Form1101
         On Error Resume Next
         txtDisAmt.BackColor = System.Drawing.Color.White
         ' The helper was armed on Enter. When it returns True, the total is not recalculated.
-        If dorlelioStopRepeatedExecutionDoubleType(txtDisAmt, False, True) Then Exit Sub
+        If pmsStopRepeatedExecutionDoubleType(txtDisAmt, False, True) Then Exit Sub
         TransferOutCalTotal(Me)
     End Sub
 
@@ -269,8 +269,8 @@ Partial Friend Class Form1101
         End If
         txtDiscCode.BackColor = System.Drawing.Color.White
         ' Delete then insert keeps one MultiDiscConvCode row in parameter2.
-        dorlelio.G_Con.Execute("delete from parameter2 where FieldName1 = 'MultiDiscConvCode'")
-        dorlelio.G_Con.Execute("insert into parameter2 (FieldName1,FieldValue1) values ('MultiDiscConvCode'," & Val(txtDiscCode.Text) & ")")
+        pms.G_Con.Execute("delete from parameter2 where FieldName1 = 'MultiDiscConvCode'")
+        pms.G_Con.Execute("insert into parameter2 (FieldName1,FieldValue1) values ('MultiDiscConvCode'," & Val(txtDiscCode.Text) & ")")
     End Sub
     Private Sub txtDiscCode_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
         On Error Resume Next

@@ -405,7 +405,7 @@ Partial Friend Class Form1101
 		sqlstring = "Select Distinct [name] As PPlan From SALEplan Order by [name]"
 
         ' The chosen plan is written to txtSalePlan and Combo9 together.
-        Sk_Selectionwindow(txtSalePlan, sqlstring , "SALE PLAN", dorlelio.G_Con, Combo9, 1)
+        Sk_Selectionwindow(txtSalePlan, sqlstring , "SALE PLAN", pms.G_Con, Combo9, 1)
 		sqlstring = Nothing
 	End Sub
 
@@ -425,9 +425,9 @@ Partial Friend Class Form1101
 		If (Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122) Then eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar)).ToString.ToUpper
 
         If Asc(eventArgs.KeyChar) = 13 Then
-            If SK_StrvalidateSingle(txtSalePlan, "name", "saleplan", dorlelio.G_Con, 0, "name", Nothing) = False Then
+            If SK_StrvalidateSingle(txtSalePlan, "name", "saleplan", pms.G_Con, 0, "name", Nothing) = False Then
                 sqlstring = "Select Distinct [name] As PPlan From SALEplan Order by [name]"
-                Call Sk_Selectionwindow(txtSalePlan, sqlstring, "SALE PLAN", dorlelio.G_Con, Combo9, 1)
+                Call Sk_Selectionwindow(txtSalePlan, sqlstring, "SALE PLAN", pms.G_Con, Combo9, 1)
             Else
                 KeyF(eventArgs)
             End If
@@ -465,8 +465,8 @@ Partial Friend Class Form1101
         ' Only parties with account type 30 are listed. After a pick, SK_Strvalidate looks up
         ' pname to fill txtSalesManCode.
         sSql = "SELECT PCODE,PNAME,address1,address2,city,state FROM PARTY where accounttype = 30 order By PNAME"
-        Call Sk_MultiColSelectionWindow(txtSalesReturnSalesMan, sSql, dorlelio.G_Con, Command9, ColName, ColWidth, TblFormat, 1, 0, Nothing, "Salesman List", 0, 1, sSql, 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
-        SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", dorlelio.G_Con, "")
+        Call Sk_MultiColSelectionWindow(txtSalesReturnSalesMan, sSql, pms.G_Con, Command9, ColName, ColWidth, TblFormat, 1, 0, Nothing, "Salesman List", 0, 1, sSql, 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
+        SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", pms.G_Con, "")
         ColName = Nothing : ColWidth = Nothing : TblFormat = Nothing : sSql = Nothing
 	End Sub
 
@@ -483,7 +483,7 @@ Partial Friend Class Form1101
         Dim sSql As String
 
         If Asc(eventArgs.KeyChar) = 13 Then
-            Result = SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", dorlelio.G_Con, "")
+            Result = SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", pms.G_Con, "")
             ' A blank name or one that does not match a party opens the salesman list. A matching
             ' name moves on.
             If Trim(txtSalesReturnSalesMan.Text) = "" Or Result = False Then
@@ -491,8 +491,8 @@ Partial Friend Class Form1101
                 ColWidth = "1000,2200,1200,1200,1200,1200"
                 TblFormat = "1,1,1,1,1"
                 sSql = "SELECT PCODE,PNAME,address1,address2,city,state FROM PARTY where accounttype = 30 order By PNAME"
-                Call Sk_MultiColSelectionWindow(txtSalesReturnSalesMan, sSql, dorlelio.G_Con, Command9, ColName, ColWidth, TblFormat, 1, 0, Nothing, "Salesman List", 0, 1, sSql, 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
-                Call SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", dorlelio.G_Con, "")
+                Call Sk_MultiColSelectionWindow(txtSalesReturnSalesMan, sSql, pms.G_Con, Command9, ColName, ColWidth, TblFormat, 1, 0, Nothing, "Salesman List", 0, 1, sSql, 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
+                Call SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", pms.G_Con, "")
             Else : KeyF(eventArgs)
             End If
         End If
@@ -506,7 +506,7 @@ Partial Friend Class Form1101
         On Error Resume Next
 
         Dim Result As Boolean
-        Result = SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", dorlelio.G_Con, "")
+        Result = SK_Strvalidate(txtSalesReturnSalesMan, txtSalesManCode, "pcode", "pname", "party", pms.G_Con, "")
         ' Focus cannot leave while the name fails the party lookup.
         If Result = False Then
             eventArgs.Cancel = True

@@ -1062,4 +1062,5 @@ Partial Class Form1101
 		Me.InitializeComponentPart6()
 	End Sub
 #End Region
+    Friend WithEvents MSHFlexGrid4 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 End Class

@@ -293,7 +293,7 @@ Partial Friend Class Form1101
                     End Select
 				End If
             Else
-                Call pmsShowPrintDialog("TRANSFEROUT", "", "TRANSFEROUT", BeforeAccept, "00", "", "", False)
+                Call dorlelioShowPrintDialog("TRANSFEROUT", "", "TRANSFEROUT", BeforeAccept, "00", "", "", False)
             End If
 
             ToutBtnAddHandle()

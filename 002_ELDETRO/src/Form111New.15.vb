@@ -3,7 +3,6 @@ Imports PmsGuidSourceNet4
 Imports System.Management
 Imports System.Security.AccessControl
 Imports PmsCommonNet4V2
-Imports Interop.ADOX
 Partial Friend Class Form111New
     Inherits System.Windows.Forms.Form
     Implements IAnalyticsReportHost

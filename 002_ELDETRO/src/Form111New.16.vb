@@ -71,7 +71,7 @@ Partial Friend Class Form111New
         ' column of the start date. The end date is in the next column. For example, "Title|PMS|5"
         ' reads the start from column 5 and the end from column 6, because the string "5" plus 1
         ' adds as a number here.
-        HdrArr = Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
+        HdrArr = VB.Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
         dtmStartDate1 = pms.DispRecord(DcellIndex, HdrArr(1))
         dtmEndDate1 = pms.DispRecord(DcellIndex, HdrArr(1) + 1)
         ' The period read back from the report replaces the shared one. The next report run starts
@@ -130,7 +130,7 @@ Partial Friend Class Form111New
         Dim HdrArr() As String
         Dim DcellIndex As Integer
         DcellIndex = pms.retval2.Item("1")
-        HdrArr = Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
+        HdrArr = VB.Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
         dtmStartDate1 = pms.DispRecord(DcellIndex, HdrArr(1))
         dtmEndDate1 = pms.DispRecord(DcellIndex, HdrArr(1) + 1)
         pms.cdt1 = dtmStartDate1
@@ -184,7 +184,7 @@ Partial Friend Class Form111New
         Dim HdrArr() As String
         Dim DcellIndex As Integer
         DcellIndex = pms.retval2.Item("1")
-        HdrArr = Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
+        HdrArr = VB.Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
         dtmStartDate1 = pms.DispRecord(DcellIndex, HdrArr(1))
         dtmEndDate1 = pms.DispRecord(DcellIndex, HdrArr(1) + 1)
         pms.cdt1 = dtmStartDate1
@@ -238,7 +238,7 @@ Partial Friend Class Form111New
         Dim HdrArr() As String
         Dim DcellIndex As Integer
         DcellIndex = pms.retval2.Item("1")
-        HdrArr = Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
+        HdrArr = VB.Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
         dtmStartDate1 = pms.DispRecord(DcellIndex, HdrArr(1))
         dtmEndDate1 = pms.DispRecord(DcellIndex, HdrArr(1) + 1)
         pms.cdt1 = dtmStartDate1
@@ -292,7 +292,7 @@ Partial Friend Class Form111New
         Dim HdrArr() As String
         Dim DcellIndex As Integer
         DcellIndex = pms.retval2.Item("1")
-        HdrArr = Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
+        HdrArr = VB.Split(pms.DispRecord(DcellIndex, 0), "|PMS|")
         dtmStartDate1 = pms.DispRecord(DcellIndex, HdrArr(1))
         dtmEndDate1 = pms.DispRecord(DcellIndex, HdrArr(1) + 1)
         pms.cdt1 = dtmStartDate1

@@ -156,15 +156,13 @@ Partial Friend Class Form111New
         AnalyticsController.HidePreview(False)
     End Sub
 
-    Private ReadOnly Property AnalyticsController As AnalyticsReportHostController
-
     Private ReadOnly Property AnalyticsOwnerForm As Form Implements IAnalyticsReportHost.AnalyticsOwnerForm
         Get
             Return Me
         End Get
     End Property
 
-    Private ReadOnly Property AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Private ReadOnly Property AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid Implements IAnalyticsReportHost.AnalyticsGrid
         Get
             Return MSHFlexGrid1
         End Get

@@ -17,8 +17,8 @@ Partial Friend Class Form11New
         Dim cdt2Local As Date
         ' The global range is only read here. It is overwritten at the end with the range stored
         ' in the new history entry.
-        cdt1Local = pmswnet.pms.CDt1
-        cdt2Local = pmswnet.pms.CDt2
+        cdt1Local = ELDETRO.pms.CDt1
+        cdt2Local = ELDETRO.pms.CDt2
         Dim objProductWisePro As New PmsEssReportNet.ReportEssNet
         Dim ES As New Form11New
         Dim ES1 As New Form11New
@@ -122,8 +122,8 @@ Partial Friend Class Form11New
         Dim R As Object
         Dim cdt1Local As Date
         Dim cdt2Local As Date
-        cdt1Local = pmswnet.pms.CDt1
-        cdt2Local = pmswnet.pms.CDt2
+        cdt1Local = ELDETRO.pms.CDt1
+        cdt2Local = ELDETRO.pms.CDt2
 
         Dim objincomereportparty As New PmsEssReportNet.ReportEssNet
         Dim ES As New Form11New
@@ -178,8 +178,8 @@ Partial Friend Class Form11New
         Dim R As Object
         Dim cdt1Local As Date
         Dim cdt2Local As Date
-        cdt1Local = pmswnet.pms.CDt1
-        cdt2Local = pmswnet.pms.CDt2
+        cdt1Local = ELDETRO.pms.CDt1
+        cdt2Local = ELDETRO.pms.CDt2
         Dim objIncProfitColltnParty As New PmsEssReportNet.ReportEssNet
         Dim ES As New Form11New
         Dim ES1 As New Form11New
@@ -235,8 +235,8 @@ Partial Friend Class Form11New
         Dim R As Object
         Dim cdt1Local As Date
         Dim cdt2Local As Date
-        cdt1Local = pmswnet.pms.CDt1
-        cdt2Local = pmswnet.pms.CDt2
+        cdt1Local = ELDETRO.pms.CDt1
+        cdt2Local = ELDETRO.pms.CDt2
         Dim objproductstkrpt As New PmsEssReportNet.ReportEssNet
         Dim ES As New Form11New
         Dim ES1 As New Form11New

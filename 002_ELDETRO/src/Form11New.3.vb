@@ -6,36 +6,6 @@ Partial Class Form11New
     Inherits System.Windows.Forms.Form
     Implements IAnalyticsReportHost
 
-    Friend WithEvents SaleReportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PurchaseReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OtherReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents GSTInputOutputReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents GSTIOOnSaleBasicToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents HSNSummaryToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents HSNSummaryToolStripMenuItem1 As ToolStripMenuItem
-    Public WithEvents HSNBillCopyDateWiseToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents HSNBillCopyDateWiseToolStripMenuItem1 As ToolStripMenuItem
-    Public WithEvents TaxStructureListToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents HSNWiseTaxListWithTaxPlanToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents ReverseChargeReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents AdvanceReceiptReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents AdvancePaymentReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents InterIntraStateIOReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents FinalStatementToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents CompanyWiseBillWiseReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents mnureversecharge As ToolStripMenuItem
-    Public WithEvents DailyProductReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents SaleWithoutOrderAndQuotationToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents PurchaseAndSaleReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents StockRegisterToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents DayWiseStockReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem8 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem7 As ToolStripMenuItem
-    Friend WithEvents MonthlyExpenseReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents DateWiseBillWiseExpenseReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents IncomeAndExpenseReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator29 As ToolStripSeparator
-    Friend WithEvents ToolStripSeparator30 As ToolStripSeparator
 
     ''' <summary>
     ''' Handles a mouse button on a menu entry. A right-click offers a temporary "Add To Favorite"

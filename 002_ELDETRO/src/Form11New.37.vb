@@ -6,7 +6,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Form11New
 	Inherits System.Windows.Forms.Form
 	Implements IAnalyticsReportHost
-	Public intDragColumn As Short
 
     Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid1.KeyDownEvent
         On Error Resume Next
@@ -35,15 +34,15 @@ Partial Friend Class Form11New
         Else
             ''------------Print Record If Ctrl-P
             If eventArgs.KeyCode = Keys.P And eventArgs.Shift = VB6.ShiftConstants.CtrlMask Then
-                DorlelioUtl.PrintRecordFromReport(Me.MSHFlexGrid1)
+                PmsUtl.PrintRecordFromReport(Me.MSHFlexGrid1)
             Else
                 ''-------------save header position
                 If eventArgs.KeyCode = Keys.F3 Then
-                    Sk_ModSplitgrid.Sk_SaveReportDefColPos(Me.Text, Me.MSHFlexGrid1, dorlelio.G_Con, "", False)
+                    Sk_ModSplitgrid.Sk_SaveReportDefColPos(Me.Text, Me.MSHFlexGrid1, pms.G_Con, "", False)
                 Else
                     ''-------------Reload header position
                     If eventArgs.KeyCode = Keys.F4 Then
-                        Sk_ModSplitgrid.Sk_GetReportDefColPos(Me.Text, Me.MSHFlexGrid1, dorlelio.G_Con)
+                        Sk_ModSplitgrid.Sk_GetReportDefColPos(Me.Text, Me.MSHFlexGrid1, pms.G_Con)
                     Else
                         ''------------Freeze Column If right or Left Arrow Is PRESSED
                         If eventArgs.KeyCode = Keys.Left Or eventArgs.KeyCode = Keys.Right Then
@@ -175,7 +174,7 @@ Partial Friend Class Form11New
         Module2.Get_Dialog(0, 0, 0, 0, "report.date-range", "")
         ' Choosing a range always turns report dates on and keeps the menu check in step with the
         ' flag.
-        dorlelio.UseReportDateUniv = True
+        pms.UseReportDateUniv = True
         Me.PopupMenuCurrentReportPeriod.Checked = True
 
     End Sub
@@ -183,10 +182,10 @@ Partial Friend Class Form11New
     Public Sub PopupMenuCurrentReportPeriod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuCurrentReportPeriod.Click
         On Error Resume Next
         If Me.PopupMenuCurrentReportPeriod.Checked = False Then
-            dorlelio.UseReportDateUniv = True
+            pms.UseReportDateUniv = True
             Me.PopupMenuCurrentReportPeriod.Checked = True
         Else
-            dorlelio.UseReportDateUniv = False
+            pms.UseReportDateUniv = False
             Me.PopupMenuCurrentReportPeriod.Checked = False
         End If
     End Sub
@@ -213,8 +212,8 @@ Partial Friend Class Form11New
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         On Error Resume Next
         ' cdt1 and cdt2 are shown as dd/MM/yyyy on every tick.
-        UseDate1.Text = VB6.Format(dorlelio.cdt1, "dd/MM/yyyy")
-        UseDate2.Text = VB6.Format(dorlelio.cdt2, "dd/MM/yyyy")
+        UseDate1.Text = VB6.Format(pms.cdt1, "dd/MM/yyyy")
+        UseDate2.Text = VB6.Format(pms.cdt2, "dd/MM/yyyy")
     End Sub
 
     Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
@@ -238,7 +237,7 @@ Partial Friend Class Form11New
 
             ' A date outside yearfrom to yearto beeps ten times and returns focus without changing
             ' cdt1.
-            If ((cDate1 < dorlelio.Mytable1000.Fields("yearfrom").Value) Or (cDate1 > dorlelio.Mytable1000.Fields("yearto").Value)) Then
+            If ((cDate1 < pms.Mytable1000.Fields("yearfrom").Value) Or (cDate1 > pms.Mytable1000.Fields("yearto").Value)) Then
                 Dim I As Short
                 For I = 1 To 10
                     Beep()
@@ -246,9 +245,9 @@ Partial Friend Class Form11New
                 Me.UseDate1.Focus()
                 Exit Sub
             End If
-            dorlelio.cdt1 = CDate(cDate1)
+            pms.cdt1 = CDate(cDate1)
         Else
-            dorlelio.cdt1 = dorlelio.Mytable1000.Fields("yearfrom").Value
+            pms.cdt1 = pms.Mytable1000.Fields("yearfrom").Value
         End If
     End Sub
 
@@ -277,21 +276,21 @@ Partial Friend Class Form11New
                     Exit Sub
                 End If
                 ' An out-of-year end date is reset to yearto in the box. cdt2 keeps its old value.
-                If ((cDate2 < dorlelio.Mytable1000.Fields("yearfrom").Value) Or (cDate2 > dorlelio.Mytable1000.Fields("yearto").Value)) Then
+                If ((cDate2 < pms.Mytable1000.Fields("yearfrom").Value) Or (cDate2 > pms.Mytable1000.Fields("yearto").Value)) Then
 
                     For I = 1 To 10
                         Beep()
                     Next
                     MsgBox("Range Out From " & Chr(13) & "Current Fin. Year")
-                    UseDate2.Text = VB6.Format(dorlelio.Mytable1000.Fields("yearto").Value, "dd/MM/yyyy")
+                    UseDate2.Text = VB6.Format(pms.Mytable1000.Fields("yearto").Value, "dd/MM/yyyy")
                     UseDate2.Focus()
                     Exit Sub
                 End If
 
-                dorlelio.cdt2 = CDate(cDate2)
+                pms.cdt2 = CDate(cDate2)
             Else
                 ' A blank end date falls back to the last day of the financial year.
-                dorlelio.cdt2 = dorlelio.Mytable1000.Fields("yearto").Value
+                pms.cdt2 = pms.Mytable1000.Fields("yearto").Value
             End If
         End If
     End Sub
@@ -307,8 +306,8 @@ Partial Friend Class Form11New
         Dim SqlCode As Object
         Dim Sm, Sn As Object
         Dim tDate1, tDate2 As Date
-        tDate1 = dorlelio.cdt1
-        tDate2 = dorlelio.cdt2
+        tDate1 = pms.cdt1
+        tDate2 = pms.cdt2
         Dim ao As New DorlelioEssReportNet.ReportEssNet
         Dim frm1 As New Form11New
         Dim Fopn As New Form11New
@@ -318,14 +317,14 @@ Partial Friend Class Form11New
         ' is cleared and its combos are hidden first.
         If NewWinFlag > 0 Then
             frm1 = Fopn
-            dorlelio.retval2 = ao.ProductWiseSaleReportDetail_Main(frm1, dorlelio.ADOStrcnn, dorlelio.UseReportDateUniv, dorlelio.cdt1, dorlelio.cdt2, dorlelio.DispStack, dorlelio.DispRecord, dorlelio.LoginOperator, "", "", 0)
+            pms.retval2 = ao.ProductWiseSaleReportDetail_Main(frm1, pms.ADOStrcnn, pms.UseReportDateUniv, pms.cdt1, pms.cdt2, pms.DispStack, pms.DispRecord, pms.LoginOperator, "", "", 0)
             ' Key "2" of the result holds a two-dimensional array, copied cell by cell into
             ' DispRecord with the same bounds.
-            SqlCode = dorlelio.retval2("2")
+            SqlCode = pms.retval2("2")
             ''=========LOAD THE ARRAY
             For Sm = LBound(SqlCode, 1) To UBound(SqlCode, 1)
                 For Sn = LBound(SqlCode, 2) To UBound(SqlCode, 2)
-                    dorlelio.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
+                    pms.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
                 Next Sn
             Next Sm
             frm1.MSHFlexGrid1.Focus()
@@ -333,12 +332,12 @@ Partial Friend Class Form11New
             Call Form11Clear()
             Me.Combo1.Visible = False
             Me.Combo2.Visible = False
-            dorlelio.retval2 = ao.ProductWiseSaleReportDetail_Main(Me, dorlelio.ADOStrcnn, dorlelio.UseReportDateUniv, dorlelio.cdt1, dorlelio.cdt2, dorlelio.DispStack, dorlelio.DispRecord, dorlelio.LoginOperator, "", "", 0)
-            SqlCode = dorlelio.retval2("2")
+            pms.retval2 = ao.ProductWiseSaleReportDetail_Main(Me, pms.ADOStrcnn, pms.UseReportDateUniv, pms.cdt1, pms.cdt2, pms.DispStack, pms.DispRecord, pms.LoginOperator, "", "", 0)
+            SqlCode = pms.retval2("2")
             ''=========LOAD THE ARRAY
             For Sm = LBound(SqlCode, 1) To UBound(SqlCode, 1)
                 For Sn = LBound(SqlCode, 2) To UBound(SqlCode, 2)
-                    dorlelio.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
+                    pms.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
                 Next Sn
             Next Sm
 
@@ -346,17 +345,17 @@ Partial Friend Class Form11New
         End If
         ' DispStack goes into the report call above and is replaced here by key "1", which is also
         ' the DispRecord row read below.
-        dorlelio.DispStack = dorlelio.retval2("1")
-        LFlag = CInt(dorlelio.retval2("1"))
+        pms.DispStack = pms.retval2("1")
+        LFlag = CInt(pms.retval2("1"))
         ' The second "|DORLELIO|" piece of column 0 is a column index. The start date is in that
         ' column and the end date in the next. For example, "5" reads columns 5 and 6.
-        RValues = VB.Split(dorlelio.DispRecord(LFlag, 0), "|DORLELIO|")
-        tDate1 = dorlelio.DispRecord(LFlag, RValues(1))
-        tDate2 = dorlelio.DispRecord(LFlag, RValues(1) + 1)
+        RValues = VB.Split(pms.DispRecord(LFlag, 0), "|DORLELIO|")
+        tDate1 = pms.DispRecord(LFlag, RValues(1))
+        tDate2 = pms.DispRecord(LFlag, RValues(1) + 1)
         ' The global dates take the loaded report's period, so the date boxes and later reports
         ' follow it.
-        dorlelio.cdt1 = tDate1
-        dorlelio.cdt2 = tDate2
+        pms.cdt1 = tDate1
+        pms.cdt2 = tDate2
         ' The display board is set on whichever form received the data.
         Call Sk_ModSplitgrid.JK_SettingDisplayBoard(VB.IIf(NewWinFlag > 0, frm1, Me), 0)
     End Sub
@@ -366,8 +365,8 @@ Partial Friend Class Form11New
         Dim SqlCode As Object
         Dim Sm, Sn As Object
         Dim tDate1, tDate2 As Date
-        tDate1 = dorlelio.cdt1
-        tDate2 = dorlelio.cdt2
+        tDate1 = pms.cdt1
+        tDate2 = pms.cdt2
         Dim ao As New DorlelioEssReportNet.ReportEssNet
         Dim frm1 As New Form11New
         Dim Fopn As New Form11New
@@ -376,12 +375,12 @@ Partial Friend Class Form11New
         ' This is the same flow as the bill-wise menu, using product-party analysis.
         If NewWinFlag > 0 Then
             frm1 = Fopn
-            dorlelio.retval2 = ao.AnalysisProductParty_Main(frm1, dorlelio.ADOStrcnn, dorlelio.UseReportDateUniv, dorlelio.cdt1, dorlelio.cdt2, dorlelio.DispStack, dorlelio.DispRecord, dorlelio.LoginOperator, "", "", 0)
-            SqlCode = dorlelio.retval2("2")
+            pms.retval2 = ao.AnalysisProductParty_Main(frm1, pms.ADOStrcnn, pms.UseReportDateUniv, pms.cdt1, pms.cdt2, pms.DispStack, pms.DispRecord, pms.LoginOperator, "", "", 0)
+            SqlCode = pms.retval2("2")
             ''=========LOAD THE ARRAY
             For Sm = LBound(SqlCode, 1) To UBound(SqlCode, 1)
                 For Sn = LBound(SqlCode, 2) To UBound(SqlCode, 2)
-                    dorlelio.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
+                    pms.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
                 Next Sn
             Next Sm
             frm1.MSHFlexGrid1.Focus()
@@ -389,25 +388,25 @@ Partial Friend Class Form11New
             Call Form11Clear()
             Me.Combo1.Visible = False
             Me.Combo2.Visible = False
-            dorlelio.retval2 = ao.AnalysisProductParty_Main(Me, dorlelio.ADOStrcnn, dorlelio.UseReportDateUniv, dorlelio.cdt1, dorlelio.cdt2, dorlelio.DispStack, dorlelio.DispRecord, dorlelio.LoginOperator, "", "", 0)
-            SqlCode = dorlelio.retval2("2")
+            pms.retval2 = ao.AnalysisProductParty_Main(Me, pms.ADOStrcnn, pms.UseReportDateUniv, pms.cdt1, pms.cdt2, pms.DispStack, pms.DispRecord, pms.LoginOperator, "", "", 0)
+            SqlCode = pms.retval2("2")
             ''=========LOAD THE ARRAY
             For Sm = LBound(SqlCode, 1) To UBound(SqlCode, 1)
                 For Sn = LBound(SqlCode, 2) To UBound(SqlCode, 2)
-                    dorlelio.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
+                    pms.DispRecord(Sm, Sn) = SqlCode(Sm, Sn)
                 Next Sn
             Next Sm
             Me.MSHFlexGrid1.Focus()
         End If
-        dorlelio.DispStack = dorlelio.retval2("1")
-        LFlag = CInt(dorlelio.retval2("1"))
+        pms.DispStack = pms.retval2("1")
+        LFlag = CInt(pms.retval2("1"))
         ' As above, column 0 of the stack row gives the column holding the start date, with the
         ' end date in the next column.
-        RValues = VB.Split(dorlelio.DispRecord(LFlag, 0), "|DORLELIO|")
-        tDate1 = dorlelio.DispRecord(LFlag, RValues(1))
-        tDate2 = dorlelio.DispRecord(LFlag, RValues(1) + 1)
-        dorlelio.cdt1 = tDate1
-        dorlelio.cdt2 = tDate2
+        RValues = VB.Split(pms.DispRecord(LFlag, 0), "|DORLELIO|")
+        tDate1 = pms.DispRecord(LFlag, RValues(1))
+        tDate2 = pms.DispRecord(LFlag, RValues(1) + 1)
+        pms.cdt1 = tDate1
+        pms.cdt2 = tDate2
         Call Sk_ModSplitgrid.JK_SettingDisplayBoard(VB.IIf(NewWinFlag > 0, frm1, Me), 0)
     End Sub
 End Class

@@ -9,30 +9,11 @@ Partial Friend Class Form11New
 	Inherits System.Windows.Forms.Form
     Implements IAnalyticsReportHost
 
-    Friend WithEvents CreditReportBillCopyPartyDatewiseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ChallanBillCopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BillCopyCompanyGroupWiseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OrderVsDifferenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PartyOrderHQtrSalesPersonToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents mnuFavorite As ToolStripMenuItem
-    Public WithEvents mnuFrequent As ToolStripMenuItem
-    Public WithEvents mnuFre1 As ToolStripMenuItem
-    Friend WithEvents mnuFav1 As ToolStripMenuItem
-    Friend WithEvents PnlHelpForWindowRpt As Panel
-    Friend WithEvents PictureBox1 As PictureBox
-    Friend WithEvents LblCallHelpForWindowRpt As Label
-    Friend WithEvents PartyTargetAchievementReportToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents shwupdt As Button
-    Friend WithEvents BillGodownWiseReportToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem12 As ToolStripMenuItem
-    Friend WithEvents EInvoiceBillWiseToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToCSVToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
-    Friend WithEvents ProductionConversonToolStripMenuItem As ToolStripMenuItem
-    Public WithEvents ToolStripMenuItem11 As ToolStripMenuItem
-    Public WithEvents PartyWiseBillWiseToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents PartyWiseCustomIIToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents ByMinMaxWithStockValueToolStripMenuItem As ToolStripMenuItem
+    Private PmsMemoryApplyingSelection As Boolean
+    Private PmsMemoryAutoReplay As PmsMemoryAutoReplayController
+    Private PmsMemoryAutoReplayPath As String = String.Empty
+    Private PmsMemoryAutoReplayAction As String = String.Empty
+
     ''' <summary>
     ''' The controller is created on first use and reused afterwards.
     ''' </summary>
@@ -146,7 +127,7 @@ Partial Friend Class Form11New
         Dim openingPath As String = PmsMemoryReportOpeningPath()
         Dim savedValue As String = String.Empty
         Dim selectedIndex As Integer = -1
-        If PmsMemoryIntegration.TryRestoreSelection(Me, openingPath, "primary-selection", savedValue) Then
+        If PmsMemoryIntegration.TryRestoreSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, "primary-selection", savedValue) Then
             ' FindStringExact ignores case but needs the whole text. If an item's text changed
             ' since it was saved, the index stays -1 and nothing is selected.
             selectedIndex = Combo1.FindStringExact(savedValue)
@@ -173,7 +154,7 @@ Partial Friend Class Form11New
         PmsMemoryCancelReportAutoReplay()
         Dim openingPath As String = PmsMemoryReportOpeningPath()
         ' The displayed text is stored, not the index, so a saved choice survives reordered items.
-        PmsMemoryIntegration.RememberSelection(Me, openingPath, "primary-selection", Combo1.Text)
+        PmsMemoryIntegration.RememberSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, "primary-selection", Combo1.Text)
         PmsMemoryRememberReportDates(openingPath)
     End Sub
 
@@ -190,7 +171,7 @@ Partial Friend Class Form11New
         PmsMemoryResetReportAutoReplay()
         PmsMemoryAutoReplayPath = openingPath
         PmsMemoryAutoReplayAction = actionId
-        PmsMemoryAutoReplay = PmsMemoryIntegration.CreateGreenAutoReplay(Me, PmsMemoryAutoReplayOwner, openingPath, actionId, actionName, replayAction)
+        PmsMemoryAutoReplay = PmsMemoryIntegration.CreateGreenAutoReplay(Me, PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, actionId, actionName, replayAction)
     End Sub
 
     Private Sub PmsMemoryExecuteCombo1Enter()
@@ -267,7 +248,7 @@ Partial Friend Class Form11New
         Dim openingPath As String = PmsMemoryReportOpeningPath()
         Dim savedValue As String = String.Empty
         Dim selectedIndex As Integer = -1
-        If PmsMemoryIntegration.TryRestoreSelection(Me, openingPath, "secondary-selection", savedValue) Then
+        If PmsMemoryIntegration.TryRestoreSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, "secondary-selection", savedValue) Then
             selectedIndex = Combo2.FindStringExact(savedValue)
         End If
 
@@ -287,7 +268,7 @@ Partial Friend Class Form11New
 
         PmsMemoryCancelReportAutoReplay()
         Dim openingPath As String = PmsMemoryReportOpeningPath()
-        PmsMemoryIntegration.RememberSelection(Me, openingPath, "secondary-selection", Combo2.Text)
+        PmsMemoryIntegration.RememberSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, "secondary-selection", Combo2.Text)
         PmsMemoryRememberReportDates(openingPath)
     End Sub
 
@@ -310,7 +291,7 @@ Partial Friend Class Form11New
         ' Any list other than List1 is stored under the second key.
         Dim listName As String = If(checkedControl Is List1, "checked-list-1", "checked-list-2")
         Dim serialized As String = String.Empty
-        If Not PmsMemoryIntegration.TryRestoreSelection(Me, PmsMemoryReportOpeningPath(), listName, serialized) Then Exit Sub
+        If Not PmsMemoryIntegration.TryRestoreSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), PmsMemoryReportOpeningPath(), listName, serialized) Then Exit Sub
 
         ' Saved checked items are joined with ChrW(31) and matched ordinally against each item's
         ' string. Every item is set explicitly, so an item missing from the saved set is

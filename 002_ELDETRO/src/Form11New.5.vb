@@ -1,26 +1,16 @@
 Imports DateFormatDll
 Imports Kbmodcommonforall
 Imports DorlelioWModule
-Imports ELDETRO.DorlelioMemoryIntegration
+Imports ELDETRO.PmsMemoryIntegration
 
 Partial Friend Class Form11New
     Inherits System.Windows.Forms.Form
     Implements IAnalyticsReportHost
 
-    Public WithEvents BtnAnalytics As System.Windows.Forms.Button
-    Public WithEvents UseDate2 As System.Windows.Forms.MaskedTextBox
-    Public WithEvents UseDate1 As System.Windows.Forms.MaskedTextBox
-    Public WithEvents List2 As System.Windows.Forms.CheckedListBox
-    Public WithEvents List1 As System.Windows.Forms.CheckedListBox
-    Public WithEvents Combo2 As System.Windows.Forms.ComboBox
-    Public WithEvents OptionButton2 As System.Windows.Forms.RadioButton
-    Public WithEvents OptionButton1 As System.Windows.Forms.RadioButton
-    Public WithEvents Combo1 As System.Windows.Forms.ComboBox
-    Public WithEvents Label3 As System.Windows.Forms.Label
 
-    Private Sub DorlelioMemoryRememberCheckedList(target As CheckedListBox)
+    Private Sub PmsMemoryRememberCheckedList(target As CheckedListBox)
         On Error Resume Next
-        If DorlelioMemoryIntegration.DorlelioMemorySuppressCaptureDepth <> 0 Then Return
+        If PmsMemoryIntegration.PmsMemorySuppressCaptureDepth <> 0 Then Return
         Dim values = New System.Collections.Generic.List(Of String)()
         For Each item In target.CheckedItems
             values.Add(Convert.ToString(item))
@@ -29,33 +19,33 @@ Partial Friend Class Form11New
         Dim key = If(target Is List1, "checked-list-1", "checked-list-2")
         ' Items are joined with ChrW(31). An item that itself contains that character will split
         ' when read back.
-        DorlelioMemoryIntegration.RememberSelection(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), DorlelioMemoryReportOpeningPath(), key, String.Join(ChrW(31), values.ToArray()))
+        PmsMemoryIntegration.RememberSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), PmsMemoryReportOpeningPath(), key, String.Join(ChrW(31), values.ToArray()))
     End Sub
     ''' <summary>
     ''' Nothing is stored while capture is suppressed, when either box is not a date, or when the
     ''' range runs backwards.
     ''' </summary>
-    Private Sub DorlelioMemoryRememberReportDates(openingPath As String)
+    Private Sub PmsMemoryRememberReportDates(openingPath As String)
         On Error Resume Next
-        If DorlelioMemoryIntegration.DorlelioMemorySuppressCaptureDepth <> 0 Then Return
+        If PmsMemoryIntegration.PmsMemorySuppressCaptureDepth <> 0 Then Return
         If Not IsDate(UseDate1.Text) OrElse Not IsDate(UseDate2.Text) Then Return
         Dim fromDate = CDate(UseDate1.Text).Date
         Dim toDate = CDate(UseDate2.Text).Date
         If toDate < fromDate Then Return
-        DorlelioMemoryIntegration.RememberDateRange(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), openingPath, fromDate, toDate)
+        PmsMemoryIntegration.RememberDateRange(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, fromDate, toDate)
     End Sub
     ''' <summary>
     ''' Restored dates are clamped to the yearfrom..yearto range. For example, a saved
     ''' 01/01/2020–31/12/2020 with a year of 01/04/2020–31/03/2021 becomes 01/04/2020–31/12/2020. If
     ''' both saved dates lie before the year, both become yearfrom.
     ''' </summary>
-    Private Sub DorlelioMemoryRestoreReportDates(openingPath As String)
+    Private Sub PmsMemoryRestoreReportDates(openingPath As String)
         On Error Resume Next
         Dim fromDate As Date, toDate As Date
         Dim sourceOpeningPath = String.Empty
-        If Not DorlelioMemoryIntegration.TryRestoreDateRange(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), openingPath, fromDate, toDate, sourceOpeningPath) Then Return
-        Dim minimumAllowed = CDate(dorlelio.Mytable1000.Fields("yearfrom").Value).Date
-        Dim maximumAllowed = CDate(dorlelio.Mytable1000.Fields("yearto").Value).Date
+        If Not PmsMemoryIntegration.TryRestoreDateRange(PmsMemoryIntegration.PmsMemoryCurrentCaption(), openingPath, fromDate, toDate, sourceOpeningPath) Then Return
+        Dim minimumAllowed = CDate(pms.Mytable1000.Fields("yearfrom").Value).Date
+        Dim maximumAllowed = CDate(pms.Mytable1000.Fields("yearto").Value).Date
         If fromDate < minimumAllowed Then fromDate = minimumAllowed
         If fromDate > maximumAllowed Then fromDate = maximumAllowed
         If toDate < minimumAllowed Then toDate = minimumAllowed
@@ -66,22 +56,22 @@ Partial Friend Class Form11New
         UseDate1.Text = Format(fromDate, "dd/MM/yyyy")
         UseDate2.Text = Format(toDate, "dd/MM/yyyy")
         ' cdt1 and cdt2 are kept in step with the text boxes.
-        dorlelio.cdt1 = fromDate
-        dorlelio.cdt2 = toDate
+        pms.cdt1 = fromDate
+        pms.cdt2 = toDate
     End Sub
     ''' <summary>
     ''' Builds the key for remembered selections and dates. Stored entries are found only if the
     ''' menu code and title produce the same path. For example, menu 1111 titled "Sales Register"
     ''' gives "pmsdisplayNew|Menu:1111|Sales Register".
     ''' </summary>
-    Private Function DorlelioMemoryReportOpeningPath() As String
+    Private Function PmsMemoryReportOpeningPath() As String
         On Error Resume Next
         ' Line breaks become spaces so the title stays on one line inside the path. Longer titles
         ' are cut to 120 characters, and a blank title becomes "Untitled".
         Dim reportTitle = Convert.ToString(Label3.Text).Replace(ChrW(13), " ").Replace(ChrW(10), " ").Trim()
         If reportTitle.Length > 120 Then reportTitle = reportTitle.Substring(0, 120)
         If reportTitle = String.Empty Then reportTitle = "Untitled"
-        Return "pmsdisplayNew|Menu:" & Convert.ToString(dorlelio.Menu_Renamed) & "|" & reportTitle
+        Return "pmsdisplayNew|Menu:" & Convert.ToString(pms.Menu_Renamed) & "|" & reportTitle
     End Function
 
     Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
@@ -91,7 +81,7 @@ Partial Friend Class Form11New
         If KeyAscii = 13 Then
             ' The path is taken before any Case remaps Menu_Renamed, so the selection is
             ' remembered under the menu code the user opened.
-            dorlelioMemoryOpeningPath = DorlelioMemoryReportOpeningPath()
+            dorlelioMemoryOpeningPath = PmsMemoryReportOpeningPath()
             Form11Clear()
             MSHFlexGrid1.ClearStructure()
             MSHFlexGrid1.Rows = 2
@@ -99,7 +89,7 @@ Partial Friend Class Form11New
             ' VB Case blocks never fall through, so every empty Case here does nothing except skip
             ' the Tab in Case Else. Only -1168 runs ConvMulPurchaseSinInv and only -9999 shows
             ' Combo2.
-            Select Case dorlelio.Menu_Renamed
+            Select Case pms.Menu_Renamed
                 Case 11498
                 Case 1111
                 Case 1112
@@ -150,12 +140,12 @@ Partial Friend Class Form11New
                     Combo2.Focus()
                     ' Combo2_KeyPress handles 8881, 8882 and 8885 without tabbing away. GoTo skips
                     ' grid focus but still records the selection below.
-                    dorlelio.Menu_Renamed = 8881
+                    pms.Menu_Renamed = 8881
                     GoTo SkipGridFocus
                 Case 9902
                     Combo2.Visible = True
                     Combo2.Focus()
-                    dorlelio.Menu_Renamed = 8882
+                    pms.Menu_Renamed = 8882
                     GoTo SkipGridFocus
                 Case 9903
                     MsgBox("Under Developmenet")
@@ -164,7 +154,7 @@ Partial Friend Class Form11New
                 Case 9905
                     Combo2.Visible = True
                     Combo2.Focus()
-                    dorlelio.Menu_Renamed = 8885
+                    pms.Menu_Renamed = 8885
                     GoTo SkipGridFocus
                 Case 1188
                 Case 1191
@@ -215,10 +205,10 @@ Partial Friend Class Form11New
             End If
         End If
 SkipGridFocus:
-        If KeyAscii = 13 AndAlso Not CurrentChangeHandled Then
-            DorlelioMemoryIntegration.RememberSelection(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "primary-selection", Combo1.Text)
-            DorlelioMemoryRememberReportDates(dorlelioMemoryOpeningPath)
-            DorlelioMemoryIntegration.RememberAction(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "combo1-enter")
+        If KeyAscii = 13 AndAlso Not PmsMemoryApplyingSelection Then
+            PmsMemoryIntegration.RememberSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "primary-selection", Combo1.Text)
+            PmsMemoryRememberReportDates(dorlelioMemoryOpeningPath)
+            PmsMemoryIntegration.RememberAction(PmsMemoryIntegration.PmsMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "combo1-enter")
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -231,11 +221,11 @@ SkipGridFocus:
         Dim dorlelioMemoryOpeningPath = String.Empty
         On Error Resume Next
         If KeyAscii = 13 Then
-            dorlelioMemoryOpeningPath = DorlelioMemoryReportOpeningPath()
+            dorlelioMemoryOpeningPath = PmsMemoryReportOpeningPath()
             Form11Clear()
             MSHFlexGrid1.ClearStructure()
             MSHFlexGrid1.Rows = 2
-            Select Case dorlelio.Menu_Renamed
+            Select Case pms.Menu_Renamed
                 Case 15555
                     Combo2.Visible = False
                 Case -9999 'Item Wise Debit & Credit Note
@@ -254,10 +244,10 @@ SkipGridFocus:
                     SendKeys.Send("{Tab}")
             End Select
         End If
-        If KeyAscii = 13 AndAlso Not CurrentChangeHandled Then
-            DorlelioMemoryIntegration.RememberSelection(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "secondary-selection", Combo2.Text)
-            DorlelioMemoryRememberReportDates(dorlelioMemoryOpeningPath)
-            DorlelioMemoryIntegration.RememberAction(DorlelioMemoryIntegration.DorlelioMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "combo2-enter")
+        If KeyAscii = 13 AndAlso Not PmsMemoryApplyingSelection Then
+            PmsMemoryIntegration.RememberSelection(PmsMemoryIntegration.PmsMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "secondary-selection", Combo2.Text)
+            PmsMemoryRememberReportDates(dorlelioMemoryOpeningPath)
+            PmsMemoryIntegration.RememberAction(PmsMemoryIntegration.PmsMemoryCurrentCaption(), dorlelioMemoryOpeningPath, "combo2-enter")
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
@@ -271,7 +261,7 @@ SkipGridFocus:
             Form11Clear()
             MSHFlexGrid1.ClearStructure()
             MSHFlexGrid1.Rows = 2
-            Select Case dorlelio.Menu_Renamed
+            Select Case pms.Menu_Renamed
                 ' Only -4001 keeps focus here. Every other menu tabs on.
                 Case -4001
                 Case Else
@@ -292,53 +282,53 @@ SkipGridFocus:
         s.Append("Closing 1" & vbCrLf)
         Dim quitflg As Boolean = False
         Dim upstackref As Boolean = False
-        If dorlelio.drildownvar Then
+        If pms.drildownvar Then
             s.Append("Closing 2" & vbCrLf)
             Me.Hide()
             System.Windows.Forms.Application.DoEvents()
-            If dorlelio.upstackmodify And dorlelio.DispStack > 0 Then
+            If pms.upstackmodify And pms.DispStack > 0 Then
                 s.Append("Closing 3" & vbCrLf)
                 ' The trailing space is part of the compared value. A ledger entry at the top of
                 ' the stack closes the form directly.
-                If CStr(dorlelio.DispRecord(dorlelio.DispStack, 0)) = "Ledger " Then
+                If CStr(pms.DispRecord(pms.DispStack, 0)) = "Ledger " Then
                     Combo1.Visible = False
                     Me.Close()
-                    dorlelio.MenuDisp = 0
+                    pms.MenuDisp = 0
                 End If
-                upstackref = DorlelioUtl.UpLoadStack
+                upstackref = PmsUtl.UpLoadStack
             Else
                 s.Append("Closing 4" & vbCrLf)
-                If CStr(dorlelio.DispRecord(dorlelio.DispStack, 0)) = "Ledger " Then
+                If CStr(pms.DispRecord(pms.DispStack, 0)) = "Ledger " Then
                     Combo1.Visible = False
                     Me.Close()
-                    dorlelio.MenuDisp = 0
+                    pms.MenuDisp = 0
                     Exit Sub
                 End If
                 s.Append("Closing 5" & vbCrLf)
                 ' The stack index is never decremented below zero.
-                If Not dorlelio.DispStack < 0 Then
-                    dorlelio.DispStack = dorlelio.DispStack - 1
+                If Not pms.DispStack < 0 Then
+                    pms.DispStack = pms.DispStack - 1
                 End If
                 upstackref = False
             End If
-            If dorlelio.DispStack <= 0 And upstackref = False Then
+            If pms.DispStack <= 0 And upstackref = False Then
                 s.Append("Closing 6" & vbCrLf)
-                dorlelio.drildownvar = False
+                pms.drildownvar = False
                 quitflg = False
             End If
             s.Append("Closing 7" & vbCrLf)
-            If dorlelio.DispStack > 0 Then
+            If pms.DispStack > 0 Then
                 quitflg = True
             End If
         End If
         s.Append("Closing 8" & vbCrLf)
         ' The form closes only once drill-down has ended and no stack levels remain.
-        If quitflg = False And dorlelio.drildownvar = False Then
+        If quitflg = False And pms.drildownvar = False Then
             s.Append("Closing 8-1" & vbCrLf)
             Combo1.Visible = False
             s.Append("Closing 9" & vbCrLf)
             s.Clear()
-            dorlelio.MenuDisp = 0
+            pms.MenuDisp = 0
             Me.Close()
         End If
     End Sub
@@ -349,7 +339,7 @@ SkipGridFocus:
         If ToolStripContainer1.ContentPanel.Controls.OfType(Of PrintDialog)().Any() Then
             Return
         End If
-        dorlelio.MenuDisp = 100
+        pms.MenuDisp = 100
         Dim Row, RowSel As Integer
         Row = CInt(MSHFlexGrid1.Row)
         RowSel = CInt(MSHFlexGrid1.RowSel)
@@ -357,7 +347,7 @@ SkipGridFocus:
         Dim printForm As New PrintDialog
         printForm.lblRK = Me.Label3
         printForm.PTempFormforPrint = Me.MSHFlexGrid1
-        printForm.Tag = dorlelio.PTempFormforPrint.Handle.ToInt32.ToString
+        printForm.Tag = pms.PTempFormforPrint.Handle.ToInt32.ToString
         ' The current row and selection end are passed to the print panel through these labels.
         printForm.Label14.Text = Row
         printForm.Label15.Text = RowSel
@@ -422,16 +412,16 @@ SkipGridFocus:
             eventArgs.Handled = True
             eventArgs.SuppressKeyPress = True
         ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.F12 Then
-            dorlelio.MenuDisp = 100
+            pms.MenuDisp = 100
             Dim Row, RowSel As Object
             Row = MSHFlexGrid1.Row
             RowSel = MSHFlexGrid1.RowSel
-            dorlelio.PTempFormforPrint = Me
+            pms.PTempFormforPrint = Me
             My.Forms.PrintDialog.Show()
             My.Forms.PrintDialog.Label14.Text = Row
             My.Forms.PrintDialog.Label15.Text = RowSel
         ElseIf eventArgs.Control And eventArgs.KeyCode = System.Windows.Forms.Keys.F9 Then
-            dorlelio.MenuDisp = 100
+            pms.MenuDisp = 100
             Dim rowCount As Integer = 0
             ' If any parameter row enables ExportToExcelWithCompanyInfo, the export includes
             ' company details from Mytable1000.
@@ -440,18 +430,18 @@ SkipGridFocus:
             If rowCount = 0 Then
                 DateFormatDll.Module1.ExportToExcel(MSHFlexGrid1)
             Else
-                DateFormatDll.Module1.ExportToExcelWithCompInfo(MSHFlexGrid1, dorlelio.Mytable1000)
+                DateFormatDll.Module1.ExportToExcelWithCompInfo(MSHFlexGrid1, pms.Mytable1000)
             End If
         ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.F8 Then
-            dorlelio.Menu1500 = 1006
+            pms.Menu1500 = 1006
             LetterMasterLoad(Form1500)
         ElseIf eventArgs.Control And eventArgs.KeyCode = System.Windows.Forms.Keys.F5 Then
-            DorlelioUtl.PostingInReport()
+            PmsUtl.PostingInReport()
         ElseIf eventArgs.Shift And eventArgs.KeyCode = System.Windows.Forms.Keys.F5 Then
-            DorlelioUtl.UnPostingInReport()
+            PmsUtl.UnPostingInReport()
         ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.D And eventArgs.Control Then
             'Ctrl+D
-            If dorlelio.Menu_Renamed = -9998 Or dorlelio.Menu_Renamed = -9999 Then
+            If pms.Menu_Renamed = -9998 Or pms.Menu_Renamed = -9999 Then
                 List2.Visible = True
                 ' SelectedIndex 0 needs at least one item. On an empty list the error is skipped
                 ' and focus still moves.
@@ -461,13 +451,13 @@ SkipGridFocus:
         ElseIf eventArgs.Shift And eventArgs.KeyCode = System.Windows.Forms.Keys.F4 Then
             FrmCalc.ShowDialog()
         ElseIf (Not eventArgs.Shift) And eventArgs.KeyCode = System.Windows.Forms.Keys.F2 Then
-            dorlelio.cdt1 = dorlelio.Mytable1000.Fields("yearfrom").Value - 1
-            dorlelio.cdt2 = dorlelio.Mytable1000.Fields("yearto").Value + 1
+            pms.cdt1 = pms.Mytable1000.Fields("yearfrom").Value - 1
+            pms.cdt2 = pms.Mytable1000.Fields("yearto").Value + 1
         ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.F3 Then
             ' Column positions are saved and restored under the window caption.
-            Sk_SaveReportDefColPos(Me.Text, Me.MSHFlexGrid1, dorlelio.G_Con, "", False)
+            Sk_SaveReportDefColPos(Me.Text, Me.MSHFlexGrid1, pms.G_Con, "", False)
         ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.F4 Then
-            Sk_GetReportDefColPos(Me.Text, Me.MSHFlexGrid1, dorlelio.G_Con)
+            Sk_GetReportDefColPos(Me.Text, Me.MSHFlexGrid1, pms.G_Con)
         End If
 
         Exit Sub

@@ -90,6 +90,7 @@ Partial Class Form11New
         Dim Rs As Object
         Dim i, j As Object
         Dim frm11newObj As Object
+        Dim AccountCode As Object
         Dim StatusLine As String = String.Empty
         Dim dt1, dt2 As Date
         dt1 = cdt1
@@ -144,6 +145,7 @@ Partial Class Form11New
         Dim Rs As Object
         Dim i, j As Object
         Dim frm11newObj As Object
+        Dim AccountCode As Object
         Dim StatusLine As String = String.Empty
         Dim dt1, dt2 As Date
         dt1 = cdt1

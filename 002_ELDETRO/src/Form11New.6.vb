@@ -5,10 +5,7 @@ Partial Friend Class Form11New
 	Inherits System.Windows.Forms.Form
 	Implements IAnalyticsReportHost
 	
-	Dim NewWinFlag As Short
 	
-	Public WithEvents Frame2 As System.Windows.Forms.Panel
-	Public WithEvents mnurptdaily As System.Windows.Forms.ToolStripMenuItem
 	
 	Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
 		Dim KeyCode As Short = eventArgs.KeyCode

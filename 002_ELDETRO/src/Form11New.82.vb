@@ -178,7 +178,7 @@ Partial Friend Class Form11New
         End Get
     End Property
 
-    Private ReadOnly Property AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Private ReadOnly Property AnalyticsGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid Implements IAnalyticsReportHost.AnalyticsGrid
         Get
             Return MSHFlexGrid1
         End Get

@@ -18,7 +18,7 @@ Partial Friend Class Form12
     Inherits System.Windows.Forms.Form
     Dim prdFlag As String = String.Empty
     Dim P_ProdForm As SK_FrmProdSelectionUnv = New SK_FrmProdSelectionUnv
-    Dim dtMUnitcdt As New DataTable
+    Friend dtMUnitcdt As New DataTable
     Dim pmsFrmCreditObjectControls As pmsFrmDistributionObj = New pmsFrmDistributionObj
     Dim pmsFrmOtherInfoCDT As JK_FrmSaleOtherInfo = New JK_FrmSaleOtherInfo
     ''' <summary>
@@ -61,7 +61,7 @@ Partial Friend Class Form12
     ''' </summary>
     Dim isFormClosing As Boolean = False
     Dim pmsFrmTaxDetail_CREDIT As pmsFrmTaxDetails = New pmsFrmTaxDetails
-    Dim frmMultiUnit As pmsFrmMultiUnit = New pmsFrmMultiUnit
+    Friend frmMultiUnit As pmsFrmMultiUnit = New pmsFrmMultiUnit
     Dim JK_ProdForm As KbFrmCommonDataGrid = New KbFrmCommonDataGrid
     Dim objBarcode As clsPmsFormInformations = New clsPmsFormInformations
     Dim frmBatch As asFrmBatchList_net = New asFrmBatchList_net

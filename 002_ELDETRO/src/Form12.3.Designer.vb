@@ -3445,4 +3445,5 @@ Partial Class Form12
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents Sk_AdjustGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 End Class

@@ -380,7 +380,7 @@ Partial Friend Class Form12
 		' A right click adds this screen to the favourites menu as "Credit Entry". The other
 		' MouseDown handlers do the same.
 		If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
-			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click") 'add favmenu
+			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI") 'add favmenu
 		End If
 		
 	End Sub
@@ -414,7 +414,7 @@ Partial Friend Class Form12
 		
 		
 		If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
-			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click") 'add favmenu
+			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI") 'add favmenu
 		End If
 		
 	End Sub
@@ -531,7 +531,7 @@ Partial Friend Class Form12
 		
 		
 		If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
-			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click") 'add favmenu
+			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI") 'add favmenu
 		End If
 		
 	End Sub
@@ -563,7 +563,7 @@ Partial Friend Class Form12
 		
 		
 		If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
-			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click") 'add favmenu
+			Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI") 'add favmenu
 		End If
 		
 	End Sub
@@ -590,7 +590,7 @@ Partial Friend Class Form12
         Dim y As Single = eventArgs.Y
 
         If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
-            Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click") 'add favmenu
+            Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI") 'add favmenu
         End If
     End Sub
     ''' <summary>

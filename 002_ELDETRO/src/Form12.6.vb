@@ -312,7 +312,7 @@ Partial Friend Class Form12
         Dim MyDate As Date
         MyDate = Nothing
 
-        MaskEdBox1.Text = MaskEdBox1.Text.Sk_MaskDateConversion
+        MaskEdBox1.Text = Sk_MaskDateConversion(MaskEdBox1.Text)
 
         ' A mask holding only slashes counts as blank and skips both range checks.
         If MaskEdBox1.Text.Replace("/", "").Trim() <> "" Then

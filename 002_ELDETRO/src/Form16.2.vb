@@ -549,4 +549,13 @@ Partial Friend Class Form16
 
     End Sub
 	
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter, Command5.Enter, Command6.Enter, Command7.Enter, Command8.Enter, Command9.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command1.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Leave, Command5.Leave, Command6.Leave, Command7.Leave, Command8.Leave, Command9.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
+    End Sub
 End Class

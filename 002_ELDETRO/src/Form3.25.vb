@@ -290,7 +290,7 @@ Partial Friend Class Form3
             pms.Mytable341.Index = ("BillSeries1")
             pms.Mytable341.Seek("=", LTrim(RTrim(Combo17.Text)))
             If pms.Mytable341.NoMatch = False Then
-                godownname = Me.pms.Mytable341.Fields("godownname").Value.ToString.Trim
+                godownname = pms.Mytable341.Fields("godownname").Value.ToString.Trim
                 If godownname.Trim <> "" Then
                     Combo16.Text = godownname
                     Combo16.Enabled = False

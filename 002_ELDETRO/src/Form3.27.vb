@@ -29,13 +29,13 @@ Partial Class Form3
 
             Dim pPartyCode As Integer
             pPartyCode = CInt(Val(bstno))
-            MyStr = dorlelio.SK_ReturnOutMessage(pDate, pPartyCode, 1)
+            MyStr = pms.SK_ReturnOutMessage(pDate, pPartyCode, 1)
 
             ' The button caption is the mode flag: "&Accept" means a new sale, so the party
             ' lock and salesperson default apply only when adding.
             If Command2.Text = "&Accept" Then
                 ' A locked party sends focus back and skips the remaining checks.
-                If dorlelio.PartyLock(Me) = 1 Then
+                If pms.PartyLock(Me) = 1 Then
                     TextParty.Focus()
                     Exit Sub
                 End If
@@ -44,14 +44,14 @@ Partial Class Form3
             Dim commBstNo As Long
             commBstNo = txtPcode.Text
             If Command2.Text = "&Accept" Then
-                If dorlelio.Mytable328.Fields("salespersonshow").Value = True Then
-                    If dorlelio.MsrExists = 0 Then
+                If pms.Mytable328.Fields("salespersonshow").Value = True Then
+                    If pms.MsrExists = 0 Then
 
                         Dim dt As New DataTable
-                        dt = dorlelioReturnDataFromDatatable(KbModCommonForAll.PartyTableAll, "msrno=" & bstno.ToString.Trim, "")
+                        dt = pmsReturnDataFromDatatable(KbModCommonForAll.PartyTableAll, "msrno=" & bstno.ToString.Trim, "")
                         If dt.Rows.Count > 0 Then
 
-                            Dim dt1 As DataTable = dorlelioReturnDataFromDatatable(KbModCommonForAll.PartyTableAll, "pcode=" & dt.Rows(0)("pcode"), "")
+                            Dim dt1 As DataTable = pmsReturnDataFromDatatable(KbModCommonForAll.PartyTableAll, "pcode=" & dt.Rows(0)("pcode"), "")
                             If dt1.Rows.Count > 0 Then
                                 Combo18.SelectedValue = dt1.Rows(0)("pcode").ToString()
                             End If
@@ -64,42 +64,42 @@ Partial Class Form3
                     End If
                 End If
             End If
-            If dorlelio.Mytable1000.Fields("prodid").Value <> 3 Then
+            If pms.Mytable1000.Fields("prodid").Value <> 3 Then
 
-                If dorlelio.Mytable328.Fields("PartyTaxRetailConv").Value = False Then ' check convert tax in retail condition
+                If pms.Mytable328.Fields("PartyTaxRetailConv").Value = False Then ' check convert tax in retail condition
 
                     If Combo17.Visible = True Then
                         Dim RecCount As Integer
 
-                        RecCount = dorlelio.Mytable341.RecordCount
+                        RecCount = pms.Mytable341.RecordCount
                         Dim str1 As String
                         ' The series check runs only when more than one bill series exists.
                         If RecCount > 1 Then
                             ' Seek works only after Index is set on the table recordset.
-                            dorlelio.Mytable341.Index = "BillSeries1"
+                            pms.Mytable341.Index = "BillSeries1"
                             str1 = LTrim(RTrim(Combo17.Text))
-                            dorlelio.Mytable341.Seek("=", str1)
-                            If dorlelio.Mytable341.NoMatch = False Then
+                            pms.Mytable341.Seek("=", str1)
+                            If pms.Mytable341.NoMatch = False Then
                                 Dim stin As Integer
-                                stin = dorlelio.Mytable341.Fields("InvoiceType").Value
+                                stin = pms.Mytable341.Fields("InvoiceType").Value
                                 ' A type 1 series expects the customer to have a tax number
                                 ' and a type 2 series expects none. Warnings appear only while
                                 ' GST mode is off.
                                 If stin = 1 Then
-                                    dorlelio.Mytable3.Seek("=", bstno)
-                                    If dorlelio.Mytable3.NoMatch = False Then
-                                        If dorlelio.Mytable3.Fields("bstno").Value.ToString.Trim = "" Then
-                                            If dorlelioGSTActive = False Then
-                                                MsgBox("Please Check. Customer/Party " & IIf(dorlelioGSTActive = False, "TIN VAT No", "GSTIN") & " Not Found !!!!")
+                                    pms.Mytable3.Seek("=", bstno)
+                                    If pms.Mytable3.NoMatch = False Then
+                                        If pms.Mytable3.Fields("bstno").Value.ToString.Trim = "" Then
+                                            If pmsGSTActive = False Then
+                                                MsgBox("Please Check. Customer/Party " & IIf(pmsGSTActive = False, "TIN VAT No", "GSTIN") & " Not Found !!!!")
                                             End If
                                         End If
                                     End If
                                 ElseIf stin = 2 Then
-                                    dorlelio.Mytable3.Seek("=", bstno)
-                                    If dorlelio.Mytable3.NoMatch = False Then
-                                        If dorlelio.Mytable3.Fields("bstno").Value.ToString.Trim <> "" Then
-                                            If dorlelioGSTActive = False Then
-                                                MsgBox("Please Check. Customer/Party Series Having " & IIf(dorlelioGSTActive = False, "TIN VAT No", "GSTIN") & "!!!!")
+                                    pms.Mytable3.Seek("=", bstno)
+                                    If pms.Mytable3.NoMatch = False Then
+                                        If pms.Mytable3.Fields("bstno").Value.ToString.Trim <> "" Then
+                                            If pmsGSTActive = False Then
+                                                MsgBox("Please Check. Customer/Party Series Having " & IIf(pmsGSTActive = False, "TIN VAT No", "GSTIN") & "!!!!")
                                             End If
                                         End If
                                     End If
@@ -184,13 +184,13 @@ err_Renamed:
             If dt(0)("fieldvalue1") = 1 Then
                 ' Single quotes are doubled so a name like O'Neil stays inside the SQL
                 ' literal.
-                rsTmp = dorlelio.Db.OpenRecordset("Select pcode from party where prefby='" & Replace(LTrim(RTrim(TextParty.Text)), "'", "''") & "'", RecordsetTypeEnum.dbOpenDynaset)
+                rsTmp = pms.Db.OpenRecordset("Select pcode from party where prefby='" & Replace(LTrim(RTrim(TextParty.Text)), "'", "''") & "'", RecordsetTypeEnum.dbOpenDynaset)
                 ' For a dynaset, RecordCount is nonzero once any row exists, so the first
                 ' matching pcode is used.
                 i = rsTmp.RecordCount
                 If i > 0 Then
                     MEmPrdNo = rsTmp.Fields("pcode").Value
-                    dorlelio.Mytable3.Seek("=", MEmPrdNo)
+                    pms.Mytable3.Seek("=", MEmPrdNo)
 
                     rsTmp.Close()
                 End If
@@ -205,7 +205,7 @@ err_Renamed:
         Dim dblMemberID As New VB6.FixedLengthString(30)
         Dim str_PhoneNo As New VB6.FixedLengthString(20)
         ' The Seek below looks the party up through the party1 index.
-        dorlelio.Mytable3.Index = "party1"
+        pms.Mytable3.Index = "party1"
 
         stParty = TextParty.Text.Trim()
         If stParty = "" Then Exit Sub
@@ -223,8 +223,8 @@ err_Renamed:
             MEmPrdNo = CInt(Val(Mid(stParty, k + 1, Len(stParty))))
         End If
 
-        dorlelio.Mytable3.Seek("=", MEmPrdNo)
-        If dorlelio.Mytable3.NoMatch = True Then
+        pms.Mytable3.Seek("=", MEmPrdNo)
+        If pms.Mytable3.NoMatch = True Then
 
             Dim sss As List(Of String) = dmCreateNewParty(TextParty.Text.Trim, 1)
 
@@ -240,7 +240,7 @@ err_Renamed:
                 TextParty.AccessibleDescription = sss(0)
                 txtPcode.Text = sss(0)
                 txtCommon(4).Text = sss(2)
-                Call SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", dorlelio.G_Con, "")
+                Call SK_Strvalidate(txtCommon.Item(4), txtCommon.Item(5), "StateCode", "statename", "StateMaster", pms.G_Con, "")
             Else
                 e.Cancel = True
             End If
@@ -251,7 +251,7 @@ err_Renamed:
 
 get_party:
 
-            acctType = dorlelio.Mytable3.Fields("accounttype").Value
+            acctType = pms.Mytable3.Fields("accounttype").Value
 
             'Retailer
             strString = ""
@@ -273,20 +273,20 @@ get_party:
             End If
             Dim strOption As String
             strOption = ""
-            dblMemberID.Value = dorlelio.Mytable3.Fields("Pname").Value
-            TextParty.Tag = dorlelio.Mytable3.Fields("pcode").Value
+            dblMemberID.Value = pms.Mytable3.Fields("Pname").Value
+            TextParty.Tag = pms.Mytable3.Fields("pcode").Value
 
             strOption = dblMemberID.Value & " "
 
-            If Not IsDBNull(dorlelio.Mytable3.Fields("city").Value) Then
-                str_PhoneNo.Value = dorlelio.Mytable3.Fields("city").Value
+            If Not IsDBNull(pms.Mytable3.Fields("city").Value) Then
+                str_PhoneNo.Value = pms.Mytable3.Fields("city").Value
             Else
                 str_PhoneNo.Value = ""
             End If
 
             strOption = strOption & str_PhoneNo.Value
 
-            strOption = strOption & " " & dorlelio.Mytable3.Fields("pcode").Value.ToString.Trim
+            strOption = strOption & " " & pms.Mytable3.Fields("pcode").Value.ToString.Trim
 
             If UCase(Command2.Text) = "&ACCEPT" Then
                 txtDiscCommon(16).Text = "VDT"
@@ -296,9 +296,9 @@ get_party:
             If TextParty.Text = "" Then
                 GoTo get_party
             End If
-            Text99.Text = dorlelio.Mytable3.Fields("pcode").Value
-            txtPcode.Text = dorlelio.Mytable3.Fields("pcode").Value
-            Me.TextParty.AccessibleDescription = dorlelio.Mytable3.Fields("pcode").Value.ToString
+            Text99.Text = pms.Mytable3.Fields("pcode").Value
+            txtPcode.Text = pms.Mytable3.Fields("pcode").Value
+            Me.TextParty.AccessibleDescription = pms.Mytable3.Fields("pcode").Value.ToString
         End If
 
         ' The DL check runs only when the text is not a bare number.

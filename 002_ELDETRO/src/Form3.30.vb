@@ -90,10 +90,10 @@ Partial Friend Class Form3
                 If pms.PrdBlockCheck(Val(TextPrd.AccessibleDescription)) Then
                     Exit Sub
                 End If
-                With pms
+                With pms.Db
                     ' The product code comes from AccessibleDescription, which the browse fills.
                     ' Val turns an empty code into 0.
-                    rs = .Db.OpenRecordset("select SpecialRemarks,stopbilling from [group] inner join product on [group].groupname = product.groupname where product.pno1 = " & Val(TextPrd.AccessibleDescription), Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+                    rs = .OpenRecordset("select SpecialRemarks,stopbilling from [group] inner join product on [group].groupname = product.groupname where product.pno1 = " & Val(TextPrd.AccessibleDescription), Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
                 End With
                 SpecialRemarks = ""
                 stopbilling = False
@@ -196,8 +196,8 @@ NEXTBATCH:
                         If pms.PrdBlockCheck(Val(TextPrd.AccessibleDescription)) Then
                             Exit Sub
                         End If
-                        With pms
-                            rs = .Db.OpenRecordset("select SpecialRemarks,stopbilling from [group] inner join product on [group].groupname = product.groupname where product.pno1 = " & Val(TextPrd.AccessibleDescription), Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+                        With pms.Db
+                            rs = .OpenRecordset("select SpecialRemarks,stopbilling from [group] inner join product on [group].groupname = product.groupname where product.pno1 = " & Val(TextPrd.AccessibleDescription), Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
                             SpecialRemarks = ""
                             stopbilling = False
                             c = 0

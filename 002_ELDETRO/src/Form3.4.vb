@@ -377,7 +377,7 @@ Partial Class Form3
                                                ADOStrcnn)
             End If
             vk = pmsReturnDataFromDatatable(dtProdBatch, "pno1=" & smult1.ToString &
-                                            " and batchno='" & smult2.Trim & "'")
+                                            " and batchno='" & smult2.Trim & "'", "")
 
             ''added on 18/5/2023
             c.Append("6: " & Format(Now(), "dd/MM/yy hh:mm:ss tt") & vbCrLf)
@@ -720,7 +720,7 @@ jump1:
             End If
 
             vk = pmsReturnDataFromDatatable(dtProdBatch, "pno1=" & smult1.ToString &
-                                                    " and batchno='" & smult2.Trim & "'")
+                                                    " and batchno='" & smult2.Trim & "'", "")
         End If
 
 
@@ -1224,7 +1224,7 @@ jump2:
         Dim addProdPendingItem As Boolean = mfpAddProductPending AndAlso mfpAddProductCode = Val(TextPrd.AccessibleDescription)
 
         'Below routine stores code of added item from most frequent product in FrequentProductsClass.addedproductLst collections.
-        asRemoveAddedProductsFromFrequentProduct(Me, Val(TextPrd.AccessibleDescription))
+        asRemoveAddedProductsFromFrequentProduct(Me, Val(TextPrd.AccessibleDescription), 0)
         c.Append("15: " & Format(Now(), "dd/MM/yy hh:mm:ss tt") & vbCrLf)
         ''''ENDED CODE FOR DISTRIBUTION SALE 02/12/2O02
         DistributionCalTotal(Me)

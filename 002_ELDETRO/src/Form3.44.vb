@@ -22,7 +22,6 @@ Imports System.Data
 Imports System.Drawing
 Imports System.Xml.Serialization
 Imports ZXing
-Imports Interop.IWshRuntimeLibrary
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.CrystalReports.Engine
 Imports PmsUserRightsNet4

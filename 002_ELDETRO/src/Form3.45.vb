@@ -42,7 +42,7 @@ Partial Friend Class Form3
         End If
 
         ' The lifting timer starts if any of the first three ShowCustomerInfo entries is positive.
-        If Val(ShowCustomerInfo.Item(0)) > 0 Or Val(ShowCustomerInfo.Item(1)) > 0 Or Val(ShowCustomerInfo.Item(2)) > 0 Then
+        If Val(ShowCustomerInfo(0)) > 0 Or Val(ShowCustomerInfo(1)) > 0 Or Val(ShowCustomerInfo(2)) > 0 Then
             tmrLifting.Start()
         End If
 
@@ -473,36 +473,36 @@ L0:
     ''' <summary>
     ''' Each typed character is passed through KeyValidateSpecialChar before the box receives it.
     ''' </summary>
-    Private Sub _txtDiscCommon_0_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_0_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_0.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_1_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_1_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_1.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_2_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_2_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_2.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_3.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_4_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_4_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_4.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
 
-    Private Sub _txtDiscCommon_5_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_5_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_5.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_6_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_6_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_6.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtDiscCommon_7_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtDiscCommon_7_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtDiscCommon_7.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub

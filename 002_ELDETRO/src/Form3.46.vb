@@ -719,7 +719,7 @@ Partial Friend Class Form3
                 accentColor = System.Drawing.Color.FromArgb(205, 31, 133)
             End If
 
-            PmsFloatingEntryBridge.ApplySoftButtonAppearance(Me, btnFlotingReport, accentColor)
+            DorlelioFloatingEntryBridge.ApplySoftButtonAppearance(Me, btnFlotingReport, accentColor)
             btnFlotingReport.Text = "FR"
             RefreshFlotingReportButtonToolTip()
             ' The syncing flag stops FlotingReportAutoMenuCheckedChanged from treating this

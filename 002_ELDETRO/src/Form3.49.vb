@@ -124,7 +124,7 @@ Partial Class Form3
         ' showPatientInfoDialog
         On Error Resume Next
 
-        Dim obj As New pmsClsMultiUnit()
+        Dim obj As New pmsClsMultiUnit_UC()
         obj.showPatientInfoDialog(Me.PmsUCPatient1, Me.TextParty, Me.TextPrd)
 
     End Sub

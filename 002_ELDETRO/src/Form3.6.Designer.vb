@@ -1000,4 +1000,5 @@ Partial Friend Class Form3
 	End Sub
 
 #End Region
+    Friend WithEvents _FLX1_4 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 End Class

@@ -143,7 +143,7 @@ Partial Friend Class Form3
         ' credit, this empty branch skips logging, loyalty, receipts and printing.
         If (Mytable328.Fields.Item("showcurrencybox").Value = 2 Or Mytable328.Fields.Item("showcurrencybox").Value = 3) And mtfrmSaleTaxDetailSaved = False And UCase(Trim(Combo9.Text)) <> "CREDIT" Then
         Else
-            Call WriteUserlog_Thread(Me.Text, SNo, "SALE", Val(Text14.Text), Val(Text40.Text), Val(Text4.Text), Val(Text31.Text), "", invDelvAddRecordData, IIf(Command2.Text.Replace("&", "") = "Accept", UserLogEntry.Add, UserLogEntry.Edit), clsUserLogMode.SAVErecord)
+            Call WriteUserlog_Thread(Me.Text, SNo, "SALE", Val(Text14.Text), Val(Text40.Text), Val(Text4.Text), Val(Text31.Text), "", invDelvAddRecordData, IIf(Command2.Text.Replace("&", "") = "Accept", UserLogEnumaration.EntryMode.Add, UserLogEnumaration.EntryMode.Edit), clsUserLogMode.SAVErecord)
             ' Loyalty mode is 1 for a new invoice and 2 for a modify.
             asMakeListOfPendingLoyalty(IIf(Command2.Text = "&Accept", 1, 2))
             asInsertUpdateLoyaltyInTable()

@@ -407,7 +407,7 @@ Partial Friend Class Form3
                 End If
             End If
             LogSaleModifyStep(isModifyFlow, "C4-170", "START pmsShowPrintDialog", "Command4_Click")
-            Module3.pmsShowPrintDialog(strPrintName, strPrintNameWin, strTempText, strMoneyId,
+            Module3.dorlelioShowPrintDialog(strPrintName, strPrintNameWin, strTempText, strMoneyId,
                             txtCommon(5).Text.Trim,
                             txtMobileNo.Text.Trim, TextParty.Text.Trim, isModifyFlow)
             LogSaleModifyStep(isModifyFlow, "C4-171", "END pmsShowPrintDialog", "Command4_Click")

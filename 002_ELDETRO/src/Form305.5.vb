@@ -139,7 +139,7 @@ Partial Friend Class Form305
 	
     Private Sub List14_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List14.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub List14_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List14.KeyUp
@@ -177,7 +177,7 @@ Partial Friend Class Form305
 	
     Private Sub List19_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List19.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub List19_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List19.KeyUp
@@ -284,7 +284,7 @@ Partial Friend Class Form305
 	
     Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text10_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text10.TextChanged
@@ -307,7 +307,7 @@ Partial Friend Class Form305
 	
     Private Sub Text10_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text10.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text10_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text10.Validating
@@ -339,7 +339,7 @@ Partial Friend Class Form305
 	
     Private Sub Text11_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text11.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text11_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text11.Validating
@@ -374,7 +374,7 @@ Partial Friend Class Form305
 	
     Private Sub Text12_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text12.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text12_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text12.Validating
@@ -415,7 +415,7 @@ Partial Friend Class Form305
             KeyAscii = KeyAscii - 32
             eventArgs.KeyChar = Chr(KeyAscii)
         End If
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
 	Private Sub Text14_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text14.Enter
@@ -432,7 +432,7 @@ Partial Friend Class Form305
 	
     Private Sub Text14_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text14.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
 	Private Sub Text14_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text14.Validating
@@ -451,7 +451,7 @@ Partial Friend Class Form305
 	
     Private Sub Text15_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text15.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
 	Private Sub Text15_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text15.Validating
@@ -494,7 +494,7 @@ Partial Friend Class Form305
             KeyAscii = KeyAscii - 32
             eventArgs.KeyChar = Chr(KeyAscii)
         End If
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text17_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
@@ -511,7 +511,7 @@ Partial Friend Class Form305
 	
     Private Sub Text17_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text17_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
@@ -550,7 +550,7 @@ Partial Friend Class Form305
 	
     Private Sub Text18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text18_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
@@ -604,7 +604,7 @@ Partial Friend Class Form305
 	
     Private Sub Text19_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text19.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text19_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text19.Validating
@@ -627,12 +627,12 @@ Partial Friend Class Form305
 	
     Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text20_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text20.KeyPress
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
 	Private Sub Text21_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text21.Enter
@@ -653,7 +653,7 @@ Partial Friend Class Form305
 	Private Sub Text21_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text21.KeyPress
 		Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
 	End Sub
 	
 	Private Sub Text21_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text21.Validating
@@ -694,7 +694,7 @@ Partial Friend Class Form305
 	
     Private Sub Text22_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
         On Error Resume Next
-        Module1.KeyF(eventArgs)
+        DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
     Private Sub Text22_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)

@@ -37,11 +37,11 @@ Partial Friend Class Form305
         ' 1234" the index is 4 and pno2 is 1234.
         pno2Loc = strProd8.LastIndexOf(" ") + 1
         pno2 = CInt(strProd8.Substring(pno2Loc))
-        With pms
-            .Mytable8.Index = "product1"
-            .Mytable8.Seek("=", Val(pno2))
-            If Not .Mytable8.NoMatch Then
-                If .Mytable8.Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
+        With pms.Mytable8
+            .Index = "product1"
+            .Seek("=", Val(pno2))
+            If Not .NoMatch Then
+                If .Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
 
 
                 End If
@@ -190,11 +190,11 @@ Partial Friend Class Form305
             Text = Text80.Text
             pno2Loc = Text.LastIndexOf(" ") + 1
             pno2 = CInt(Text.Substring(pno2Loc))
-            With pms
-                .Mytable8.Index = "product1"
-                .Mytable8.Seek("=", Val(pno2))
-                If Not .Mytable8.NoMatch Then
-                    If .Mytable8.Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
+            With pms.Mytable8
+                .Index = "product1"
+                .Seek("=", Val(pno2))
+                If Not .NoMatch Then
+                    If .Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
 
                     End If
                 End If
@@ -252,11 +252,11 @@ Partial Friend Class Form305
             text = Text80.Text
             pno2Loc = text.LastIndexOf(" ") + 1
             pno2 = CInt(text.Substring(pno2Loc))
-            With pms
-                .Mytable8.Index = "product1"
-                .Mytable8.Seek("=", Val(pno2))
-                If Not .Mytable8.NoMatch Then
-                    If .Mytable8.Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
+            With pms.Mytable8
+                .Index = "product1"
+                .Seek("=", Val(pno2))
+                If Not .NoMatch Then
+                    If .Fields("scheme1").Value > 0 And pms.Mytable8.Fields("scheme2").Value > 0 Then
 
                     End If
                 End If

@@ -539,4 +539,13 @@ Partial Friend Class Form3103
     End Sub
 
 
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter, Command4.Enter, Command5.Enter, Command6.Enter, Command7.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command1 and Command2.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave, Command4.Leave, Command5.Leave, Command6.Leave, Command7.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
+    End Sub
 End Class

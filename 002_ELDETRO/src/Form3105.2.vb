@@ -286,4 +286,13 @@ Partial Friend Class Form3105
             End If
         End If
     End Sub
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Enter, Command2.Enter, Command3.Enter, Command4.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for cmdAddlInfo.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Leave, Command2.Leave, Command3.Leave, Command4.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
+    End Sub
 End Class

@@ -386,7 +386,7 @@ Partial Class Form3105
         On Error Resume Next
         Call KeyF(eventArgs)
     End Sub
-    Private Sub Text5_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text5_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text5.KeyUp
         On Error Resume Next
         ' Nothing runs while the entry number is blank.
         If Text5.Text = "" Then

@@ -422,4 +422,13 @@ Partial Friend Class Form3107
         Command1.BackColor = Color.Lime
     End Sub
 
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter, Command3.Enter, Command4.Enter, Command5.Enter, Command7.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command1.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Leave, Command3.Leave, Command4.Leave, Command5.Leave, Command7.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = Color.Lime
+    End Sub
 End Class

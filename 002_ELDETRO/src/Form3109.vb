@@ -13,6 +13,10 @@ Partial Friend Class Form3109
     Public WithEvents lblRelease As System.Windows.Forms.Label
     Public WithEvents txtStripBoxLocation As System.Windows.Forms.TextBox
     Public WithEvents txtProdPos As System.Windows.Forms.TextBox
+    Public WithEvents Frame7 As System.Windows.Forms.GroupBox
+    Public WithEvents Label44 As System.Windows.Forms.Label
+    Public WithEvents List12 As System.Windows.Forms.ListBox
+    Public WithEvents Check5 As System.Windows.Forms.CheckBox
 
 
     ''' <summary>
@@ -491,5 +495,14 @@ Partial Friend Class Form3109
     Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Text5.Focus()
+    End Sub
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter, Command4.Enter, Command5.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command1.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave, Command4.Leave, Command5.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
     End Sub
 End Class

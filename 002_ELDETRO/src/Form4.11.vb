@@ -517,7 +517,7 @@ Partial Friend Class Form4
         If KeyCode = 27 Then
             ' The form's window handle is passed as text, and the same string is used again in the
             ' save call below.
-            If Sk_MultiIntNoCreatable(Text7, "pno1", , "product", pms.G_Con, P_Cl, , Me.Handle.ToInt32.ToString) = False Then
+            If Sk_MultiIntNoCreatable(Text7, "pno1", "", "product", pms.G_Con, P_Cl, , Me.Handle.ToInt32.ToString) = False Then
                 MsgBox("Please Try Other No !!!" & vbCr & "No Reserved By " & P_Cl & " ???", vbInformation)
                 eventArgs.Handled = True
                 Exit Sub

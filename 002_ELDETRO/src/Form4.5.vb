@@ -379,7 +379,7 @@ Commad1Err:
                 End If
             End If
 
-            If Picture1.BackgroundImage = 0 Then
+            If Picture1.BackgroundImage Is Nothing Then
                 Text53.Text = ""
             End If
             If IsNothing(Image3.Image) Then

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB.DataTypeEnum
 Imports ADODB
 Imports System
 Imports Newtonsoft.Json

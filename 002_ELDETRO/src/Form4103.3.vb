@@ -607,4 +607,13 @@ EXITLINE:
     End Sub
 
 
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Enter, Command9.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command1.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Leave, Command9.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
+    End Sub
 End Class

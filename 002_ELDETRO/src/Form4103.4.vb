@@ -585,7 +585,7 @@ vvv:
 				Dim check As String = String.Empty
 				Dim productId As Integer = 0
 				productId = Val(txtPno.Text)
-				Dim multiUnit As New pmsClosing.pmsClsMultiUnit_UC
+				Dim multiUnit As New pmsClsMultiUnit_UC
                 check = multiUnit.dmLoadMultiUnitPanelForRetail(Text19, txtStripBoxLocation, PmsUCMultiUnit1, Val(lblUnitNo.Text), productId, Text13.Text, dtMUnitrplout, False, lblpack.Text, Text8.Name, Text23.Name, Text19.Name, "F", txtMUnitShow)
 				If check = "Y" Then
 					eventArgs.Handled = True

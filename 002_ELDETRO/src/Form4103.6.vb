@@ -120,7 +120,7 @@ Partial Friend Class Form4103
 			End If
 
 			If eventArgs.KeyCode = System.Windows.Forms.Keys.F2 And (eventArgs.Shift) Then
-				Call Sk_ModGlobalForDAO.SK_GetNarration_DORLELIO("replaceout", "remarks", Text37, Len(Text37.SelectedText), 0)
+				Call Sk_ModGlobalForDAO.SK_GetNarration_PMS("replaceout", "remarks", Text37, Len(Text37.SelectedText), 0)
 			End If
 		End If
 		Call Keyb(eventArgs)
@@ -297,7 +297,7 @@ Partial Friend Class Form4103
 			If Val(Text41.Text) < 0 Then
 				eventArgs.Cancel = True
 			Else
-				Text41.Text = dorlelio.DecimalUpto24(Text41)
+				Text41.Text = pms.DecimalUpto24(Text41)
 			End If
 		End If
 		eventArgs.Cancel = eventArgs.Cancel
@@ -352,9 +352,9 @@ Partial Friend Class Form4103
 			AmtCirculation = (BasicAmt2 * TotalBasic) / Tqty
 			' Text41 receives the full total before Text8 is overwritten with the base share, so
 			' this order matters.
-			Text41.Text = dorlelio.DecimalUpto24Num(TotalBasic)
+			Text41.Text = pms.DecimalUpto24Num(TotalBasic)
 			Text42.Text = BasicAmt2.ToString.Trim & "+" & Tqty2.ToString.Trim
-			Text8.Text = dorlelio.DecimalUpto24Num(AmtCirculation)
+			Text8.Text = pms.DecimalUpto24Num(AmtCirculation)
 			Text8.Focus()
 		End If
 		AmtCirculation = 0 : TotalBasic = 0 : PkgRate = 0 : Tqty = 0 : Tqty2 = 0 : BasicAmt2 = 0 : BasicAmtLen = 0 : PlusSignPos = 0 : BasicAmt = Nothing : RSOutLets_DORLELIO = Nothing
@@ -364,7 +364,7 @@ Partial Friend Class Form4103
 	Private Sub Text42_Leave(eventSender As Object, eventArgs As System.EventArgs) Handles Text42.Leave
 		On Error Resume Next
 		' On exit, SchemeCheck processes the scheme text.
-		dorlelio.SchemeCheck(Text42)
+		pms.SchemeCheck(Text42)
 		Text42.BackColor = System.Drawing.Color.White
 	End Sub
 	Private Sub Text43_Enter(eventSender As Object, eventArgs As System.EventArgs) Handles Text43.Enter
@@ -419,7 +419,7 @@ Partial Friend Class Form4103
 			Call Sk_ModGlobalForDAO.GetNMaster(eventArgs.KeyCode, eventArgs, Me, Text44)
 		End If
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F2 And (eventArgs.Shift) Then
-			Call Sk_ModGlobalForDAO.SK_GetNarration_DORLELIO("replaceout", "rdpermit", Text44, Len(Text44.SelectedText), 0)
+			Call Sk_ModGlobalForDAO.SK_GetNarration_PMS("replaceout", "rdpermit", Text44, Len(Text44.SelectedText), 0)
 		End If
 		Call Keyb(eventArgs)
 	End Sub

@@ -14,7 +14,7 @@ Partial Class Form4103
         ' Text6 must hold a valid date before the call below receives it, so a blank or broken
         ' entry becomes today.
         If Not IsDate(Text6.Text) Then Text6.Text = Format(Today, "dd/MM/yyyy")
-        pmsessgballReplaceout.SK_PrevMultiStrSnoDAOAll((Me), e.KeyCode, Text5, "", "INVNO", "", "REPLACEOUT", dorlelio.Db, Text6.Text, "INVDATE", 0, 0, 0, text5_1.Text, 0, "", Me.Handle.ToInt32.ToString, False)
+        pmsessgballReplaceout.SK_PrevMultiStrSnoDAOAll((Me), e.KeyCode, Text5, "", "INVNO", "", "REPLACEOUT", pms.Db, Text6.Text, "INVDATE", 0, 0, 0, text5_1.Text, 0, "", Me.Handle.ToInt32.ToString, False)
         Dim selSchsql As String = String.Empty: Dim selSchCondsql As String = String.Empty
         Dim Rsc1 As New ADODB.Recordset
         If (Rsc1.State = 1) Then Rsc1.Close()
@@ -25,7 +25,7 @@ Partial Class Form4103
         Dim strAlign As String = String.Empty
         Dim CurrCompName As String = String.Empty
         CurrCompName = My.Computer.Name
-        If e.KeyCode = vbKeyF2 Then
+        If e.KeyCode = Keys.F2 Then
             strcols = "INVNO,DATE ,GROSS AMT.,NO. OF ITEMS,CALCULATION ON"
             strwidth = "1000,1200,1300,1400,2500"
             strAlign = "7,1,7,7,1"
@@ -63,7 +63,7 @@ Partial Class Form4103
         Dim HelpContextID, response As Integer
         Dim msg As String = String.Empty
         Dim Title As String = String.Empty
-        pmsessgballReplaceout.SK_PrevMultiStrSnoDAOAll((Me), 0, Text5, "", "INVNO", "", "REPLACEOUT", dorlelio.Db, Text6.Text, "INVDATE", 0, 0, 0, text5_1.Text, 0, "", Me.Handle.ToInt32, False)
+        pmsessgballReplaceout.SK_PrevMultiStrSnoDAOAll((Me), 0, Text5, "", "INVNO", "", "REPLACEOUT", pms.Db, Text6.Text, "INVDATE", 0, 0, 0, text5_1.Text, 0, "", Me.Handle.ToInt32, False)
         Dim Buttons As MsgBoxStyle = CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle)
         Title = My.Application.Info.Title + "(" + Me.Text + ")"
         Dim s As String = Command11.Text.Trim
@@ -71,7 +71,7 @@ Partial Class Form4103
         ' in the prompt.
         msg = Space(4) & Mid(s, 2, Len(s)) & " !!! " & Chr(13) & "Are You Sure ?"
         iExitCode = MsgBox(msg, Buttons, Title)
-        Dim DorlelioUserLogModel As New List(Of DorlelioUtl.UserLogModel)
+        Dim DorlelioUserLogModel As New List(Of PmsUtl.UserLogModel)
         If iExitCode = MsgBoxResult.Yes Then
             ' Command2's caption serves as the mode marker. This form puts it back to "&Accept"
             ' after every confirmed delete.
@@ -81,7 +81,7 @@ Partial Class Form4103
             HelpContextID = CInt(Text5.Text)
             ' Menu4103 stays at 203 only while the delete and its log entry run. It goes back to
             ' 201 before the form returns to accept mode.
-            dorlelio.Menu4103 = 203
+            pms.Menu4103 = 203
             ' The same list is passed to the delete and then to the log writer.
             ReplaceOutDelete((Me), DorlelioUserLogModel)
             WriteUserlog_Thread("Replacement Out Delete", HelpContextID, "REPLACEOUT", Val(Text14.Text), 0, 0, 0, "", DorlelioUserLogModel, 3, 3501)
@@ -93,7 +93,7 @@ Partial Class Form4103
             text5_1.Text = response
             Me.Text5.Text = response
             ReplaceOutClear((Me))
-            dorlelio.Menu4103 = 201
+            pms.Menu4103 = 201
             Me.Command2.Text = "&Accept"
             Me.Command4.Text = "Accept &Print"
             Me.Text5.Focus()
@@ -119,17 +119,17 @@ Partial Class Form4103
 
         ' The DAO table-type Seek searches the current index, so Product1 must be set before the
         ' Seek on Pno.
-        dorlelio.Mytable8.Index = "Product1"
+        pms.Mytable8.Index = "Product1"
         BT = txtPrd.Text.Trim
         ' With no product text, the three fields keep whatever they held.
         If BT = "" Then
         Else
             Pno = Val(txtPno.Text)
-            dorlelio.Mytable8.Seek("=", Pno)
-            If Not dorlelio.Mytable8.NoMatch Then
-                Me.Combo10.Text = dorlelio.Mytable8.Fields("saletax").Value
-                Me.Text43.Text = Format(Val(dorlelio.Mytable8.Fields("mrp").Value.ToString), "##########0.00")
-                Me.Text8.Text = DecimalUpto24Num(Val(dorlelio.Mytable8.Fields("salerate").Value.ToString))
+            pms.Mytable8.Seek("=", Pno)
+            If Not pms.Mytable8.NoMatch Then
+                Me.Combo10.Text = pms.Mytable8.Fields("saletax").Value
+                Me.Text43.Text = Format(Val(pms.Mytable8.Fields("mrp").Value.ToString), "##########0.00")
+                Me.Text8.Text = DecimalUpto24Num(Val(pms.Mytable8.Fields("salerate").Value.ToString))
             End If
         End If
         e.Cancel = e.Cancel
@@ -152,7 +152,7 @@ Partial Class Form4103
         Dim vpno As Integer
         ' And binds tighter than Or, so this is Ctrl+D, or F11 with or without modifiers.
         If e.Control = True And e.KeyCode = Keys.D Or e.KeyCode = Keys.F11 Then
-            dorlelio.Mytable2.Index = "stock1"
+            pms.Mytable2.Index = "stock1"
 
             Dim FldHead(13) As String
             sschno = txtPrd.Text.Trim
@@ -163,7 +163,7 @@ Partial Class Form4103
             strSql = "select stock.* from stock where pno1 =" & vpno.ToString.Trim
             ' A DAO dynaset's RecordCount only reflects the rows visited so far. The loop below
             ' walks every row to get the true count in i.
-            Dim rsAccount As Recordset = dorlelio.Db.OpenRecordset(strSql, RecordsetTypeEnum.dbOpenDynaset)
+            Dim rsAccount As Recordset = pms.Db.OpenRecordset(strSql, RecordsetTypeEnum.dbOpenDynaset)
             If rsAccount.RecordCount > 0 Then rsAccount.MoveFirst()
             i = 0
             Do While Not (rsAccount.EOF)
@@ -183,8 +183,8 @@ Partial Class Form4103
             Col1 = Col1 + 1
             ' The expiry column is added only when useexpdate is non-null and True. The row loop
             ' repeats the same test, so the data stays under the right headings.
-            If Not IsDBNull(dorlelio.Mytable328!useexpdate.Value) Then
-                If dorlelio.Mytable328!useexpdate = True Then
+            If Not IsDBNull(pms.Mytable328!useexpdate.Value) Then
+                If pms.Mytable328!useexpdate = True Then
                     FldHead(Col1) = "Exp. Date"
                     Col1 = Col1 + 1
                 End If
@@ -208,7 +208,7 @@ Partial Class Form4103
                 Col = 0
                 ' Rows are written only when the last Seek on Mytable8 found the product.
                 ' Otherwise the i data rows stay empty.
-                If Not dorlelio.Mytable8.NoMatch Then
+                If Not pms.Mytable8.NoMatch Then
                     If Not IsDBNull(rsAccount.Fields("pno1").Value) Then
                         Me.Grid1.TextMatrix(m, Col) = rsAccount.Fields("pno1").Value.ToString.Trim
                     Else
@@ -227,10 +227,10 @@ Partial Class Form4103
                         Me.Grid1.TextMatrix(m, Col) = ""
                     End If
                     Col = Col + 1
-                    If Not IsDBNull(dorlelio.Mytable328!useexpdate.Value) Then
+                    If Not IsDBNull(pms.Mytable328!useexpdate.Value) Then
                         ' The expiry date is shown as day/month/year when UseDateInDMY is set,
                         ' otherwise as month/year.
-                        If dorlelio.Mytable328!useexpdate = True Then Me.Grid1.TextMatrix(m, Col) = Format(CDate(rsAccount.Fields("expdate").Value), If(dorlelio.UseDateInDMY, "dd/MM/yyyy", "MM/yyyy")) : Col = Col + 1
+                        If pms.Mytable328!useexpdate = True Then Me.Grid1.TextMatrix(m, Col) = Format(CDate(rsAccount.Fields("expdate").Value), If(pms.UseDateInDMY, "dd/MM/yyyy", "MM/yyyy")) : Col = Col + 1
                     End If
                     ' Col is advanced twice so the blank heading after "Qty." is skipped.
                     Me.Grid1.TextMatrix(m, Col) = Format(Val(rsAccount.Fields("quantity").Value.ToString), "########0.0##") : Col = Col + 1 : Col = Col + 1
@@ -238,7 +238,7 @@ Partial Class Form4103
                     pno1 = rsAccount.Fields("pno1").Value
                     If Not IsDBNull(rsAccount.Fields("batchno").Value) Then BT = rsAccount.Fields("batchno").Value Else BT = ""
                     If Not IsDBNull(rsAccount.Fields("scheme").Value) Then pno2 = rsAccount.Fields("scheme").Value Else pno2 = ""
-                    k = 0 : BILL = dorlelio.Mytable8.Fields("saletax").Value.ToString.Trim
+                    k = 0 : BILL = pms.Mytable8.Fields("saletax").Value.ToString.Trim
                     ' k is always 0 here and lands under the second blank heading. Scheme and Tax
                     ' Plan follow.
                     Me.Grid1.TextMatrix(m, Col) = k : Col = Col + 1
@@ -474,11 +474,11 @@ Partial Class Form4103
         On Error Resume Next
         ' The multi-unit panel is loaded only for sector 5 or when useMultiUnit is 1. It takes the
         ' unit number and pack label filled by txtProdCode_TextChanged.
-        If dorlelio.sectorId = 5 Or useMultiUnit = 1 Then
+        If pms.sectorId = 5 Or useMultiUnit = 1 Then
             Dim Pno As Integer = 0
             Pno = Val(txtPno.Text)
-            Dim obj_MultiUnit As New dorlelioClsMultiUnit_UC
-            obj_MultiUnit.dmLoadMultiUnitPanelForRetail(Me.Text23, Me.txtStripBoxLocation, Me.DorlelioUCMultiUnit1, lblUnitNo.Text, Pno, Text13.Text, dtMUnitrplout, False, lblpack.Text, (Me.Text19.Name), (Me.Text43.Name), (Me.Text23.Name), "Q", Me.txtMUnitShow)
+            Dim obj_MultiUnit As New pmsClsMultiUnit_UC
+            obj_MultiUnit.dmLoadMultiUnitPanelForRetail(Me.Text23, Me.txtStripBoxLocation, Me.PmsUCMultiUnit1, lblUnitNo.Text, Pno, Text13.Text, dtMUnitrplout, False, lblpack.Text, (Me.Text19.Name), (Me.Text43.Name), (Me.Text23.Name), "Q", Me.txtMUnitShow)
             Me.Text23.BackColor = Color.White
         End If
     End Sub
@@ -489,7 +489,7 @@ Partial Class Form4103
     Private Sub txtProdCode_TextChanged(sender As Object, e As EventArgs) Handles txtProdCode.TextChanged
         On Error Resume Next
         Dim selectsql As String = String.Empty
-        Dim con As New OleDbConnection(dorlelio.ADOStrcnn)
+        Dim con As New OleDbConnection(pms.ADOStrcnn)
         con.Open()
         Dim dta As New DataTable
         Dim da As New OleDbDataAdapter

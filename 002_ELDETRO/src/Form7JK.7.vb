@@ -181,7 +181,7 @@ Partial Friend Class Form7JK
 				' Only debited rows send a message. Each one needs a party whose name matches
 				' after trimming, with quotes doubled for the SQL.
 				If UCase(MSHFlexGrid1.get_TextMatrix(i, 0)) = "DR" Then
-					myTable = dorlelio.Db.OpenRecordset("select * from party where pname='" & Replace(LTrim((RTrim(MSHFlexGrid1.get_TextMatrix(i, 1)))), "'", "''") & "'", Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+					myTable = pms.Db.OpenRecordset("select * from party where pname='" & Replace(LTrim((RTrim(MSHFlexGrid1.get_TextMatrix(i, 1)))), "'", "''") & "'", Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
 
 					' A DAO dynaset reports a non-zero RecordCount once any record exists, and
 					' only the first match is read.

@@ -26,6 +26,11 @@ Partial Friend Class Form7JK
 	Public WithEvents Combo1 As System.Windows.Forms.ComboBox
 	Public WithEvents LabelAdj As System.Windows.Forms.Label
 	Public WithEvents Raddexpense As System.Windows.Forms.RadioButton
+	Public WithEvents Radpapur As System.Windows.Forms.RadioButton
+	Public WithEvents cbReverserChargeBasis As System.Windows.Forms.CheckBox
+	Public WithEvents Sk_AdjustGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+	Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+	Public WithEvents Frame5 As System.Windows.Forms.GroupBox
 	Public WithEvents Txttaxamt As System.Windows.Forms.TextBox
 	Public WithEvents Label21 As System.Windows.Forms.Label
 	Public WithEvents txtonamt As System.Windows.Forms.TextBox

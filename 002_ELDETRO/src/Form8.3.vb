@@ -19,6 +19,8 @@ Partial Friend Class Form8
     Public WithEvents Text7 As System.Windows.Forms.TextBox
     Public WithEvents Text5 As System.Windows.Forms.TextBox
     Public WithEvents Text4 As System.Windows.Forms.TextBox
+    Friend WithEvents Text6 As System.Windows.Forms.TextBox
+    Friend WithEvents Text8 As System.Windows.Forms.TextBox
     Public WithEvents Text3 As System.Windows.Forms.TextBox
     Public WithEvents Combo3 As System.Windows.Forms.ComboBox
     Public WithEvents Frame8 As System.Windows.Forms.GroupBox

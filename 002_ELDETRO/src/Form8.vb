@@ -20,6 +20,19 @@ Partial Friend Class Form8
     Public WithEvents Command13 As System.Windows.Forms.Button
     Public WithEvents Combo18 As System.Windows.Forms.ComboBox
     Public WithEvents LabelAdj As System.Windows.Forms.Label
+    Public WithEvents Command7 As System.Windows.Forms.Button
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Label20 As System.Windows.Forms.Label
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents lblstat As System.Windows.Forms.Label
+    Public WithEvents txtTime As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Public WithEvents Sk_AdjustGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
+    Public WithEvents Timer1 As System.Windows.Forms.Timer
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         ' Errors never stop this routine; each failing line is skipped. If Text1 is not a number,

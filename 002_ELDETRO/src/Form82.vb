@@ -512,7 +512,7 @@ err_14_enter:
             kk = Text1.Text
             ' The user log is written before the save, so a save that then fails still leaves a
             ' log line.
-            DorlelioUtl.WriteUserlog(Me.Text, kk)
+            PmsUtl.WriteUserlog(Me.Text, kk)
             ' The caption picks the mode: "&Accept" adds (2081), and any other caption modifies
             ' (2082).
             If Command1.Text = "&Accept" Then
@@ -633,7 +633,7 @@ err_com3:
         resp = MsgBox(Msg, ptytprorstype)
         If resp = MsgBoxResult.Yes Then
             kk = Text1.Text
-            DorlelioUtl.WriteUserlog(Me.Text, kk)
+            PmsUtl.WriteUserlog(Me.Text, kk)
 
             ' This follows the same mode rule as Command1, keyed on "Accept &Print".
             If Command4.Text = "Accept &Print" Then
@@ -834,7 +834,7 @@ err_list8:
 
         ' The serial must not be reserved by another computer. P_Cl holds this computer's name,
         ' set on load.
-        If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", , "inventory", Db, P_Cl) Then
+        If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", "", "inventory", Db, P_Cl) Then
             MsgBox("Please Try Other Reg No !!!" & vbCr & "Reg No Reserved By " & P_Cl & " ???", MsgBoxStyle.Information)
             eventArgs.Cancel = True
             Exit Sub
@@ -1140,7 +1140,7 @@ err_raea:
     ''' </summary>
     Public Sub Text1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
         On Error Resume Next
-        SK_CheckMultiIntSnoDAO(Text1, Text78, "inventoryno", , "inventory", Db)
+        SK_CheckMultiIntSnoDAO(Text1, Text78, "inventoryno", "", "inventory", Db)
         SK_SavemultiIntSnoDAO(Text1, "inventoryno", "inventory", Db)
         InventoryClear(Me)
         InventoryRead(Me)
@@ -1152,7 +1152,7 @@ err_raea:
         Dim qry As String = String.Empty
 
         If e.KeyCode = Keys.F2 Then
-            SK_PrevMultiIntSnoDAO(e, Text1, "inventoryno", , "inventory", Db, Text3.Text, "dateofinventory")
+            SK_PrevMultiIntSnoDAO(e, Text1, "inventoryno", "", "inventory", Db, Text3.Text, "dateofinventory")
         End If
 
         Dim aStrHelp As String = String.Empty
@@ -1171,13 +1171,13 @@ err_raea:
                 qry = "SELECT inventory.inventoryno, inventory.dateofinventory, format(inventory.amount,'#########0.00'), inventory.noofitem, inventory.calculationon FROM inventory Order By inventoryno desc,dateofinventory desc"
             End If
             Sk_MultiColSelectionWindow(Text1, qry, G_Con, Text3, aStrHead, aStrWid, aStrPer, , , , "INVENTORY EXISTING RECORDS", 1, 1, , , , , , , , , 1, False, "MS Sans Serif;10;0;0;0;1")
-            If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", , "inventory", Db, P_Cl) Then
+            If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", "", "inventory", Db, P_Cl) Then
                 MsgBox("Please Try Other Reg No !!!" & vbCr & "Reg No Reserved By " & P_Cl & " ???", MsgBoxStyle.Information)
                 Text1.Focus()
             End If
         End If
 
-        SK_PrevMultiIntSnoDAO(e, Text1, "inventoryno", , "inventory", Db, Text3.Text, "dateofinventory")
+        SK_PrevMultiIntSnoDAO(e, Text1, "inventoryno", "", "inventory", Db, Text3.Text, "dateofinventory")
 
         ' Insert fills the date with the current month in MM/yyyy, matching the mask of Text3.
         If e.KeyCode = Keys.Insert Then
@@ -1202,7 +1202,7 @@ err_KeyUp:
         If e.KeyCode = Keys.Escape Then
             ' Escape on the serial checks the reservation and saves the serial. When Check3 is
             ' checked it also reloads the entry, then moves to the product box.
-            If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", , "inventory", Db, P_Cl) Then
+            If Not Sk_MultiIntNoCreatableDAO(Text1, "inventoryno", "", "inventory", Db, P_Cl) Then
                 MsgBox("Please Try Other Reg No !!!" & vbCr & "Reg No Reserved By " & P_Cl & " ???", MsgBoxStyle.Information)
                 Text1.Focus()
             Else
@@ -1240,7 +1240,7 @@ err_KeyDown:
             kk = Text1.Text
             InventoryAdd(Me, 2083)
             InventoryClear(Me)
-            DorlelioUtl.WriteUserlog(Me.Text, kk)
+            PmsUtl.WriteUserlog(Me.Text, kk)
         End If
         kk = Nothing
         resp = Nothing
@@ -1395,7 +1395,7 @@ err_11_change:
 
     Private Sub Form82_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         On Error Resume Next
-        SK_CheckMultiStrSno(Text1, Text1, "inventoryno", , "inventory", G_Con)
+        SK_CheckMultiStrSno(Text1, Text1, "inventoryno", "", "inventory", G_Con)
         P_Cl = Nothing
         GC.Collect()
     End Sub
@@ -1459,7 +1459,7 @@ err_11_change:
             End If
             Exit Sub
         End If
-        DorlelioUtl.Sk_ValidMSKDateMMYY(Text3)
+        PmsUtl.Sk_ValidMSKDateMMYY(Text3)
     End Sub
 
     Private Sub Text3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress

@@ -12,10 +12,10 @@ Partial Friend Class Form888
 		If KeyAscii = 27 Then
 			' Escape returns focus to Text1 in menus 8012 and 8013. Otherwise it goes to Text1
 			' when prodid in Mytable1000 is 1, and to Text10 for any other value.
-			If dorlelio.Menu888 = 8012 Or dorlelio.Menu888 = 8013 Then
+			If pms.Menu888 = 8012 Or pms.Menu888 = 8013 Then
 				Text1.Focus()
 			Else
-				If dorlelio.Mytable1000.Fields("prodid").Value = 1 Then
+				If pms.Mytable1000.Fields("prodid").Value = 1 Then
 					Text1.Focus()
 				Else
 					Text10.Focus()
@@ -70,7 +70,7 @@ Partial Friend Class Form888
 		Dim JournalNo As String = String.Empty
 		
 		' This call runs before the Enabled check, so it happens even when the button is disabled.
-		pmsessgballJournal.SK_PrevMultiStrSnoDAOAll(Me, 0, Text1, "", "mno", "", "journal", dorlelio.Db, Text2.Text, "mdate", 0, 0, 0, Text78.Text, 0, "", Me.Handle.ToInt32, False)
+		pmsessgballJournal.SK_PrevMultiStrSnoDAOAll(Me, 0, Text1, "", "mno", "", "journal", pms.Db, Text2.Text, "mdate", 0, 0, 0, Text78.Text, 0, "", Me.Handle.ToInt32, False)
 		
 		If Not Command3.Enabled Then Return
 		Dim result As Integer = JournalCheck(Me)
@@ -78,9 +78,9 @@ Partial Friend Class Form888
 		If result = 2 Then Return
 		Dim style As Microsoft.VisualBasic.MsgBoxStyle = CType((Microsoft.VisualBasic.MsgBoxStyle.YesNo + Microsoft.VisualBasic.MsgBoxStyle.Question), Microsoft.VisualBasic.MsgBoxStyle)
 		If MsgBox("Are You Sure", style) <> vbYes Then Return
-		Dim objWriteUserLog_Thread As New List(Of DorlelioUtl.UserLogModel)
+		Dim objWriteUserLog_Thread As New List(Of PmsUtl.UserLogModel)
 		
-		If dorlelio.Menu888 = 8011 Then
+		If pms.Menu888 = 8011 Then
 			JournalNo = Text1.Text
 		Else
 			JournalNo = Text1.Text
@@ -90,22 +90,22 @@ Partial Friend Class Form888
 		If Command1.Text = "&Accept" Then
 			pmsessgballJournal.JK_AcceptAll(Text1.Text, "journal", Me.Handle.ToInt32)
 		End If
-		If dorlelio.Menu888 = 8011 Or dorlelio.Menu888 = 8012 Or dorlelio.Menu888 = 8013 Then
+		If pms.Menu888 = 8011 Or pms.Menu888 = 8012 Or pms.Menu888 = 8013 Then
 			JournalReceiptAdd(Me, objWriteUserLog_Thread)
-			DorlelioUtl.WriteUserlog_Thread(Me.Text, JournalNo, "", "", "", "", "", "", objWriteUserLog_Thread,
+			PmsUtl.WriteUserlog_Thread(Me.Text, JournalNo, "", "", "", "", "", "", objWriteUserLog_Thread,
 											IIf(Command1.Text.Replace("&", "") = "Accept", 1, 2), 5201)
 			If GetParameterDataTable("invoiceformatselection", False, 0) = False Then
-				dorlelio.Mytable900.MoveFirst()
-				If dorlelio.Mytable900.RecordCount > 0 Then
-					dorlelio.Mytable900.MoveFirst()
-					While Not dorlelio.Mytable900.EOF
-						If dorlelio.Mytable900.Fields("recordname").Value.ToString.Trim.ToUpper = "JOURNAL" Then Mfacno = 1
+				pms.Mytable900.MoveFirst()
+				If pms.Mytable900.RecordCount > 0 Then
+					pms.Mytable900.MoveFirst()
+					While Not pms.Mytable900.EOF
+						If pms.Mytable900.Fields("recordname").Value.ToString.Trim.ToUpper = "JOURNAL" Then Mfacno = 1
 						If Mfacno = 1 Then Exit While
-						dorlelio.Mytable900.MoveNext()
+						pms.Mytable900.MoveNext()
 					End While
 				End If
 				If Mfacno = 1 Then
-					accno = dorlelio.Mytable900.Fields("invoiceprintno").Value
+					accno = pms.Mytable900.Fields("invoiceprintno").Value
 					' 4444 selects the half-page layout; every other number, and a missing JOURNAL
 					' row, prints the general layout.
 					Select Case accno
@@ -129,7 +129,7 @@ Partial Friend Class Form888
 			JournalLoad(0, Me, "", Nothing)
 			Command1.Enabled = False
 			Command3.Enabled = False
-			If dorlelio.Menu888 = 8012 Then
+			If pms.Menu888 = 8012 Then
 				Text1.Text = JournalNo
 				Text1_Change()
 				Text1.Focus()
@@ -158,10 +158,10 @@ Partial Friend Class Form888
 		On Error Resume Next
 		Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
 		If KeyAscii = 27 Then
-			If dorlelio.Menu888 = 8012 Or dorlelio.Menu888 = 8013 Then
+			If pms.Menu888 = 8012 Or pms.Menu888 = 8013 Then
 				Text1.Focus()
 			Else
-				If dorlelio.Mytable1000.Fields("prodid").Value = 1 Then
+				If pms.Mytable1000.Fields("prodid").Value = 1 Then
 					Text1.Focus()
 				Else
 					Text10.Focus()
@@ -246,7 +246,7 @@ Partial Friend Class Form888
 		j = LastCount
 
 		LastCount = 0
-		SK_PrevMultiStrSnoDAO(0, Text1, "", "mno", "", "journal", dorlelio.Db, Text2.Text, "mdate", 0, 0, 0, False, "")
+		SK_PrevMultiStrSnoDAO(0, Text1, "", "mno", "", "journal", pms.Db, Text2.Text, "mdate", 0, 0, 0, False, "")
 		j = 0
 		LastCount = 0
 	End Sub
@@ -430,17 +430,17 @@ Partial Friend Class Form888
 	
 	Private Sub Command7_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
 		On Error Resume Next
-		Dim objWriteUserLog_Thread As New List(Of DorlelioUtl.UserLogModel)
+		Dim objWriteUserLog_Thread As New List(Of PmsUtl.UserLogModel)
 		Dim style As MsgBoxStyle
 		Dim msg, Title As String
 		Dim answer As Integer
 		
-		pmsessgballJournal.SK_PrevMultiStrSnoDAOAll(Me, 0, Text1, "", "mno", "", "journal", dorlelio.Db, Text2.Text, "mdate", 0, 0, 0, Text78.Text, 0, "", Me.Handle.ToInt32, False)
+		pmsessgballJournal.SK_PrevMultiStrSnoDAOAll(Me, 0, Text1, "", "mno", "", "journal", pms.Db, Text2.Text, "mdate", 0, 0, 0, Text78.Text, 0, "", Me.Handle.ToInt32, False)
 		
 		If Not Command7.Enabled Then Return
 		' Menu888 is set to 8013 before JournalCheck, so the check runs in delete mode. If the
 		' check fails or the user cancels, Menu888 stays 8013.
-		dorlelio.Menu888 = 8013
+		pms.Menu888 = 8013
 		Dim result As Integer = JournalCheck(Me)
 		If result = 2 Then Return
 		style = CType((Microsoft.VisualBasic.MsgBoxStyle.OkCancel + Microsoft.VisualBasic.MsgBoxStyle.Question), Microsoft.VisualBasic.MsgBoxStyle)
@@ -455,9 +455,9 @@ Partial Friend Class Form888
 				pmsessgballJournal.JK_DeleteAll(Text1.Text, "journal", Me.Handle.ToInt32)
 
 			End If
-			dorlelio.Menu888 = 8013
+			pms.Menu888 = 8013
 			JournalRecorddelete(Me, objWriteUserLog_Thread)
-			DorlelioUtl.WriteUserlog_Thread("Journal Delete", Text1.Text, "ACCOUNTS", "", "", "", "", "", objWriteUserLog_Thread, 3, 5201)
+			PmsUtl.WriteUserlog_Thread("Journal Delete", Text1.Text, "ACCOUNTS", "", "", "", "", "", objWriteUserLog_Thread, 3, 5201)
 			Dim V As String = Text1.Text
 			' Text1 is blanked before being set back to the same number so that its change logic
 			' fires. Text78 keeps the deleted number.
@@ -467,7 +467,7 @@ Partial Friend Class Form888
 			JournalClear(Me)
 			' After the delete the screen returns to new-entry mode (8011) with the accept
 			' captions.
-			dorlelio.Menu888 = 8011
+			pms.Menu888 = 8011
 			Command1.Text = "&Accept"
 			Command3.Text = "Accept &Print"
 			Text1.Focus()
@@ -512,14 +512,14 @@ Partial Friend Class Form888
 	
 	Private Sub Command8_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
 		On Error Resume Next
-		dorlelio.ToChild(Me.Handle.ToInt32, Form16.Handle.ToInt32)
+		pms.ToChild(Me.Handle.ToInt32, Form16.Handle.ToInt32)
 		' Text23 is handed over in dorlelio.globalPartyCtr before the account creation screen
 		' opens. The group is preset only after mnupartyent_Click has shown Form16.
-		dorlelio.PartyCre = 1
+		pms.PartyCre = 1
 		
-		dorlelio.globalPartyCtr = Text23
+		pms.globalPartyCtr = Text23
 		Dim VBGeneratedCallToHandleOnLoadForSubformOfMDIParent1 As Boolean = True
-		dorlelio.MDIForm1.mnupartyent_Click(Nothing, New System.EventArgs())
+		pms.MDIForm1.mnupartyent_Click(Nothing, New System.EventArgs())
 		
 		
 		Form16.Combo2.Text = "Management(Personal) 30"
@@ -543,12 +543,12 @@ Partial Friend Class Form888
 	
 	Private Sub Command9_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
 		On Error Resume Next
-		dorlelio.ToChild(Me.Handle.ToInt32, Form16.Handle.ToInt32)
-		dorlelio.PartyCre = 1
+		pms.ToChild(Me.Handle.ToInt32, Form16.Handle.ToInt32)
+		pms.PartyCre = 1
 		
 		' Same as Command8, but for Text3 and the sundry debtors group.
-		dorlelio.globalPartyCtr = Text3
-		dorlelio.MDIForm1.mnupartyent_Click(Nothing, New System.EventArgs())
+		pms.globalPartyCtr = Text3
+		pms.MDIForm1.mnupartyent_Click(Nothing, New System.EventArgs())
 		
 		
 		Form16.Combo2.Text = "PARTY(Sundry Deb) 1"

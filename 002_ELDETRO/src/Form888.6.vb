@@ -1,6 +1,5 @@
 Imports Microsoft.Office.Interop.Access.Dao
 Imports DateFormatDll.Module1
-Imports ADODB.DataTypeEnum
 Imports ELDETRO.pms
 
 Partial Friend Class Form888

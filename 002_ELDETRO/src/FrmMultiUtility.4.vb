@@ -163,6 +163,50 @@ Partial Public Class FrmMultiUtility
     'Description: Paint handler of the auto adjust panel.
     Private Sub pnlAutoAdjust_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles pnlAutoAdjust.Paint
     End Sub
+    'Description: Runs the auto adjustment batch from the Auto Adjust label, panel or image.
+    Private Sub Label10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label10.Click
+        On Error Resume Next
+        Dim adjustedCount As Integer
+        lblMessage.Text = "Auto Adjust Is Being Processed..."
+        asLoadPNlWait()
+        Application.DoEvents()
+        adjustedCount = ExecuteAutoAdjustBatch()
+        pnlWait.Visible = False
+        lblMessage.Text = "Auto Adjust Completed. Adjusted Records: " & adjustedCount
+        tmrClear.Enabled = True
+        Call WriteUserlog("Auto Adjust", Me.Name, "", "", "", "", "", "", Nothing, 1, 0)
+    End Sub
+    Private Sub pnlAutoAdjust_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pnlAutoAdjust.MouseClick, PictureBox22.MouseClick
+        Label10_Click(sender, e)
+    End Sub
+#End Region
+
+#Region "Other Utilities"
+    'Description: Repairs the tax account details from the "Tax Account DataBase Repair" label.
+    Private Sub Label9_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label9.Click
+        On Error Resume Next
+        RepairTaxAcDetails_MultiUtility()
+        tmrClear.Enabled = True
+        Call WriteUserlog("Tax Account DataBase Repair", Me.Name, "", "", "", "", "", "", Nothing, 1, 0)
+    End Sub
+    'Description: Opens the invoice number change screen, whose Data Maintenance button comes back to this form.
+    Private Sub lblChangeNo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblChangeNo.Click
+        On Error Resume Next
+        Sk_FrmChangeInvoice.MdiParent = Me.MdiParent
+        Sk_FrmChangeInvoice.Show()
+        Sk_FrmChangeInvoice.BringToFront()
+    End Sub
+    'Description: Shows the more-utilities menu at the clicked point of the label.
+    Private Sub lblmoreutlity_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lblmoreutlity.MouseClick
+        On Error Resume Next
+        If e.Button = MouseButtons.Left Then
+            cmsmultiutilty.Show(lblmoreutlity, e.Location)
+        End If
+    End Sub
+    'Description: Ends the drag of the borderless form started in Panel1_MouseDown.
+    Private Sub Panel1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Panel1.MouseUp, PictureBox1.MouseUp, Label1.MouseUp
+        bit = 0
+    End Sub
 #End Region
 
 #Region "Closing Menu"

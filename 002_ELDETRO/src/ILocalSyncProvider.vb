@@ -4,13 +4,11 @@
 ''' </summary>
 Public Interface ILocalSyncProvider
     ReadOnly Property Kind As LocalSyncProviderKind
-    ReadOnly Property ProviderId As String
     ReadOnly Property DisplayName As String
-    ReadOnly Property Scope As String
     ReadOnly Property ProcessName As String
     ReadOnly Property ExpectedExecutableName As String
 
     Function DiscoverExecutable() As String
-    Function DiscoverSyncRoots() As IReadOnlyList(Of String)
+    Function DiscoverSyncRoots() As IList(Of String)
     Function IsValidSyncRoot(ByVal path As String) As Boolean
 End Interface

@@ -114,7 +114,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
 
         Try
             Dim ret As String = "FAILED"
-            Dim clsWS As New pmsWebService
+            Dim clsWS As New com.dynodesoft.pmsWebService
             ' expiryD is sent as today's date, and the label text below shows whatever expiryD
             ' holds once the call returns.
             Dim expiryD As String = Format(Today, "dd/MM/yyyy")
@@ -134,11 +134,11 @@ Partial Public Class JK_FrmCloudBackupAndRestore
             ' tabs stay hidden until it is verified.
             If ret = "OK" Then
                 If (expiryD.Trim <> "") Then
-                    ' DateDiff is given a string here, so expiryD is converted with the current
+                    ' CDate converts the string expiryD with the current
                     ' culture; a dd/MM/yyyy value reads correctly only where that culture puts day
                     ' before month. An expiry 20 days ahead gives 20 and a plain notice, while 10
                     ' days gives 10 and the red "expires on" text.
-                    If DateDiff(DateInterval.Day, DateTime.Now, expiryD) > 15 Then
+                    If DateDiff(DateInterval.Day, DateTime.Now, CDate(expiryD)) > 15 Then
                         sender.Label29.Text = "PMS Cloud Drive active until " & expiryD & "."
                     Else
                         sender.Label29.Text = "PMS Cloud Drive expires on " & expiryD & "."
@@ -157,7 +157,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
                 Exit Sub
             ElseIf ret = "DIRECT" Then
                 If (expiryD.Trim <> "") Then
-                    If DateDiff(DateInterval.Day, DateTime.Now, expiryD) > 15 Then
+                    If DateDiff(DateInterval.Day, DateTime.Now, CDate(expiryD)) > 15 Then
                         sender.Label29.Text = "PMS Cloud Drive active until " & expiryD & "."
                     Else
                         sender.Label29.Text = "PMS Cloud Drive expires on " & expiryD & "."

@@ -137,7 +137,7 @@ Partial Module JK_ModUserRightGlobalfunction
         ElseIf KeyCode = Keys.Insert Then
             ' Insert fetches a new number only when P_Insert is 0.
             If P_Insert = 0 Then
-                P_Nbox.Text = RK_NewMultiIntSNo(Fd1, Tbl, P_Cnn, P_Date, Dfd)
+                P_Nbox.Text = SK_NewMultiIntSNo(Fd1, Tbl, P_Cnn, P_Date, Dfd)
                 JK_SetModifyRights(P_Nbox.FindForm, (1), False, #12:00:00 AM#, "", "")
             End If
         Else

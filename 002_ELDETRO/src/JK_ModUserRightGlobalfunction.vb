@@ -66,7 +66,7 @@ Partial Module JK_ModUserRightGlobalfunction
 			RScount = RsR.RecordCount
 			' A row already holding this Sno means the number is taken, and nothing is written.
 			If RScount = 0 Then
-				If RK_IntSnoExist(P_Nbox.Text, Fd1, Tbl, P_Cnn) = False Then
+				If SK_IntSnoExist(P_Nbox.Text, Fd1, Tbl, P_Cnn) = False Then
 					RsR.AddNew()
 					RsR.Fields.Item("Sno").Value = Snop
 					RsR.Fields.Item("No").Value = P_Nbox.Text

@@ -625,7 +625,7 @@ Module JK_Modprogress
         End If
         Dim name = xx.Descendants()
         Dim nodes = From updater In name Select updater
-        For Each b In nodes
+        For Each b As XElement In nodes
             If b.Name.ToString().Equals("CustomImage", StringComparison.OrdinalIgnoreCase) Then
             Else
                 Dim fileName As String = b.Name.ToString().Trim()
@@ -681,7 +681,7 @@ Module JK_Modprogress
         Dim name = xx.Descendants()
         Dim nodes = From updater In name Select updater
         Dim nameip = nodes
-        For Each b In nameip
+        For Each b As XElement In nameip
             If b.Name.ToString().ToLower() = "CustomImage".ToLower() Then
             Else
                 PrgDisplayFilejk.Add(b.Name.ToString())

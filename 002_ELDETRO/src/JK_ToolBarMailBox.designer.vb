@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class JK_ToolBarMailBox
     Inherits System.Windows.Forms.Form
 
@@ -727,4 +728,5 @@ Partial Class JK_ToolBarMailBox
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -38,7 +38,7 @@ Partial Module KFullBackup
         Dim objzip As Ionic.Zip.ZipFile
 
         Dim backupForm As kfrmnewbackup
-        backupForm = kfrmnewbackup.ActiveInstance()
+        backupForm = kfrmnewbackup.ActiveInstance
 
         ExitLoop = False
         progressValue = 2 * 1000

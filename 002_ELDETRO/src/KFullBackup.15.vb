@@ -48,7 +48,7 @@ Partial Module KFullBackup
         Dim targetFolder As String
         Dim zipPath As String
         Dim nm0 As String
-        Dim lstProgress As kfrmnewbackup = kfrmnewbackup.ActiveInstance()
+        Dim lstProgress As kfrmnewbackup = kfrmnewbackup.ActiveInstance
 
         Dim count As Integer = 0
         Dim sMsg1 As String

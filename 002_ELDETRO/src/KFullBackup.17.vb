@@ -8,32 +8,6 @@ Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Core
 Partial Module KFullBackup
 
-    Public Structure PROCESS_INFORMATION
-        Dim hProcess As Integer
-        Dim hThread As Integer
-        Dim dwProcessId As Integer
-        Dim dwThreadId As Integer
-    End Structure
-    Public Structure STARTUPINFO
-        Dim dwY As Integer
-        Dim cb As Integer
-        Dim dwX As Integer
-        Dim dwXSize As Integer
-        Dim dwYSize As Integer
-        Dim dwXCountChars As Integer
-        Dim dwYCountChars As Integer
-        Dim dwFillAttribute As Integer
-        Dim dwFlags As Integer
-        Dim lpReserved2 As Integer
-        Dim hStdInput As Integer
-        Dim hStdOutput As Integer
-        Dim hStdError As Integer
-        Dim lpReserved As String
-        Dim lpDesktop As String
-        Dim lpTitle As String
-        Dim wShowWindow As Short
-        Dim cbReserved2 As Short
-    End Structure
 
 
     ''' <summary>

@@ -141,7 +141,7 @@ Module K_Mod_OPT_GROUP_FUNCTION
                         End If
                         cmd.Dispose() : cmUpdate = Nothing
 
-                        K_Login_Accept = pms.LoginOperator()
+                        K_Login_Accept = pms.LoginOperator
 
                         pms.PMS_UserLastModify = CBool(.Item("Lastmodify").ToString)
                         K_Sql1 = "Select iif(rdlog is null,'', rdlog) as vl from company"

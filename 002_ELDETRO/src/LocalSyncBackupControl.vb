@@ -218,7 +218,7 @@ Public NotInheritable Class LocalSyncBackupControl
         _status.Text = status.Message
         _executable.Text = status.ExecutablePath
         ' Only these two states stop setup; every other state goes on to folder selection.
-        If status.State = LocalSyncProviderState.ClientExecutableMissing OrElse status.State = LocalSyncProviderState.LaunchBlocked Then
+        If status.State = LocalSyncProviderState.NotInstalled OrElse status.State = LocalSyncProviderState.LaunchBlocked Then
             MessageBox.Show(status.Message, "Local Drive Backup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return
         End If

@@ -1,10 +1,3 @@
-Public Class LocalSyncProviderStatus
-    Public Property State As LocalSyncProviderState
-    Public Property Message As String
-    Public Property ExecutablePath As String
-    Public Property SyncRoot As String
-End Class
-
 ''' <summary>
 ''' Every list property is created with the instance, so a new policy has empty folders, extensions
 ''' and patterns instead of Nothing lists.
@@ -34,31 +27,6 @@ End Class
 Public Class LocalSyncPolicyEvaluation
     Public Property AcceptedFiles As New List(Of LocalSyncMatchedFile)()
     Public Property RejectedFiles As New List(Of LocalSyncMatchedFile)()
-End Class
-
-''' <summary>
-''' Success starts False, and the other fields stay zero or Nothing until a copy fills them in.
-''' </summary>
-Public Class LocalSyncCopyResult
-    Public Property Success As Boolean
-    Public Property SourcePath As String
-    Public Property DestinationPath As String
-    Public Property ManifestPath As String
-    Public Property BytesCopied As Long
-    Public Property Sha256 As String
-    Public Property Message As String
-End Class
-
-Public Class LocalSyncBackupManifest
-    Public Property SourceFileName As String
-    Public Property OriginalSourceFileName As String
-    Public Property FinalFileName As String
-    Public Property Length As Long
-    Public Property Sha256 As String
-    Public Property ProviderId As String
-    Public Property LicenseNo As String
-    Public Property ComputerName As String
-    Public Property CreatedUtc As Date
 End Class
 
 Public Class LocalSyncRestoreCandidate

@@ -25,19 +25,6 @@ Public NotInheritable Class LocalSyncProviderStatus
     Public Property ExecutablePath As String
 End Class
 
-Public NotInheritable Class LocalSyncConfiguration
-    Public Property ProviderId As String
-    Public Property ProviderKind As LocalSyncProviderKind
-    ''' <summary>
-    ''' RetentionCount defaults to seven backups kept per destination folder. ApplyRetention prunes
-    ''' nothing when the count is below one.
-    ''' </summary>
-    Public Property SyncRoot As String = String.Empty
-    Public Property DestinationRelativePath As String = String.Empty
-    Public Property RetentionCount As Integer = 7
-    Public Property LicenseSubfolderEnabled As Boolean = True
-End Class
-
 ''' <summary>
 ''' Written beside each backup as a .pmsbackup.xml sidecar. XmlSerializer uses the property names as
 ''' element names, and retention reads FinalFileName and CreatedUtc back, so renaming them breaks
@@ -56,17 +43,6 @@ Public NotInheritable Class LocalSyncBackupManifest
     Public Property ComputerName As String
     <XmlElement(DataType:="dateTime")>
     Public Property CreatedUtc As DateTime
-End Class
-
-Public NotInheritable Class LocalSyncHistoryRecord
-    Public Property ProviderId As String
-    Public Property SourceFileName As String
-    Public Property DestinationPath As String
-    Public Property Length As Long
-    Public Property Sha256 As String
-    <XmlElement(DataType:="dateTime")>
-    Public Property CompletedUtc As DateTime
-    Public Property UploadOutcome As String
 End Class
 
 Public NotInheritable Class LocalSyncCopyResult

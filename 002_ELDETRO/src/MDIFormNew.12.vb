@@ -20,7 +20,7 @@ Partial Friend Class MDIFormNew
 
 
 
-    Public Sub mnuutmultiprint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutmultiprint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutmultiprint.Click
         On Error Resume Next
         PrintSelectSeries.MdiParent = Me
         PrintSelectSeries.Show()

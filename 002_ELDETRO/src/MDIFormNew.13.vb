@@ -39,7 +39,7 @@ Partial Friend Class MDIFormNew
         Dim pmsRS As New Recordset
         Dim pmsRS1 As New Recordset
         Dim objUm As New Encrypt()
-        If MDIFormNew.asMdlXML.RegistrationNo.Trim() <> "" Then
+        If asMdlXML.RegistrationNo.Trim() <> "" Then
             LogLicenseValidationMessage("Registered branch started.", "pmsValidationOfLicense", "PmsMdiMainNew.vb", False)
             ' START: MAMA-970 - Registered Branch > If validity is empty, forcefully expire the license
             Dim tillValid As String = Trim(pmslic.getTillValid)
@@ -50,7 +50,7 @@ Partial Friend Class MDIFormNew
                 LogLicenseValidationMessage("getTillValid blank. Running JK_LicenceVerify fallback.", "pmsValidationOfLicense", "PmsMdiMainNew.vb", False)
                 ' Reached only when no till-valid date is stored locally. Status 1 or 2, with a
                 ' non-empty value returned, is taken as a usable answer.
-                Dim refreshStatus As Integer = pmslic.JK_LicenceVerify(onlineGuid, MDIFormNew.asMdlXML.RegistrationNo, True, "", "", G_Con)
+                Dim refreshStatus As Integer = pmslic.JK_LicenceVerify(onlineGuid, asMdlXML.RegistrationNo, True, "", "", G_Con)
                 LogLicenseValidationMessage("JK_LicenceVerify returned status=" & refreshStatus & ", onlineGuidLength=" & Len(onlineGuid) & ".", "pmsValidationOfLicense", "PmsMdiMainNew.vb", False)
 
                 If (refreshStatus = 1 Or refreshStatus = 2) AndAlso onlineGuid.Trim() <> "" Then
@@ -93,7 +93,7 @@ Partial Friend Class MDIFormNew
                 G_Con.Execute(pmsupdatestrq)
                 LogLicenseValidationMessage("License active. REGGRACE entries cleared.", "pmsValidationOfLicense", "PmsMdiMainNew.vb", False)
             End If
-            If canUseLegacyLicenseUi Then Sk_FrmCpanel.lblLicNo.Text = "Lic No. - " & MDIFormNew.asMdlXML.RegistrationNo
+            If canUseLegacyLicenseUi Then Sk_FrmCpanel.lblLicNo.Text = "Lic No. - " & asMdlXML.RegistrationNo
             If canUseLegacyLicenseUi Then Sk_FrmCpanel.lblRegister.Visible = False 'Make lblRegister invisible
             If canUseLegacyLicenseUi Then Sk_FrmCpanel.Shape2.Item(0).Visible = False 'Hide unwanted shapes
             If canUseLegacyLicenseUi Then Sk_FrmCpanel.Shape2.Item(1).Visible = False 'Hide unwanted shapes

@@ -320,7 +320,7 @@ Err_:
         DistributionLoad_SP(kkk)
     End Sub
 
-    Public Sub mnupurinv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub mnupurent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupurent.Click
         On Error Resume Next
         Dim kkk As Form
         JK_ModUserRightGlobalfunction.pmsRmapp.jkWriteRmwFiles("Purchase Entry", "mnupurent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
@@ -374,7 +374,7 @@ Err_:
             End If
             kkk.BringToFront()
         End If
-        ' Rights come from the mnupurent menu item even though this handler is named mnupurinv.
+        ' Rights come from the mnupurent menu item that this handler serves.
         Sk_GetMenuRight(Me.mnupurent, kkk, 0, 0)
         ' The MDI parent is set here so the purchase window opens inside this main window.
         kkk.MdiParent = Me

@@ -231,7 +231,7 @@ Partial Class MDIFormNew
         JournalLoad(0, Nothing, "", mnuaccjouent)
     End Sub
     Public WithEvents mnuutlrptanamanagement As System.Windows.Forms.ToolStripMenuItem
-    Private Sub mnuutlrptanamanagement_Click(sender As Object, e As EventArgs)
+    Private Sub mnuutlrptanamanagement_Click(sender As Object, e As EventArgs) Handles mnuutlrptanamanagement.Click
         On Error Resume Next
         ' When the rights check returns False, the form is closed and nothing is shown.
         If JK_DiableReportMenuRights(mnuutlrptanamanagement, Form111New, mnuutlrptanamanagement) = False Then
@@ -251,7 +251,7 @@ Partial Class MDIFormNew
         ' focus. Shell returns at once without waiting for it to end.
         Call Shell(Application.StartupPath & "\PmsPatch.exe " & D_pwd, AppWinStyle.MinimizedFocus)
     End Sub
-    Private Sub mnuutlrptanalrdispatch_Click(sender As Object, e As EventArgs)
+    Private Sub mnuutlrptanalrdispatch_Click(sender As Object, e As EventArgs) Handles mnuutlrptanalrdispatch.Click
         On Error Resume Next
         Menu33111 = 101
         ' This menu entry now only sends the user to Sale->Lorry Entry.

@@ -319,13 +319,13 @@ Partial Class MDIFormNew
         End If
     End Sub
 
-    Private Sub Timer8_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer8_Tick(sender As Object, e As EventArgs) Handles Timer8.Tick
         On Error Resume Next
         ' The tick only disables the timer, so each Enabled = True gives exactly one tick.
         Timer8.Enabled = False
     End Sub
 
-    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         On Error Resume Next
 
         If Me.BackgroundWorker1.CancellationPending Then
@@ -337,7 +337,7 @@ Partial Class MDIFormNew
         End If
     End Sub
 
-    Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         On Error Resume Next
 
         If e.Cancelled = True Then

@@ -319,7 +319,7 @@ Partial Class MDIFormNew
 
     End Sub
 
-    Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
 
         On Error Resume Next
 
@@ -341,14 +341,14 @@ Partial Class MDIFormNew
 
     End Sub
 
-    Private Sub BgwProductLoad_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BgwProductLoad_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BgwProductLoad.DoWork
         On Error Resume Next
         Dim rstTemp As New ADODB.Recordset
         rstTemp = pms.objSaleRsd.asBrowsProduct("SALE", 0, 1, False, "", "SALE", "", 0)
         e.Result = rstTemp
     End Sub
 
-    Private Sub BgwProductLoad_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BgwProductLoad_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BgwProductLoad.RunWorkerCompleted
         On Error Resume Next
         pms.objSaleRsd.rsdPrd = e.Result
     End Sub

@@ -162,7 +162,7 @@ tryagain:
     End Function
 
 
-    Private Sub tmrApplicationControl_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrApplicationControl_Tick(sender As Object, e As EventArgs) Handles tmrApplicationControl.Tick
         Dim c As New clsPmsFormInformations
         Dim r As Integer
         ' Mode 2 is passed on every tick, and the returned value is not used.
@@ -225,7 +225,7 @@ tryagain:
         End Try
     End Function
 
-    Private Sub BackgroundWorker4_DoWork(sender As Object, e As DoWorkEventArgs)
+    Private Sub BackgroundWorker4_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker4.DoWork
 
         On Error Resume Next
 
@@ -262,7 +262,7 @@ tryagain:
         End If
     End Sub
 
-    Private Sub PropertyMasterToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PropertyMasterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PropertyMasterToolStripMenuItem.Click
 
         Dim _frmPropertyMaster As frmPropertyMaster
         _frmPropertyMaster = New frmPropertyMaster
@@ -271,7 +271,7 @@ tryagain:
         _frmPropertyMaster.Show()
 
     End Sub
-    Private Sub PropertyBillingToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PropertyBillingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PropertyBillingToolStripMenuItem.Click
 
         Dim _frmPropertyBill As frmPropertyBillGeneration
         _frmPropertyBill = New frmPropertyBillGeneration
@@ -297,7 +297,7 @@ tryagain:
         frm.ShowDialog()
     End Sub
 
-    Private Sub discountwiseratechange_Click(sender As Object, e As EventArgs)
+    Private Sub discountwiseratechange_Click(sender As Object, e As EventArgs) Handles discountwiseratechange.Click
         On Error Resume Next
         KillProcessByNamejk("pmsLt")
         ' The rate change dialog does not open when the current database is open on the network.

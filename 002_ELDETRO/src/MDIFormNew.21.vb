@@ -213,13 +213,13 @@ er_Renamed:
 #End Region
 
 #Region "Help Menu"
-    Private Sub RegularCustomerToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RegularCustomerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RegularCustomerToolStripMenuItem.Click
         On Error Resume Next
         Sk_FrmRegularCust.MdiParent = Me
         Sk_FrmRegularCust.Show()
     End Sub
 
-    Private Sub CompositionWithChemicalToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CompositionWithChemicalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CompositionWithChemicalToolStripMenuItem.Click
         On Error Resume Next
         Dim pmsCon As New PmsConversionNet4.Main
         pmsCon = New PmsConversionNet4.Main
@@ -236,7 +236,7 @@ er_Renamed:
     ''' Hide the current MDIForm1 before the reassignment, because after it the name refers to the
     ''' new MDIFormOld instance.
     ''' </summary>
-    Private Sub mnuutlShowOldDesign_Click(sender As Object, e As System.EventArgs)
+    Private Sub mnuutlShowOldDesign_Click(sender As Object, e As System.EventArgs) Handles mnuutlShowOldDesign.Click
         On Error Resume Next
 
         MDIForm1.hide()
@@ -245,7 +245,7 @@ er_Renamed:
         MDIForm1.Show()
 
     End Sub
-    Public Sub mnuProductionSection_Click(sender As Object, e As System.EventArgs)
+    Public Sub mnuProductionSection_Click(sender As Object, e As System.EventArgs) Handles mnuProductionSection.Click
         On Error Resume Next
 
         pmsdisplayMfgNew.MdiParent = Me
@@ -339,14 +339,14 @@ er_Renamed:
             Me.Location = New Point(nextLeft, nextTop)
         End If
     End Sub
-    Private Sub mnuCreateLoyaltyScheme_Click(sender As Object, e As EventArgs)
+    Private Sub mnuCreateLoyaltyScheme_Click(sender As Object, e As EventArgs) Handles mnuCreateLoyaltyScheme.Click
         On Error Resume Next
         pmslol = New PmsLoyaltyProNet4.Main()
         pmslol.ShowLoyaltySettingEntry(G_Con, LoginOperator, Me)
         ' Runs even if the settings call above fails, because errors resume at the next line.
         SaleLoyaltyDispatcher.InvalidateClientLoyaltyState()
     End Sub
-    Private Sub MnuLoyaltyCardTypeMaster_Click(sender As Object, e As EventArgs)
+    Private Sub MnuLoyaltyCardTypeMaster_Click(sender As Object, e As EventArgs) Handles MnuLoyaltyCardTypeMaster.Click
         On Error Resume Next
         pmslol = New PmsLoyaltyProNet4.Main()
         pmslol.ShowCardTypeEntry(G_Con, LoginOperator, CInt(Me.Handle))
@@ -569,6 +569,9 @@ er_Renamed:
 
         ApplyRoundedButtonRegion(PmsAdvanceButton, 7)
         PositionPmsAdvanceButtonNearFrequent()
+
+        RemoveHandler PmsAdvanceButton.Click, AddressOf PmsAdvanceButton_Click
+        AddHandler PmsAdvanceButton.Click, AddressOf PmsAdvanceButton_Click
 
         RemoveHandler PmsAdvanceButton.Resize, AddressOf PmsAdvanceButton_Resize
         AddHandler PmsAdvanceButton.Resize, AddressOf PmsAdvanceButton_Resize

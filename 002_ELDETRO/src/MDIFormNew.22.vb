@@ -80,6 +80,38 @@ Partial Class MDIFormNew
         ' Restores the normal border colour after the hover colour set in MouseEnter.
         PmsAdvanceButton.FlatAppearance.BorderColor = pmsAdvanceColorBorder
     End Sub
+
+    ''' <summary>
+    ''' Starts PMS Advance through Launch-OfflineDb.cmd of the PmsAdvance folder (the places
+    ''' common.IsPmsAdvanceOfflineLauncherAvailable looks in), once its offline SQL Server is ready.
+    ''' </summary>
+    Private Sub PmsAdvanceButton_Click(sender As Object, e As EventArgs)
+        Try
+            Dim launcherPath As String = String.Empty
+            For Each advanceFolder As String In {"PmsAdvance", "..\PmsAdvance", "..\..\PmsAdvance", "..\..\..\PmsAdvance",
+                                                 "..\bin\Release\PmsAdvance", "..\..\bin\Release\PmsAdvance", "..\..\..\bin\Release\PmsAdvance"}
+                Dim candidate As String = Path.GetFullPath(Path.Combine(Application.StartupPath, advanceFolder, "Launch-OfflineDb.cmd"))
+                If File.Exists(candidate) Then
+                    launcherPath = candidate
+                    Exit For
+                End If
+            Next
+
+            If launcherPath = String.Empty Then
+                If common.LaunchMissingOptionalPackageUpdater("pmsadvance") Then Exit Sub
+                MessageBox.Show("PMS Advance offline feature is not installed yet on this system." & vbCrLf & vbCrLf &
+                                "Please keep full 'PmsAdvance' folder near PMS EXE and try again.", "PMS Advance",
+                                MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
+
+            Dim publishFolder As String = Path.GetDirectoryName(launcherPath)
+            If Not EnsureOfflineSqlServerReady(publishFolder) Then Exit Sub
+            Process.Start(New ProcessStartInfo(launcherPath) With {.WorkingDirectory = publishFolder, .UseShellExecute = True})
+        Catch ex As Exception
+            MessageBox.Show("Unable to open PMS Advance." & vbCrLf & ex.Message, "PMS Advance", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
     Private Sub ApplyRoundedButtonRegion(targetButton As System.Windows.Forms.Button, radius As Integer)
         If targetButton Is Nothing Then Exit Sub
         ' Resize can fire while the button has no size yet. No region is built then.

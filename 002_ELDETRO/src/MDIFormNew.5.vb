@@ -499,7 +499,7 @@ ErrorHandle:
         Call Module1500.PurchaseChaLoad(chform, "", False)
     End Sub
 
-    Sub mnupurchallantopurconversion_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Sub mnupurchallantopurconversion_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles mnupurchallantopurconversion.Click
 
         pmsRmapp.jkWriteRmwFiles(" ", "mnupurchallantopurconversion_Click", My.Application.Info.DirectoryPath, "MDI", 1)
         Call ConvMulPurchaseSinInv()

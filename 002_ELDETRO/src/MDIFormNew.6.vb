@@ -259,6 +259,7 @@ Partial Friend Class MDIFormNew
     Public Sub mnusaleprint_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
         On Error Resume Next
         Dim myForm As New Object
+        Dim Menu3206 As Integer
         Menu3206 = 1001
         myForm.Show()
     End Sub

@@ -5,7 +5,6 @@ Imports System.Drawing.Text
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports ADODB
 Imports System.Net.Http
-Imports Interop
 Imports pmsCommonNet4
 Imports Microsoft.Office
 Imports System.Net.Sockets
@@ -152,7 +151,7 @@ ERR_Ren:
         SK_FrmPrdComission.Show()
     End Sub
 
-    Public Sub mnuutlcustomformentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlcustomformentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlcustomformentry.Click
         On Error Resume Next
 
         With Sk_FrmPartyQCEntry
@@ -164,7 +163,7 @@ ERR_Ren:
     End Sub
 
     Public Sub mnuutlcustomformmaster_Click(ByVal eventSender As System.Object,
-                                            ByVal eventArgs As System.EventArgs)
+                                            ByVal eventArgs As System.EventArgs) Handles mnuutlcustomformmaster.Click
         On Error Resume Next
 
         With Sk_FrmPartyQCmaster
@@ -179,7 +178,7 @@ ERR_Ren:
     ''' <summary>
     ''' MdiParent is assigned before On Error Resume Next, so an error there is not suppressed.
     ''' </summary>
-    Public Sub mnuutlcustomreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlcustomreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlcustomreport.Click
         KfrmCustomReport.MdiParent = Me
         On Error Resume Next
         With KfrmCustomReport
@@ -248,7 +247,7 @@ ERR_Ren:
         frm.Show()
     End Sub
 
-    Public Sub mnuutlinvconvert_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlinvconvert_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlinvconvert.Click
         On Error Resume Next
         Sk_SalePurConversion_NOV2009()
     End Sub
@@ -475,6 +474,7 @@ ERR_Ren:
                                   ByVal eventArgs As System.EventArgs) Handles mnuutlrptana.Click
         On Error Resume Next
         Form11New.MdiParent = Me
+        AddTodaysBusinessResultReportMenuToForm11New()
         Form11New.Frame2.Visible = False
         Form11New.Combo1.Visible = False
         Form11New.Show()

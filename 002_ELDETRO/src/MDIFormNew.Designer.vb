@@ -63,23 +63,23 @@ Partial Class MDIFormNew
         Next Mitem
         Dim rsFullScreen As New ADODB.Recordset
         Dim lnrsFullScreen As Short = 0
-        rsFullScreen.Open("select * from parameter2 where FieldName1='FULLSCREEN'", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        rsFullScreen.Open("select * from parameter2 where FieldName1='FULLSCREEN'", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         lnrsFullScreen = rsFullScreen.RecordCount
 
         If lnrsFullScreen > 0 Then
             If rsFullScreen.Fields("FieldValue1").Value = -1 Then
                 mnuutlFullScreen.Checked = True
-                dorlelio.DORLELIOFullScreen = True
-                dorlelio.DORLELIOFullScreenFill = False
+                pms.PMSFullScreen = True
+                pms.PMSFullScreenFill = False
             ElseIf rsFullScreen.Fields("FieldValue1").Value = 2 Then
                 mnuutlFullScreen.Checked = True
-                dorlelio.DORLELIOFullScreen = True
-                dorlelio.DORLELIOFullScreenFill = True
+                pms.PMSFullScreen = True
+                pms.PMSFullScreenFill = True
             End If
         Else
             mnuutlFullScreen.Checked = False
-            dorlelio.DORLELIOFullScreen = False
-            dorlelio.DORLELIOFullScreenFill = False
+            pms.PMSFullScreen = False
+            pms.PMSFullScreenFill = False
         End If
         rsFullScreen.Close()
     End Sub

@@ -246,7 +246,7 @@ Partial Class MDIFormOld
         If pms.Mytable328.Fields("saleautoshowqtyf2").Value = True Or objCustRow2(0)("filedvalue2").ToString.Substring(0, 3).Contains("1") Then
             ' A new Thread is a foreground thread by default, so the process stays alive until
             ' the copy ends.
-            Dim t1 As New Threading.Thread(Function()
+            Dim t1 As New Threading.Thread(Sub()
                                                Dim strSourceFile As String = pms.fileName & ".accdb"
                                                Dim strDbName As String
                                                ' Takes the file name after the last backslash. For
@@ -263,17 +263,17 @@ Partial Class MDIFormOld
                                                ' If a copy was already written today, no new copy
                                                ' is made, so this runs at most once per day.
                                                If IO.File.Exists(WArea & "\" & strArName & ".accdb") AndAlso IO.File.GetLastWriteTime(WArea & "\" & strArName & ".accdb").Date = Now.Date Then
-                                                   Exit Function
+                                                   Exit Sub
                                                End If
                                                ' No copy is made while server maintenance does not
                                                ' allow it.
                                                If Not JK_CanRunServerDatabaseMaintenance("Dashboard Snapshot Refresh", False) Then
-                                                   Exit Function
+                                                   Exit Sub
                                                End If
                                                fso = New IWshRuntimeLibrary.FileSystemObject
                                                fso.CopyFile(pms.fileName & ".accdb", WArea & "\" & strArName & ".accdb", True)
                                                fso = Nothing
-                                           End Function)
+                                           End Sub)
             t1.Start()
         End If
 

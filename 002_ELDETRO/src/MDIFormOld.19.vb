@@ -27,7 +27,7 @@ Partial Class MDIFormOld
         ' For example, a details part missing from the open-form list leaves the prompt text
         ' empty.
         On Error Resume Next
-        Call jkWriteRmwFiles("Purchase Entry", "mnupurent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
+        Call pmsRmapp.jkWriteRmwFiles("Purchase Entry", "mnupurent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
         Call asCreateFileForRecentUsedMenu("Purchase Entry", "mnupurent_Click", "MDI", 1)
 
         Dim frm As System.Windows.Forms.Form
@@ -128,7 +128,7 @@ Partial Class MDIFormOld
 
     Private Sub mnuacccreent_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuacccreent.Click
         On Error Resume Next
-        Call jkWriteRmwFiles(" ", "mnuacccreent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
+        Call pmsRmapp.jkWriteRmwFiles(" ", "mnuacccreent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
         Dim frm As System.Windows.Forms.Form
         Dim strFormOpenedList As String = String.Empty
         Dim spltFormOpenedList() As String
@@ -196,7 +196,7 @@ Partial Class MDIFormOld
 
     Private Sub mnusetstockinent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnusetstockinent.Click
         On Error Resume Next
-        Call jkWriteRmwFiles("Transfer IN", "mnusetstockinent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
+        Call pmsRmapp.jkWriteRmwFiles("Transfer IN", "mnusetstockinent_Click", My.Application.Info.DirectoryPath, "MDI", 1)
         Call asCreateFileForRecentUsedMenu("Transfer IN", "mnusetstockinent_Click", "MDI", 1)
 
         Dim frm As System.Windows.Forms.Form
@@ -261,7 +261,7 @@ Partial Class MDIFormOld
 
     Private Sub mnusettret_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnusettret.Click
         On Error Resume Next
-        Call jkWriteRmwFiles(" ", "mnusettret_Click", My.Application.Info.DirectoryPath, "MDI", 1)
+        Call pmsRmapp.jkWriteRmwFiles(" ", "mnusettret_Click", My.Application.Info.DirectoryPath, "MDI", 1)
         Dim frm As System.Windows.Forms.Form
         Dim strFormOpenedList As String = String.Empty
         Dim spltFormOpenedList() As String

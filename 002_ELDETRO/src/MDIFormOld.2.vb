@@ -8,6 +8,7 @@ Partial Friend Class MDIFormOld
     Public P_ActiveFrmCaption As String = String.Empty
     Public jkparm As String = String.Empty
     Public AllowChangeUSER As Boolean = False
+    Dim iu As Boolean
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

@@ -236,7 +236,7 @@ Partial Class MDIFormOld
         pmsStartRTBackup()
         ls &= vbCrLf & "22. pmsStartRTBackup LOADING COMPLETE." & Format(Now, "dd/MM/yy hh:mm:ss")
 
-        If JK_detectAccept(DotNetVal) = False Then
+        If Class1.JK_detectAccept(DotNetVal) = False Then
 
         End If
         ls &= vbCrLf & "23. JK_detectAccept LOADING COMPLETE." & Format(Now, "dd/MM/yy hh:mm:ss")

@@ -16,6 +16,20 @@ Partial Friend Class MDIFormOld
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Hooks SendToFavoritemnu_Click to the mouse-down of every menu item under mnu, at any depth.
+    ''' </summary>
+    Private Sub AddHandlerForMouseClick(ByVal mnu As ToolStripMenuItem)
+        For Each i In mnu.DropDownItems
+            If TypeOf i Is ToolStripMenuItem Then
+                Dim child As ToolStripMenuItem = i
+                RemoveHandler child.MouseDown, AddressOf SendToFavoritemnu_Click
+                AddHandler child.MouseDown, AddressOf SendToFavoritemnu_Click
+                AddHandlerForMouseClick(child)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Right-click adds a temporary "Add To Favorite" entry to the clicked menu. Left-click records
     ''' the menu as frequently used and rebuilds the frequent list.
     ''' </summary>

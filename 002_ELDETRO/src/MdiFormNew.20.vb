@@ -126,7 +126,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub SaleTypeToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaleTypeToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaleTypeToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -136,7 +136,7 @@ Partial Friend Class MDIFormNew
 
 
 
-    Private Sub ProductMsrRateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ProductMsrRateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProductMsrRateToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -144,7 +144,7 @@ Partial Friend Class MDIFormNew
         k.pmsShowpmsFrmProductMSRRate(G_Con, Me)
     End Sub
 
-    Private Sub TargetPlanToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TargetPlanToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TargetPlanToolStripMenuItem.Click
         On Error Resume Next
 
         Dim k As New PmsConversionNet4.Main
@@ -153,7 +153,7 @@ Partial Friend Class MDIFormNew
         k.pmsShowFrmTargetPlan(G_Con, Me)
     End Sub
 
-    Private Sub TargetEntryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TargetEntryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TargetEntryToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -161,7 +161,7 @@ Partial Friend Class MDIFormNew
         k.pmsShowpmsFrmTargetEntryMaster(G_Con, Me)
     End Sub
 
-    Private Sub PartySharingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PartySharingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PartySharingToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -170,7 +170,7 @@ Partial Friend Class MDIFormNew
 
     End Sub
 
-    Private Sub MSRGiftDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MSRGiftDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MSRGiftDetailToolStripMenuItem.Click
 
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -192,7 +192,7 @@ Partial Friend Class MDIFormNew
     ''' text split on "|PMS|": element 0 is the count of open copies, and element 1 is their list,
     ''' with "/PMS/" between entries.
     ''' </summary>
-    Private Sub MSRSaleTransferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MSRSaleTransferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MSRSaleTransferToolStripMenuItem.Click
 
 
         On Error Resume Next
@@ -285,7 +285,7 @@ Partial Friend Class MDIFormNew
     ''' Opens SK_FrmTargetEntry under the same multi-window rules as the MSR sale transfer handler,
     ''' including the 27-window overflow line and the default-No prompt.
     ''' </summary>
-    Private Sub HeadQtrTargetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HeadQtrTargetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeadQtrTargetToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -356,7 +356,7 @@ Partial Friend Class MDIFormNew
         F_Form.BringToFront()
         F_Form.Show()
     End Sub
-    Private Sub MgtPartySharingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MgtPartySharingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MgtPartySharingToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -369,7 +369,7 @@ Partial Friend Class MDIFormNew
         SK_FrmPartySharing.Show()
     End Sub
 
-    Private Sub PartyDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PartyDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PartyDetailToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -383,7 +383,7 @@ Partial Friend Class MDIFormNew
         kfrm310308.Show()
     End Sub
 
-    Private Sub ProductDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ProductDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProductDetailToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -395,7 +395,7 @@ Partial Friend Class MDIFormNew
         kfrm310308.Show()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -407,7 +407,7 @@ Partial Friend Class MDIFormNew
         Sk_FrmInventory.Show()
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -418,7 +418,7 @@ Partial Friend Class MDIFormNew
         SK_FrmDRAMSR.BringToFront()
         SK_FrmDRAMSR.Show()
     End Sub
-    Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -430,12 +430,12 @@ Partial Friend Class MDIFormNew
         frmInvoiceSerachLinked.Show()
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click
         On Error Resume Next
         Sk_FrmFoterpartydetail.Show()
     End Sub
 
-    Private Sub mnuservicecleardata_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuservicecleardata_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuservicecleardata.Click
         If Not JK_CanRunServerDatabaseMaintenance("Clear All Database Data", True) Then Exit Sub
 
         On Error Resume Next
@@ -458,7 +458,7 @@ Partial Friend Class MDIFormNew
 
     End Sub
 
-    Private Sub tsmDailyTransactionPatch_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsmDailyTransactionPatch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmDailyTransactionPatch.Click
         On Error Resume Next
         frmZalveviaPatch.StartPosition = FormStartPosition.CenterParent
         frmZalveviaPatch.MdiParent = Me
@@ -476,7 +476,7 @@ Partial Friend Class MDIFormNew
         JK_ValidateForTaxAcDetailsTable(False)
     End Sub
 
-    Private Sub DiagnosisToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DiagnosisToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiagnosisToolStripMenuItem.Click
         ' "Diagnosis"
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -494,7 +494,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub DrugGroupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DrugGroupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DrugGroupToolStripMenuItem.Click
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
         k = New PmsConversionNet4.Main
@@ -507,7 +507,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub IndicationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IndicationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IndicationToolStripMenuItem.Click
         ' "Indication"
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -521,7 +521,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub ContraIndicationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ContraIndicationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContraIndicationToolStripMenuItem.Click
         ' "Contra Indication"
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -535,7 +535,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub SideEffectsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SideEffectsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SideEffectsToolStripMenuItem.Click
         ' "Side Effects"
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -548,7 +548,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub DosageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DosageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DosageToolStripMenuItem.Click
         ' "Dosage"
         On Error Resume Next
         Dim k As New PmsConversionNet4.Main
@@ -561,7 +561,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
 
-    Private Sub CompositionToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CompositionToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompositionToolStripMenuItem1.Click
         On Error Resume Next
 
         Dim k As New PmsConversionNet4.Main
@@ -575,7 +575,7 @@ Partial Friend Class MDIFormNew
         SK_FrmCusparty.Close()
     End Sub
     Sub SupplierReportToolStripMenuItem_Click(ByVal sender As Object, _
- ByVal e As System.EventArgs)
+ ByVal e As System.EventArgs) Handles SupplierReportToolStripMenuItem.Click
         On Error Resume Next
         pmsdisplayRNew.MdiParent = Me
 

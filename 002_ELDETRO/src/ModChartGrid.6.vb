@@ -1,5 +1,5 @@
 Partial Module ModChartGrid
-    Private kForm4 As Object
+    Friend kForm4 As Object
 
     '*****GSTR-2
     Public Structure AutoFuncK

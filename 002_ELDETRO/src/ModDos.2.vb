@@ -238,7 +238,7 @@ Partial Module ModDos
             Loop
         End If
 
-        Randomize(Timer)
+        Randomize(DateAndTime.Timer)
 
 FIND1:
         ' The temporary name is "\T" + a random 1-99999 + the day of month + ".txt", so 4821

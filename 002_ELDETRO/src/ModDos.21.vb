@@ -8,7 +8,7 @@ Partial Module ModDos
 	''' slot. DisArr, DisArr2 and DisArr3 hold discount percent, base and amount for slots 1 to
 	''' Dispop.
 	''' </summary>
-	Public Function FooterDosGeneralCustom_Extra(ByVal Arr() As String, ByVal Arr2() As Double, ByVal Arr3() As Double, ByVal InvNo As String, ByVal DisArr() As Single, ByVal DisArr2() As Single, ByVal DisArr3() As Single, ByVal Dispop As Double, ByVal SchDisc As Double, ByVal TradeDisc As Double, ByVal MyTempSale As Recordset, ByVal MyTemp900 As Recordset) As Object
+	Public Function FooterDosGeneralCustom_Extra(ByVal Arr() As String, ByVal Arr2() As Double, ByVal Arr3() As Double, ByVal InvNo As String, ByVal DisArr() As Single, ByVal DisArr2() As Single, ByVal DisArr3() As Single, ByVal Dispop As Double, ByVal SchDisc As Double, ByVal TradeDisc As Double, ByVal MyTempSale As Recordset, ByVal MyTemp900 As Object) As Object
 		Dim TextLine As String
 		Dim E As Object
 		Dim TempRec As New Recordset

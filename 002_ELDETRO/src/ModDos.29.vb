@@ -29,27 +29,27 @@ Partial Module ModDos
         Print(1, Chr(18))
         Print(1, Chr(14))
 
-        bstno_adno = AlignCentre(LTrim(RTrim(dorlelio.Mytable1000.Fields("name").Value)), 40)
+        bstno_adno = AlignCentre(LTrim(RTrim(pms.Mytable1000.Fields("name").Value)), 40)
         Print(1, TAB(1), bstno_adno)
         LineCount = LineCount + 1
         Print(1, Chr(18))
-        If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("bstno").Value))) > 0 Then
+        If Len(RTrim(LTrim(pms.Mytable1000.Fields("bstno").Value))) > 0 Then
 
-            Print(1, TAB(1), Mid(RTrim(LTrim(dorlelio.Mytable1000.Fields("bstno").Value)), 1, 20))
+            Print(1, TAB(1), Mid(RTrim(LTrim(pms.Mytable1000.Fields("bstno").Value)), 1, 20))
 
         End If
         Print(1, Chr(18))
-        If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("address1").Value))) > 0 Then
+        If Len(RTrim(LTrim(pms.Mytable1000.Fields("address1").Value))) > 0 Then
 
-            bstno_adno = AlignCentre(LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("address1").Value))), 40)
+            bstno_adno = AlignCentre(LTrim(RTrim(CStr(pms.Mytable1000.Fields("address1").Value))), 40)
             Print(1, TAB(21), bstno_adno)
         End If
         bstno_adno = ""
-        If RTrim(LTrim(dorlelio.Mytable1000.Fields("phone1").Value)) > 0 Then
-            bstno_adno = Trim(dorlelio.Mytable1000.Fields("phone1").Value)
+        If RTrim(LTrim(pms.Mytable1000.Fields("phone1").Value)) > 0 Then
+            bstno_adno = Trim(pms.Mytable1000.Fields("phone1").Value)
         End If
-        If RTrim(LTrim(dorlelio.Mytable1000.Fields("phone2").Value)) > 0 Then
-            bstno_adno = bstno_adno + Trim(dorlelio.Mytable1000.Fields("phone2").Value)
+        If RTrim(LTrim(pms.Mytable1000.Fields("phone2").Value)) > 0 Then
+            bstno_adno = bstno_adno + Trim(pms.Mytable1000.Fields("phone2").Value)
         End If
         ' Both phones are combined and cut to 25 characters so they fit the right-hand column
         ' at TAB(68) in condensed print.
@@ -60,25 +60,25 @@ Partial Module ModDos
         Print(1, Chr(18))
         LineCount = LineCount + 1
         bstno_adno = ""
-        If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("cstno").Value))) > 0 Then
+        If Len(RTrim(LTrim(pms.Mytable1000.Fields("cstno").Value))) > 0 Then
 
-            Print(1, TAB(1), Mid(RTrim(LTrim(dorlelio.Mytable1000.Fields("cstno").Value)), 1, 20))
+            Print(1, TAB(1), Mid(RTrim(LTrim(pms.Mytable1000.Fields("cstno").Value)), 1, 20))
 
         End If
 
         PanString = 0
 
         Print(1, Chr(18))
-        If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("address2").Value))) > 0 Then
+        If Len(RTrim(LTrim(pms.Mytable1000.Fields("address2").Value))) > 0 Then
 
-            bstno_adno = AlignCentre(LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("address2").Value))), 40)
+            bstno_adno = AlignCentre(LTrim(RTrim(CStr(pms.Mytable1000.Fields("address2").Value))), 40)
             Print(1, TAB(21), bstno_adno)
             LineCount = LineCount + 1
-        ElseIf Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("nature").Value))) > 0 Then
+        ElseIf Len(RTrim(LTrim(pms.Mytable1000.Fields("nature").Value))) > 0 Then
 
-            bstno_adno = bstno_adno + LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("nature").Value)))
+            bstno_adno = bstno_adno + LTrim(RTrim(CStr(pms.Mytable1000.Fields("nature").Value)))
 
-            bstno_adno = AlignCentre(LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("nature").Value))), 40)
+            bstno_adno = AlignCentre(LTrim(RTrim(CStr(pms.Mytable1000.Fields("nature").Value))), 40)
             Print(1, TAB(21), bstno_adno)
             LineCount = LineCount + 1
             ' The flag records that nature has been printed in place of address2, so the later
@@ -86,9 +86,9 @@ Partial Module ModDos
             PanString = 1
         End If
 
-        If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("dlno").Value))) > 0 Then
+        If Len(RTrim(LTrim(pms.Mytable1000.Fields("dlno").Value))) > 0 Then
 
-            strNature = Mid(RTrim(LTrim(dorlelio.Mytable1000.Fields("dlno").Value)), 1, 25)
+            strNature = Mid(RTrim(LTrim(pms.Mytable1000.Fields("dlno").Value)), 1, 25)
 
             tmpstr = Left(strNature, m_Lenstring)
             Print(1, Chr(15))
@@ -99,10 +99,10 @@ Partial Module ModDos
         ' This prints nature only when address2 took the earlier slot.
         If PanString = 0 Then
             Print(1, Chr(18))
-            If Len(RTrim(LTrim(dorlelio.Mytable1000.Fields("nature").Value))) > 0 Then
-                bstno_adno = bstno_adno + LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("nature").Value)))
+            If Len(RTrim(LTrim(pms.Mytable1000.Fields("nature").Value))) > 0 Then
+                bstno_adno = bstno_adno + LTrim(RTrim(CStr(pms.Mytable1000.Fields("nature").Value)))
 
-                bstno_adno = AlignCentre(LTrim(RTrim(CStr(dorlelio.Mytable1000.Fields("nature").Value))), 40)
+                bstno_adno = AlignCentre(LTrim(RTrim(CStr(pms.Mytable1000.Fields("nature").Value))), 40)
                 Print(1, TAB(21), bstno_adno)
 
                 LineCount = LineCount + 1
@@ -112,7 +112,7 @@ Partial Module ModDos
         rs = New ADODB.Recordset
 
         ' A static cursor is used so RecordCount is filled in before the loop.
-        rs.Open("select party.prefby from party where accounttype=2 order by prefby", dorlelio.G_Con, CursorTypeEnum.adOpenStatic)
+        rs.Open("select party.prefby from party where accounttype=2 order by prefby", pms.G_Con, CursorTypeEnum.adOpenStatic)
         If rs.RecordCount > 0 Then
             rs.MoveFirst()
         End If

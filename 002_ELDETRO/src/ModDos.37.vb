@@ -1,7 +1,6 @@
 Imports System.Data.OleDb
 Imports ADODB
 Imports Newtonsoft.Json
-Imports Interop
 Imports MMMTax
 Partial Module ModDos
 

@@ -135,7 +135,7 @@ Partial Module ModDos
         If MyTempSale.Fields("adjustment").Value <> 0 Then
             ' Appending an empty string turns a Null invoice number into an empty string. Doubling
             ' single quotes keeps the number inside the SQL literal.
-            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 1", pms.G_Con, adOpenKeyset, adLockOptimistic)
+            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 1", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
             If MyRs.RecordCount > 0 Then
                 MyRs.MoveFirst()
                 Do While MyRs.EOF = False
@@ -146,7 +146,7 @@ Partial Module ModDos
                         ' Myrs1 is reused, and ADODB will not open a recordset that is already
                         ' open, so it is closed first.
                         If Myrs1.State = 1 Then Myrs1.Close()
-                        Myrs1.Open("select * from credit where creditno='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, adOpenKeyset, adLockOptimistic)
+                        Myrs1.Open("select * from credit where creditno='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                         ' Chr(15) is the ESC/P condensed-mode code, which lets the long adjustment
                         ' line fit.
                         Print(1, TAB(1), Chr(15))
@@ -156,7 +156,7 @@ Partial Module ModDos
 
                     Else
                         If Myrs1.State = 1 Then Myrs1.Close()
-                        Myrs1.Open("select * from openingbalance where no1='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, adOpenKeyset, adLockOptimistic)
+                        Myrs1.Open("select * from openingbalance where no1='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                         MN = 0
                         MN = Myrs1.RecordCount
                         If MN > 0 Then
@@ -178,7 +178,7 @@ Partial Module ModDos
 
             ' MyRs may still be open from the credit-note pass above.
             If MyRs.State = 1 Then MyRs.Close()
-            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 11", pms.G_Con, adOpenKeyset, adLockOptimistic)
+            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 11", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             If MyRs.RecordCount > 0 Then
                 MyRs.MoveFirst()
@@ -187,7 +187,7 @@ Partial Module ModDos
 
                     ' Str puts a leading space before positive numbers, for example Str(5) gives "
                     ' 5", so it is trimmed before being added to the query.
-                    Myrs1.Open("select moneydetail.* from moneydetail where mno ='" & Replace(LTrim(RTrim(MyRs.Fields("tono").Value)), "'", "''") & "' and pcode =" & LTrim(RTrim(Str(pms.Mytable900.Fields("advance").Value))), pms.G_Con, adOpenKeyset, adLockOptimistic)
+                    Myrs1.Open("select moneydetail.* from moneydetail where mno ='" & Replace(LTrim(RTrim(MyRs.Fields("tono").Value)), "'", "''") & "' and pcode =" & LTrim(RTrim(Str(pms.Mytable900.Fields("advance").Value))), pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
                     If Myrs1.RecordCount > 0 Then
                         Myrs1.MoveFirst()
@@ -228,17 +228,17 @@ Partial Module ModDos
         Dim LineCount As Object
         LineCount = 0
         If MyTempSale.Fields("adjustment").Value <> 0 Then
-            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 31", pms.G_Con, adOpenKeyset, adLockOptimistic)
+            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 31", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
             If MyRs.Fields("totype").Value = "CreditNote" Then
                 If Myrs1.State = 1 Then Myrs1.Close()
-                Myrs1.Open("select * from credit where creditno='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, adOpenKeyset, adLockOptimistic)
+                Myrs1.Open("select * from credit where creditno='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                 LineCount = LineCount + 1
                 Print(1, TAB(1), Chr(15))
                 Print(1, "[#]C.Note No.:", Trim((MyRs.Fields("tono").Value)) + " " + "Dt.:" + Format(Myrs1.Fields("creditdate").Value, "DD/MM/YY") + " " + "Total:" + Format(Trim(Myrs1.Fields("gross").Value), "########0.00") + " " + _
                                          "Adj.Amt.:" + Format(Trim(MyRs.Fields("amount").Value), "#######0.00"))
             Else
                 If Myrs1.State = 1 Then Myrs1.Close()
-                Myrs1.Open("select date,cramount from openingbalance where no1='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, adOpenKeyset, adLockOptimistic)
+                Myrs1.Open("select date,cramount from openingbalance where no1='" & Replace(MyRs.Fields("tono").Value & "", "'", "''") & "'", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                 LineCount = LineCount + 1
                 Print(1, TAB(1), Chr(15))
                 Print(1, "[#]Op.C/N No.:" + Trim((MyRs.Fields("tono").Value)) + " " + "Dt.:" + Format(Myrs1.Fields("date").Value, "DD/MM/YY") + " " + "Total:" + Format(Trim(Myrs1.Fields("cramount").Value), "########0.00") + " " + _
@@ -249,13 +249,13 @@ Partial Module ModDos
 
         If MyTempSale.Fields("padjustment").Value <> 0 Then
             If MyRs.State = 1 Then MyRs.Close()
-            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 32", pms.G_Con, adOpenKeyset, adLockOptimistic)
+            MyRs.Open("select adjustvalue.* from adjustvalue where fromno ='" & Replace(MyTempSale.Fields("invno").Value & "", "'", "''") & "' and type = 32", pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
             If MyRs.RecordCount > 0 Then
                 MyRs.MoveFirst()
                 Do While MyRs.EOF = False
                     If Myrs1.State = 1 Then Myrs1.Close()
 
-                    Myrs1.Open("select moneydetail.* from moneydetail where mno ='" & Replace(LTrim(RTrim(MyRs.Fields("tono").Value)), "'", "''") & "' and pcode =" & LTrim(RTrim(Str(Bmc))), pms.G_Con, adOpenKeyset, adLockOptimistic)
+                    Myrs1.Open("select moneydetail.* from moneydetail where mno ='" & Replace(LTrim(RTrim(MyRs.Fields("tono").Value)), "'", "''") & "' and pcode =" & LTrim(RTrim(Str(Bmc))), pms.G_Con, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                     If Myrs1.RecordCount > 0 Then
                         Myrs1.MoveFirst()
                         Do While Myrs1.EOF = False

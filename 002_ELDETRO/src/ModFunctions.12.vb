@@ -52,7 +52,7 @@ Partial Module ModFunctions
 
         RS = Nothing
         ' Str(12) gives " 12" with a leading space, which the trimming removes.
-        RS = dorlelio.Db.OpenRecordset("select party.billingon from  party where pcode=" & LTrim(RTrim(Str((pCode)))), Dao.RecordsetTypeEnum.dbOpenDynaset)
+        RS = pms.Db.OpenRecordset("select party.billingon from  party where pcode=" & LTrim(RTrim(Str((pCode)))), Dao.RecordsetTypeEnum.dbOpenDynaset)
         PartyBillingOn = RS.Fields("billingOn").Value
     End Function
     Function Sk_ProdSelectionTbl() As Object '6.0.6 FOR KNOCKOFF PRODUCT SELECTION
@@ -64,7 +64,7 @@ Partial Module ModFunctions
         Sk_ProdSelectionTbl = False
 
         ' The flag is reset before the query so a missing table leaves it False rather than stale.
-        dorlelio.G_PRODSELECTIONTABLE = False
+        pms.G_PRODSELECTIONTABLE = False
 
         Dim RS = New ADODB.Recordset
         Dim ColName As Object
@@ -72,7 +72,7 @@ Partial Module ModFunctions
 
         ' A table with no rows still exposes its columns, so any readable column name means the
         ' table exists.
-        RS.Open("Select * From ProdSelection", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+        RS.Open("Select * From ProdSelection", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
         If RS.Fields(0).Name <> "" Then
             ColName = RS.Fields(0).Name
         Else
@@ -82,7 +82,7 @@ Partial Module ModFunctions
 
         If LTrim(RTrim(CStr(ColName))) <> "" Then
             Sk_ProdSelectionTbl = True
-            dorlelio.G_PRODSELECTIONTABLE = True
+            pms.G_PRODSELECTIONTABLE = True
             Exit Function
         End If
     End Function

@@ -25,7 +25,7 @@ Partial Module ModFunctions
     ''' in quantity P_Qty on date P_Date. It searches party-specific offers before general ones, and
     ''' dated offers before ones with no date limit. If nothing matches it returns "".
     ''' </summary>
-    Private Function Sk_ProductScheme(ByRef P_Pno As Object, ByRef P_Qty As Object, ByRef P_Date As Object, Optional ByRef P_Fraction As Integer = 0, Optional ByRef P_RTYPE As Integer = 0, Optional ByRef P_PCODE As Object = Nothing) As Object
+    Friend Function Sk_ProductScheme(ByRef P_Pno As Object, ByRef P_Qty As Object, ByRef P_Date As Object, Optional ByRef P_Fraction As Integer = 0, Optional ByRef P_RTYPE As Integer = 0, Optional ByRef P_PCODE As Object = Nothing) As Object
 
 
         'P_Fraction = 0 'with integer

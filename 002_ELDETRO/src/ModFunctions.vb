@@ -22,7 +22,7 @@ Partial Module ModFunctions
     Public Form52 As Object
     Public Form51 As Object
     Public Form70 As Object
-    Public DateFormatDllClass1_definst As New Object
+    Public DateFormatDllClass1_definst As New DateFormatDll.Class1
     Public CRUFLPRINTDST_definst As New Object
     Public Printer As PowerPacks.Printing.Compatibility.VB6.Printer
 

@@ -366,7 +366,7 @@ MyerrorHandler:     ' Handle Errors
 
         ' The old file keeps a copy named with the day, month, hour, minute and second, without
         ' padding. At 5 March 14:07:09 the suffix is 531479.
-        WOldPath = pms.fileName & Day(Today).ToString.Trim & Month(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & Second(TimeOfDay).ToString.Trim & ".accdb"
+        WOldPath = pms.fileName & DateAndTime.Day(Today).ToString.Trim & Month(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & Second(TimeOfDay).ToString.Trim & ".accdb"
 
         ' The current file is renamed before the copy, so the restored file takes its name.
         Rename(pms.fileName & ".accdb", WOldPath)

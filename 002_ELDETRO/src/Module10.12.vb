@@ -158,7 +158,7 @@ Partial Module Module10
                         ' Unpadded date parts, e.g. 5 Mar 2024 at 09:07 gives "20243597.Old".
                         ' Branches handled in the same minute share this name, and CopyFile
                         ' overwrites it.
-                        RecTarget = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & Day(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
+                        RecTarget = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & DateAndTime.Day(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
 
                         Dim strUserAuthPwd As String = String.Empty
                         If fso.FileExists(STDB & ".accdb") = True Then

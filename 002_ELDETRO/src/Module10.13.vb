@@ -154,4 +154,9 @@ Partial Module Module10
         fs = Nothing
     End Sub
 
+    ' The blank template databases (st_pmsw, st_pmsur, st_pmstax ...) are kept in WArea.
+    Private Function JK_GetTemplateAccdbPath(ByVal templateName As String) As String
+        Return Path.Combine(WArea, templateName & ".accdb")
+    End Function
+
 End Module

@@ -143,7 +143,7 @@ Partial Module Module10
             ' The parts are not zero-padded, so different times can give the same name. For
             ' example, hour 1 minute 12 and hour 11 minute 2 both give "112". CopyFile then
             ' overwrites the earlier backup.
-            DbOldNameToCopy = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & Day(Today).ToString.Trim & Hour(TimeOfDay).ToString().Trim & Minute(TimeOfDay).ToString().Trim & ".Old"
+            DbOldNameToCopy = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & DateAndTime.Day(Today).ToString.Trim & Hour(TimeOfDay).ToString().Trim & Minute(TimeOfDay).ToString().Trim & ".Old"
 
             ' The .accdb file is preferred over .mdb. If neither exists, Ver stays False and the
             ' MDB branch runs with no .Old backup taken.

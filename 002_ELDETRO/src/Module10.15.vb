@@ -56,13 +56,13 @@ Partial Module Module10
             Dim extenstionfile As String = String.Empty
             Dim _i As Int32 = 1
             ' Backup name is year, month, day, hour and minute joined unpadded, plus .Old.
-            extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
+            extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + DateAndTime.Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
             Minute(TimeOfDay).ToString.Trim + ".Old"
             ' Tries the plain name, then _1 to _9. If those are all taken, the current second is
             ' appended instead.
             While _i < 11
                 If File.Exists(extenstionfile) = True Then
-                    extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
+                    extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + DateAndTime.Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
                         Minute(TimeOfDay).ToString.Trim + "_" + _i.ToString + ".Old"
                     _i += 1
                 Else
@@ -70,7 +70,7 @@ Partial Module Module10
                 End If
             End While
             If _i >= 11 Then
-                extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
+                extenstionfile = WArea + "\" + Year(Today).ToString.Trim + Month(Today).ToString.Trim + DateAndTime.Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
                     Minute(TimeOfDay).ToString.Trim + Now.Second.ToString + ".Old"
             End If
             File.Copy(DirectCast(KPathOriginal, String) + ".mdb", extenstionfile)
@@ -262,7 +262,7 @@ replck:
 
         ' The old .mdb is kept under a timestamped .bak name, and the converted file takes the
         ' branch's name.
-        Rename(pms.fileName & ".mdb", pms.fileName & Year(Today).ToString.Trim + Month(Today).ToString.Trim + Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
+        Rename(pms.fileName & ".mdb", pms.fileName & Year(Today).ToString.Trim + Month(Today).ToString.Trim + DateAndTime.Day(Today).ToString.Trim + Hour(TimeOfDay).ToString.Trim +
                Minute(TimeOfDay).ToString.Trim + ".bak")
 
         Rename(tgtFile & ".accdb", pms.fileName & ".accdb")

@@ -104,7 +104,7 @@ Partial Module Module10
             ' The backup name has no zero padding. For example, month 1 with day 12 and month 11
             ' with day 2 both produce "112". Names only change once per minute, and the copy
             ' overwrites an existing .Old file.
-            fso2.CopyFile(Mfgfile & ".accdb", WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old", True)
+            fso2.CopyFile(Mfgfile & ".accdb", WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (DateAndTime.Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old", True)
             ' Only the open is routed to L1. Elsewhere, Resume Next lets failures pass silently.
             On Error GoTo L1
             Db = JK_TryOpenAccdbWithKnownPasswords(fileTarget, accdbDestinationPassword, True, 8, 400)
@@ -113,7 +113,7 @@ Partial Module Module10
         Else
             If fso2.FileExists(Mfgfile & ".mdb") Then
                 isMfg = False
-                fso2.CopyFile(Mfgfile & ".mdb", WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old", True)
+                fso2.CopyFile(Mfgfile & ".mdb", WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (DateAndTime.Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old", True)
                 On Error GoTo L1
                 ' DAO opens the MDB exclusively with the old D_pwdOD password.
                 Db = DAODBEngine_Mfg.Workspaces(0).OpenDatabase(Mfgfile & ".mdb", True, False, ";pwd=" & D_pwdOD)
@@ -337,7 +337,7 @@ L1:
         Dim fileDestination As String = WArea & "\blanktmp"
 
 
-        Dim BackupFile As String = WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old"
+        Dim BackupFile As String = WArea & "\" & (Year(Today)).ToString.Trim & (Month(Today)).ToString.Trim & (DateAndTime.Day(Today)).ToString.Trim & (Hour(TimeOfDay)).ToString.Trim & (Minute(TimeOfDay)).ToString.Trim & ".Old"
         FileCopy(fileTarget & ".accdb", BackupFile)
         On Error GoTo L1
         dbTarget = TryOpenAccdb(fileDestination & ".accdb", D_pwd, False, 8, 400)

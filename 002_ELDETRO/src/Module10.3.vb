@@ -345,4 +345,9 @@ Partial Module Module10
 
 #End Region
 
+    ' Access field names are compared without regard to case.
+    Private Function JK_AdoFieldNameEquals(ByVal fieldName As String, ByVal otherName As String) As Boolean
+        Return String.Equals(fieldName, otherName, StringComparison.OrdinalIgnoreCase)
+    End Function
+
 End Module

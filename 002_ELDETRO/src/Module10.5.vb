@@ -370,16 +370,16 @@ Partial Module Module10
             If UCase(Trim(sourceDbType)) = "ACCDB" Then
                 sourcePath = sfile & ".accdb"
                 effectiveSourcePassword = sourcePassword
-                If String.IsNullOrEmpty(effectiveSourcePassword) Then effectiveSourcePassword = dorlelio.D_pwd
+                If String.IsNullOrEmpty(effectiveSourcePassword) Then effectiveSourcePassword = pms.D_pwd
             Else
                 sourcePath = sfile & ".mdb"
-                effectiveSourcePassword = dorlelio.D_pwdOD
+                effectiveSourcePassword = pms.D_pwdOD
             End If
 
             ' The source is opened read-only. sfile and dfile are passed without an extension,
             ' which is added here.
             sourceDb = dao.Workspaces(0).OpenDatabase(sourcePath, False, True, ";pwd=" & effectiveSourcePassword)
-            destinationDb = dao.Workspaces(0).OpenDatabase(dfile & ".accdb", False, False, ";pwd=" & dorlelio.D_pwd)
+            destinationDb = dao.Workspaces(0).OpenDatabase(dfile & ".accdb", False, False, ";pwd=" & pms.D_pwd)
 
             ' A snapshot is enough for reading the source. The destination needs a dynaset to
             ' accept AddNew.
@@ -524,7 +524,7 @@ Partial Module Module10
             Return JK_GetKnownAccdbCopyPasswords(preferredPassword)
         End If
 
-        Dim candidates() As String = {dorlelio.D_pwdOD, dorlelio.D_pwdODAccdb, dorlelio.D_pwd, dorlelio.D_pwdNW}
+        Dim candidates() As String = {pms.D_pwdOD, pms.D_pwdODAccdb, pms.D_pwd, pms.D_pwdNW}
         For Each candidate As String In candidates
             If Not String.IsNullOrEmpty(candidate) AndAlso Not passwords.Contains(candidate) Then passwords.Add(candidate)
         Next

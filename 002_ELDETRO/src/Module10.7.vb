@@ -285,7 +285,7 @@ Partial Module Module10
         SafeCloseOleDbConnection(G_Con5_TaxDB)
         ' Year, month, day, hour and minute are joined without separators. The .Old copy
         ' overwrites any earlier one with the same name.
-        totalCount = Year(Today).ToString.Trim & Month(Today).ToString.Trim & Day(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim
+        totalCount = Year(Today).ToString.Trim & Month(Today).ToString.Trim & DateAndTime.Day(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim
 
         oldfile = WArea & "\" & totalCount & ".Old"
 

@@ -105,7 +105,7 @@ Partial Module Module10
                 Extension = "ACCDB"
                 ' Parts of the name are not zero padded. A second run within the same minute gives
                 ' the same name, and CopyFile overwrites the earlier .Old copy.
-                DestinationPath = WArea & "\" & Year(CDate(Today)).ToString.Trim & Month(CDate(Today)).ToString.Trim & Day(CDate(Today)).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
+                DestinationPath = WArea & "\" & Year(CDate(Today)).ToString.Trim & Month(CDate(Today)).ToString.Trim & DateAndTime.Day(CDate(Today)).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
 
                 objFs.CopyFile(GNAME & ".accdb", DestinationPath, True)
 
@@ -121,7 +121,7 @@ Partial Module Module10
             ElseIf objFs.FileExists(GNAME & ".mdb") Then
                 B_Result = False
                 Extension = "MDB"
-                DestinationPath = WArea & "\" & Year(CDate(Today)).ToString.Trim & Month(CDate(Today)).ToString.Trim & Day(CDate(Today)).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
+                DestinationPath = WArea & "\" & Year(CDate(Today)).ToString.Trim & Month(CDate(Today)).ToString.Trim & DateAndTime.Day(CDate(Today)).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & ".Old"
 
                 objFs.CopyFile(GNAME & ".mdb", DestinationPath, True)
 

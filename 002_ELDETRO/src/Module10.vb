@@ -77,7 +77,7 @@ Partial Module Module10
         ' The parts are not zero-padded. Month 3, day 5, hour 9, minute 7 appends "3597" after the
         ' year, so the name's length varies. A second run in the same minute uses the same .Old
         ' path.
-        JK_DateInclude = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & Day(Today).ToString.Trim & Hour(CDate(TimeOfDay)).ToString.Trim & Minute(CDate(TimeOfDay)).ToString.Trim & ".Old"
+        JK_DateInclude = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & DateAndTime.Day(Today).ToString.Trim & Hour(CDate(TimeOfDay)).ToString.Trim & Minute(CDate(TimeOfDay)).ToString.Trim & ".Old"
 
         FileClose(FS)
         fso = New IWshRuntimeLibrary.FileSystemObjectClass
@@ -130,7 +130,7 @@ Partial Module Module10
         SafeCloseDaoDb(DB_mfg)
         ' The backup path comes from the live name, so the previous live file is kept under its
         ' own unique name during the swap.
-        Dim bakFile As String = JK_GetUniqueBackupPath(sfile)
+        Dim bakFile As String = JK_GetUniqueBackupPath(sfile, ".bak")
         JK_SwapDatabaseWithBackup(FileMfg & ".accdb", sfile & ".accdb", bakFile)
         If Not JK_EnsureLiveDatabaseAfterSwap(sfile & ".accdb", FileMfg & ".accdb", bakFile) Then
             Throw New IOException("Failed to swap Copy Master database into place.")
@@ -254,7 +254,7 @@ L1:
         File.Copy(WArea & "\st_pmsw.accdb", WArea & "\blank.accdb", True)
 
         FileMfg = WArea & "\blank"
-        JK_DateInclude = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & Day(Today).ToString.Trim & Hour(CDate(TimeOfDay)).ToString.Trim & Minute(CDate(TimeOfDay)).ToString.Trim & ".Old"
+        JK_DateInclude = WArea & "\" & Year(Today).ToString.Trim & Month(Today).ToString.Trim & DateAndTime.Day(Today).ToString.Trim & Hour(CDate(TimeOfDay)).ToString.Trim & Minute(CDate(TimeOfDay)).ToString.Trim & ".Old"
 
         FileClose(FS)
         fso = New IWshRuntimeLibrary.FileSystemObjectClass
@@ -293,7 +293,7 @@ L1:
 
         SafeCloseDaoDb(Db)
         SafeCloseDaoDb(DB_mfg)
-        Dim bakFile As String = JK_GetUniqueBackupPath(sfile)
+        Dim bakFile As String = JK_GetUniqueBackupPath(sfile, ".bak")
         JK_SwapDatabaseWithBackup(FileMfg & ".accdb", sfile & ".accdb", bakFile)
         If Not JK_EnsureLiveDatabaseAfterSwap(sfile & ".accdb", FileMfg & ".accdb", bakFile) Then
             Throw New IOException("Failed to swap Copy Master database into place.")

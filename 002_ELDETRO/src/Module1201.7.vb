@@ -131,8 +131,8 @@ Partial Module Module1201
             .MSHFlexItemList.ColWidth(43) = 1000
             .MSHFlexItemList.ColWidth(56) = 1200
             .MSHFlexItemList.ColWidth(57) = 300
-            .MSHFlexItemList.ColAlignment(42) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(43) = flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(42) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(43) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
 
 
             .MSHFlexItemList.TextMatrix(0, 44) = "Disc1%"
@@ -154,12 +154,12 @@ Partial Module Module1201
                 .MSHFlexItemList.ColWidth(gridRowPos) = 1000
             Next gridRowPos
 
-            .MSHFlexItemList.ColAlignment(0) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(1) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(18) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(19) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(7) = flexAlignLeftCenter
-            .MSHFlexItemList.ColAlignment(16) = flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(0) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(1) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(18) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(19) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(7) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            .MSHFlexItemList.ColAlignment(16) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
         End With
 
         ' pPos returns the row index written. On Accept it is also stored as the row's ProdPos,

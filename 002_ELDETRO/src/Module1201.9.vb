@@ -126,7 +126,7 @@ Partial Module Module1201
                 .txtDiscCommon(2).Text = .MSHFlexItemList.TextMatrix(curIndexTin, 54)
                 .txtDiscCommon(3).Text = .MSHFlexItemList.TextMatrix(curIndexTin, 55)
                 ' Must follow the txtDiscCommon loads above, because it reads boxes 4 to 7.
-                Call dmCalculateMultiDiscountBasedOnPlan_PUR(frmTIN, frmTIN.TextPPlan.Text, Val(frmTIN.txtDiscCommon(4).Text), Val(frmTIN.txtDiscCommon(5).Text), Val(frmTIN.txtDiscCommon(6).Text), Val(frmTIN.txtDiscCommon(7).Text))
+                Call dmCalculateMultiDiscountBasedOnPlanPur(frmTIN, frmTIN.TextPPlan.Text, Val(frmTIN.txtDiscCommon(4).Text), Val(frmTIN.txtDiscCommon(5).Text), Val(frmTIN.txtDiscCommon(6).Text), Val(frmTIN.txtDiscCommon(7).Text))
                 .txtProdPos.text = .MSHFlexItemList.TextMatrix(curIndexTin, 56)
                 .Text89.Text = .MSHFlexItemList.TextMatrix(curIndexTin, 58)
                 .txtPrdDisc.Text = .MSHFlexItemList.TextMatrix(curIndexTin, 59)

@@ -313,7 +313,7 @@ Partial Module Module1300
 
 
 
-            Dim Rstz, NewRstz As DAO.Recordset
+            Dim Rstz As DAO.Recordset, NewRstz As Object
             Dim XX2 As String
             Dim XX4 As Object
             Dim XX3 As DAO.Database
@@ -601,7 +601,7 @@ Partial Module Module1300
             End If
 
 
-            Dim Rstz, NewRstz As DAO.Recordset
+            Dim Rstz As DAO.Recordset, NewRstz As Object
             Dim XX2 As String
             Dim XX4 As Object
             Dim XX3 As DAO.Database
@@ -894,7 +894,7 @@ Partial Module Module1300
             End If
 
 
-            Dim Rstz, NewRstz As DAO.Recordset
+            Dim Rstz As DAO.Recordset, NewRstz As Object
             Dim XX2 As String
             Dim XX4 As Object
             Dim XX3 As DAO.Database
@@ -1152,7 +1152,7 @@ Partial Module Module1300
                 Rsty.MoveFirst()
 
             End If
-            Dim Rstz, NewRstz As DAO.Recordset
+            Dim Rstz As DAO.Recordset, NewRstz As Object
             Dim XX2 As String
             Dim XX4 As Object
             Dim XX3 As DAO.Database
@@ -1419,7 +1419,7 @@ Partial Module Module1300
                 Rsty.MoveFirst()
 
             End If
-            Dim Rstz, NewRstz As DAO.Recordset
+            Dim Rstz As DAO.Recordset, NewRstz As Object
             Dim XX2 As String
             Dim XX4 As Object
             Dim XX3 As DAO.Database

@@ -296,7 +296,7 @@ Partial Module Module1300
             ElseIf counter1 >= 2 Then
                 Dim xdb As Database
                 Dim dabse, dt As Object
-                Dim xrss As Recordset
+                Dim xrss As Object
                 Dim xdatabase As String = String.Empty
                 ':added on 5/17/2007 very very important in future it may change.
                 dt = xrs.Fields("datafile").Value

@@ -338,7 +338,7 @@ Partial Module Module1400
 
             ' The district table is read fresh on each load. The number is compared as quoted text
             ' in the Select filter.
-            Dim TdtblDist As DataTable = dorlelioFillDataTable("Select * from district order by districtname Asc", G_Con.ConnectionString)
+            Dim TdtblDist As DataTable = pmsFillDataTable("Select * from district order by districtname Asc", G_Con.ConnectionString)
             Dim TdrDist As DataRow() = TdtblDist.Select("districtno = '" & Tdist & "'")
 
             If (TdrDist.Length() > 0) Then

@@ -14,16 +14,16 @@ Partial Module Module15
         Dim qu As Double
         Dim scheme As String = String.Empty
         Mytable8.Index = "product1"
-        Dim Rs1 As Recordset
-        Dim Rs2 As Recordset
-        Dim Myreorder1 As Recordset
+        Dim Rs1 As Microsoft.Office.Interop.Access.Dao.Recordset
+        Dim Rs2 As Microsoft.Office.Interop.Access.Dao.Recordset
+        Dim Myreorder1 As Microsoft.Office.Interop.Access.Dao.Recordset
         Dim pno1 As Integer
         Dim ff As New ADODB.Connection
         Dim gf As Double
         Dim ql As Double
         Dim rf As Double
-        Dim myrec1 As Recordset
-        Dim reorder As Recordset
+        Dim myrec1 As Microsoft.Office.Interop.Access.Dao.Recordset
+        Dim reorder As Microsoft.Office.Interop.Access.Dao.Recordset
         Dim fr1 As Date
         Dim to1 As Date
         Dim dsd1 As Double

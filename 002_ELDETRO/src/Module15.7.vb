@@ -393,7 +393,7 @@ Partial Module Module15
             .MSHFlexGrid1.ColWidth(3) = 1000
             ' Width 1 keeps the Type column practically hidden.
             .MSHFlexGrid1.ColWidth(4) = 1
-            .MSHFlexGrid1.ColAlignment(0) = flexAlignLeftCenter
+            .MSHFlexGrid1.ColAlignment(0) = MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignLeftCenter
             .MSHFlexGrid1.TextMatrix(0, 0) = "Product"
             .MSHFlexGrid1.TextMatrix(0, 1) = "Cur.Qty"
             .MSHFlexGrid1.TextMatrix(0, 2) = "Desired"

@@ -206,7 +206,7 @@ Partial Module Module15
                         Else
                             .MSHFLEXBATCH.set_ColWidth(AddCol, 1)
                         End If
-                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHFlexGridLib.AlignmentSettings.flexAlignRightCenter)
+                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                         AddCol = AddCol + 1
 
                         '-----------Sale Rate-------------------------------
@@ -224,13 +224,13 @@ Partial Module Module15
                         End If
                         .MSHFLEXBATCH.set_TextMatrix(cntrow, AddCol, pms.DecimalUpto24Num((pms.mytemp.Fields(displayname).Value)))
                         .MSHFLEXBATCH.set_ColWidth(AddCol, 1000)
-                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHFlexGridLib.AlignmentSettings.flexAlignRightCenter)
+                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                         AddCol = AddCol + 1
                         '---------------------------------------------------
 
                         .MSHFLEXBATCH.set_TextMatrix(cntrow, AddCol, Format(Val(pms.mytemp.Fields("mrp").Value), "########0.00"))
                         .MSHFLEXBATCH.set_ColWidth(AddCol, 1000)
-                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHFlexGridLib.AlignmentSettings.flexAlignRightCenter)
+                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                         AddCol = AddCol + 1
 
                         .MSHFLEXBATCH.set_TextMatrix(cntrow, AddCol, pms.mytemp.Fields("scheme").Value)
@@ -319,7 +319,7 @@ Partial Module Module15
                         Else
                             .MSHFLEXBATCH.set_ColWidth(AddCol, 1)
                         End If
-                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHFlexGridLib.AlignmentSettings.flexAlignRightCenter)
+                        .MSHFLEXBATCH.set_ColAlignment(AddCol, MSHierarchicalFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                         AddCol = AddCol + 1
 
                         cntrow = cntrow + 1

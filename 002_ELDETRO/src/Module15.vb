@@ -7,7 +7,7 @@ Imports Microsoft.VisualBasic
 Imports VB = Microsoft.VisualBasic
 Partial Module Module15
 
-       Public pmsessgballCompanyOrder As New pmsEssGbNetAll.pmsEssGbNetAll
+       Public pmsessgballCompanyOrder As New pmsEssGbNetAll
 
        Public Sub CompanyOrderRead(ByRef pmsFrmOInfoPurord As Object, Form1001 As Form1001)
            ' With Resume Next, any seek or field read that raises an error is skipped and the

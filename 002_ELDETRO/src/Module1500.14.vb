@@ -65,7 +65,7 @@ Partial Module Module1500
 
             ' The plan's result is shown in Text37 and then read back as the GST percent for every
             ' line.
-            frmpur.Text37.Text = dmCalculateMultiDiscountBasedOnPlan_PUR(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
+            frmpur.Text37.Text = dmCalculateMultiDiscountBasedOnPlanPur(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
             Dim GstPer As Single = Val(frmpur.Text37.Text)
 
             ' With t = 100, taxtotal equals GstPer, so 18 gives NT = 18. When GstPer is 0,

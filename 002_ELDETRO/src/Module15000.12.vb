@@ -184,7 +184,7 @@ Partial Module Module15000
             .txtDiscCommon(2).Text = pct.MSHFlexItemList.get_TextMatrix(curIndex, 58)
             .txtDiscCommon(3).Text = pct.MSHFlexItemList.get_TextMatrix(curIndex, 59)
 
-            Dim disper As Double = dmCalculateMultiDiscountBasedOnPlan_PUR(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
+            Dim disper As Double = dmCalculateMultiDiscountBasedOnPlanPur(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
 
             .txtProdPos.Text = pct.MSHFlexItemList.get_TextMatrix(curIndex, 60)
         End With

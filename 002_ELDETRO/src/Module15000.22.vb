@@ -55,7 +55,7 @@ Partial Module Module15000
             ActualRetail = 0
             vnetdis = 0
 
-            frmpur.Text37.Text = dmCalculateMultiDiscountBasedOnPlan_PUR(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
+            frmpur.Text37.Text = dmCalculateMultiDiscountBasedOnPlanPur(frmpur, frmpur.TextPPlan.Text, Val(frmpur.txtDiscCommon(4).Text), Val(frmpur.txtDiscCommon(5).Text), Val(frmpur.txtDiscCommon(6).Text), Val(frmpur.txtDiscCommon(7).Text))
             ' Str puts a leading space before positive numbers, so LTrim removes it. Text222 of 5
             ' and Text223 of 2 give "5+2" for column 33.
             vNetDisPc = LTrim(Str(Val(frmpur.Text222.Text))) + "+" + LTrim(Str(Val(frmpur.Text223.Text)))
@@ -89,7 +89,7 @@ Partial Module Module15000
                 vCenVatTotal = 0
                 vStVatTotal = 0
                 vchCess = 0
-                rec = db.OpenRecordset(sql:="select product.nodiscount from product where pno1 = " & Val(frmpur.MSHFlexItemList.TextMatrix(RecPosDeatil, 38)), Type:=Dao.RecordsetTypeEnum.dbOpenDynaset)
+                rec = db.OpenRecordset(Name:="select product.nodiscount from product where pno1 = " & Val(frmpur.MSHFlexItemList.TextMatrix(RecPosDeatil, 38)), Type:=Dao.RecordsetTypeEnum.dbOpenDynaset)
                 If rec.Fields("nodiscount").Value <> "" Then
                     noDis = rec.Fields("nodiscount").Value
                 End If

@@ -29,7 +29,7 @@ Partial Module Module15000
         End If
         ' This returns before the target grid is resized, so the grid stays unchanged when labour
         ' detail is off.
-        If dorlelio.useLabourDetail = False Then
+        If pms.useLabourDetail = False Then
             Exit Sub
         End If
         Dim ck As Boolean = False
@@ -57,7 +57,7 @@ Partial Module Module15000
             ' Doubling apostrophes keeps each value one SQL literal. The left join keeps stored
             ' rows whose product is missing, with a Null pname.
             rsname = "select product.pname,PurchaseLabourDetail.* from PurchaseLabourDetail left outer join product on PurchaseLabourDetail.pno1 = product.pno1 where sno='" & Replace(purFrm.Text26.Text, "'", "''") & "' and type='" & Replace(Type, "'", "''") & "' order by prodpos"
-            rs1 = dorlelio.Db.OpenRecordset(rsname, Dao.RecordsetTypeEnum.dbOpenDynaset)
+            rs1 = pms.Db.OpenRecordset(rsname, Dao.RecordsetTypeEnum.dbOpenDynaset)
             If rs1.RecordCount > 0 Then
                 frm.MSHFlexGrid1.Rows = cntTot
                 ' ck marks that items may have no stored row yet, so they are filled after the

@@ -12,7 +12,6 @@ Imports System.Drawing.Printing
 Imports System.Net.Mail
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports System.Web.Extensions
-Imports Microsoft.Office.Interop.Access.Dao.DataTypeEnum
 Imports System.Reflection
 Imports Ionic.Zip
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6

@@ -45,7 +45,7 @@ Partial Module Module15000
         Else
             If frmpur.Command2.Text = "&Accept" Then
                 pms.mytable11.index = "voucher1"
-                Dim EccN As New pmsEssAcNet4V2.pmsEssGbNetAll
+                Dim EccN As New pmsEssGbNetAll
                 EccN.Main(pms.ADOStrcnn, pms.ADOStrcnn3, pms.LoginOperator, asLoginDate, asLoginTime, RunFromNode, pms.NOMISSINGINVONCLIENT)
                 Dim NewMnoXP As New System.Windows.Forms.TextBox
                 EccN.JK_NewMultiSeriesNo_All(NewMnoXP, "", Format(Now, "dd/MM/yyyy"), 0, "[voucher]", "mno", "mdate", False, 0, frmpur.Handle.ToInt32, 1)
@@ -139,7 +139,7 @@ Partial Module Module15000
                 ' was not written here (fromwhere other than 1). This way a cash modify always has
                 ' a voucher to post into.
                 If credri = 0 Then
-                    Dim EccN As New pmsEssAcNet4V2.pmsEssGbNetAll
+                    Dim EccN As New pmsEssGbNetAll
                     EccN.Main(pms.ADOStrcnn, pms.ADOStrcnn3, pms.LoginOperator, asLoginDate, asLoginTime, RunFromNode, pms.NOMISSINGINVONCLIENT)
                     Dim NewMnoXP As New System.Windows.Forms.TextBox
                     EccN.JK_NewMultiSeriesNo_All(NewMnoXP, "", Format(Now, "dd/MM/yyyy"), 0, "[voucher]", "mno", "mdate", False, 0, frmpur.Handle.ToInt32, 1)
@@ -212,7 +212,7 @@ Partial Module Module15000
                                 ' The header is deleted only after its lines and their balance
                                 ' effects are gone.
                                 pms.mytable11.Delete()
-                                Dim EccN As New pmsEssAcNet4V2.pmsEssGbNetAll
+                                Dim EccN As New pmsEssGbNetAll
                                 EccN.JK_DeleteAll(jshj, "[voucher]", frmpur.Handle.ToInt32)
                                 EccN.JK_RejectAll(jshj, "[voucher]", frmpur.Handle.ToInt32)
                                 'SK02022023

@@ -7,7 +7,6 @@ Imports System.Xml.XPath
 
 
 Imports Microsoft.Office.Interop
-Imports Interop = Microsoft.Office.Interop
 Imports System.Web.Script.Serialization
 
 Partial Module Module16

@@ -43,7 +43,7 @@ Partial Module Module16
         Dim K_Ubound2 As Integer
 
         If K > 0 Then
-            K_Tarrec1.MoveLast(0)
+            K_Tarrec1.MoveLast()
             K_Ubound2 = K_Tarrec1.RecordCount
             K_Tarrec1.MoveFirst()
 

@@ -89,14 +89,14 @@ Partial Module Module17
             Dim sqlt4 As String = String.Empty
 
             sqlt4 = "Select * from " & PD_Mst & ""
-            rs_master_old.Open(sqlt4, cs, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockPessimistic)
+            rs_master_old.Open(sqlt4, cs, CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockPessimistic)
 
             rs_gpg_mast = New ADODB.Recordset
 
             Dim sqlt3 As String = String.Empty
 
             sqlt3 = "Select * from " & prodgroupprefix & ""
-            rs_gpg_mast.Open(sqlt3, cs, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockPessimistic)
+            rs_gpg_mast.Open(sqlt3, cs, CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockPessimistic)
             ' New products are numbered on from the highest pno1 in use, or from 1 when the
             ' product table is empty.
             strsql = "Select max(product.pno1) As sn from product "
@@ -285,7 +285,7 @@ Partial Module Module17
                 codeno = "Select product.* from product where pname In (Select " & PD_Mst & ".pdname  from " & PD_Mst & " In " & rtot & _
                 " where pdcode In (Select " & PartyMst & ".bhpdcode from " & PartyMst & " In " & rtot & "))"
                 rs_master = New ADODB.Recordset
-                rs_master.Open(codeno, G_Con, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockPessimistic)
+                rs_master.Open(codeno, G_Con, CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockPessimistic)
                 If rs_master.RecordCount > 0 Then
                     Wait.Show()
                     Wait.ProgressBar1.Minimum = 0
@@ -312,7 +312,7 @@ Partial Module Module17
                         ' quotes are doubled so the name stays a valid SQL literal.
                         codeno = "Select " & PartyMst & ".* from " & PartyMst & " where bhpdcode In (Select " & PD_Mst & _
                                         ".pdcode As pcode from " & PD_Mst & " where pdname = '" & CodeStr.Trim.Replace("'", "''") & "' order by pdcode)"
-                        rs_tran_old.Open(codeno, cs, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockPessimistic)
+                        rs_tran_old.Open(codeno, cs, CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockPessimistic)
                         If rs_tran_old.RecordCount > 0 Then
                             rs_tran_old.MoveFirst()
                             pr = 0
@@ -397,7 +397,7 @@ Partial Module Module17
             If sflesk = "" Then
             Else
                 cmd = "select " & PGP_Mst & ".* from " & PGP_Mst & " where cuscisno = " & Val(sflesk.Trim) & " order by cuname"
-                rs_TranBatch.Open(cmd, cs, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockPessimistic)
+                rs_TranBatch.Open(cmd, cs, CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockPessimistic)
 
 
                 If rs_TranBatch.State = ADODB.ObjectStateEnum.adStateOpen Then

@@ -1,7 +1,6 @@
 Imports VB = Microsoft.VisualBasic
 Imports ADODB
 Imports System.Math
-Imports System.Drawing.FontStyle
 Partial Module Module2
     ''' <summary>
     ''' Builds the balance sheet. It collects the groups to itemise and the confirmed stock values,

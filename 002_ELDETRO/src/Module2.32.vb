@@ -24,11 +24,12 @@ Partial Module Module2
     ''' returns inward minus outward without opening stock. All inward and outward totals use rows
     ''' dated between cdtt1 and cdtt2, both days included.
     ''' </summary>
-    Public Function MRV_ReturnOpeningStockValueTotal(ByVal constring As String, ByVal cdtt1 As DateTime, ByVal cdtt2 As DateTime, ByVal Opy) As Object
+    Public Function MRV_ReturnOpeningStockValueTotal(ByVal constring As String, ByVal cdtt1 As DateTime, ByVal cdtt2 As DateTime, ByVal Opy As Object) As Object
         ' A failing open or query does not raise here. Execution goes on and that movement's total
         ' is not added, so the result can be low without any error.
         On Error Resume Next
         Dim XXF, OPs, CLs, SSQL
+        Dim AccountingYear, group_code As Integer
         Dim Cn As New ADODB.Connection
         Cn.Open(constring)
         Dim Pr_Rs As New ADODB.Recordset

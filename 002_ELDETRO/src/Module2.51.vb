@@ -2,12 +2,16 @@ Imports System.Math
 Imports Microsoft.Office.Interop
 Imports System
 Partial Module Module2
+    Private OP, cr1, cr2, cr3, tcnet, tcobtot, tcrtot7, tcibtot, tcibtot1, tcibtot2, tcibtot3, tcibtot4, tcibtot5, tcibtot6, tcibtot7, tcibtot8, tcibtot9, totreim As Double
+    Private atam, atam1, famt, codamt, net1, netx, tax1, tax2, tax4, taxamt, vat1, causetiob, causetiob1, generatedbill1 As Double
+    Private nccr, taxcr2, rstfooter, rstnarr As Microsoft.Office.Interop.Access.Dao.Recordset
     Public Function ReturnPurchase(ByRef acc As Integer, ByRef cdtt As Date, ByRef cdtt2 As Date, ByRef DC As Object)
         ' A failing statement, such as a query that cannot be opened or a missing field, is
         ' skipped rather than raised to the caller. Sums that were never read keep the values they
         ' were reset to below.
         On Error Resume Next
         Dim totdebit As Double
+        Dim net As Double
         Dim rst70 As Microsoft.Office.Interop.Access.Dao.Recordset
         Dim rst5 As Microsoft.Office.Interop.Access.Dao.Recordset
         Dim rst71 As Microsoft.Office.Interop.Access.Dao.Recordset

@@ -229,7 +229,7 @@ Partial Module Module2
                     ' When G_OleCon2 is Nothing, ObjEssGb.Main runs before the delete instead of
                     ' opening the connection.
                     If G_OleCon2 Is Nothing Then
-                        Dim ObjEssGb As New pmsEssGbNet.pmsEssGbNetAll
+                        Dim ObjEssGb As New pmsEssGbNetAll
                         ObjEssGb.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, Sk_ModGlobalForDAO.asLoginDate, Sk_ModGlobalForDAO.asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
                     Else
                         If G_OleCon2.State = ConnectionState.Closed Then
@@ -290,7 +290,7 @@ Partial Module Module2
                     End While
                     Dim Olecmd3 As OleDb.OleDbCommand
                     If G_OleCon2 Is Nothing Then
-                        Dim ObjEssGb As New pmsEssGbNet.pmsEssGbNetAll
+                        Dim ObjEssGb As New pmsEssGbNetAll
                         ObjEssGb.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, Sk_ModGlobalForDAO.asLoginDate, Sk_ModGlobalForDAO.asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
 
                     Else
@@ -355,7 +355,7 @@ Partial Module Module2
                     End While
                     Dim Olecmd3 As OleDb.OleDbCommand
                     If G_OleCon2 Is Nothing Then
-                        Dim ObjEssGb As New pmsEssGbNet.pmsEssGbNetAll
+                        Dim ObjEssGb As New pmsEssGbNetAll
                         ObjEssGb.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, Sk_ModGlobalForDAO.asLoginDate, Sk_ModGlobalForDAO.asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
 
                     Else

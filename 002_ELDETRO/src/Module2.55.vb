@@ -109,14 +109,14 @@ Partial Module Module2
     ''' Asks for parties or cities and a date range, then runs LedgerMasterSub. Its parameters are
     ''' also pushed onto DispStack/DispRecord.
     ''' </summary>
-    Public Function LedgerMaster_main(ByRef myform,
-                                      ByRef constring,
-                                      ByRef UseReportDateUniv,
-                                      ByRef cddt1,
-                                      ByRef cddt2,
-                                      ByRef DispStack,
-                                      ByRef DispRecord,
-                                      ByRef LoginOperator,
+    Public Function LedgerMaster_main(ByRef myform As Object,
+                                      ByRef constring As Object,
+                                      ByRef UseReportDateUniv As Object,
+                                      ByRef cddt1 As Object,
+                                      ByRef cddt2 As Object,
+                                      ByRef DispStack As Object,
+                                      ByRef DispRecord As Object,
+                                      ByRef LoginOperator As Object,
                                       Optional ByRef RptMenuPath As String = "",
                                       Optional ByRef RptLegend As String = "")
         On Error Resume Next

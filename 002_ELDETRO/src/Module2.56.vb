@@ -273,7 +273,7 @@ Partial Module Module2
             j = j + 1
         End If
         ' Only the first 200 characters of the caption text are logged.
-        DorlelioUtl.WriteUserlog(Form11.Text, Mid(Form11.Label3.Text, 1, 200), constring, LoginOperator, "", "", "", "", Nothing, 1, 0)
+        PmsUtl.WriteUserlog(Form11.Text, Mid(Form11.Label3.Text, 1, 200), constring, LoginOperator, "", "", "", "", Nothing, 1, 0)
         L_Rs1.Close()
     End Sub
 

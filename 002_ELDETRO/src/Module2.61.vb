@@ -5,7 +5,6 @@ Imports pmsCommonNet4v2.CommonProcedures
 Imports AxMSHFlexGridArray
 Imports System.Data.OleDb
 
-Imports Interop.Microsoft.Vbe.Interop
 Imports Microsoft.Vbe.Interop
 Imports Newtonsoft.Json
 Imports System.IO.Compression

@@ -90,8 +90,8 @@ Partial Module Module2
         col(4) = "INV DATE"
         col(5) = "COMPANY NAME"
         col(6) = "DL NO"
-        col(7) = KB.KbModCommonForAll.GetParameterDataTable("LocalTaxName", False, 0)
-        col(8) = KB.KbModCommonForAll.GetParameterDataTable("CentralTaxName", False, 0)
+        col(7) = KbModCommonForAll.GetParameterDataTable("LocalTaxName", False, 0)
+        col(8) = KbModCommonForAll.GetParameterDataTable("CentralTaxName", False, 0)
         col(9) = "CHALLAN NO"
         col(10) = "CH DATE"
         col(11) = "LR NO"

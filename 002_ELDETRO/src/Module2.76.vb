@@ -104,14 +104,14 @@ Partial Module Module2
 
     End Function
 
-    Public Function MR_DORLELIOCheckTable(ByRef tblName As String, ByRef constring As String, Optional ByRef ClearIfTableFound As Boolean = True) As Boolean
+    Public Function MR_PMSCheckTable(ByRef tblName As String, ByRef constring As String, Optional ByRef ClearIfTableFound As Boolean = True) As Boolean
 
         On Error Resume Next
 
         Dim f, cat, con
 
         ' The result stays False unless a matching table name is found.
-        MR_DORLELIOCheckTable = False
+        MR_PMSCheckTable = False
 
         cat = CreateObject("ADOX.Catalog")
         con = CreateObject("ADODB.Connection")
@@ -120,7 +120,7 @@ Partial Module Module2
         For Each f In cat.tables
             ' Names are matched case-insensitively.
             If LCase(f.Name) = LCase(tblName) Then
-                MR_DORLELIOCheckTable = True
+                MR_PMSCheckTable = True
                 Exit Function
 
             End If

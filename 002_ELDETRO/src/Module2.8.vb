@@ -16,7 +16,7 @@ Partial Module Module2
     ''' otherwise opening plus inward minus outward. Opening stock from prodstockopening is included
     ''' only when Opy is 1. Any other Opy value gives the full balance without opening stock.
     ''' </summary>
-    Public Function ReturnOpeningStockValueTotal(ByVal cdtt1 As Date, ByVal cdtt2 As Date, ByVal Opy) As Object
+    Public Function ReturnOpeningStockValueTotal(ByVal cdtt1 As Date, ByVal cdtt2 As Date, ByVal Opy As Object) As Object
         ' Errors are never raised to the caller. A failing query or conversion is passed over, so
         ' a wrong result can come back without any error being shown.
         On Error Resume Next

@@ -111,7 +111,7 @@ Partial Module Module20
     Public Function RkCheckduplicatePno() As Integer
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='AllowedDuplicatePcode'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='AllowedDuplicatePcode'", False, 0, False)
         ' The setting is read as text and converted to Integer. A missing row or a non-numeric
         ' value leaves 0.
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
@@ -121,7 +121,7 @@ Partial Module Module20
     Public Function RkCheckPnoNoMendatry() As Integer
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductPnoStyle'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductPnoStyle'", False, 0, False)
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
         RkCheckPnoNoMendatry = p1
     End Function
@@ -167,7 +167,7 @@ Partial Module Module20
     Public Function rKcNoStopCursorTinToutTax() As Integer 'Stop CursoreShowFilm into Show Toutgrid in Sales Entry
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='NoStopCurTinToutTaxProd'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='NoStopCurTinToutTaxProd'", False, 0, False)
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
         rKcNoStopCursorTinToutTax = p1
     End Function
@@ -175,7 +175,7 @@ Partial Module Module20
     Public Function rKcNoProductWtCap() As Integer
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductWtCaption'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductWtCaption'", False, 0, False)
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
         rKcNoProductWtCap = p1
     End Function
@@ -183,7 +183,7 @@ Partial Module Module20
     Public Function rKcNoProductWtCapStr() As String
         On Error Resume Next
         Dim pstr As String = ""
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductWtCaption'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='ProductWtCaption'", False, 0, False)
         ' This reads the asFontName column of the ProductWtCaption row, not FieldValue1. It
         ' returns an empty string when the row is absent.
         If MyRow.Length > 0 Then pstr = MyRow(0)("asFontName").ToString
@@ -193,7 +193,7 @@ Partial Module Module20
     Public Function rKProductWtTextFormat() As Integer
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='PRODUCTWTFORMAT'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='PRODUCTWTFORMAT'", False, 0, False)
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
         rKProductWtTextFormat = p1
     End Function
@@ -201,7 +201,7 @@ Partial Module Module20
     Public Function rKProductCaseTextFormat() As Integer
         On Error Resume Next
         Dim p1 As Integer = 0
-        Dim MyRow As DataRow() = Common1.KbModCommonForAll.GetParameter2DataTable("FieldName1='PRODUCTCSFORMAT'", False, 0, False)
+        Dim MyRow As DataRow() = KbModCommonForAll.GetParameter2DataTable("FieldName1='PRODUCTCSFORMAT'", False, 0, False)
         If MyRow.Length > 0 Then p1 = MyRow(0)("FieldValue1").ToString
         rKProductCaseTextFormat = p1
     End Function

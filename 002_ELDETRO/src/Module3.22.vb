@@ -8,7 +8,6 @@ Imports System.Management
 Imports System.Windows
 Imports System.IO
 Imports CrystalDecisions.Windows.Forms
-Imports Interop
 Imports Microsoft.VisualBasic.Compatibility.VB6
 Partial Module Module3
     ''' <summary>

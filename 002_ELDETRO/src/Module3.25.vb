@@ -47,7 +47,7 @@ Partial Module Module3
         Dim rs3 As New ADODB.Recordset
         Dim Bno = ""
         Dim Bno2 = 1
-        rs3.Open("SELECT recordname,MfgPrintStyle from distributionpara where recordname='" & Replace(RecNm, "'", "''") & "'", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+        rs3.Open("SELECT recordname,MfgPrintStyle from distributionpara where recordname='" & Replace(RecNm, "'", "''") & "'", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
         Dim cnt = 0
         cnt = rs3.RecordCount
 
@@ -64,8 +64,8 @@ Partial Module Module3
         Dim rs102 As New ADODB.Recordset
 
 
-        rs101.Open("select * from distributionparameter where recordname='" & Replace(RecNm, "'", "''") & "'", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
-        rs102.Open("select * from distributionpara where recordname='" & Replace(RecNm, "'", "''") & "'", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+        rs101.Open("select * from distributionparameter where recordname='" & Replace(RecNm, "'", "''") & "'", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+        rs102.Open("select * from distributionpara where recordname='" & Replace(RecNm, "'", "''") & "'", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
         If rs101.RecordCount <= 0 Then
             MsgBox("Printing Record Not Found", vbInformation)
             Exit Function
@@ -74,7 +74,7 @@ Partial Module Module3
         Bno1 = "SELECT product.*,stock.batchno AS batch1, stock.mrp AS mrp1, stock.salerate as salerate1, stock.traderate as traderate1" & _
         " FROM stock INNER JOIN product ON stock.pno1 = product.pno1 WHERE stock.batchno IN (" & batchName & ") and stock.pno1 IN (" & Pno1 & ") order by product.pname"
 
-        rs2.Open(Bno1, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+        rs2.Open(Bno1, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
 
         If rs2.RecordCount > 0 Then
             rs2.MoveFirst()
@@ -97,10 +97,10 @@ Partial Module Module3
         End While
 lable1:
         q = Int((99999 * Rnd()) + 1)
-        dorlelio.PFile = "\T" + LTrim(Str(q)) + DateTime.Now.Day.ToString + ".txt"
-        If Dir(WAreaAppPath + dorlelio.PFile) <> "" Then GoTo lable1
+        pms.PFile = "\T" + LTrim(Str(q)) + DateTime.Now.Day.ToString + ".txt"
+        If Dir(WAreaAppPath + pms.PFile) <> "" Then GoTo lable1
 
-        FileOpen(1, WAreaAppPath + dorlelio.PFile, OpenMode.Output)
+        FileOpen(1, WAreaAppPath + pms.PFile, OpenMode.Output)
 
         If rs2.RecordCount > 0 Then rs2.MoveFirst()
 

@@ -134,17 +134,17 @@ Partial Module Module3
     ' Verify a saved default record name still exists in distributionparameter.
     Private Function JK_DefaultPrintRecordExists(ByVal savedRecordName As String) As Boolean
         Try
-            If dorlelio.Mytable900 IsNot Nothing Then
-                If dorlelio.Mytable900.RecordCount > 0 Then dorlelio.Mytable900.MoveFirst()
-                dorlelio.Mytable900.Index = "distributionparameter1"
-                dorlelio.Mytable900.Seek("=", savedRecordName)
-                If Not dorlelio.Mytable900.NoMatch Then Return True
+            If pms.Mytable900 IsNot Nothing Then
+                If pms.Mytable900.RecordCount > 0 Then pms.Mytable900.MoveFirst()
+                pms.Mytable900.Index = "distributionparameter1"
+                pms.Mytable900.Seek("=", savedRecordName)
+                If Not pms.Mytable900.NoMatch Then Return True
             End If
         Catch
         End Try
         Try
             Dim escaped As String = savedRecordName.Replace("'", "''")
-            Dim dt As DataTable = KbModCommonForAll.dorlelioFillDataTable("SELECT TOP 1 recordname FROM distributionparameter WHERE UCASE(TRIM(recordname))='" & escaped.ToUpperInvariant() & "'", dorlelio.ADOStrcnn)
+            Dim dt As DataTable = KbModCommonForAll.pmsFillDataTable("SELECT TOP 1 recordname FROM distributionparameter WHERE UCASE(TRIM(recordname))='" & escaped.ToUpperInvariant() & "'", pms.ADOStrcnn)
             Return dt IsNot Nothing AndAlso dt.Rows.Count > 0
         Catch
             Return False

@@ -262,4 +262,9 @@ Partial Module Module3
         Alzeros = within - AlLen
         AlignLeft = txt & Space(Alzeros)
     End Function
+
+    ' Pads on the left so that the trimmed text ends at column within; wider text is returned as it is.
+    Public Function AlignRight(ByVal txt As String, ByVal within As Integer) As String
+        Return Space(Math.Max(within - Len(LTrim(RTrim(txt))), 0)) & txt
+    End Function
 End Module

@@ -13,7 +13,7 @@ Public Class Module3101
     ''' <summary>
     ''' One instance per Module3101, set up by Main in BreakageLoad before a number is fetched.
     ''' </summary>
-    Public pmsessgballBreakage As New pmsEssGbNetAll.pmsEssGbNetAll
+    Public pmsessgballBreakage As New pmsEssGbNetAll
     ''' <summary>
     ''' Saves the voucher on screen under the number in Text5. It updates the header if the number
     ''' exists and adds it otherwise, replaces all detail lines, and moves batch and godown stock to

@@ -34,10 +34,10 @@ Partial Module Module3107
 
 
             Dim PrdPosition As Integer = 0
-            Dim useMultiUnit As New dorlelioClsMultiUnit_UC
-            If dorlelio.sectorId = 5 Or Form3107.useMultiUnit = 1 Then
+            Dim useMultiUnit As New pmsClsMultiUnit_UC
+            If pms.sectorId = 5 Or Form3107.useMultiUnit = 1 Then
                 ' This must run after the fields above are filled, because it reads them.
-                useMultiUnit.dmAddUpMultiUnitList(Form3107.DorlelioUCMultiUnit1, Form3107.Text23, Form3107.dtMUnitHold, Form3107.TextPrd.AccessibleDescription, Form3107.txtProdPos.Text, Form3107.Text13.Text, Form3107.lblUnitNo.Text, Form3107.txtStripBoxLocation, False, Form3107.lblPack.Text, False, Form3107.Text19.Name, Form3107.TextPrd.Name, Form3107.Text23.Name, Form3107.Text78)
+                useMultiUnit.dmAddUpMultiUnitList(Form3107.PmsUCMultiUnit1, Form3107.Text23, Form3107.dtMUnitHold, Form3107.TextPrd.AccessibleDescription, Form3107.txtProdPos.Text, Form3107.Text13.Text, Form3107.lblUnitNo.Text, Form3107.txtStripBoxLocation, False, Form3107.lblPack.Text, False, Form3107.Text19.Name, Form3107.TextPrd.Name, Form3107.Text23.Name, Form3107.Text78)
             End If
 
             ' Columns 0 to 11 are cleared, but column 12 is kept.

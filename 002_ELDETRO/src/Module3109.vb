@@ -3,6 +3,7 @@ Option Explicit On
 
 Imports ADODB
 Partial Module Module3109
+    Public pmsessgballRelease As New pmsEssGbNetAll
     ''' <summary>
     ''' Saves the release document whose number is in Text5. The "&amp;Accept" caption on Command2
     ''' adds a new document and "&amp;Modify" rewrites an existing one. Released quantities

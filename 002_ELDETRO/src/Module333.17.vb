@@ -2,7 +2,6 @@ Imports System.Data.OleDb
 
 Imports pmsCommonNet4v2
 Imports PmsRmAppNet4V2
-Imports Interop.ADODB
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports ELDETRO.pmsFrmFormInformations
 

@@ -58,7 +58,7 @@ Partial Module Module333
 
         Dim NewAmount As Double
 
-        Dim crObj As New pmsEssGbNetAll.pmsEssGbNetAll
+        Dim crObj As New pmsEssGbNetAll
 
         crObj.Main(pms.ADOStrcnn, pms.ADOStrcnn3, pms.LoginOperator, asLoginDate, asLoginTime, RunFromNode, pms.NOMISSINGINVONCLIENT)
         Dim moneyNoTextBox As New TextBox
@@ -196,7 +196,7 @@ Partial Module Module333
         pms.Mytable1101.Index = "sale1"
         pms.mytable9.Index = "money1"
         Dim NewAmount As Double
-        Dim crObj As New pmsEssGbNetAll.pmsEssGbNetAll
+        Dim crObj As New pmsEssGbNetAll
         crObj.Main(pms.ADOStrcnn, pms.ADOStrcnn3, pms.LoginOperator, asLoginDate, asLoginTime, RunFromNode, pms.NOMISSINGINVONCLIENT)
         Dim moneyNoTextBox As New TextBox
         crObj.JK_NewMultiSeriesNo_All(moneyNoTextBox, "", Format(Now, "dd/MM/yyyy"), "0", "[money]", "mno", "mdate", False, 0, asfrm.Handle.ToInt32, 1)

@@ -24,9 +24,9 @@ Partial Module Module4103
 		Dim sqln As String = String.Empty
 		Dim prt As String = String.Empty
 		'year1
-		dorlelio.Mytable2.Index = "stock1"
+		pms.Mytable2.Index = "stock1"
 		' The party seek relies on the "party1" index set here.
-		dorlelio.Mytable3.Index = "party1"
+		pms.Mytable3.Index = "party1"
 		Dim rs1 As Microsoft.Office.Interop.Access.Dao.Recordset
 		Dim pno1 As Integer
 		Dim valstr As String = String.Empty
@@ -45,7 +45,7 @@ Partial Module Module4103
 		pno = Val(form4103.txtPno.Text)
 		desp = pn.Trim()
 		sqln = "select stock.* from stock where (pno1=" & pno.ToString().Trim() & " and quantity>0)"
-		rs = dorlelio.Db.OpenRecordset(sqln, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+		rs = pms.Db.OpenRecordset(sqln, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
 		'year1
 		If rs.RecordCount > 0 Then
 			rs.MoveFirst()
@@ -76,7 +76,7 @@ Partial Module Module4103
 			fieldname(c) = "Exp. Date"
 			c = c + 1
 		End If
-		fieldname(c) = dorlelio.batchName
+		fieldname(c) = pms.batchName
 		c = c + 1
 		fieldname(c) = "Quantity"
 		c = c + 1
@@ -118,19 +118,19 @@ Partial Module Module4103
 		'year1
 		Do While Not rs.EOF
 			c = 0
-			dorlelio.Mytable8.Seek("=", rs.Fields("pno1").Value)
+			pms.Mytable8.Seek("=", rs.Fields("pno1").Value)
 			Dim qty As Double
 			qty = 0
 			qty = IIf(IsDBNull(rs.Fields("quantity").Value), 0, rs.Fields("quantity").Value)
 			If qty > 0 Then
 				' Batches whose product is not found in Mytable8 are skipped. j only advances for
 				' rows actually written, so unused rows stay blank at the bottom.
-				If dorlelio.Mytable8.NoMatch = False Then
+				If pms.Mytable8.NoMatch = False Then
 					form4103.Grid1.set_TextMatrix(j, c, rs.Fields("pno1").Value.ToString().Trim())
 					c = c + 1
-					form4103.Grid1.set_TextMatrix(j, c, dorlelio.Mytable8.Fields("pname").Value)
+					form4103.Grid1.set_TextMatrix(j, c, pms.Mytable8.Fields("pname").Value)
 					c = c + 1
-					form4103.Grid1.set_TextMatrix(j, c, dorlelio.Mytable8.Fields("pack1").Value.ToString().Trim() & " X " & dorlelio.Mytable8.Fields("pack2").Value.ToString().Trim())
+					form4103.Grid1.set_TextMatrix(j, c, pms.Mytable8.Fields("pack1").Value.ToString().Trim() & " X " & pms.Mytable8.Fields("pack2").Value.ToString().Trim())
 					c = c + 1
 					' The date column only exists when useexpdate is on. Every later column, and
 					' the fixed widths and alignments set above, shift by one with that setting.
@@ -139,7 +139,7 @@ Partial Module Module4103
 							form4103.Grid1.set_TextMatrix(j, c, "")
 							c = c + 1
 						Else
-							form4103.Grid1.set_TextMatrix(j, c, Format(rs.Fields("expdate").Value, If(dorlelio.UseDateInDMY, "dd/MM/yyyy", "MM/yyyy")))
+							form4103.Grid1.set_TextMatrix(j, c, Format(rs.Fields("expdate").Value, If(pms.UseDateInDMY, "dd/MM/yyyy", "MM/yyyy")))
 							c = c + 1
 						End If
 					End If
@@ -157,26 +157,26 @@ Partial Module Module4103
 					' + excise, e.g. 100 + 12 = 112.
 					p4 = IIf(IsDBNull(rs.Fields("PRateWExcise").Value), 0, rs.Fields("PRateWExcise").Value)
 					If p4 > 0 Then
-						form4103.Grid1.set_TextMatrix(j, c, dorlelio.DecimalUpto24Num(Val(rs.Fields("PRateWExcise").Value.ToString())))
+						form4103.Grid1.set_TextMatrix(j, c, pms.DecimalUpto24Num(Val(rs.Fields("PRateWExcise").Value.ToString())))
 						c = c + 1
 					Else
-						form4103.Grid1.set_TextMatrix(j, c, dorlelio.DecimalUpto24Num(Val(rs.Fields("purchaserate").Value.ToString()) + Val(rs.Fields("excise").Value.ToString())))
+						form4103.Grid1.set_TextMatrix(j, c, pms.DecimalUpto24Num(Val(rs.Fields("purchaserate").Value.ToString()) + Val(rs.Fields("excise").Value.ToString())))
 						c = c + 1
 					End If
-					dorlelio.Mytable3.Seek("=", pc)
-					If dorlelio.Mytable3.NoMatch = False Then
+					pms.Mytable3.Seek("=", pc)
+					If pms.Mytable3.NoMatch = False Then
 						' billingon names the stock field used as the sale rate, e.g. "mrp" shows
 						' the batch's mrp in S. Rate. If it is null, or the party is not found,
 						' "salerate" is used.
-						If dorlelio.Mytable3.Fields("billingon").Value Is System.DBNull.Value Then
+						If pms.Mytable3.Fields("billingon").Value Is System.DBNull.Value Then
 							autoscm = "salerate"
 						Else
-							autoscm = dorlelio.Mytable3.Fields("billingon").Value.ToString().Trim()
+							autoscm = pms.Mytable3.Fields("billingon").Value.ToString().Trim()
 						End If
 					Else
 						autoscm = "salerate"
 					End If
-					form4103.Grid1.set_TextMatrix(j, c, dorlelio.DecimalUpto24Num(Val(rs.Fields(autoscm).Value.ToString())))
+					form4103.Grid1.set_TextMatrix(j, c, pms.DecimalUpto24Num(Val(rs.Fields(autoscm).Value.ToString())))
 					c = c + 1
 					form4103.Grid1.set_TextMatrix(j, c, Format(Val(rs.Fields("mrp").Value.ToString()), "########0.00"))
 					c = c + 1
@@ -189,7 +189,7 @@ Partial Module Module4103
 					billon = ""
 					' Quotes in the batch number are doubled so the SQL literal stays intact.
 					prt = "select scheme from purchasedetail where (pno1=" & pno1.ToString().Trim() & " and batchno='" & valstr.Trim().Replace("'", "''") & "')"
-					rs1 = dorlelio.Db.OpenRecordset(prt, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
+					rs1 = pms.Db.OpenRecordset(prt, Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenDynaset)
 					If rs1.RecordCount > 0 Then
 						rs1.MoveFirst()
 					End If
@@ -214,7 +214,7 @@ Partial Module Module4103
 					Loop 
 					form4103.Grid1.set_TextMatrix(j, c, billon)
 					c = c + 1
-					form4103.Grid1.set_TextMatrix(j, c, dorlelio.DecimalUpto24Num(Val(rs.Fields("netrate").Value.ToString())))
+					form4103.Grid1.set_TextMatrix(j, c, pms.DecimalUpto24Num(Val(rs.Fields("netrate").Value.ToString())))
 					c = c + 1
 					j = j + 1
 				End If

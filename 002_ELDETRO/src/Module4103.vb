@@ -2,6 +2,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports DateFormatDll.Module1
 
 Partial Module Module4103
+    Public pmsessgballReplaceout As New pmsEssGbNetAll
 
     Public Sub ReplaceOutAdd(ByVal FORM4103 As Form4103, Optional ByRef userLogProduct As List(Of userLogModel) = Nothing)
         ' Any statement that fails is skipped and the save carries on, so a failed Seek, Edit or

@@ -61,7 +61,7 @@ Partial Module Module6001
             SaleRateInclusiveRateSale_Order(.cmbTax.Text, .Text6, Val(.txtpno.Text), .txtBatch.Text.ToString.Trim, Val(.txtPartyNo.Text))
             ' This runs after the inclusive-rate conversion, which may have rewritten Text6, so
             ' tax is worked on the rate Text6 holds now.
-            TxAmt = TaxCal(Val(.Text6.Text), 0, Val(.Text4.Text), Val(.Text5.Text), Val(Disc), .cmbTax.Text)
+            TxAmt = TaxCal(Val(.Text6.Text), 0, Val(.Text4.Text), Val(.Text5.Text), Val(Disc), .cmbTax.Text, 0, 0, 0, 0)
             ' Amt 1000 at Disc 5 gives 50.
             DiscAmt = (Amt * Disc / 100)
 

@@ -60,11 +60,11 @@ Partial Module Module6001
         ' This label keeps its " Q:0 F:0 T_Qty:0" layout, not an empty string.
         Form6001.lblTotalQty.Text = " Q:0 F:0 T_Qty:0"
         Form6001.dtMUnitSOrd.Rows.Clear()
-        Form6001.DorlelioUCMultiUnit1.txtQty.Clear()
-        Form6001.DorlelioUCMultiUnit1.txtFree.Clear()
-        Form6001.DorlelioUCMultiUnit1.txtMRpl.Clear()
-        Form6001.DorlelioUCMultiUnit1.chkRetail.Checked = False
-        Form6001.DorlelioUCMultiUnit1.chkBatchFactor.Checked = False
+        Form6001.PmsUCMultiUnit1.txtQty.Clear()
+        Form6001.PmsUCMultiUnit1.txtFree.Clear()
+        Form6001.PmsUCMultiUnit1.txtMRpl.Clear()
+        Form6001.PmsUCMultiUnit1.chkRetail.Checked = False
+        Form6001.PmsUCMultiUnit1.chkBatchFactor.Checked = False
         Form6001.txtProdPos.Clear()
         Form6001.txtScheme.Clear()
         
@@ -92,7 +92,7 @@ Partial Module Module6001
 
     Public Sub OrderINAdd(ByVal Form6001 As Form6001,
                            ByRef dorlelioFrmOInfoSorder As Object,
-                Optional ByRef userLogProduct As List(Of DorlelioUtl.UserLogModel) = Nothing)
+                Optional ByRef userLogProduct As List(Of PmsUtl.UserLogModel) = Nothing)
         ' Under On Error Resume Next, a field assignment that fails is skipped and the save still
         ' continues, so a partial record can be written.
         On Error Resume Next
@@ -203,17 +203,17 @@ Partial Module Module6001
             ' On edit, every stored detail row for this order is deleted and rebuilt from the
             ' grid. A row removed from the grid therefore disappears from the database.
             pDelSql = "delete from OrderINdetail where sno = " & pSerial.ToString.Trim
-            dorlelioRunSQLQuery(pDelSql, G_Con.ConnectionString)
+            pmsRunSQLQuery(pDelSql, G_Con.ConnectionString)
         End If
 
         ' The caller's list is replaced on every call, not appended to.
-        userLogProduct = New List(Of DorlelioUtl.UserLogModel)
+        userLogProduct = New List(Of PmsUtl.UserLogModel)
         ' Row 0 is the grid header, so data runs from row 1 to Rows - 1. With Rows = 1 the loop
         ' does not run.
         For p = 1 To Val(Form6001.MSHFlexList.Rows - 1)
             ' The log entry is added before the blank-row check, so rows with an empty column 0
             ' are logged as well.
-            userLogProduct.Add(New DorlelioUtl.UserLogModel(KKno, Form6001.MSHFlexList.TextMatrix(p, 1), Val(Form6001.MSHFlexList.TextMatrix(p, 5)), Val(Form6001.MSHFlexList.TextMatrix(p, 14)), "N", Val(Form6001.MSHFlexList.TextMatrix(p, 23))))
+            userLogProduct.Add(New PmsUtl.UserLogModel(KKno, Form6001.MSHFlexList.TextMatrix(p, 1), Val(Form6001.MSHFlexList.TextMatrix(p, 5)), Val(Form6001.MSHFlexList.TextMatrix(p, 14)), "N", Val(Form6001.MSHFlexList.TextMatrix(p, 23))))
             Mytable6002.AddNew()
             Mytable6002.Fields("sno").Value = pSerial
             B1 = Form6001.MSHFlexList.TextMatrix(p, 0)
@@ -266,7 +266,7 @@ wh1:    Next p
         End If
 
         If sectorId = 5 Or Form6001.useMultiUnit = 1 Then
-            Dim dorlelioClsMultiUnit_Obj1 As New dorlelioClsMultiUnit_UC
+            Dim dorlelioClsMultiUnit_Obj1 As New pmsClsMultiUnit_UC
             ' The fourth argument depends only on the caption of Command2: 0 when it reads
             ' "&Accept", otherwise 1.
             If Form6001.Command2.Text = "&Accept" Then

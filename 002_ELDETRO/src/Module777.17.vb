@@ -1,4 +1,4 @@
-Imports ELDETRO.dorlelio
+Imports ELDETRO.pms
 Imports ADODB
 Imports Microsoft.Office.Interop.Access
 Imports Microsoft.VisualBasic.Compatibility
@@ -19,7 +19,7 @@ Partial Module Module777
         Dim uu As String = ""
         Dim cnt2 As Integer
 
-        dorlelio.Mytable8.Index = "product1"
+        pms.Mytable8.Index = "product1"
         ' Row 0 of the grid is the header, so zero or fewer here means the bill has no product
         ' rows.
         Dim cnt As Integer = myform.ListGrid3.Rows - 1
@@ -51,7 +51,7 @@ Partial Module Module777
             batchno = myform.ListGrid3.get_TextMatrix(t, 1).ToString.Trim
             ' The stock row is matched on the product number in column 14 and the batch in column
             ' 1, and its netrate is the purchase cost per unit.
-            rs5 = dorlelio.Db.OpenRecordset("select stock.* from stock where (pno1=" & tempno.ToString.Trim & " and batchno='" & Replace(batchno, "'", "''") & "')", DAO.RecordsetTypeEnum.dbOpenDynaset)
+            rs5 = pms.Db.OpenRecordset("select stock.* from stock where (pno1=" & tempno.ToString.Trim & " and batchno='" & Replace(batchno, "'", "''") & "')", DAO.RecordsetTypeEnum.dbOpenDynaset)
             temps = Val(myform.ListGrid3.get_TextMatrix(t, 3))
             purQTY = Val(myform.ListGrid3.get_TextMatrix(t, 4))
             freeqty = Val(myform.ListGrid3.get_TextMatrix(t, 5))
@@ -168,7 +168,7 @@ Partial Module Module777
             If Trim(.txtSalePlan.Text) = "" Then Exit Sub
             ss = ""
             s = "select * from saleplan where [name]='" & Replace(.txtSalePlan.Text, "'", "''") & "'"
-            r.Open(s, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
+            r.Open(s, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
             count = r.RecordCount
             ' When no plan has this name, the rate and tax plan fields are left as they are.
             If count = 0 Then
@@ -189,7 +189,7 @@ Partial Module Module777
                 avgsnet = 0
                 avgpnet = 0
                 totpurnet = 0
-                fDbRs.Open("select NETRATE,ActualRate,PRateWExcise,purchaserate,excise,salerate from stock where (pno1=" & Val(.Text36.Text).ToString & " and batchno='" & Replace(LTrim(RTrim(.Text13.Text)), "'", "''") & "')", dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
+                fDbRs.Open("select NETRATE,ActualRate,PRateWExcise,purchaserate,excise,salerate from stock where (pno1=" & Val(.Text36.Text).ToString & " and batchno='" & Replace(LTrim(RTrim(.Text13.Text)), "'", "''") & "')", pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
                 totpurnet = fDbRs.Fields("netrate").Value
                 avgsnet = fDbRs.Fields("salerate").Value
 
@@ -237,7 +237,7 @@ Partial Module Module777
                 End If
                 ' Text8 is filled first because its value is passed back in along with the tax
                 ' plan and the MRP from Text43.
-                .Text8.Text = dorlelio.DecimalUpto24Num(calcRate)
+                .Text8.Text = pms.DecimalUpto24Num(calcRate)
                 Sk_Mod_Req_Globalfunction.asSaleRateInclusinveWhileSalePlan(.Text8, .Text47.Text, Val(.Text8.Text), Val(.Text43.Text))
                 s = Nothing
                 r = Nothing

@@ -37,7 +37,7 @@ SendAgain:
 
         tmpstring = ""
         tstminu = 2
-        tmpShellId = Timer
+        tmpShellId = DateAndTime.Timer
         Tryst1 = 1
 
         TmpStr = InStr(tmpstring.Trim, "OK")

@@ -132,13 +132,13 @@ ErrorHandler:
             funname = frame.GetMethod.Name + Chr(13) + Chr(10)
         Next
         If Err.Description.Contains("currently locked") Or Err.Description.Contains("Could Not update") Then
-            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\operation\errorlog\MailSmsSettingSaveErr.txt", "  LN: -" & line & Err.Number.ToString & " -Run Time Ex:(" & Err.Description & ") Fun:" & funname, True)
+            My.Computer.FileSystem.WriteAllText(System.Windows.Forms.Application.StartupPath & "\operation\errorlog\MailSmsSettingSaveErr.txt", "  LN: -" & line & Err.Number.ToString & " -Run Time Ex:(" & Err.Description & ") Fun:" & funname, True)
             Threading.Thread.Sleep(2000)
             ' Resume re-runs the statement that failed, so a lock error keeps retrying every two
             ' seconds for as long as it persists.
             Resume
         End If
-        My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\operation\errorlog\MailSmsSettingSaveErr.txt", "  LN: -" & line & Err.Number.ToString & " -Run Time Ex:(" & Err.Description & ") Fun:" & funname, True)
+        My.Computer.FileSystem.WriteAllText(System.Windows.Forms.Application.StartupPath & "\operation\errorlog\MailSmsSettingSaveErr.txt", "  LN: -" & line & Err.Number.ToString & " -Run Time Ex:(" & Err.Description & ") Fun:" & funname, True)
         ' Any other error is logged and skipped, so later rows and fields still load and the
         ' failed ones keep their previous values.
         Resume Next

@@ -18,7 +18,6 @@ Imports Microsoft.Office.Interop.Word
 Imports Microsoft.Office.Interop.Access
 Imports Microsoft.Office.Interop.Access.Dao
 Imports System.Xml.XPath
-Imports Interop.Shell32
 Imports DrawingRectangle = System.Drawing.Rectangle
 Imports PMSWNET.SK_ModAdjustBill.ADJ_TYPE
 
@@ -40,43 +39,43 @@ Partial Module PMSModMailSMS
         ' SMSDetail is matched against the transaction column of mailtextsetting, so changing its
         ' spelling stops the template from being found. An unmapped type leaves it empty, and no
         ' template then matches.
-        If SMSType = ADJ_SALE Then
+        If SMSType = ADJ_TYPE.ADJ_SALE Then
             SMSDetail = "SALE"
             Mailcat = "SALE"
-        ElseIf SMSType = ADJ_PUR Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_PUR Then
             SMSDetail = "PURCHASE"
             Mailcat = "PURCHASE"
-        ElseIf SMSType = ADJ_TOUT Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_TOUT Then
             SMSDetail = "TRANSFER OUT"
             Mailcat = "TOUT"
-        ElseIf SMSType = ADJ_TIN Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_TIN Then
             SMSDetail = "TRANSFER IN"
             Mailcat = "TIN"
-        ElseIf SMSType = ADJ_CDT Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_CDT Then
             SMSDetail = "CREDIT NOTE"
             Mailcat = "CREDITNOTE"
-        ElseIf SMSType = ADJ_DBT Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_DBT Then
             SMSDetail = "DEBIT NOTE"
             Mailcat = "DEBITNOTE"
-        ElseIf SMSType = ADJ_MRT Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_MRT Then
             SMSDetail = "MONEY RECEIPT"
             Mailcat = "MONEY"
-        ElseIf SMSType = ADJ_VHR Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_VHR Then
             SMSDetail = "VOUCHER"
             Mailcat = "VOUCHER"
-        ElseIf SMSType = ADJ_COMPANYORDER Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_COMPANYORDER Then
             SMSDetail = "COMPANY ORDER"
             Mailcat = "COMPANYORDER"
-        ElseIf SMSType = ADJ_ORDERIN Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_ORDERIN Then
             SMSDetail = "ORDER IN"
             Mailcat = "ORDERIN"
-        ElseIf SMSType = ADJ_QUOTATION Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_QUOTATION Then
             SMSDetail = "QUOTATION"
             Mailcat = "QUOTATION"
-        ElseIf SMSType = ADJ_SALEIMPEXP Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_SALEIMPEXP Then
             SMSDetail = "SaleImpExp"
             Mailcat = "SALE"
-        ElseIf SMSType = ADJ_LMASTER Then
+        ElseIf SMSType = ADJ_TYPE.ADJ_LMASTER Then
             SMSDetail = "LETTER MASTER"
             Mailcat = "LETTERMASTER"
         End If

@@ -548,10 +548,10 @@ Module P_ModTaxPlan
             ' A plan that already exists switches the form to modify mode (804). A name with no
             ' records switches it to new-plan mode (801). TaxPlanListAdd relies on the button text
             ' set here.
-            dorlelio.menu19 = 804
+            pms.menu19 = 804
             Mform.Command1.Text = "&Modify"
         Else
-            dorlelio.menu19 = 801
+            pms.menu19 = 801
             Mform.Command1.Text = "&Accept"
         End If
         Mform.DgTaxPlan.ClearSelection()

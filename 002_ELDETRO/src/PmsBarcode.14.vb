@@ -17,6 +17,7 @@ Partial Module PmsBarcode
         Const BAddr As Integer = 25
         Dim WTmpData, DBMsg, temp, tp1, temp3, str4, BillPrnt, Rent1, price, BData, Rcd, batchstr, brandstr, qrystr
         Dim Cnt As Integer, Rcd1 As Integer, Rcd2, MaxQty As Integer
+        Dim tp, tp2, tp55, temp1, temp4, temp7, ch, Bcode, WBarcode, WTmpName, MRPStr, MRPCol, NewStrName, Dno, prodcode, ProdQty, DdRack, WPlace1, Dtp, Dplace, Dmaxqty, DdBatch, DMfg, DDue
         Const WMrp As Integer = 4
         Const WRate As Integer = 5
         Const Wsale As Integer = 6
@@ -65,9 +66,9 @@ Partial Module PmsBarcode
             MsgBox("Printing Record Not Found", MsgBoxStyle.Information)
             Exit Function
         End If
-        ' Both lists go into the IN clauses as they are. Each must be a comma-separated list of
+        ' Both lists go into the IN clauses as they are. Each must be a non-blank comma-separated list of
         ' quoted strings or plain numbers, otherwise nothing is printed.
-        If Not IsSqlLiteralList(batchName) OrElse Not IsSqlLiteralList(Pno1) Then
+        If Trim(batchName & "") = "" OrElse Not IsSqlLiteralList(batchName) OrElse Not IsSqlLiteralList(Pno1) Then
             Exit Function
         End If
         ' The two lists are not paired. Any stock row whose batch is in the batch list and whose
@@ -725,56 +726,4 @@ Partial Module PmsBarcode
 
     End Function
 
-    ''' <summary>
-    ''' Accepts items that are either a single-quoted string, where '' stands for one quote, or an
-    ''' optional sign followed by digits. Whitespace is allowed around items. For example, "'A1',
-    ''' 'B''2', 15" passes.
-    ''' </summary>
-    Private Function IsSqlLiteralList(ByVal list As String) As Boolean
-        ' A missing list, an empty list, a blank list and a trailing comma all return False, so
-        ' the caller exits before querying.
-        If list Is Nothing Then Return False
-        Dim i As Integer = 0
-        Dim n As Integer = list.Length
-        Do
-            While i < n AndAlso Char.IsWhiteSpace(list(i))
-                i += 1
-            End While
-            If i >= n Then Return False
-            If list(i) = "'"c Then
-                i += 1
-                Do
-                    ' A string that is still open at the end of the input is rejected.
-                    If i >= n Then Return False
-                    If list(i) = "'"c Then
-                        ' A doubled quote is an escaped quote inside the string and does not close
-                        ' it.
-                        If i + 1 < n AndAlso list(i + 1) = "'"c Then
-                            i += 2
-                            Continue Do
-                        End If
-                        i += 1
-                        Exit Do
-                    End If
-                    i += 1
-                Loop
-            Else
-                If list(i) = "-"c OrElse list(i) = "+"c Then i += 1
-                Dim start As Integer = i
-                ' Digits and dots are taken in any order, so "1.2.3" is accepted as one item.
-                While i < n AndAlso ((list(i) >= "0"c AndAlso list(i) <= "9"c) OrElse list(i) = "."c)
-                    i += 1
-                End While
-                ' A sign with no digits after it, or a bare word, is rejected.
-                If i = start Then Return False
-            End If
-            While i < n AndAlso Char.IsWhiteSpace(list(i))
-                i += 1
-            End While
-            If i >= n Then Return True
-            ' After an item, only a comma or the end of the input may follow.
-            If list(i) <> ","c Then Return False
-            i += 1
-        Loop
-    End Function
 End Module

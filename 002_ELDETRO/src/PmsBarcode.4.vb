@@ -557,6 +557,7 @@ Partial Module PmsBarcode
 
                         Dim Vj7 As Object
                         Dim idx As Object
+                        Dim Vi11 As Object
                         For Vj7 = 1 To PrintInt - 1
                             If Vj7 = tProdgroup Then
                                 VPrintfield = VPrintRec(Vj7)

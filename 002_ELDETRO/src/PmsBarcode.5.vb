@@ -1236,30 +1236,6 @@ Partial Module PmsBarcode
 
     End Function
 
-    ''' <summary>
-    ''' Builds the body of an SQL IN (...) list from comma-separated text. An item already wrapped
-    ''' in single quotes keeps them, with inner quotes doubled. An item that parses as an
-    ''' invariant-culture decimal goes in bare, and anything else is quoted with quotes doubled.
-    ''' Example: "12, 'A'B', x" gives "12,'A''B','x'".
-    ''' </summary>
-    Private Function SqlInList(ByVal List As String) As String
-        Dim Items As New System.Collections.Generic.List(Of String)
-        Dim Num As Decimal
-        ' Splitting happens before quote handling, so a quoted item cannot hold a comma: "'a,b'"
-        ' becomes two items. An empty or null List still yields one empty item, giving ''.
-        For Each Item As String In Split(List & "", ",")
-            Dim T As String = Trim(Item)
-            If Len(T) >= 2 AndAlso Left(T, 1) = "'" AndAlso Right(T, 1) = "'" Then
-                Items.Add("'" & Replace(Mid(T, 2, Len(T) - 2), "'", "''") & "'")
-            ElseIf Decimal.TryParse(T, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Num) Then
-                Items.Add(T)
-            Else
-                Items.Add("'" & Replace(T, "'", "''") & "'")
-            End If
-        Next
-        Return Join(Items.ToArray(), ",")
-    End Function
-
 #End Region
 
 End Module

@@ -11,38 +11,6 @@ Partial Module PmsBarcode
 
 #Region "Label Printing According to Galnonor Print Style"
 
-    ''' <summary>
-    ''' Builds the body of an SQL IN (...) list from a comma-separated string. Tokens that parse as
-    ''' invariant-culture numbers pass through unchanged. Any other token loses one pair of
-    ''' surrounding single or double quotes and is then re-quoted with embedded single quotes
-    ''' doubled. For example, `12, 'A''B', "x"` becomes `12,'A''B','x'`.
-    ''' </summary>
-    Private Function SqlInList(ByVal Items As String) As String
-        Dim Parts As New System.Collections.Generic.List(Of String)
-        For Each Item As String In Split(Items, ",")
-            Dim Token As String = Trim(Item)
-            ' Blank entries such as a trailing comma are dropped. Input with no tokens returns an
-            ' empty string, which leaves the IN list empty.
-            If Token = "" Then Continue For
-            Dim Num As Decimal
-            ' NumberStyles.Float accepts a sign, a decimal point and an exponent, so "1e3" or
-            ' "-4.5" go into the SQL unquoted.
-            If Decimal.TryParse(Token, NumberStyles.Float, CultureInfo.InvariantCulture, Num) Then
-                Parts.Add(Token)
-            Else
-                ' A single-quoted token has its doubled quotes undone first, so re-quoting on the
-                ' line after the If does not double them twice.
-                If Len(Token) >= 2 AndAlso Left(Token, 1) = "'" AndAlso Right(Token, 1) = "'" Then
-                    Token = Replace(Mid(Token, 2, Len(Token) - 2), "''", "'")
-                ElseIf Len(Token) >= 2 AndAlso Left(Token, 1) = Chr(34) AndAlso Right(Token, 1) = Chr(34) Then
-                    Token = Replace(Mid(Token, 2, Len(Token) - 2), Chr(34) & Chr(34), Chr(34))
-                End If
-                Parts.Add("'" & Replace(Token, "'", "''") & "'")
-            End If
-        Next
-        Return String.Join(",", Parts)
-    End Function
-
     Function BarCodePrintLabelPurchase301(ByVal RecNm As String, ByVal P_Sno As String, ByVal Pno1 As String, ByVal P_Type As String, ByVal R_Qty As Integer) As Object
 
         ' Any failing statement below is skipped and execution continues with the next one. This

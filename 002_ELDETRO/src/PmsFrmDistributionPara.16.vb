@@ -40,6 +40,43 @@ Partial Public Class PmsFrmDistributionPara
         End If
     End Sub
 
+    ''' <summary>
+    ''' The same check for the other Pos and Size boxes listed in RkDuplicatePosSize. The partner
+    ''' box is found by name, so TextWeightPos pairs with TextWeightSize; a Pos box without a Size
+    ''' box is checked with size 0, as its row in that list has no size control.
+    ''' </summary>
+    Private Sub TextPosSize_LostFocus(sender As Object, e As EventArgs) Handles TextCasesPos.LostFocus, TextCompositionPos.LostFocus, TextCompositionSize.LostFocus,
+            TextDiscountAmtPos.LostFocus, TextDiscountRSPos.LostFocus, TextDiscountRSSize.LostFocus,
+            TextFreeAmtPos.LostFocus, TextFreeAmtSize.LostFocus, TextGodownPos.LostFocus,
+            TextGodownSize.LostFocus, TextLeakagePos.LostFocus, TextMRPTotalPos.LostFocus,
+            TextMRPTotalSize.LostFocus, TextMarginAmtPos.LostFocus, TextMarginAmtSize.LostFocus,
+            TextNetSaleAmtPos.LostFocus, TextPackInvPos.LostFocus, TextPrivateMarkPos.LostFocus,
+            TextProdCompPos.LostFocus, TextProdCompSize.LostFocus, TextShortPos.LostFocus,
+            TextSlNoPos.LostFocus, TextTRateAmountPos.LostFocus, TextTRateAmountSize.LostFocus,
+            TextTaxAmountPos.LostFocus, TextTotMarginAmtPos.LostFocus, TextTotMarginAmtSize.LostFocus,
+            TextTradeDisAmtPos.LostFocus, TextTradeDisAmtSize.LostFocus, TextTradeDiscountPos.LostFocus,
+            TextWeightPos.LostFocus, TextWeightSize.LostFocus, TextdispertotPos.LostFocus,
+            TextdispertotSize.LostFocus, TxtAmountRatePos.LostFocus, TxtCGSTTaxPerPos.LostFocus,
+            TxtCGSTTaxPos.LostFocus, TxtCessTaxPerPos.LostFocus, TxtCessTaxPos.LostFocus,
+            TxtDiscount3AmtPos.LostFocus, TxtDiscount3PerPos.LostFocus, TxtDiscount4AmtPos.LostFocus,
+            TxtDiscount4PerPos.LostFocus, TxtDiscountRatePos.LostFocus, TxtIGSTTaxPerPos.LostFocus,
+            TxtIGSTTaxPos.LostFocus, TxtSGSTTaxPerPos.LostFocus, TxtSGSTTaxPos.LostFocus,
+            TxtSalesManPos.LostFocus, TxtSalesManSize.LostFocus, TxtSpecificcessTaxPerPos.LostFocus,
+            TxtSpecificcessTaxPos.LostFocus, TxtTaxableAmtPos.LostFocus, TxtUnitPos.LostFocus
+        Dim TFlagForValidation As Boolean = True
+        Dim columnName As String = sender.name
+        columnName = columnName.Substring(0, columnName.Length - If(columnName.EndsWith("Pos"), 3, 4))
+        Dim posBox() As Control = Me.Controls.Find(columnName & "Pos", True)
+        Dim sizeBox() As Control = Me.Controls.Find(columnName & "Size", True)
+
+        TFlagForValidation = RkDuplicatePosSize(sender.text, sender.name, If(sizeBox.Length > 0, Val(sizeBox(0).Text), 0), If(posBox.Length > 0, Val(posBox(0).Text), 0))
+        If TFlagForValidation = False Then
+            MsgBox("Duplicate Pos/Size Not Allowed!", MsgBoxStyle.Information)
+            sender.focus()
+            Exit Sub
+        End If
+    End Sub
+
 #End Region
     Private Sub TxtNewRecordName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtNewRecordName.KeyPress
         ' KeyChar for Enter is a carriage return, whose code equals Keys.Enter (13). Enter in this

@@ -513,7 +513,7 @@ Partial Friend Class PmsFrmMailSms
             lblSMSSettingCharCount.Text = ""
         End If
     End Sub
-    Private Sub txtMover_DragDrop(ByRef Source As System.Windows.Forms.Control, ByRef X As Single, ByRef Y As Single) Handles txtMover.DragDrop
+    Private Sub txtMover_DragDrop(ByRef Source As System.Windows.Forms.Control, ByRef X As Single, ByRef Y As Single)
         On Error Resume Next
         Dim sTxt As String = String.Empty
         Dim sPrevTxt As String = String.Empty

@@ -5,7 +5,6 @@ Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
 Imports ADODB
 Imports System.Data.SqlClient
-Imports Interop.ADOX
 Imports pmsCommonNet4v2
 Imports pmsCommon
 Imports PMSBase

@@ -1,7 +1,6 @@
 Imports System.Reflection
 
 Partial Module PmsUtl
-    Public Const MF_BYPOSITION As Integer = 1024
 
 
     ''' <summary>

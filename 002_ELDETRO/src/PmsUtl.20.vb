@@ -21,7 +21,7 @@ Partial Module PmsUtl
         ' so a field that fails to read leaves its button blank rather than showing the previous
         ' product.
         On Error Resume Next
-        Dim db As DAO.DBEngine
+        Dim db As DAO.Database
         Dim CNT, cnt1, cnt2 As Integer
         Dim WArea As String = String.Empty
         Dim Query As String = String.Empty

@@ -229,7 +229,7 @@ Partial Module PmsUtl
                 ' Receipt numbers come from the series object, which is asked for a number against
                 ' today's date and then accepts it. Voucher numbers come from the next mno in
                 ' [voucher].
-                Dim objMulseries As New pmsEssGbNetAll.pmsEssGbNetAll
+                Dim objMulseries As New pmsEssGbNetAll
                 objMulseries.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
                 Dim Mutlttxt As New TextBox
                 objMulseries.JK_NewMultiSeriesNo_All(Mutlttxt, "", Format(Now, "dd/MM/yyyy"), 0, "[money]", "mno", "mdate", False, 0, MDIForm1.Handle.ToInt32, 1)

@@ -501,7 +501,7 @@ ErrHandle:
             backupName = Mid(pms.fileName, I + 4)
             ' The backup name is b + tail + a + day, month, hour, minute, second, with no zero
             ' padding. For day 5 of month 3 at 14:07:09 the suffix is a531479.
-            BackupFile = WArea & "\b" & LTrim(Str(backupName)) & "a" & LTrim(RTrim(Str(Day(Now)))) & LTrim(RTrim(Str(Month(Now)))) & LTrim(RTrim(Str(Hour(Now)))) & LTrim(RTrim(Str(Minute(Now)))) & LTrim(RTrim(Str(Second(Now)))) & ".accdb"
+            BackupFile = WArea & "\b" & LTrim(Str(backupName)) & "a" & LTrim(RTrim(Str(DateAndTime.Day(Now)))) & LTrim(RTrim(Str(Month(Now)))) & LTrim(RTrim(Str(Hour(Now)))) & LTrim(RTrim(Str(Minute(Now)))) & LTrim(RTrim(Str(Second(Now)))) & ".accdb"
             Dim fso As New IWshRuntimeLibrary.FileSystemObject
             If IsNothing(fso) = True Then
                 System.IO.File.Copy(pms.fileName & ".accdb", BackupFile, True)
@@ -735,7 +735,7 @@ ErrHandle:
                 End If
             Next
             backupName = Mid(pms.fileName, I + 4)
-            BackupFile = WArea & "\b" & LTrim(Str(backupName)) & "a" & LTrim(RTrim(Str(Day(Now)))) & LTrim(RTrim(Str(Month(Now)))) & LTrim(RTrim(Str(Hour(Now)))) & LTrim(RTrim(Str(Minute(Now)))) & LTrim(RTrim(Str(Second(Now)))) & ".accdb"
+            BackupFile = WArea & "\b" & LTrim(Str(backupName)) & "a" & LTrim(RTrim(Str(DateAndTime.Day(Now)))) & LTrim(RTrim(Str(Month(Now)))) & LTrim(RTrim(Str(Hour(Now)))) & LTrim(RTrim(Str(Minute(Now)))) & LTrim(RTrim(Str(Second(Now)))) & ".accdb"
             Dim fso As New IWshRuntimeLibrary.FileSystemObject
             fso.CopyFile(pms.fileName & ".accdb", BackupFile)
             fso = Nothing

@@ -1,4 +1,4 @@
-Partial Public Class PrintSelectSeries
+Partial Friend Class PrintSelectSeries
     Inherits System.Windows.Forms.Form
 
     Public WithEvents Command4 As System.Windows.Forms.Button

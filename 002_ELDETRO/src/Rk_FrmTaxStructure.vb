@@ -283,9 +283,9 @@ Friend Class Rk_FrmTaxStructure
                     rkgsttypenarw = 0
                     ' Each matching account becomes a row of a structure named after its prefix,
                     ' with the GST code used elsewhere: SGST 0, IGST 1, CGST 2.
-                    If Left(rkrs.Fields("pname").Value, 4) = "SGST" Then : StructureNarwa = "SGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 0
-                    ElseIf Left(rkrs.Fields("pname").Value, 4) = "IGST" Then : StructureNarwa = "IGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 1
-                    ElseIf Left(rkrs.Fields("pname").Value, 4) = "CGST" Then : StructureNarwa = "CGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 2
+                    If Strings.Left(rkrs.Fields("pname").Value, 4) = "SGST" Then : StructureNarwa = "SGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 0
+                    ElseIf Strings.Left(rkrs.Fields("pname").Value, 4) = "IGST" Then : StructureNarwa = "IGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 1
+                    ElseIf Strings.Left(rkrs.Fields("pname").Value, 4) = "CGST" Then : StructureNarwa = "CGST" : AccountNoNarw = rkrs.Fields("pcode").Value : rkgsttypenarw = 2
                     End If
                     rksql = "INSERT INTO TAXPLANSTRUCTURE (StructureName,AccountNo,GSTTYPE)" & "VALUES('" & StructureNarwa & "'," & AccountNoNarw & "," & rkgsttypenarw & ")"
                     G_Con.Execute(rksql)

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SK_FrmDiscountMaster
     Inherits System.Windows.Forms.Form
 
@@ -1687,4 +1688,66 @@ Private Sub InitializeComponent()
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Command7 As System.Windows.Forms.Button
+    Friend WithEvents Command6 As System.Windows.Forms.Button
+    Friend WithEvents Command5 As System.Windows.Forms.Button
+    Friend WithEvents Command4 As System.Windows.Forms.Button
+    Friend WithEvents Command3 As System.Windows.Forms.Button
+    Friend WithEvents Command9 As System.Windows.Forms.Button
+    Friend WithEvents txtFromQty As System.Windows.Forms.TextBox
+    Friend WithEvents cbQuantity As System.Windows.Forms.CheckBox
+    Friend WithEvents Check2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents BtnApply As System.Windows.Forms.Button
+    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdMultiDiscount1 As System.Windows.Forms.ComboBox
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents ChkStopDiscount As System.Windows.Forms.CheckBox
+    Friend WithEvents txtbxRemark As System.Windows.Forms.TextBox
+    Friend WithEvents lblRemark As System.Windows.Forms.Label
+    Friend WithEvents Check1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblCash2 As System.Windows.Forms.Label
+    Friend WithEvents _Label77_1 As System.Windows.Forms.Label
+    Friend WithEvents _Label77_2 As System.Windows.Forms.Label
+    Friend WithEvents _Label77_3 As System.Windows.Forms.Label
+    Friend WithEvents _Label77_4 As System.Windows.Forms.Label
+    Friend WithEvents Text18 As System.Windows.Forms.TextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents lblToQty As System.Windows.Forms.Label
+    Friend WithEvents lblFromQty As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Frame10 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
 End Class

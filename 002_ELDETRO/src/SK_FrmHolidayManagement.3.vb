@@ -609,4 +609,103 @@ Partial Friend Class Sk_FrmHolidayManagement
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
+    Private Sub address_TXT_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles address_TXT.Enter
+        On Error Resume Next
+        address_TXT.BackColor = System.Drawing.Color.Lime
+    End Sub
+    Private Sub address_TXT_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles address_TXT.KeyPress
+        On Error Resume Next
+        Call KeyF(eventArgs)
+        If Asc(eventArgs.KeyChar) = 27 Then
+            Call mkm_Lost_Focus()
+            Call mkm_contactbook_clear()
+            Frame16.Visible = False
+            Frame18.Visible = True
+            MSHFlexGrid5.Focus()
+        End If
+    End Sub
+    Private Sub address_TXT_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles address_TXT.Leave
+        On Error Resume Next
+        address_TXT.BackColor = System.Drawing.Color.White
+    End Sub
+    Private Sub city_TXT_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles city_TXT.Enter
+        On Error Resume Next
+        city_TXT.BackColor = System.Drawing.Color.Lime
+    End Sub
+    Private Sub city_TXT_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles city_TXT.KeyPress
+        On Error Resume Next
+        Call KeyF(eventArgs)
+        If Asc(eventArgs.KeyChar) = 27 Then
+            Call mkm_Lost_Focus()
+            Call mkm_contactbook_clear()
+            Frame16.Visible = False
+            Frame18.Visible = True
+            MSHFlexGrid5.Focus()
+        End If
+    End Sub
+    Private Sub city_TXT_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles city_TXT.Leave
+        On Error Resume Next
+        city_TXT.BackColor = System.Drawing.Color.White
+    End Sub
+
+    ''' <summary>
+    ''' Saves the card: "&Accept" inserts it and "&Modify" updates it (mkm_save_contact_detail turns
+    ''' the caption to "&Modify" after an insert), so the card stays open for further changes.
+    ''' </summary>
+    Private Sub accept_BTN_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles accept_BTN.Click
+        On Error Resume Next
+        Call mkm_Lost_Focus()
+        Call mkm_save_contact_detail(accept_BTN.Text)
+    End Sub
+    Private Sub accept_BTN_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles accept_BTN.Enter
+        On Error Resume Next
+        accept_BTN.BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub accept_BTN_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles accept_BTN.KeyPress
+        On Error Resume Next
+        If Asc(eventArgs.KeyChar) = 27 Then
+            Call mkm_Lost_Focus()
+            Call mkm_contactbook_clear()
+            Frame16.Visible = False
+            Frame18.Visible = True
+            MSHFlexGrid5.Focus()
+        End If
+        eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
+    End Sub
+    Private Sub accept_BTN_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles accept_BTN.Leave
+        On Error Resume Next
+        accept_BTN.BackColor = System.Drawing.Color.Lime
+    End Sub
+
+    ''' <summary>
+    ''' Picks the card's image. Only the form's image fields are filled, as remove_BTN only clears
+    ''' them; mkm_save_contact_detail copies the file into the contactimage folder on save.
+    ''' </summary>
+    Private Sub browse_BTN_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles browse_BTN.Click
+        On Error Resume Next
+        If imageDialogOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        filename_TXT.Text = imageDialogOpen.FileName
+        ext_TXT.Text = Mid(imageDialogOpen.FileName, InStrRev(imageDialogOpen.FileName, ".") + 1)
+        contactimage.Image = Image.FromFile(imageDialogOpen.FileName)
+    End Sub
+    Private Sub browse_BTN_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles browse_BTN.Enter
+        On Error Resume Next
+        browse_BTN.BackColor = System.Drawing.Color.Lime
+    End Sub
+    Private Sub browse_BTN_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles browse_BTN.KeyPress
+        On Error Resume Next
+        Call KeyF(eventArgs)
+        If Asc(eventArgs.KeyChar) = 27 Then
+            Call mkm_Lost_Focus()
+            Call mkm_contactbook_clear()
+            Frame16.Visible = False
+            Frame18.Visible = True
+            MSHFlexGrid5.Focus()
+        End If
+        eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
+    End Sub
+    Private Sub browse_BTN_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles browse_BTN.Leave
+        On Error Resume Next
+        browse_BTN.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0C0C0)
+    End Sub
 End Class

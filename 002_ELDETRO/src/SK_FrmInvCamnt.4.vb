@@ -167,7 +167,7 @@ Partial Public Class SK_FrmInvCamnt
         Else
             mpEnableDisableCurrency(Me, 0)
             If LTrim(RTrim(Text10.Text)) = "WALLET" Or LTrim(RTrim(Text10.Text)) = "UPI" Then
-                Dim WalletProperForm As String = mpReturnProperCaseLetter(LTrim(RTrim(Text10.Text)))
+                Dim WalletProperForm As String = modinvamt.mpReturnProperCaseLetter(LTrim(RTrim(Text10.Text)))
                 Dim NormTmp As Object
                 NormTmp = WalletProperForm & " Name"
                 lblWalletName.Text = NormTmp
@@ -475,7 +475,7 @@ Partial Public Class SK_FrmInvCamnt
         KeyAscii = Asc(e.KeyChar)
         KeyF(e)
         ' KeyF runs before the check. A key KeyValidateFixDouble rejects with 0 is then dropped.
-        If KeyValidateFixDouble(txtAmtRefund.Text, Asc(e.KeyChar)) = 0 Then
+        If modinvamt.KeyValidateFixDouble(txtAmtRefund.Text, Asc(e.KeyChar)) = 0 Then
             e.Handled = True
             Exit Sub
         End If
@@ -493,7 +493,7 @@ Partial Public Class SK_FrmInvCamnt
     Private Sub Text2_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtInvAmt.KeyPress
         On Error Resume Next
         ' Here the key is validated before KeyF runs, the reverse of the refund box.
-        If KeyValidateFixDouble(txtInvAmt.Text, Asc(e.KeyChar)) = 0 Then
+        If modinvamt.KeyValidateFixDouble(txtInvAmt.Text, Asc(e.KeyChar)) = 0 Then
             e.Handled = True
         End If
         KeyF(e)
@@ -589,7 +589,7 @@ Partial Public Class SK_FrmInvCamnt
     Private Sub Text3_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtAmtReceived.KeyPress
         On Error Resume Next
         KeyF(e)
-        If KeyValidateFixDouble(txtAmtReceived.Text, Asc(e.KeyChar)) = 0 Then
+        If modinvamt.KeyValidateFixDouble(txtAmtReceived.Text, Asc(e.KeyChar)) = 0 Then
             e.Handled = True
             Exit Sub
         End If

@@ -16,7 +16,7 @@ Partial Public Class SK_FrmInvCamnt
     Private Sub Text4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAmtCollected.KeyPress
         ' KeyValidateFixDouble sees the text before the new character is added. A zero result
         ' discards the key. There is no On Error here, so an exception from it is not suppressed.
-        If KeyValidateFixDouble(txtAmtCollected.Text, Asc(e.KeyChar)) = 0 Then e.Handled = True
+        If modinvamt.KeyValidateFixDouble(txtAmtCollected.Text, Asc(e.KeyChar)) = 0 Then e.Handled = True
     End Sub
     Private Sub Text4_Change(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAmtCollected.TextChanged
         On Error Resume Next

@@ -130,7 +130,7 @@ Partial Class SK_FrmMultiVoucher
         ' The group-head form is closed and rebuilt so the next voucher starts from a freshly
         ' loaded "MJRL" instance.
         frmAcGroupHead_MJRL.Close()
-        frmAcGroupHead_MJRL = New frmAcGroupHead
+        frmAcGroupHead_MJRL = New pmsCommonNet4v2.frmAcGroupHead
         pmsLoadAcGroupHead(frmAcGroupHead_MJRL, "MJRL")
 
         ' The voucher is already saved by this point; Yes only prints and prepares the next

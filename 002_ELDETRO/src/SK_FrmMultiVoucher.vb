@@ -50,5 +50,5 @@ Partial Friend Class SK_FrmMultiVoucher
     ''' This field is also Nothing until assigned, so any use before that raises a
     ''' NullReferenceException.
     ''' </summary>
-    Dim dorlelioFrmRevChargVhrobjControl As dorlelioFrmRevChargeVhrObjJK
+    Dim dorlelioFrmRevChargVhrobjControl As pmsFrmRevChargeVhrObjJK
 End Class

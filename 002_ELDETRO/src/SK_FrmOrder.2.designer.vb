@@ -1,55 +1,5 @@
 Partial Class SK_FrmOrder
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents _DTPicker1_1 As AxMSComCtl2.AxDTPicker
-    Public WithEvents _DTPicker1_2 As AxMSComCtl2.AxDTPicker
-    Public WithEvents Option8 As System.Windows.Forms.RadioButton
-    Public WithEvents Option7 As System.Windows.Forms.RadioButton
-    Public WithEvents Option6 As System.Windows.Forms.RadioButton
-    Public WithEvents Option5 As System.Windows.Forms.RadioButton
-    Public WithEvents Option4 As System.Windows.Forms.RadioButton
-    Public WithEvents Label3 As System.Windows.Forms.Label
-    Public WithEvents Frame4 As System.Windows.Forms.GroupBox
-    Public WithEvents Label20 As System.Windows.Forms.Label
-    Public WithEvents Label21 As System.Windows.Forms.Label
-    Public WithEvents Label22 As System.Windows.Forms.Label
-    Public WithEvents Label23 As System.Windows.Forms.Label
-    Public WithEvents Label27 As System.Windows.Forms.Label
-    Public WithEvents Label28 As System.Windows.Forms.Label
-    Public WithEvents Label29 As System.Windows.Forms.Label
-    Public WithEvents Label30 As System.Windows.Forms.Label
-    Public WithEvents Label31 As System.Windows.Forms.Label
-    Public WithEvents txtOtherAdj As System.Windows.Forms.TextBox
-    Public WithEvents txtGross As System.Windows.Forms.TextBox
-    Public WithEvents txtPrdDis As System.Windows.Forms.TextBox
-    Public WithEvents txtProdTAx As System.Windows.Forms.TextBox
-    Public WithEvents Command8 As System.Windows.Forms.Button
-    Public WithEvents txtGrossAmt As System.Windows.Forms.TextBox
-    Public WithEvents Check10 As System.Windows.Forms.CheckBox
-    Public WithEvents Check9 As System.Windows.Forms.CheckBox
-    Public WithEvents Command6 As System.Windows.Forms.Button
-    Public WithEvents Timer2 As System.Windows.Forms.Timer
-    Public WithEvents Image2 As System.Windows.Forms.PictureBox
-    Public WithEvents Image1 As System.Windows.Forms.PictureBox
-    Public WithEvents Frame12 As System.Windows.Forms.GroupBox
-    Public WithEvents Text21 As System.Windows.Forms.TextBox
-    Public WithEvents Text18 As System.Windows.Forms.TextBox
-    Public WithEvents Picture2 As System.Windows.Forms.Panel
     Public WithEvents MSHFlexGrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
-    Public WithEvents Label16 As System.Windows.Forms.Label
-    Public WithEvents Label15 As System.Windows.Forms.Label
-    Public WithEvents Label14 As System.Windows.Forms.Label
-    Public WithEvents Label13 As System.Windows.Forms.Label
-    Public WithEvents Label9 As System.Windows.Forms.Label
-    Public WithEvents Label5 As System.Windows.Forms.Label
-    Public WithEvents Frame16 As System.Windows.Forms.GroupBox
-    Public WithEvents Text7 As System.Windows.Forms.TextBox
-    Public WithEvents Label10 As System.Windows.Forms.Label
-    Public WithEvents Frame6 As System.Windows.Forms.GroupBox
-    Public WithEvents txtTmp As System.Windows.Forms.TextBox
-    Public WithEvents Command4 As System.Windows.Forms.Button
-    Public WithEvents Text8 As System.Windows.Forms.TextBox
-    Public WithEvents Command2 As System.Windows.Forms.Button
-    Public WithEvents Command1 As System.Windows.Forms.Button
-    Public WithEvents Command3 As System.Windows.Forms.Button
 End Class

@@ -4,7 +4,6 @@ Imports DateFormatDll
 Partial Friend Class SK_FrmOrder
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents rbPurNetRate As System.Windows.Forms.RadioButton
 
     ''' <summary>
     ''' Handling the key at form level catches Ctrl+D before the focused control sees it.

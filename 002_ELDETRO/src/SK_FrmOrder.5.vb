@@ -3,7 +3,6 @@ Option Explicit On
 Partial Friend Class SK_FrmOrder
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents txtSalesPer As System.Windows.Forms.TextBox
 
     ' Leave event of TextOrderLevel
     Private Sub TextOrderLevel_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextOrderLevel.Leave

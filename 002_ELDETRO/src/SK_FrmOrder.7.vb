@@ -9,7 +9,6 @@ Imports DateFormatDll
 
 Partial Class SK_FrmOrder
     Inherits System.Windows.Forms.Form
-    Dim KCount As Integer
 
 	''' <summary>
 	''' In-cell editor for MSHFlexGrid1. Enter writes Text21 back to the current cell. Columns 4, 8,

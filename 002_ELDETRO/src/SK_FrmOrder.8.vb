@@ -7,26 +7,8 @@ Imports ELDETRO.pms
 Imports ELDETRO.Sk_ModOrder
 Partial Class SK_FrmOrder
     Inherits System.Windows.Forms.Form
-    Const WM_HOTKEY = &H312
-    Const HOTKEY_PREVIOUS_ORDER_HISTORY = 240720
 
-    Dim ShowSalesPerBill As Boolean
 
-    Public WithEvents lblinvno As System.Windows.Forms.Label
-    Public WithEvents MaskEdBox2 As System.Windows.Forms.MaskedTextBox
-    Public WithEvents MaskEdBox3 As System.Windows.Forms.MaskedTextBox
-    Public WithEvents MaskEdBox4 As System.Windows.Forms.MaskedTextBox
-    Public WithEvents TabControl2 As System.Windows.Forms.TabControl
-    Public WithEvents rbLoadSheetAll As System.Windows.Forms.RadioButton
-    Public WithEvents rbLoadSheetBySalesMan As System.Windows.Forms.RadioButton
-    Public WithEvents maskEdLoadFrom As System.Windows.Forms.MaskedTextBox
-    Public WithEvents maskEdLoadTo As System.Windows.Forms.MaskedTextBox
-    Public WithEvents dtpLoadFrom As System.Windows.Forms.DateTimePicker
-    Public WithEvents dtpLoadTo As System.Windows.Forms.DateTimePicker
-    Public WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
-    Public WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
-    Public WithEvents txtSPNo As System.Windows.Forms.TextBox
-    Public WithEvents Frame9 As System.Windows.Forms.Panel
 
     Private Sub txtOtherAdj_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtOtherAdj.Validating
         On Error Resume Next
@@ -491,7 +473,7 @@ Partial Class SK_FrmOrder
 
 
         Dim Ctr As String = "Save"
-        ShowInputBox(Ctr, "Quick Daily Wanting Order", "", "Product Name: Metasure 500Mg", "Min Value =50 " & vbCr & " Max Value=500", "Daily Wanting Qty", "", 1, ModCustomeInputBox.enmMsgBoxStyle.MsgInfo, 0, Nothing, Nothing)
+        ShowInputBox(Ctr, "Quick Daily Wanting Order", "", "Product Name: Metasure 500Mg", "Min Value =50 " & vbCr & " Max Value=500", "Daily Wanting Qty", "", 1, JK_ModCustomeMsgBox.enmMsgBoxStyle.MsgInfo, 0, Nothing, Nothing)
     End Sub
     Private Sub txtSalesPer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         On Error Resume Next

@@ -27,7 +27,7 @@ Partial Friend Class SK_FrmPrdComission
                 Cancel = True
             End If
         Else
-            MaskEdBox2.Text = CStr(dorlelio.DateFormat(MaskEdBox2))
+            MaskEdBox2.Text = CStr(pms.DateFormat(MaskEdBox2))
             ' With the spaces removed, an empty to-date mask reads "//". The comparison is skipped
             ' for it.
             If VB.Replace(MaskEdBox3.Text, " ", "") <> "//" And VB.Replace(MaskEdBox3.Text, " ", "") <> "//" Then
@@ -87,7 +87,7 @@ err_Renamed:
             End If
         Else
             ' A DateCheck result of 1 keeps focus in the box. Any other result lets it leave.
-            Errmsg = CInt(dorlelio.DateCheck(MaskEdBox3))
+            Errmsg = CInt(pms.DateCheck(MaskEdBox3))
             If Errmsg = 1 Then
                 eventArgs.Cancel = True
             End If
@@ -143,7 +143,7 @@ err_Renamed:
                 GoTo Cont
             End If
         Else
-            errmsg = CInt(dorlelio.DateCheck(MaskEdBox6))
+            errmsg = CInt(pms.DateCheck(MaskEdBox6))
             If errmsg = 1 Then
                 Cancel = True
             End If
@@ -207,14 +207,14 @@ err_Renamed:
             End If
         Else
             ' A DateCheck failure skips both the reformat and the range comparison.
-            errmsg = CInt(dorlelio.DateCheck(MaskEdBox7))
+            errmsg = CInt(pms.DateCheck(MaskEdBox7))
             If errmsg = 1 Then
                 Cancel = True
                 GoTo Cont
             End If
             ' The text is reformatted only after DateCheck passes, so the CDate comparison below
             ' reads the normalised text.
-            MaskEdBox7.Text = CStr(dorlelio.DateFormat(MaskEdBox7))
+            MaskEdBox7.Text = CStr(pms.DateFormat(MaskEdBox7))
         End If
         ' A blank to-date also reaches this point. The "//" test skips the comparison for it.
         If VB.Replace(MaskEdBox7.Text, " ", "") <> "//" Then
@@ -337,10 +337,10 @@ err_Renamed:
     ''' </summary>
     Private Sub Text1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.TextChanged
         On Error GoTo err_Renamed
-        Call SK_CheckMultiIntSno(Text1, Text16, "Sno", "noofitems", "commission", dorlelio.G_Con, "")
-        Call SK_SavemultiIntSno(Text1, "Sno", "commission", dorlelio.G_Con, "")
+        Call SK_CheckMultiIntSno(Text1, Text16, "Sno", "noofitems", "commission", pms.G_Con, "")
+        Call SK_SavemultiIntSno(Text1, "Sno", "commission", pms.G_Con, "")
         Call Sk_GetCommissionsno()
-        Call SK_PrevMultiIntSno(CShort(0), Text1, "Sno", "noofitems", "commission", dorlelio.G_Con, MaskEdBox1.Text, "", 0)
+        Call SK_PrevMultiIntSno(CShort(0), Text1, "Sno", "noofitems", "commission", pms.G_Con, MaskEdBox1.Text, "", 0)
         Exit Sub
 err_Renamed:
         Resume Next
@@ -360,11 +360,11 @@ err_Renamed:
         ' The machine name goes to the reservation check and is also shown in the refusal message.
         G_Computername = My.Computer.Name.ToString
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
-            If SK_MultiIntNoCreatable(Text1, "Sno", "noofitems", "commission", dorlelio.G_Con, G_Computername, "", "") = False Then
+            If SK_MultiIntNoCreatable(Text1, "Sno", "noofitems", "commission", pms.G_Con, G_Computername, "", "") = False Then
                 MsgBox("Please Try Other No !!!" & Chr(13) & "No Reserved By " & G_Computername & " ???", MsgBoxStyle.Information)
                 Text1.Focus()
             Else
-                If SK_SavemultiIntSno(Text1, "Sno", "commission", dorlelio.G_Con, "") = True Then
+                If SK_SavemultiIntSno(Text1, "Sno", "commission", pms.G_Con, "") = True Then
                     ' Check2 causes Sk_GetCommissionsno to run once and is then cleared, so it
                     ' affects only the next accepted number.
                     If Check2.CheckState = System.Windows.Forms.CheckState.Checked Then
@@ -423,7 +423,7 @@ err_Renamed:
             MaskEdBox1.Text = VB.Format(Today, "dd/MM/yyyy")
         End If
         ' The code of every released key is passed on, not only F2 and Insert.
-        Call SK_PrevMultiIntSno(CShort(eventArgs.KeyCode), Text1, "Sno", "noofitems", "commission", dorlelio.G_Con, MaskEdBox1.Text, "", 0)
+        Call SK_PrevMultiIntSno(CShort(eventArgs.KeyCode), Text1, "Sno", "noofitems", "commission", pms.G_Con, MaskEdBox1.Text, "", 0)
         If eventArgs.KeyCode = System.Windows.Forms.Keys.F2 Then
             Call Sk_CommissionSnoGrid()
         End If
@@ -457,12 +457,12 @@ err_Renamed:
         G_Computername = My.Computer.Name.ToString
         ' Tabbing out repeats the reservation and save checks of the Escape path. Setting Cancel
         ' keeps focus in Text1 until both pass.
-        If SK_MultiIntNoCreatable(Text1, "Sno", "noofitems", "commission", dorlelio.G_Con, G_Computername, "", "") = False Then
+        If SK_MultiIntNoCreatable(Text1, "Sno", "noofitems", "commission", pms.G_Con, G_Computername, "", "") = False Then
             MsgBox("Please Try Other No !!!" & Chr(13) & "No Reserved By " & G_Computername & " ???", MsgBoxStyle.Information)
             eventArgs.Cancel = True
         Else
             ' A failed save cancels without its own message.
-            If SK_SavemultiIntSno(Text1, "Sno", "commission", dorlelio.G_Con, "") = False Then
+            If SK_SavemultiIntSno(Text1, "Sno", "commission", pms.G_Con, "") = False Then
                 eventArgs.Cancel = True
             Else
                 If Check2.CheckState = System.Windows.Forms.CheckState.Checked Then
@@ -507,10 +507,10 @@ err_Renamed:
         ssswid = "1000,3000,3000,3000,2000,2000,2000,2000,2000"
         sssalign = "1,1,1,1,1,1,1,1,1"
         sss = "SELECT Doctor.sno, Doctor.Pname, Doctor.Address1, Doctor.Address2, Doctor.City, Doctor.phone1, Doctor.Qualification, Doctor.RegNo, Doctor.specname FROM Doctor order By doctor.pname"
-        Call Sk_MultiColSelectionWindow(Text10, sss, dorlelio.G_Con, Text3, sssfld, ssswid, sssalign, 1, 0, Nothing, "", 0, 0, "", 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
+        Call Sk_MultiColSelectionWindow(Text10, sss, pms.G_Con, Text3, sssfld, ssswid, sssalign, 1, 0, Nothing, "", 0, 0, "", 0, Nothing, "", "", 0, "", 0, 0, False, "MS Sans Serif;10;0;0;0;1", "")
         ' This runs after the selection window returns, so it checks whatever name ended up in
         ' Text10 against the Doctor table's Sno and Pname columns, with Text4 passed alongside.
-        Call SK_Strvalidate(Text10, Text4, "Sno", "Pname", "Doctor", dorlelio.G_Con, "")
+        Call SK_Strvalidate(Text10, Text4, "Sno", "Pname", "Doctor", pms.G_Con, "")
         Exit Sub
 err_Renamed:
         Resume Next
@@ -530,7 +530,7 @@ err_Renamed:
         Call Keyb((eventArgs))
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
             Retstring1 = (Text10.Text.Trim = "")
-            Retstring2 = SK_Strvalidate(Text10, Text4, "Sno", "Pname", "Doctor", dorlelio.G_Con, "")
+            Retstring2 = SK_Strvalidate(Text10, Text4, "Sno", "Pname", "Doctor", pms.G_Con, "")
             ' Escape moves on to Text13 only for an empty box or a name that validates. Otherwise
             ' focus stays in Text10.
             If Retstring1 Or Retstring2 = True Then

@@ -33,6 +33,8 @@ Partial Friend Class SK_FrmProtocol
     Public WithEvents Command3 As System.Windows.Forms.Button
     Public WithEvents Command2 As System.Windows.Forms.Button
     Public WithEvents Text5 As System.Windows.Forms.TextBox
+    Friend WithEvents Text3 As System.Windows.Forms.TextBox
+    Friend WithEvents Command1 As System.Windows.Forms.Button
 
 #Region "Text6 Events"
     Private Sub Text6_DoubleClick(sender As Object, e As EventArgs) Handles Text6.DoubleClick

@@ -84,7 +84,7 @@ Partial Friend Class SK_FrmReplaceInOut
 		If GetParameterDataTable("stoponmastertax", False, 0) = True And MstrTaxCombo1.Text.Trim <> "" Then
 			Text46.Text = MstrTaxCombo1.Text.Trim
 		Else
-			Text46.Text = SK_CodeStr("SALETAX", "Pno1", CStr(Val(Text69.Text)), "Product", dorlelio.G_Con)
+			Text46.Text = SK_CodeStr("SALETAX", "Pno1", CStr(Val(Text69.Text)), "Product", pms.G_Con)
 		End If
 		' The master discount replaces Text48 only when the parameter is on and the discount is
 		' above zero. Otherwise Text48 keeps whatever it already holds.
@@ -186,7 +186,7 @@ Partial Friend Class SK_FrmReplaceInOut
 		' reads as 0.
 		lstr_sel_sql = "Select Invno As B From Replaceout Where Pcode = (" & Val(Text71.Text) & ") Order by Invno"
 
-		Call Sk_Selectionwindow(Text77, lstr_sel_sql, "IN NO LIST", dorlelio.G_Con, Text77, 0)
+		Call Sk_Selectionwindow(Text77, lstr_sel_sql, "IN NO LIST", pms.G_Con, Text77, 0)
 
 		' Re-validates after the pick so that the chosen number fills in the dependent fields just
 		' as a typed one would.
@@ -224,7 +224,7 @@ Partial Friend Class SK_FrmReplaceInOut
 			Dim lblnNumeric = (Text77.Text.Trim = "")
 			If (lblnNumeric) Or Not (Sk_RplOutnoValidate(Me, Text77)) Then
 				lstr_sel_sql = "Select Invno As B From Replaceout Where Pcode = (" & Val(Text71.Text) & ") Order by Invno"
-				Call Sk_Selectionwindow(Text77, lstr_sel_sql, "IN NO LIST", dorlelio.G_Con, Text77, 0)
+				Call Sk_Selectionwindow(Text77, lstr_sel_sql, "IN NO LIST", pms.G_Con, Text77, 0)
 
 				Call Sk_RplOutnoValidate(Me, Text77)
 			Else

@@ -416,4 +416,30 @@ Partial Class SK_FrmReplaceInOut
         Command7.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
     End Sub
 
+    Private Sub cmdAddlInfo_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdAddlInfo.Click
+        On Error Resume Next
+        cmdAddlInfo.TabStop = True
+        ' The same "RPLIN" other-info form that the replace-in save and delete write and read.
+        pmsFrmOtherInforplin.lblOtherInfoType.Text = "RPLIN"
+        pmsFrmOtherInforplin.ShowDialog()
+        pmsFrmOtherInforplin.Text1.Focus()
+    End Sub
+    Private Sub cmdAddlInfo_Enter(eventSender As Object, eventArgs As EventArgs) Handles cmdAddlInfo.Enter
+        On Error Resume Next
+        cmdAddlInfo.BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub cmdAddlInfo_Leave(eventSender As Object, eventArgs As EventArgs) Handles cmdAddlInfo.Leave
+        On Error Resume Next
+        cmdAddlInfo.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
+    End Sub
+
+    Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Enter
+        On Error Resume Next
+        ' The focused button turns Red and turns back on Leave, as for Command12 to Command14.
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Red
+    End Sub
+    Private Sub CommandButton_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Leave
+        On Error Resume Next
+        CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
+    End Sub
 End Class

@@ -701,7 +701,7 @@ Friend Partial Class SK_FrmReplaceInOut
         Me.Label1.Text = "Description"
         Me.Frame4.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.Frame4.Controls.Add(Frame15)
-        Me.Frame4.Controls.Add(DorlelioUCMultiUnit1)
+        Me.Frame4.Controls.Add(PmsUCMultiUnit1)
         Me.Frame4.Controls.Add(MSHFlexGrid1)
         Me.Frame4.Location = New System.Drawing.Point(12, 262)
         Me.Frame4.Name = "Frame4"
@@ -725,14 +725,14 @@ Friend Partial Class SK_FrmReplaceInOut
         Me.txtPrdDisc.Name = "txtPrdDisc"
         Me.txtPrdDisc.Size = New System.Drawing.Size(158, 40)
         Me.txtPrdDisc.TabIndex = 119
-        Me.DorlelioUCMultiUnit1.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.DorlelioUCMultiUnit1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.DorlelioUCMultiUnit1.Location = New System.Drawing.Point(5, -253)
-        Me.DorlelioUCMultiUnit1.Margin = New System.Windows.Forms.Padding(3, 6, 3, 6)
-        Me.DorlelioUCMultiUnit1.Name = "DorlelioUCMultiUnit1"
-        Me.DorlelioUCMultiUnit1.Size = New System.Drawing.Size(460, 110)
-        Me.DorlelioUCMultiUnit1.TabIndex = 26
-        Me.DorlelioUCMultiUnit1.Visible = False
+        Me.PmsUCMultiUnit1.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.PmsUCMultiUnit1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(5, -253)
+        Me.PmsUCMultiUnit1.Margin = New System.Windows.Forms.Padding(3, 6, 3, 6)
+        Me.PmsUCMultiUnit1.Name = "DorlelioUCMultiUnit1"
+        Me.PmsUCMultiUnit1.Size = New System.Drawing.Size(460, 110)
+        Me.PmsUCMultiUnit1.TabIndex = 26
+        Me.PmsUCMultiUnit1.Visible = False
         Me.MSHFlexGrid1.DataSource = Nothing
         Me.MSHFlexGrid1.Location = New System.Drawing.Point(1, 13)
         Me.MSHFlexGrid1.Name = "MSHFlexGrid1"

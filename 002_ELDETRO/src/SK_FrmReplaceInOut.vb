@@ -15,8 +15,8 @@ Partial Friend Class SK_FrmReplaceInOut
     ''' <summary>
     ''' Unit data is likewise kept per side; both tables start empty, with no columns.
     ''' </summary>
-    Dim dtMUnitrplinoutIn As New DataTable
-    Dim dtMUnitrplinoutout As New DataTable
+    Friend dtMUnitrplinoutIn As New DataTable
+    Friend dtMUnitrplinoutout As New DataTable
 #End Region
 #Region "Windows Form Designer generated code "
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()

@@ -11,6 +11,13 @@ Module SK_ModDiscountMaster
     ''' </summary>
     Private PendingPartyDiscountEdit As Boolean = False
 
+    ''' <summary>The discount master form these routines fill and read (its default instance).</summary>
+    Private ReadOnly Property ObjFrmDiscountMaster As SK_FrmDiscountMaster
+        Get
+            Return SK_FrmDiscountMaster
+        End Get
+    End Property
+
     ''' <summary>
     ''' Probes for the cash2 column and adds it when the probe fails. Any error on the open, not
     ''' only a missing column, leads to the ALTER. Resume Next hides a failed ALTER too. It is

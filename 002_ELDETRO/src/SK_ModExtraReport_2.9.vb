@@ -1,4 +1,4 @@
-Imports ELDETRO.dorlelio
+Imports ELDETRO.pms
 Imports System.Math
 Imports System.Management
 Imports System.Data.SqlClient
@@ -35,7 +35,7 @@ Partial Module SK_ModExtraReport_2
 
 
         ' Single quotes in the bill number are doubled so it fits inside the SQL string literal.
-        Rs_LastOpBillPayAmt.Open("Select Sum(Amount) As Paid From adjustvalue Where tono = '" & Replace(P_BillNo & "", "'", "''") & "' And Type In (" & StrType & ") And Totype In (" & StrcrTo & ")", G_Con, adOpenDynamic, adLockOptimistic)
+        Rs_LastOpBillPayAmt.Open("Select Sum(Amount) As Paid From adjustvalue Where tono = '" & Replace(P_BillNo & "", "'", "''") & "' And Type In (" & StrType & ") And Totype In (" & StrcrTo & ")", G_Con, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
         If Rs_LastOpBillPayAmt.Fields("Paid").Value <> "" Then
             LastOpBillPayAmt = Format(Rs_LastOpBillPayAmt.Fields("Paid").Value, "########0.00")
@@ -68,7 +68,7 @@ Partial Module SK_ModExtraReport_2
 
         Dim rs As New ADODB.Recordset
         SomeAmt = 0
-        rs.Open("Select * From Taxplan Where Taxname = '" & Replace(P_TaxPlan & "", "'", "''") & "' Order By [orderby]", G_Con, adOpenDynamic, adLockOptimistic)
+        rs.Open("Select * From Taxplan Where Taxname = '" & Replace(P_TaxPlan & "", "'", "''") & "' Order By [orderby]", G_Con, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         RecordCount1 = rs.RecordCount
 
         If RecordCount1 > 0 Then
@@ -164,7 +164,7 @@ Partial Module SK_ModExtraReport_2
 
         Dim rs As New ADODB.Recordset
         SomeAmt = 0
-        rs.Open("Select * From Taxplan Where Taxname = '" & Replace(P_TaxPlan & "", "'", "''") & "' Order By [orderby] DESC", G_Con, adOpenDynamic, adLockOptimistic)
+        rs.Open("Select * From Taxplan Where Taxname = '" & Replace(P_TaxPlan & "", "'", "''") & "' Order By [orderby] DESC", G_Con, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         RecordCount1 = rs.RecordCount
         Dim idd As Int16 = 0
         If RecordCount1 > 0 Then

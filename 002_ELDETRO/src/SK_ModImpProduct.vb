@@ -204,7 +204,7 @@ ERR1:
                         .CellBackColor = .BackColorFixed
                         .set_TextMatrix(mRow, 17, 0)
                     End If
-                Case vbKeyF3
+                Case Keys.F3
                     mRow = .Row : mCol = .Col
                     ' Both branches use fill-repeat over rows 1 to the last, so the flag text and
                     ' picture are set for the whole range in one step.

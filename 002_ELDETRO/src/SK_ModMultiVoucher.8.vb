@@ -11,7 +11,7 @@ Partial Module SK_ModMultiVoucher
     ''' their state. Otherwise every type-3 button is disabled. This routine never enables a button;
     ''' Sk_EnableAllVchnameButton does that.
     ''' </summary>
-    Public Function Sk_DisableVchnameButton(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Entype) As Object
+    Public Function Sk_DisableVchnameButton(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Entype As Object) As Object
         On Error Resume Next
         Dim Ent As Object
         Dim Ctrl As String = String.Empty
@@ -74,7 +74,7 @@ Partial Module SK_ModMultiVoucher
         I = 0
 
     End Sub
-    Public Function Sk_GetVchnameButtonFocus(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Vch) As Object
+    Public Function Sk_GetVchnameButtonFocus(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Vch As Object) As Object
         On Error Resume Next
         Dim Vch As String = String.Empty
         Dim I As Int32
@@ -144,7 +144,7 @@ Partial Module SK_ModMultiVoucher
     ''' one digit and nothing else. With prefix "JV", "JV0012" passes, while "JV" and "JVA1" fail.
     ''' With an empty prefix, the whole number must be digits.
     ''' </summary>
-    Public Function SK_VchMnoValidate(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Mno) As Boolean
+    Public Function SK_VchMnoValidate(ByVal SK_FrmMultiVoucher As SK_FrmMultiVoucher, ByVal P_Mno As Object) As Boolean
         On Error Resume Next
         Dim Btp As String = String.Empty
         Dim CharSet As String = String.Empty

@@ -157,10 +157,10 @@ Partial Module Sk_ModOrder
         SK_FrmMulticolMultiSelection.Text2.Text = ""
         SK_FrmMulticolMultiSelection.Label1.Text = P_Nbox.Text
         SK_FrmMulticolMultiSelection.MSHFlexGrid1.Tag = P_Sql
-        Dim P_R As DorlelioUtl.RECT
+        Dim P_R As PmsUtl.RECT
         ' The box's screen rectangle comes back in pixels and is converted to twips for placing
         ' the form.
-        DorlelioUtl.GetWindowRect(P_Nbox.Handle.ToInt32, P_R)
+        PmsUtl.GetWindowRect(P_Nbox.Handle.ToInt32, P_R)
         SK_FrmMulticolMultiSelection.Label10.Text = ""
         SK_FrmMulticolMultiSelection.Label10.Text = P_MSQL
         MTop = P_R.Top * VB6.TwipsPerPixelY()
@@ -243,7 +243,7 @@ Partial Module Sk_ModOrder
         Next
         frmMultiSel.MSHFlexGrid1.Col = P_FocusCol
         frmMultiSel.Label9.Text = P_ReturnCol
-        DorlelioUtl.SK_Resetgridtext(SK_FrmMulticolMultiSelection.MSHFlexGrid1, SK_FrmMulticolMultiSelection.Label1.Text, 0, 0)
+        PmsUtl.SK_Resetgridtext(SK_FrmMulticolMultiSelection.MSHFlexGrid1, SK_FrmMulticolMultiSelection.Label1.Text, 0, 0)
         ' Label8 gets the data row count, header excluded.
         frmMultiSel.Label8.Text = frmMultiSel.MSHFlexGrid1.Rows - 1
         frmMultiSel.ShowDialog()

@@ -89,7 +89,7 @@ NextP_Counter:
         On Error Resume Next
         ' The allowed keys are 0, 1, comma, backspace and Enter. Any other key is set to 0, both
         ' in the ByRef argument and in the return value.
-        Dim ValidString As String = "" & ChrW(Keys.D0) & "" & ChrW(Keys.D1) & "," & Chr(vbKeyBack) & Chr(13)
+        Dim ValidString As String = "" & ChrW(Keys.D0) & "" & ChrW(Keys.D1) & "," & Chr(Keys.Back) & Chr(13)
         If InStr(ValidString, Chr(Intkeyvalue)) = 0 Then Intkeyvalue = 0
         rK_keyValidateNew = Intkeyvalue
         ValidString = Nothing
@@ -97,7 +97,7 @@ NextP_Counter:
     Public Function rkeyValidateNew(ByRef Intkeyval As Short) As Short
         On Error Resume Next
         ' Same rule as above, but all digits 0 to 9 are allowed.
-        Dim ValidString As String = "" & ChrW(Keys.D0) & "" & ChrW(Keys.D1) & "" & ChrW(Keys.D2) & "" & ChrW(Keys.D3) & "" & ChrW(Keys.D4) & "" & ChrW(Keys.D5) & "" & ChrW(Keys.D6) & "" & ChrW(Keys.D7) & "" & ChrW(Keys.D8) & "" & ChrW(Keys.D9) & "," & Chr(vbKeyBack) & Chr(13)
+        Dim ValidString As String = "" & ChrW(Keys.D0) & "" & ChrW(Keys.D1) & "" & ChrW(Keys.D2) & "" & ChrW(Keys.D3) & "" & ChrW(Keys.D4) & "" & ChrW(Keys.D5) & "" & ChrW(Keys.D6) & "" & ChrW(Keys.D7) & "" & ChrW(Keys.D8) & "" & ChrW(Keys.D9) & "," & Chr(Keys.Back) & Chr(13)
         If InStr(ValidString, Chr(Intkeyval)) = 0 Then Intkeyval = 0
         rkeyValidateNew = Intkeyval
         ValidString = Nothing

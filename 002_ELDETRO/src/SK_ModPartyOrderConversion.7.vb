@@ -1,5 +1,3 @@
-Imports ADODB.CursorTypeEnum
-Imports ADODB.LockTypeEnum
 Partial Module Sk_ModPartyOrderConversion
     ''' <summary>
     ''' Copies a party's pending packing slip or challan lines into P_ListGrid and logs each one in
@@ -70,7 +68,7 @@ Partial Module Sk_ModPartyOrderConversion
         ' Reads the Parameter table for the near-expiry days shown in the picker and for the
         ' billing options.
         Struq = "Select * From Parameter"
-        Msk.Open(Struq, pms.G_Con, adOpenDynamic, adLockUnspecified)
+        Msk.Open(Struq, pms.G_Con, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockUnspecified)
         If Not IsDBNull(Msk.Fields("AutoSchemeSaleFrom").Value) Then
             AutoSchemeSaleFrom = Msk.Fields("AutoSchemeSaleFrom").Value
         Else
@@ -160,7 +158,7 @@ Partial Module Sk_ModPartyOrderConversion
         Str = "SELECT product.pname, (Packdetail.quantity) As Qty, Packdetail.freequantity as Free, Pack.Invno, format(Pack.Invdate,'dd/MM/yyyy'),Product.Pno1 As Pno1,FORMAT(packdetail.NetAmount,'########0.00') as NetAmount ,packdetail.batchno,format(packdetail.mrp,'#####0.00') as Mrp,packdetail.expdate,format(packdetail.rate,'########0.00####') as Rate, format(packdetail.orgrate,'#########0.00####') as OrgRate,packdetail.scheme,packdetail.discountper,packdetail.discount,packdetail.tax,packdetail.amount,packdetail.batchtoprint,packdetail.godownname,packdetail.discountrs,packdetail.productpos,packdetail.netrate,packdetail.TaxPer,packdetail.flatrate,packdetail.excise,packdetail.repqty,product.pack2,packdetail.discount1 As Disc1,packdetail.discount2 As Disc2  FROM (Pack INNER JOIN Packdetail ON Pack.Invno = Packdetail.Invno) INNER JOIN product ON Packdetail.pno1 = product.pno1  Where Pack.Pcode " & pCond & " And Pack.[invdate] <= #" & Format(P_Date, "MM/dd/yyyy") & "#  And (Packdetail.quantity+Packdetail.FreeQuantity+Packdetail.repqty) > Packdetail.ConvQty And Packdetail.Entrytype = " & exp & " Order By Product.Pname,Pack.invdate,val(Pack.invno)"
 
         PendingCount = 0
-        Msk.Open(Str, pms.G_Con, adOpenStatic, adLockUnspecified)
+        Msk.Open(Str, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
         PendingCount = Msk.RecordCount
         If PendingCount <= 0 Then
             MsgBox("No. Pending Packing Slip / Challan ", MsgBoxStyle.Information)

@@ -354,8 +354,8 @@ Partial Module SK_ModReplaceInOut
     ''' Adds P_Qty to the stock batch matching the product and the trimmed batch number. If no such
     ''' batch exists, it creates one with the given prices and dates.
     ''' </summary>
-    Public Function Sk_AddtoStock(ByRef P_Pno, ByRef P_Infocode, ByRef P_Mrp, ByRef P_PRATE, ByRef P_SRATE, _
-                          ByRef P_Qty, ByRef P_EXPDATE, Optional ByRef P_Netrate As Integer = Nothing, _
+    Public Function Sk_AddtoStock(ByRef P_Pno As Object, ByRef P_Infocode As Object, ByRef P_Mrp As Object, ByRef P_PRATE As Object, ByRef P_SRATE As Object, _
+                          ByRef P_Qty As Object, ByRef P_EXPDATE As Object, Optional ByRef P_Netrate As Integer = Nothing, _
                           Optional ByRef P_Traderate As Integer = Nothing, Optional ByRef P_INSTRATE As Integer = Nothing, Optional ByRef P_Entdate As Object = Nothing)
         On Error Resume Next
         Dim G_Qty As Double

@@ -21,12 +21,12 @@ Partial Module SK_ModReplaceInOut
         Dim M_Bottom As Object
         Dim M_Right As Object
         Dim RetConvQty As New Sk_FrmRetConvQty
-        Dim MChkBoundx As DorlelioUtl.RECT
+        Dim MChkBoundx As PmsUtl.RECT
         Dim RECLOCAL As Recordset
         With RetConvQty
             .Text1.Text = ""
             .Text2.Text = ""
-            DorlelioUtl.GetWindowRect(P_Nbox.Handle.ToInt32, MChkBoundx)
+            PmsUtl.GetWindowRect(P_Nbox.Handle.ToInt32, MChkBoundx)
             M_Top = MChkBoundx.Top
             M_Left = MChkBoundx.Left
             M_Bottom = MChkBoundx.bottom
@@ -53,7 +53,7 @@ Partial Module SK_ModReplaceInOut
             RECLOCAL = New Recordset
 
             SSQL = "Select * From Product Where Saleableno = (" & Val(P_Pno) & ")"
-            RECLOCAL.Open(SSQL, dorlelio.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            RECLOCAL.Open(SSQL, pms.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             M_DelSign = RECLOCAL.RecordCount
             If M_DelSign > 0 Then
                 ' Text1 stays empty when no product row matches, so Val gives 0 for the factor
@@ -63,7 +63,7 @@ Partial Module SK_ModReplaceInOut
             RECLOCAL.Close()
             '----------------------------------------------
             SSQL = "Select Sum(replaceoutdetail.Quantity+replaceoutdetail.freequantity) As Qty From replaceoutdetail INNER JOIN Product On replaceoutdetail.pno1 = Product.pno1  Where replaceoutdetail.Invno = (" & Val(P_Sno) & ") And Product.saleableno = (" & Val(P_Pno) & ")"
-            RECLOCAL.Open(SSQL, dorlelio.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            RECLOCAL.Open(SSQL, pms.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             M_DelSign = RECLOCAL.RecordCount
             If M_DelSign > 0 Then
                 ' SUM over no rows returns NULL, so NULL and empty both count as nothing sent.
@@ -81,7 +81,7 @@ Partial Module SK_ModReplaceInOut
 
             '----------------------------- AGAINST SALERETURN ADD AND REFLECT IN BALANCE QTY
             SSQL = "Select Sum(Replaceindetail.Quantity+Replaceindetail.quantityfree) As Qty From replacein INNER JOIN replaceindetail On replacein.creditno = replaceindetail.creditno Where replacein.Rploutno = (" & Val(P_Sno) & ") And replaceindetail.Pno1 = (" & Val(P_Pno) & ")"
-            RECLOCAL.Open(SSQL, dorlelio.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            RECLOCAL.Open(SSQL, pms.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             M_DelSign = RECLOCAL.RecordCount
             If M_DelSign > 0 Then
                 If IsDBNull(RECLOCAL.Fields("Qty").Value) = False Then
@@ -161,7 +161,7 @@ Partial Module SK_ModReplaceInOut
         ' Quotes in the tax name are doubled so the name stays inside the SQL literal.
         QryTaxPlan = "Select Party.Pname As Party,Taxplan.* From Taxplan INNER JOIN Party On Taxplan.Account = Party.Pcode Where Taxname = '" & Replace(P_Taxper & "", "'", "''") & "' Order By [orderby]"
 
-        RECTaxPlan.Open(QryTaxPlan, dorlelio.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        RECTaxPlan.Open(QryTaxPlan, pms.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Dim M_DCount = RECTaxPlan.RecordCount
         If M_DCount > 0 Then
             RECTaxPlan.MoveFirst()
@@ -288,7 +288,7 @@ Partial Module SK_ModReplaceInOut
 
             ' Only the first row matching the product and batch is read.
             Dim StockBat As String = "Select * From Stock Where Val(pno1) = '" + Replace(.Text70.Text, "'", "''") + "' And Batchno = '" + Replace(.Text2.Text, "'", "''") + "'"
-            RecStockBat.Open(StockBat, dorlelio.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            RecStockBat.Open(StockBat, pms.G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             M_DelSign = RecStockBat.RecordCount
             If M_DelSign > 0 Then
 

@@ -1,6 +1,8 @@
 Imports ADODB
 Imports System.Data.SqlClient
 Partial Module SK_ModReplaceInOut
+    Private Const GNumericValueZero As Integer = 0
+    Private Const GNumericValueOne As Integer = 1
 
     ''' <summary>
     ''' Saves the replacement out note in Text37 from the form and MSHFlexGrid2. A nonzero P_Type

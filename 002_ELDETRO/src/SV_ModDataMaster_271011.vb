@@ -18,6 +18,7 @@ Module SV_ModDataMaster_271011
     Public SV_gEditRS As ADODB.Recordset
     Private rsMaster As ADODB.Recordset
     Public SV_gEditFrame As GroupBox
+    Public SV_gEditGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
     ''' <summary>
     ''' Declared without a type, so it is an Object under Option Strict Off. It holds the grid row
     ''' of the cell being edited.

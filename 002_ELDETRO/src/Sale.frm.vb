@@ -24,7 +24,7 @@ Partial Class Form3
         Dim msel As Integer
         Dim oScheme As Object
         Dim Scheme1, Scheme2 As Integer
-        Dim z As pmsClsMultiUnit
+        Dim z As pmsClsMultiUnit_UC
         Dim rrsCpack As Recordset
         Dim iPrd As Integer
         Dim DTemp As String
@@ -331,7 +331,7 @@ Partial Class Form3
         ' M is matched with or without modifier keys.
         If e.KeyCode = Keys.M Then
             Dim sPrd As Double
-            z = New pmsClsMultiUnit()
+            z = New pmsClsMultiUnit_UC()
             ' The quantity is saved before the multi-unit panel loads, so it can be restored if
             ' the box comes back as zero.
             sPrd = Val(Text23.Text)

@@ -79,6 +79,7 @@ Partial Friend Class Sk_FrmBillCollection
         On Error Resume Next
 
         Dim cLen As Integer
+        Dim G_PrevL As Integer
         'Handle keys
         Select Case e.keyAscii
             ' Enter, Tab and Esc leave the search text unchanged.

@@ -2091,4 +2091,5 @@ Partial Class Sk_FrmHolidayManagement
 
     End Sub
 #End Region
+    Friend WithEvents MSHFlexGrid2 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 End Class

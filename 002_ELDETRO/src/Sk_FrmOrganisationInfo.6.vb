@@ -402,7 +402,7 @@ Partial Friend Class Sk_FrmOrganisationInfo
         bValue = checkGSTIN()
         If bValue = False Then e.Cancel = True : Exit Sub
         bValue = IsValidGstNo(Text17.Text)
-        If bValue = True Or CommonMod.VerifyGSTNo(Text17.Text) = True Then
+        If bValue = True Or PmsGstValidationDll.CommonMod.VerifyGSTNo(Text17.Text) = True Then
             e.Cancel = False
         Else
             MessageBox.Show("Invalid GST NO.")
@@ -476,7 +476,7 @@ Partial Friend Class Sk_FrmOrganisationInfo
         If String.IsNullOrEmpty(GSTIN) Then
             IsValid = True
         Else
-            If CommonMod.VerifyGSTNo(GSTIN) Then
+            If PmsGstValidationDll.CommonMod.VerifyGSTNo(GSTIN) Then
                 ' For a 15-character GSTIN the first 14 characters feed the checksum and the 15th
                 ' is compared as a Char. The comparison is case-sensitive, and the input is not
                 ' upper-cased before it.

@@ -643,4 +643,48 @@ Partial Friend Class Sk_FrmPara
         Label5.Text = ""
     End Sub
 
+    ''' <summary>
+    ''' The shared key and Leave handling of the options above, for the options that have no
+    ''' handlers of their own: KeyDown goes to Keyb, KeyPress to KeyF, and Leave blanks the help.
+    ''' </summary>
+    Private Sub ChkOption_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles ChkAppBillSlipDeleteafterconv.KeyDown, ChkAppBillSlipMultiWindow.KeyDown, ChkAppDefBillSlip.KeyDown,
+            ChkAppShowBillSlipOption.KeyDown, ChkAppShowCashDiscount.KeyDown, ChkAppShowdiscountRs.KeyDown,
+            ChkApprateshowautoonqty.KeyDown, ChkAutoAdjustment.KeyDown, ChkAutoSelectionMR.KeyDown,
+            ChkAutoSelectionVR.KeyDown, ChkChallanshowbillslipoption.KeyDown, ChkCustomHeadReport.KeyDown,
+            ChkGodNegative.KeyDown, ChkGodown.KeyDown, ChkInvoiceFormatSelection.KeyDown,
+            ChkMultiuser.KeyDown, ChkNonmovingProduct.KeyDown, Chkcomboascdec.KeyDown,
+            Chkdefaultmboxcancel.KeyDown, Chkdiffmarginamount.KeyDown, Chkfreecalculationinfraction.KeyDown,
+            Chkmasterlock.KeyDown, ChkmessageboxonschemeRNI.KeyDown, chkCcredit.KeyDown,
+            chkDefCcredit.KeyDown, chkDifSaleNetPurNet.KeyDown, chkDiffMrpTrade.KeyDown, chkDisTotal.KeyDown,
+            chkFree.KeyDown, chkHotInfo.KeyDown, chkMaster.KeyDown, chkMstTax.KeyDown, chkOrderQty.KeyDown,
+            chkbookmultidiscount.KeyDown, chkdiststoponscheme.KeyDown, chknegativebilling.KeyDown
+        On Error Resume Next
+        Keyb(eventArgs)
+    End Sub
+    Private Sub ChkOption_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles ChkAppBillSlipDeleteafterconv.KeyPress, ChkAppBillSlipMultiWindow.KeyPress,
+            ChkAppDefBillSlip.KeyPress, ChkAppShowBillSlipOption.KeyPress, ChkAppShowCashDiscount.KeyPress,
+            ChkAppShowdiscountRs.KeyPress, ChkApprateshowautoonqty.KeyPress, ChkAutoAdjustment.KeyPress,
+            ChkAutoSelectionMR.KeyPress, ChkAutoSelectionVR.KeyPress, ChkChallanshowbillslipoption.KeyPress,
+            ChkCustomHeadReport.KeyPress, ChkGodNegative.KeyPress, ChkGodown.KeyPress,
+            ChkInvoiceFormatSelection.KeyPress, ChkMultiuser.KeyPress, ChkNonmovingProduct.KeyPress,
+            Chkcomboascdec.KeyPress, Chkdefaultmboxcancel.KeyPress, Chkdiffmarginamount.KeyPress,
+            Chkfreecalculationinfraction.KeyPress, Chkmasterlock.KeyPress, ChkmessageboxonschemeRNI.KeyPress,
+            chkCcredit.KeyPress, chkDefCcredit.KeyPress, chkDifSaleNetPurNet.KeyPress,
+            chkDiffMrpTrade.KeyPress, chkDisTotal.KeyPress, chkFree.KeyPress, chkHotInfo.KeyPress,
+            chkMaster.KeyPress, chkMstTax.KeyPress, chkOrderQty.KeyPress, chkbookmultidiscount.KeyPress,
+            chkdiststoponscheme.KeyPress, chknegativebilling.KeyPress
+        On Error Resume Next
+        KeyF(eventArgs)
+    End Sub
+    Private Sub ChkOption_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAppBillSlipDeleteafterconv.Leave, ChkAppShowBillSlipOption.Leave, ChkAppShowCashDiscount.Leave,
+            ChkAppShowdiscountRs.Leave, ChkApprateshowautoonqty.Leave, ChkAutoAdjustment.Leave,
+            ChkAutoSelectionMR.Leave, ChkAutoSelectionVR.Leave, ChkChallanshowbillslipoption.Leave,
+            ChkGodNegative.Leave, ChkGodown.Leave, ChkInvoiceFormatSelection.Leave, Chkcomboascdec.Leave,
+            Chkdefaultmboxcancel.Leave, Chkdiffmarginamount.Leave, Chkfreecalculationinfraction.Leave,
+            ChkmessageboxonschemeRNI.Leave, chkCcredit.Leave, chkDefCcredit.Leave, chkDifSaleNetPurNet.Leave,
+            chkDiffMrpTrade.Leave, chkDisTotal.Leave, chkFree.Leave, chkHotInfo.Leave, chkMaster.Leave,
+            chkMstTax.Leave, chkOrderQty.Leave, chknegativebilling.Leave
+        On Error Resume Next
+        Label5.Text = ""
+    End Sub
 End Class

@@ -219,18 +219,18 @@ Partial Class Sk_FrmParaNew
         Me.CmbSalesPerson.TabIndex = 27
         Me.CmbSalesPerson.Text = " "
         Me.ToolTip1.SetToolTip(Me.CmbSalesPerson, "Select a Value.")
-        Me.CmbDorlelioAppSRateChange.BackColor = System.Drawing.Color.White
-        Me.CmbDorlelioAppSRateChange.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmbDorlelioAppSRateChange.DropDownWidth = 200
-        Me.CmbDorlelioAppSRateChange.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmbDorlelioAppSRateChange.Items.AddRange(New Object() {"Default", "For Rate Increase", "Rate Decrease"})
-        Me.CmbDorlelioAppSRateChange.Location = New System.Drawing.Point(668, 386)
-        Me.CmbDorlelioAppSRateChange.Name = "CmbDorlelioAppSRateChange"
-        Me.CmbDorlelioAppSRateChange.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CmbDorlelioAppSRateChange.Size = New System.Drawing.Size(282, 22)
-        Me.CmbDorlelioAppSRateChange.TabIndex = 40
-        Me.CmbDorlelioAppSRateChange.Text = " "
-        Me.ToolTip1.SetToolTip(Me.CmbDorlelioAppSRateChange, "Select a Value.")
+        Me.CmbPmsAppSRateChange.BackColor = System.Drawing.Color.White
+        Me.CmbPmsAppSRateChange.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmbPmsAppSRateChange.DropDownWidth = 200
+        Me.CmbPmsAppSRateChange.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmbPmsAppSRateChange.Items.AddRange(New Object() {"Default", "For Rate Increase", "Rate Decrease"})
+        Me.CmbPmsAppSRateChange.Location = New System.Drawing.Point(668, 386)
+        Me.CmbPmsAppSRateChange.Name = "CmbDorlelioAppSRateChange"
+        Me.CmbPmsAppSRateChange.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmbPmsAppSRateChange.Size = New System.Drawing.Size(282, 22)
+        Me.CmbPmsAppSRateChange.TabIndex = 40
+        Me.CmbPmsAppSRateChange.Text = " "
+        Me.ToolTip1.SetToolTip(Me.CmbPmsAppSRateChange, "Select a Value.")
         Me.ChkUseExpDateInDMY.AutoSize = True
         Me.ChkUseExpDateInDMY.BackColor = System.Drawing.Color.Transparent
         Me.ChkUseExpDateInDMY.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -426,7 +426,7 @@ Partial Class Sk_FrmParaNew
         Me.Frame2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.Frame2.Controls.Add(Me.ChkUseExpDateInDMY)
         Me.Frame2.Controls.Add(Me.Label119)
-        Me.Frame2.Controls.Add(Me.CmbDorlelioAppSRateChange)
+        Me.Frame2.Controls.Add(Me.CmbPmsAppSRateChange)
         Me.Frame2.Controls.Add(Me.Label118)
         Me.Frame2.Controls.Add(Me.txtBatchPname)
         Me.Frame2.Controls.Add(Me._Label30_2)

@@ -5,7 +5,7 @@ Partial Class Sk_FrmParaNew
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.components = New ComponentModel.Container()
+        Me.components = New System.ComponentModel.Container()
         Me.ToolTip1 = New ToolTip(components)
         Me.TxtDis5 = New TextBox()
         Me.TxtDis4 = New TextBox()
@@ -371,7 +371,7 @@ Partial Class Sk_FrmParaNew
         Me.ChkMfg = New CheckBox()
         Me.CmbCurrentbal = New ComboBox()
         Me.CmbSalesPerson = New ComboBox()
-        Me.CmbDorlelioAppSRateChange = New ComboBox()
+        Me.CmbPmsAppSRateChange = New ComboBox()
         Me.ChkUseExpDateInDMY = New CheckBox()
         Me.Cmbdistlockpur = New ComboBox()
         Me.CmbMultiDiscConvCode = New ComboBox()
@@ -598,7 +598,7 @@ Partial Class Sk_FrmParaNew
         Me.CommonDialog1Save = New SaveFileDialog()
         Me.CommonDialog1Font = New FontDialog()
         Me.CommonDialog1Color = New ColorDialog()
-        Me.CommonDialog1Print = New PrintDialog()
+        Me.CommonDialog1Print = New System.Windows.Forms.PrintDialog()
         Me._Label87_3 = New Label()
         Me._Label87_2 = New Label()
         Me.ChkPartyPrintName = New Compatibility.VB6.CheckBoxArray(components)

@@ -5,6 +5,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 Imports System.Data.SqlClient
 
 Partial Module Sk_ModBillCollection
+    Public pmsessgballBillCollection As New pmsEssGbNetAll
     ''' <summary>
     ''' Re-saves an edited collection: validates the form, undoes every posting made by the stored
     ''' BillAdjustment rows for this serial, then posts each grid row again and writes fresh

@@ -173,7 +173,7 @@ Partial Module Sk_ModBillCollection
                 Tsamt1 = ""
                 Mno = ""
 
-                JK_AcceptAll(Sk_FrmBillCollection.Text1.Text, "BillAdjustment", Sk_FrmBillCollection.Handle.ToInt32())
+                pmsessgballBillCollection.JK_AcceptAll(Sk_FrmBillCollection.Text1.Text, "BillAdjustment", Sk_FrmBillCollection.Handle.ToInt32())
                 ' Row 0 of the grid is skipped. The columns used are: 6 total, 7 discount, 8 mode,
                 ' 9 and 10 instrument number and date, 11 cheque amount, 12 clear date, 13 gross,
                 ' 14 stored voucher numbers, 15 and 16 invoice number and type, 17 party code.
@@ -659,7 +659,7 @@ Partial Module Sk_ModBillCollection
                 ' generated into Text1 for the following entry. Otherwise focus returns to Text1.
                 If Sk_FrmBillCollection.Command3.Text = "&Accept" Then
 
-                    JK_NewMultiSeriesNo_All(Sk_FrmBillCollection.Text1, "", Sk_FrmBillCollection.MaskEdBox1.Text _
+                    pmsessgballBillCollection.JK_NewMultiSeriesNo_All(Sk_FrmBillCollection.Text1, "", Sk_FrmBillCollection.MaskEdBox1.Text _
                             , Sk_FrmBillCollection.Text7.Text, "BillAdjustment", "Sno", "Sdate", False, 0, Sk_FrmBillCollection.Handle.ToInt32(), 0)
 
 

@@ -73,7 +73,7 @@ PError:
 Err_Renamed:
         Resume Next
     End Function
-    Public Function Sk_ValidBillAdjAmt(ByVal P_Tgt As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid, ByVal P_Amt, ByVal P_GAmt, ByVal P_Adj) As Boolean
+    Public Function Sk_ValidBillAdjAmt(ByVal P_Tgt As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid, ByVal P_Amt As Object, ByVal P_GAmt As Object, ByVal P_Adj As Object) As Boolean
         On Error GoTo Err_Renamed
         Dim Tmpt As Double, Tmpa As Double
         Dim I As Integer, Tmpi As Integer

@@ -51,7 +51,7 @@ Partial Module Sk_ModFooterdetail
             UnitCode = 7
 
 
-            strSrRet = SK_CodeStr("Pname", "Pcode", 7, "Party", dorlelio.G_Con)
+            strSrRet = SK_CodeStr("Pname", "Pcode", 7, "Party", pms.G_Con)
 
             ' Even with posting off, the old return rows are cleared and Text12 is recomputed
             ' below.
@@ -119,7 +119,7 @@ Partial Module Sk_ModFooterdetail
                                       "Where Taxname = '" & Replace(SRTaxName, "'", "''") & "' Order By [orderby]"
 
                             ' A static cursor makes RecordCount the true row count.
-                            .Open(tDbName, dorlelio.G_Con, CursorTypeEnum.adOpenStatic)
+                            .Open(tDbName, pms.G_Con, CursorTypeEnum.adOpenStatic)
                             tLine = .RecordCount
                             If tLine > 0 Then
                                 While Not .EOF
@@ -311,7 +311,7 @@ Partial Module Sk_ModFooterdetail
                         SqlStr = "Select Party.Pname As Party,Party.Pcode As Pcode,Taxplan.* From Taxplan INNER JOIN Party On Taxplan.Account = Party.Pcode " & _
                                       "Where Taxname = '" & Replace(SRTaxName, "'", "''") & "' Order By [orderby]"
 
-                        .Open(SqlStr, dorlelio.G_Con, CursorTypeEnum.adOpenStatic)
+                        .Open(SqlStr, pms.G_Con, CursorTypeEnum.adOpenStatic)
                         tLine = .RecordCount
                         If tLine > 0 Then
                             While Not .EOF

@@ -36,7 +36,7 @@ Partial Module Sk_ModFooterdetail
             ' literals.
             Sk_SqlQstr = "Select Party.Pname As Party ,Footerdetail.* From Footerdetail INNER JOIN Party On Footerdetail.pcode = Party.Pcode Where Footerdetail.mno = '" & Replace(P_Mno & "", "'", "''") & "' And Footerdetail.Type = '" & Replace(P_Type & "", "'", "''") & "'"
             ' A static cursor is used so RecordCount returns the real number of rows.
-            Sk_RsFdetail.Open(Sk_SqlQstr, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
+            Sk_RsFdetail.Open(Sk_SqlQstr, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
             Sk_TotalRows = Sk_RsFdetail.RecordCount
             If Sk_TotalRows > 0 Then
                 ' The header party comes from the first record only, and a NULL code is shown as
@@ -47,7 +47,7 @@ Partial Module Sk_ModFooterdetail
                     .Text7.Text = Sk_RsFdetail.Fields("PartyCode").Value
                 End If
 
-                .Text2.Text = Sk_Mod_Req_Globalfunction.SK_CodeStr("Pname", "Pcode", Val(.Text7.Text), "Party", dorlelio.G_Con)
+                .Text2.Text = Sk_Mod_Req_Globalfunction.SK_CodeStr("Pname", "Pcode", Val(.Text7.Text), "Party", pms.G_Con)
                 Do While Not Sk_RsFdetail.EOF
 
 

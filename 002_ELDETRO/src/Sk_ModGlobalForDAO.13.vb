@@ -90,7 +90,7 @@ err_Renamed:
             Sk_FrmNmaster.MSHFlexGrid1.FixedCols = 0
             Sk_FrmNmaster.MSHFlexGrid1.Sort = 1
             Sk_FrmNmaster.MSHFlexGrid1.Focus()       'VERY IMP
-            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(vbGreen)
+            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(&HFF00)
         End With
 
         FN = Nothing : LN = Nothing : SQLX = Nothing
@@ -214,7 +214,7 @@ err_Renamed:
                     I = I + 1
                 Loop
             End If
-            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(vbGreen)
+            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(&HFF00)
         End With
 
 
@@ -257,7 +257,7 @@ err_Renamed:
                 Loop
             End If
             If Not RSX1All Is Nothing Then RSX1All.Close()
-            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(vbGreen)
+            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(&HFF00)
         End With
 
         I = Nothing : tranrec = Nothing : curr = Nothing : count = Nothing
@@ -302,7 +302,7 @@ err_Renamed:
             End If
             If Not RSX1AA Is Nothing Then RSX1AA.Close()
 
-            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(vbGreen)
+            Sk_FrmNmaster.MSHFlexGrid1.CellBackColor = ColorTranslator.FromOle(&HFF00)
         End With
 
         I = Nothing : tranrec = Nothing : curr = Nothing : count = Nothing

@@ -161,7 +161,7 @@ ERR1:
         Dim RsCm As Dao.Recordset
         Dim windowid As String
         Dim NType As String = String.Empty
-        CM = dorlelio.ComputerName
+        CM = pms.ComputerName
         MMRsNo = P_Sbox.Text
         NType = Tbl & MMRsNo
         Qry2 = "Select * from XXX Where Sno = '" & Replace(NType, "'", "''") & "'"
@@ -203,7 +203,7 @@ sk_I123:
         Dim SnoOfYear As String
         Dim CM As String = String.Empty, Qry1 As String
         Dim sq As String = String.Empty, RecCount As Integer
-        CM = dorlelio.ComputerName
+        CM = pms.ComputerName
         SnoOfYear = Tbl & P_Nbox.Text
         If Val(P_Nbox.Text) > 0 Then
             If asWindowID.Trim = "" Then
@@ -214,7 +214,7 @@ sk_I123:
             RsSno = P_Db.OpenRecordset(Qry1, Dao.RecordsetTypeEnum.dbOpenDynaset)
             ' The same query also runs through the shared connection. Its rows are counted only
             ' when DAO finds none.
-            Dim sas As DataTable = dorlelioFillDataTable(Qry1, dorlelio.G_Con.ConnectionString)
+            Dim sas As DataTable = pmsFillDataTable(Qry1, pms.G_Con.ConnectionString)
             RecCount = RsSno.RecordCount
             If RecCount = 0 Then RecCount = sas.Rows.Count
             If RecCount = 0 Then
@@ -232,7 +232,7 @@ sk_I123:
                     RsSno.Fields("Date").Value = Format(Today, "dd/MM/yyyy")
                     RsSno.Fields("Time").Value = Format(TimeOfDay, "hh:mm:ss tt")
                 End If
-                RsSno.Fields("loggedinuser").Value = dorlelio.LoginOperator
+                RsSno.Fields("loggedinuser").Value = pms.LoginOperator
                 RsSno.Fields("windowid").Value = asWindowID
                 RsSno.Update(Dao.UpdateCriteriaEnum.dbCriteriaKey, False)
                 SK_SavemultiIntSnoDAO = True
@@ -268,7 +268,7 @@ ErrWithoutSer:
         Dim NType As String = String.Empty, RecCount As Integer
         Dim CM As String
 
-        CM = dorlelio.ComputerName
+        CM = pms.ComputerName
         ' True is the default. Only a conflicting reservation or a non-positive number turns it
         ' False.
         Sk_MultiIntNoCreatableDAO = True

@@ -338,7 +338,7 @@ Err_Renamed:
     strSQL = "Select * from XXX Where Sno = '" & SK_SqlText(Sno) & "'"
     ' With optimistic locking, a competing insert shows up as error 3022 on Update and not when
     ' the recordset is opened.
-    Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockType:=Dao.LockTypeEnum.dbOptimistic)
+    Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockEdit:=Dao.LockTypeEnum.dbOptimistic)
     Totrec = Rs1.RecordCount
     If Totrec = 0 Then
       Rs1.AddNew()
@@ -400,7 +400,7 @@ Done:
     NNo = P_Prf & nnn
     Sno = Tbl & NNo
     strSQL = "Select * from XXX Where Sno = '" & SK_SqlText(Sno) & "'"
-    Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockType:=Dao.LockTypeEnum.dbOptimistic)
+    Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockEdit:=Dao.LockTypeEnum.dbOptimistic)
     Totrec = Rs1.RecordCount
     If Totrec = 0 Then
       Rs1.AddNew()
@@ -466,7 +466,7 @@ Err1:
       NNo = P_Prf & nnn
       Sno = Tbl & NNo
       strSQL = "Select * from XXX Where Sno = '" & SK_SqlText(Sno) & "'"
-      Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockType:=Dao.LockTypeEnum.dbOptimistic)
+      Rs1 = P_Db.OpenRecordset(strSQL, Type:=Dao.RecordsetTypeEnum.dbOpenDynaset, LockEdit:=Dao.LockTypeEnum.dbOptimistic)
       Totrec = Rs1.RecordCount
       If Totrec = 0 Then
         Rs1.AddNew()

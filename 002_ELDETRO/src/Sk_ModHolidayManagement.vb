@@ -1155,7 +1155,7 @@ Err1:
     ''' The cell text is converted to Date using the current culture, so that culture must read the
     ''' dd/MM/yyyy text the grid holds.
     ''' </summary>
-    Public Function Sk_DuplicateDate(ByRef P_Tgt As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid, ByRef P_Date) As Boolean
+    Public Function Sk_DuplicateDate(ByRef P_Tgt As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid, ByRef P_Date As Object) As Boolean
 
         On Error Resume Next
         Dim i As Integer

@@ -5,7 +5,7 @@ Partial Module Sk_ModImportData
     ''' Turns supplier orders dated between p_Dt1 and p_Dt2 into purchase bills and detail lines and
     ''' raises stock. Returns the number of bills created.
     ''' </summary>
-    Public Function Sk_ImportPurchaseOrderToPurchase(ByRef p_Dt1, ByRef p_Dt2, ByRef P_Db As Dao.Database, ByRef P_Db1 As Dao.Database, ByRef Con As ADODB.Connection, ByRef con1 As ADODB.Connection, ByRef P_Tdb, ByRef P_StockFld, Optional ByRef P_Salesman = Nothing, Optional ByRef P_STx = Nothing, Optional ByRef P_Cancel As Boolean = False)
+    Public Function Sk_ImportPurchaseOrderToPurchase(ByRef p_Dt1 As Object, ByRef p_Dt2 As Object, ByRef P_Db As Dao.Database, ByRef P_Db1 As Dao.Database, ByRef Con As ADODB.Connection, ByRef con1 As ADODB.Connection, ByRef P_Tdb As Object, ByRef P_StockFld As Object, Optional ByRef P_Salesman As Object = Nothing, Optional ByRef P_STx As Object = Nothing, Optional ByRef P_Cancel As Boolean = False)
         '************* Version Macro Beginning *************
         '$Version=1.0.0$
         '$Comments=P_ImportPurchaseOrderToPurchase$$
@@ -68,7 +68,6 @@ Partial Module Sk_ModImportData
         Dim tmpPTaxData As Double
         Dim tmpSDate As String
         Dim tmpPCode1 As Integer
-        Dim tmpSno1 As String
         Dim Tmp_deptno As Integer
         Dim Tmp_deptno1 As Integer
         Dim SqlStr As String

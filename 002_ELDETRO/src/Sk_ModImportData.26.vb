@@ -866,11 +866,4 @@ L2:
         Resume Next
     End Function
 
-    Private Function Sk_SqlText(ByVal Value As String) As String
-        If Value Is Nothing Then
-            Return ""
-        End If
-        Return Value.Replace("'", "''")
-    End Function
-
 End Module

@@ -178,7 +178,7 @@ ErrPart:
             RsGetOpInvt = New ADODB.Recordset
             ' Months are matched as "MMM YY" text on both sides of the query, so a count dated on
             ' any day of the previous month is picked up.
-            StrPrevdate = Format(DateAdd(DateInterval.Month, -1, .MaskEdBox1.Text), "MMM YY")
+            StrPrevdate = Format(DateAdd(DateInterval.Month, -1, CDate(.MaskEdBox1.Text)), "MMM YY")
             ' Only these six fixed column names ever enter the SQL text. Any other Text7 value
             ' keeps the purchase rate.
             StrProdRate = "PRODUCT.PURCHASERATE"

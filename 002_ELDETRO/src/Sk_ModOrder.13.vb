@@ -383,7 +383,7 @@ Partial Module Sk_ModOrder
             Call SK_OrderSplSel(SK_FrmOrder, 114, P_Tgt)
 
             P_Tgt.Col = Val(l_Col) + 1
-            P_Tgt.CellBackColor = ColorTranslator.FromOle(vbGreen)
+            P_Tgt.CellBackColor = ColorTranslator.FromOle(&HFF00)
         End If
         ' A row is added below the header first, so FixedRows = 1 is accepted even when no line
         ' was placed.

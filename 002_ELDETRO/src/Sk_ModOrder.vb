@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports ELDETRO.SK_FrmOrder
 Partial Module Sk_ModOrder
 
-    Public pmsessgballPOrder As New PmsSMESS.pmsEssGbNetAll
+    Public pmsessgballPOrder As New pmsEssGbNetAll
     Private Function dmOrderGridContainsProduct(ByVal frm As SK_FrmOrder, ByVal productNo As Integer) As Boolean
         On Error Resume Next
 

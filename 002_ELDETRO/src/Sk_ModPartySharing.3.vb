@@ -80,7 +80,7 @@ Partial Module Sk_ModPartySharing
 
 		' The labels below expect the fields to land from column 2 onward: pcode in 2, pname in 3
 		' and Msrper (SHARED%) in 4.
-		RsTgt.Open(P_DateStr, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+		RsTgt.Open(P_DateStr, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
 		RecCount = RsTgt.RecordCount
 		If RecCount > 0 Then
 			fgobj.MSHFlexGrid1.Recordset = RsTgt
@@ -344,7 +344,7 @@ ErrFnt:
 			' The current msrno is excluded so that its own stored share is not counted against
 			' itself.
 			SQLSTR = "Select Sum(msrper) As Per From Partysharedetail Where Partycode = (" & Val(LoopParty) & ") And Format(Sdate,'MMM YY') = '" & P_SDateStr & "' And msrno <> (" & Val(P_MsrNo) & ")"
-			Rs.Open(SQLSTR, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
+			Rs.Open(SQLSTR, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockUnspecified)
 			' When there are no matching rows there is no sum, and 0 is used.
 			If (Rs.Fields("Per").Value) <> "" Then P_per = Rs.Fields("Per").Value Else P_per = 0
 			If Not Rs Is Nothing Then Rs.Close()

@@ -243,12 +243,12 @@ ERR1:
         ' The dialog opens only while the total is strictly below 100. For example, shares of 60
         ' and 40 give 100, which shows the message instead.
         If Val(mTotalShare) < 100 Then
-            With SK_FrmMulticolMultiSelection
-                SK_FrmMulticolMultiSelection.Text1.Text = ""
+            With My.Forms.SK_FrmMulticolMultiSelection
+                .Text1.Text = ""
                 ' Text2 is cleared before showing the dialog so a cancel value from an earlier use
                 ' does not carry over.
-                SK_FrmMulticolMultiSelection.Text2.Text = ""
-                SK_FrmMulticolMultiSelection.Label1.Text = ""
+                .Text2.Text = ""
+                .Label1.Text = ""
 
 
                 ' GetWindowRect gives screen pixels. Converting to twips places the picker at the
@@ -260,21 +260,21 @@ ERR1:
                 mBottom = mMERect.bottom * Compatibility.VB6.TwipsPerPixelX()
                 mRight = mMERect.Right * Compatibility.VB6.TwipsPerPixelX()
 
-                mFormRight = SK_FrmMulticolMultiSelection.Width + mX
-                mFormBottom = SK_FrmMulticolMultiSelection.Height + mY
+                mFormRight = .Width + mX
+                mFormBottom = .Height + mY
 
                 ' If the picker would run past the right edge of the primary screen, its right
                 ' edge is lined up with the grid's right edge instead.
                 If mFormRight > Compatibility.VB6.PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) Then
-                    mX = mRight - SK_FrmMulticolMultiSelection.Width
+                    mX = mRight - .Width
                 End If
                 If mFormBottom > Compatibility.VB6.PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height) Then
-                    mY = mBottom - SK_FrmMulticolMultiSelection.Height
+                    mY = mBottom - .Height
                 End If
 
 
-                SK_FrmMulticolMultiSelection.Top = mY
-                SK_FrmMulticolMultiSelection.Left = mX
+                .Top = mY
+                .Left = mX
 
                 'FORM'S LOAD
                 .MSHFlexGrid1.Rows = 1
@@ -406,7 +406,7 @@ ERR1:
 
                 .MSHFlexGrid1.Col = 2
                 .Label9.Text = CStr(2)
-                Call PmsUtl.SK_Resetgridtext(SK_FrmMulticolMultiSelection.MSHFlexGrid1, SK_FrmMulticolMultiSelection.Label1.Text, 0, 0)
+                Call PmsUtl.SK_Resetgridtext(.MSHFlexGrid1, .Label1.Text, 0, 0)
                 .Label8.Text = .MSHFlexGrid1.Rows - 1
 
                 .ShowDialog()
@@ -444,7 +444,7 @@ ERR1:
                     ' representative was picked.
                     P_Chk.CheckState = CheckState.Checked
                 End If
-                SK_FrmMulticolMultiSelection.Close()
+                .Close()
 
                 P_Tgt.Row = mCheck1
                 P_Tgt.Col = 2

@@ -52,7 +52,7 @@ Partial Module Sk_ModProcess
                       "Where batchtabledetail2.Pno = (0) And Prodstart.Sno = (0)"
 
         strprdqry = "Select * From Product Where Val(Pno1) In (" & pnoStr0 & ")"
-        cmd = New OleDb.OleDbCommand(strprdqry, pms.G_Con)
+        cmd = New OleDb.OleDbCommand(strprdqry, pms.G_OleCon)
         dr = cmd.ExecuteReader
         While dr.Read
             ' Single quotes are doubled because the name is pasted into a SQL literal, so

@@ -553,7 +553,7 @@ Partial Module Sk_ModPurchasePlan
 
             I = 0
             Do While Not rs.EOF
-                Call SetItemString(Mform.List2, I, rs.Fields("Party"))
+                Call SetItemString(Mform.List2, I, rs.Fields("Party").Value)
                 Call SetItemData(Mform.List2, I, rs.Fields("Pcode").Value)
                 I = I + 1
                 rs.MoveNext()

@@ -53,6 +53,7 @@ Module Sk_ModSplitgrid
     ''' </summary>
     Public P_Cleft1 As Integer, P_Ctop1 As Integer
     Public P_FW1 As Integer, P_FH1 As Integer
+    Public P_Splgrid1 As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 
     ''' <summary>
     ''' Set by Sk_ShowGridEditWnd to the cell being edited and the navigation order passed in.

@@ -354,7 +354,7 @@ Partial Module Sk_Mod_Req_Globalfunction
             rs.Close()
         Else
             Dim DTNEW As New DataTable
-            DTNEW = pmsReturnDataFromDatatable(PartyTableAll, "pcode=" & PartyCode.ToString)
+            DTNEW = pmsReturnDataFromDatatable(PartyTableAll, "pcode=" & PartyCode.ToString, "")
             If DTNEW.Rows.Count > 0 Then
 
                 If Not IsDBNull(DTNEW.Rows(0).Item("validupto1")) Then

@@ -310,7 +310,7 @@ err_Renamed:
                 grid.Recordset = rsCheck
                 grid.Refresh()
             End If
-            rsCheck.clode()
+            rsCheck.Close()
         End If
     End Sub
 

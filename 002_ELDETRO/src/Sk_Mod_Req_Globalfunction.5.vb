@@ -249,7 +249,7 @@ er:
                     End If
                 End If
                 If Val(x) = 0 Then
-                    x = SK_MissingIntSno(P_Date, Dfd, Fd, Tbl, P_Cnn)
+                    x = SK_MissingIntSno_SQL(P_Date, Dfd, Fd, Tbl, P_Cnn)
                 End If
             End If
         End If

@@ -70,7 +70,7 @@ Partial Module Sk_Mod_Req_Globalfunction
         On Error Resume Next
         Dim Maxsv, jkCounter, jkSv As Integer
         Select Case KeyCode
-            Case vbKeyPageUp
+            Case Keys.PageUp
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Dim P_Rs1 As ADODB.Recordset
                 P_Rs1 = New ADODB.Recordset
@@ -95,7 +95,7 @@ Partial Module Sk_Mod_Req_Globalfunction
                 End If
                 P_Rs1.Close()
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-            Case vbKeyPageDown
+            Case Keys.PageDown
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Dim P_Rs1 As ADODB.Recordset
                 P_Rs1 = New ADODB.Recordset
@@ -118,7 +118,7 @@ Partial Module Sk_Mod_Req_Globalfunction
                 End If
                 P_Rs1.Close()
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-            Case vbKeyInsert
+            Case Keys.Insert
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Dim P_Rs1 As ADODB.Recordset
                 P_Rs1 = New ADODB.Recordset

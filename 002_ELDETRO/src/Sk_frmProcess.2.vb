@@ -34,8 +34,8 @@ Partial Friend Class Sk_frmProcess
         Dim MyCOMMND As New OleDb.OleDbCommand
         Dim MyDA As New OleDb.OleDbDataAdapter
         Dim MyTAbleAddhar As New DataTable
-        dorlelio.scon = New System.Data.OleDb.OleDbConnection(DorlelioConMfg)
-        dorlelio.scon.Open()
+        pms.scon = New System.Data.OleDb.OleDbConnection(PmsConMfg)
+        pms.scon.Open()
 
         ' Both sides are trimmed, so padded batch sizes still match. Chr(32) is a space.
         SQRY = "Select batchtable.batchsizelt,batchtable.batchsizeunit From" & Chr(32) & "batchtable" & Chr(32) & "Where" & Chr(32) & "ltrim(Rtrim(batchsizelt)) = ?"
@@ -69,7 +69,7 @@ Partial Friend Class Sk_frmProcess
             End If
         End If
         MyTAbleAddhar.Dispose()
-        dorlelio.scon.Dispose()
+        pms.scon.Dispose()
     End Sub
 
     Private Function JK_SNoValidate(ByRef keyvalue As Short) As Short
@@ -90,7 +90,7 @@ Partial Friend Class Sk_frmProcess
         ' on and a godown is entered. Available quantity 0 blocks the line; a smaller quantity
         ' caps Text3 to it, e.g. 8 in stock and 10 entered sets Text3 to 8, and the line is not
         ' added.
-        If dorlelio.Mytable328.Fields("GodNegative").Value = False And dorlelio.Mytable328.Fields("Godown").Value = True And Text42.Text.Trim <> "" Then
+        If pms.Mytable328.Fields("GodNegative").Value = False And pms.Mytable328.Fields("Godown").Value = True And Text42.Text.Trim <> "" Then
             Dim Qty As Double
             Qty = ModFunctions.StockPno1BatchGodown(Text35.Text, Text20.Text, Text42.Text)
             If Qty = 0 Then
@@ -126,7 +126,7 @@ Partial Friend Class Sk_frmProcess
         On Error Resume Next
         Dim intin As Integer
         Dim Tempcon As New ADODB.Connection
-        Tempcon.Open(DorlelioConMfg)
+        Tempcon.Open(PmsConMfg)
         If Command1.Text = "&Accept" Then
             ' The serial is captured before saving because Text1 is replaced with the next number
             ' below. The detail grids must be saved under the serial of the entry just written.

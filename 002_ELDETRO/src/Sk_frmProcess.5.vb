@@ -10,7 +10,7 @@ Partial Class Sk_frmProcess
     ''' number also returns True without a query, so callers test for blank text themselves.
     ''' Val("12A") is 12.
     ''' </summary>
-    Function SK_RqProdstartvalidate(ByRef P_Prodno As Object, ByRef P_Cnn As ADODB.Connection) As Boolean
+    Function SK_RqProdstartvalidate(ByRef P_Prodno As Object, ByRef P_Cnn As Object) As Boolean
         ' If a database step fails, L_RecCount stays 0 and the result is False.
         On Error Resume Next
         Dim L_FndMode As Boolean

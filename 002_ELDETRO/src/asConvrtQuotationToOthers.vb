@@ -9,7 +9,7 @@ Module asConvrtQuotationToOthers
     ''' Shared by every transfer-out conversion in this module. Main is called on it again for each
     ''' quotation.
     ''' </summary>
-    Dim pmsessgballTransferoutMenu As New pmsEssGbNet.pmsEssGbNetAll
+    Dim pmsessgballTransferoutMenu As New pmsEssGbNetAll
 
     Public Sub asConvetQoutationToOther()
         ' Every failing statement is skipped and the next one runs, so a missing grid cell or a
@@ -666,11 +666,11 @@ Module asConvrtQuotationToOthers
             If pmsIxvalinEnt = True Then
                 R_ivno = MInvNo
                 If R_ivno.Trim = "" Then
-                    Dim SaleEss As New pmsEssGbNet.pmsEssGbNet
+                    Dim SaleEss As New pmsEssGbNet
                     R_ivno = SaleEss.pmsGenerateInvoiceNoString(G_Con.ConnectionString, ADOStrcnn3, BillSeries, dateOfInvoice, "123456")
                 End If
             Else
-                Dim SaleEss As New pmsEssGbNet.pmsEssGbNet
+                Dim SaleEss As New pmsEssGbNet
                 R_ivno = SaleEss.pmsGenerateInvoiceNoString(G_Con.ConnectionString, ADOStrcnn3, BillSeries, dateOfInvoice, "123456")
             End If
 
@@ -874,7 +874,7 @@ Module asConvrtQuotationToOthers
 
 
                 If sectorId = sectors.MultiUnit Then
-                    Dim opclass As New pmsEssRickSetupNet4V2.pmsClsMultiUnit_UC
+                    Dim opclass As New pmsClsMultiUnit_UC
                     Dim ALLStockDT As DataTable
                     opclass.dmFillMultiUnitDatatableFromExistingBill(ALLStockDT, Inno(R_i), "31001", "OutDetailVariety")
                     opclass.dmAcceptMultiUnit(ALLStockDT, R_ivno, 0, 1101, 1, True)
@@ -955,11 +955,11 @@ Module asConvrtQuotationToOthers
             If pmsIxvalinEnt = True Then
                 R_ivno = MInvNo
                 If R_ivno.Trim = "" Then
-                    Dim SaleEss As New pmsEssGbNet.pmsEssGbNet
+                    Dim SaleEss As New pmsEssGbNet
                     R_ivno = SaleEss.pmsGenerateInvoiceNoString(G_Con.ConnectionString, ADOStrcnn3, BillSeries, dateOfInvoice, "123456")
                 End If
             Else
-                Dim SaleEss As New pmsEssGbNet.pmsEssGbNet
+                Dim SaleEss As New pmsEssGbNet
                 R_ivno = SaleEss.pmsGenerateInvoiceNoString(G_Con.ConnectionString, ADOStrcnn3, BillSeries, dateOfInvoice, "123456")
             End If
 
@@ -1137,7 +1137,7 @@ Module asConvrtQuotationToOthers
                 R_sql = "DELETE * FROM XXX WHERE UCASE(SNO)='SALE" & asSqlText(R_ivno) & "'"
                 G_Con.Execute(R_sql)
                 If sectorId = sectors.MultiUnit Then
-                    Dim opclass As New pmsEssRickSetupNet4V2.pmsClsMultiUnit_UC
+                    Dim opclass As New pmsClsMultiUnit_UC
                     Dim ALLStockDT As DataTable
                     opclass.dmFillMultiUnitDatatableFromExistingBill(ALLStockDT, Inno(R_i), "31001", "OutDetailVariety")
                     opclass.dmAcceptMultiUnit(ALLStockDT, R_ivno, 0, 1101, 1, True)
@@ -1372,7 +1372,7 @@ Module asConvrtQuotationToOthers
                 G_Con.Execute(R_sql)
 
                 If sectorId = sectors.MultiUnit Then
-                    Dim opclass As New pmsEssRickSetupNet4V2.pmsClsMultiUnit_UC
+                    Dim opclass As New pmsClsMultiUnit_UC
                     Dim ALLStockDT As DataTable
                     opclass.dmFillMultiUnitDatatableFromExistingBill(ALLStockDT, Inno(R_i), "31001", "OutDetailVariety")
                     opclass.dmAcceptMultiUnit(ALLStockDT, R_ivno, 0, 3301, 1, True)
@@ -1426,7 +1426,7 @@ Module asConvrtQuotationToOthers
         mytable9.Index = "money1"
 Retry1:
 
-        Dim R_SaleEss As New pmsEssGbNet.pmsEssGbNetAll
+        Dim R_SaleEss As New pmsEssGbNetAll
         R_SaleEss.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
         Dim R_TextBox As New TextBox
         ' The money number is generated for today's date, while the entry itself is dated invDate.

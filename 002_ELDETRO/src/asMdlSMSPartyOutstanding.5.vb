@@ -14,14 +14,14 @@ Partial Module asMdlSMSPartyOutstanding
 
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-        dorlelio.cdt1 = dorlelio.Mytable1000.Fields("yearfrom").Value
-        dorlelio.cdt2 = dorlelio.Mytable1000.Fields("yearto").Value
+        pms.cdt1 = pms.Mytable1000.Fields("yearfrom").Value
+        pms.cdt2 = pms.Mytable1000.Fields("yearto").Value
         If asShowDate = True Then
             Get_Dialog(0, 0, 0, 0, "report.date-range")
             ' The dialog's range is clamped to the yearfrom/yearto bounds, so a range wider than
             ' those bounds is cut down to them.
-            If dorlelio.cdt1 < dorlelio.Mytable1000.Fields("yearfrom").Value Then dorlelio.cdt1 = dorlelio.Mytable1000.Fields("yearfrom").Value
-            If dorlelio.cdt2 > dorlelio.Mytable1000.Fields("yearto").Value Then dorlelio.cdt2 = dorlelio.Mytable1000.Fields("yearto").Value
+            If pms.cdt1 < pms.Mytable1000.Fields("yearfrom").Value Then pms.cdt1 = pms.Mytable1000.Fields("yearfrom").Value
+            If pms.cdt2 > pms.Mytable1000.Fields("yearto").Value Then pms.cdt2 = pms.Mytable1000.Fields("yearto").Value
         End If
 
 
@@ -110,7 +110,7 @@ Partial Module asMdlSMSPartyOutstanding
         sql = ""
 
         sql = "Select smsfield from mailsms"
-        RsMNO.Open(sql, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
+        RsMNO.Open(sql, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
 
 
         If RsMNO.RecordCount > 0 Then
@@ -151,8 +151,8 @@ Partial Module asMdlSMSPartyOutstanding
             & " Party.faxno,Party.email,Party.dlno,Party.pincode,party.pcode" _
             & " FROM (([Money] INNER JOIN Moneydetail ON [Money].Mno = Moneydetail.Mno) " _
             & " LEFT JOIN Party ON MONEYDETAIL.PCODE=PARTY.PCODE) " _
-            & " where moneydetail.acctype='Cr' and  [Money].Mdate between #" & Format(dorlelio.cdt1, "MM/dd/yyyy") & "# and #" & Format(dorlelio.cdt2, "MM/dd/yyyy") & "# Order By [MONEY].Mdate desc,val([MONEY].MNO) desc"
-        RsMNO.Open(sql, dorlelio.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
+            & " where moneydetail.acctype='Cr' and  [Money].Mdate between #" & Format(pms.cdt1, "MM/dd/yyyy") & "# and #" & Format(pms.cdt2, "MM/dd/yyyy") & "# Order By [MONEY].Mdate desc,val([MONEY].MNO) desc"
+        RsMNO.Open(sql, pms.G_Con, ADODB.CursorTypeEnum.adOpenStatic)
 
         cnt = RsMNO.RecordCount
         If cnt > 0 Then

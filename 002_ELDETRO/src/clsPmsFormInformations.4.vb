@@ -22,7 +22,7 @@ Partial Public Class clsPmsFormInformations
             msdadp = New OleDbDataAdapter
             dtinvd = New DataTable
             mSQlString = "select * from parameter"
-            msdadp = New OleDbDataAdapter(mSQlString, common.pms.ADOStrcnn)
+            msdadp = New OleDbDataAdapter(mSQlString, pms.ADOStrcnn)
             msdadp.Fill(dtinvd)
             msdadp.Dispose()
             If Not IsDBNull(dtinvd.Rows(0).Item("BillSeriesSize")) Then
@@ -34,7 +34,7 @@ Partial Public Class clsPmsFormInformations
             dtinvd.Dispose()
             dtinvd.Clear()
             dtinvd = New DataTable
-            msdadp = New OleDbDataAdapter(mSQlString, common.pms.ADOStrcnn)
+            msdadp = New OleDbDataAdapter(mSQlString, pms.ADOStrcnn)
             msdadp.Fill(dtinvd)
             msdadp.Dispose()
             h = 0
@@ -58,7 +58,7 @@ Partial Public Class clsPmsFormInformations
                             " select iif(pack.numberd>0,ltrim(rtrim(str(pack.numberd))),'PACK-'+pack.invno) AS [Inv No],format(PACK.invdate,'dd/MM/yyyy') as [Inv Date], PACKDETAIL.Quantity,PACKDETAIL.freequantity as [Free], PACKDETAIL.MRP,PACKDETAIL.Rate,PACKDETAIL.discountper as [Disc%], party.PNAME as [Party Name],pack.invdate from (pack inner join packdetail on pack.invno=packdetail.invno)  left join party on pack.pcode=party.pcode  where packdetail.pno1=" & productcode.ToString
             End If
             Dim dtOutQty As New DataTable
-            msdadp = New OleDbDataAdapter(mSQlString, common.pms.ADOStrcnn)
+            msdadp = New OleDbDataAdapter(mSQlString, pms.ADOStrcnn)
             msdadp.Fill(dtOutQty)
             h = 1
             ' Text70 is made read-only only when the history comes from the current database.
@@ -70,14 +70,14 @@ Partial Public Class clsPmsFormInformations
                 ' The call with Nothing is used as the company count. Companies are searched from
                 ' the highest index down, and the search stops at the first database that has rows
                 ' for this product code.
-                Dim companycount As Integer = common.pms.CompanyListReturn(Nothing)
+                Dim companycount As Integer = pms.CompanyListReturn(Nothing)
                 For mpdbexist = companycount To 1 Step -1
                     Dim originalConnectionString As String
                     Dim connectionStringWithPassword As String
                     originalConnectionString = String.Empty
                     connectionStringWithPassword = String.Empty
-                    originalConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=<file>.accdb;Persist Security Info=False;Jet OLEDB:Database Password=" & common.pms.D_pwd
-                    pathCPY = common.pms.CompanyListReturn(mpdbexist)
+                    originalConnectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=<file>.accdb;Persist Security Info=False;Jet OLEDB:Database Password=" & pms.D_pwd
+                    pathCPY = pms.CompanyListReturn(mpdbexist)
                     pathCPY = WArea & pathCPY
                     connectionStringWithPassword = originalConnectionString.Replace("<file>", pathCPY)
                     dtOutQty.Dispose()

@@ -390,6 +390,21 @@ Public Partial Class CommonError
         Next
     End Sub
 
+    Public Shared Sub mpDeleteFile(ByVal filePath As String)
+        If IO.File.Exists(filePath) Then IO.File.Delete(filePath)
+    End Sub
+
+    ''' <summary>
+    ''' Writes one line: isAfter 0 starts the file anew with it, 1 adds it after the lines already there.
+    ''' </summary>
+    Public Shared Sub mpWriteToTextFile(ByVal filePath As String, ByVal text As String, ByVal isAfter As Integer)
+        If isAfter = 0 Then
+            IO.File.WriteAllText(filePath, text & vbCrLf)
+        Else
+            IO.File.AppendAllText(filePath, text & vbCrLf)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Pads with spaces on the right up to maxlength, for example "12." at width 6 becomes "12.
     ''' ". Longer text comes back unchanged and is not cut.

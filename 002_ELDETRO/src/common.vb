@@ -10,6 +10,8 @@ Partial Module common
     Public pmsG_con As ADODB.Connection
     Public pmsConstr As String = String.Empty
     Public PerG_Con As ADODB.Connection
+    Public count As Integer
+    Public tblname As String
     Public PreConstr As String = String.Empty
     Public fileRead() As String
     Public ClosingFlag As String = String.Empty

@@ -1,11 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Partial Module dorlelio
-    Public Db As Microsoft.Office.Interop.Access.Dao.Database
-    Public Mytable70 As Microsoft.Office.Interop.Access.Dao.Recordset
-    Public less As Double
-    Public G_Con As ADODB.Connection
+Partial Module pms
 
     ''' <summary>
     ''' Calculate Taxes.

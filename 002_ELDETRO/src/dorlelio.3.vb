@@ -3,9 +3,8 @@ Option Explicit On
 Imports System.IO.File
 Imports ADODB
 Imports Microsoft.VisualBasic.Compatibility
-Partial Module dorlelio
+Partial Module pms
 
-    Public Mytable6005 As Microsoft.Office.Interop.Access.Dao.Recordset
 
     ''' <summary>
     ''' Works out the tax on free goods by walking every row of the named tax plan in its "orderby"

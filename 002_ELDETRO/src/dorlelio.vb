@@ -9,7 +9,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports System.Web.Script.Serialization
 Imports System.Data.SqlClient
 
-Partial Module dorlelio
+Partial Module pms
 
     ''' <summary>
     ''' Opens the company data file and its side databases, checks that each side file belongs to
@@ -139,13 +139,13 @@ TYPEPASS:
         ADOStrcnn3 = JK_BuildAccdbConnectionString(File2 & ".accdb", JK_GetRuntimeAccdbPassword(File2 & ".accdb", D_pwd), "")
         ADOStrcnn4 = JK_BuildAccdbConnectionString(file4 & ".accdb", JK_GetRuntimeAccdbPassword(file4 & ".accdb", D_pwd), "")
         ADOStrcnn5_TaxDB = JK_BuildAccdbConnectionString(fileTaxDB & ".accdb", JK_GetRuntimeAccdbPassword(fileTaxDB & ".accdb", D_pwd), "")
-        DorlelioConMfg = JK_BuildAccdbConnectionString(FileMfg & ".accdb", JK_GetRuntimeAccdbPassword(FileMfg & ".accdb", D_pwd), "")
-        DorlelioConTmp = JK_BuildAccdbConnectionString(fileTmp & ".accdb", JK_GetRuntimeAccdbPassword(fileTmp & ".accdb", D_pwd), "")
+        PmsConMfg = JK_BuildAccdbConnectionString(FileMfg & ".accdb", JK_GetRuntimeAccdbPassword(FileMfg & ".accdb", D_pwd), "")
+        PmsConTmp = JK_BuildAccdbConnectionString(fileTmp & ".accdb", JK_GetRuntimeAccdbPassword(fileTmp & ".accdb", D_pwd), "")
         vatConStr = JK_BuildAccdbConnectionString(WArea & "\" & asVatDbName() & ".accdb", JK_GetRuntimeAccdbPassword(WArea & "\" & asVatDbName() & ".accdb", D_pwd), "")
-        vQuery = "DSN=MS Access Database;DBQ=accdb;FIL=RedISAM;UID=Admin;PWD=" & dorlelio.D_pwd & ";"
+        vQuery = "DSN=MS Access Database;DBQ=accdb;FIL=RedISAM;UID=Admin;PWD=" & pms.D_pwd & ";"
         Dim res As Integer
         ' A result of 1 closes the open files and ends the program.
-        res = DorlelioUtl.ConfigApp()
+        res = PmsUtl.ConfigApp()
         If res = 1 Then
             FileClose()
             End
@@ -178,11 +178,11 @@ TYPEPASS:
             End If
         End If
 
-        If parentCheckType.JK_CheckParentNodeIsValid(ADOStrcnn, DorlelioConMfg) = False Then
+        If parentCheckType.JK_CheckParentNodeIsValid(ADOStrcnn, PmsConMfg) = False Then
             retH = "  " & FileMfg.Substring(FileMfg.LastIndexOf("\") + 1).ToUpper & ".accdb is not a valid database for " & vbNewLine & "  " & rCmpName.ToUpper
             retH = ShowCustomeMsgBoxJK(retH, "&Ok", "DataBase Parent Check", "", "1", JK_ModCustomeMsgBox.enmMsgBoxStyle.MsgWarning, 0, tStyle, Nothing, "", False, 3)
         End If
-        If parentCheckType.JK_CheckParentNodeIsValid(ADOStrcnn, DorlelioConTmp) = False Then
+        If parentCheckType.JK_CheckParentNodeIsValid(ADOStrcnn, PmsConTmp) = False Then
             retH = "  " & fileTmp.Substring(fileTmp.LastIndexOf("\") + 1).ToUpper & ".accdb is not a valid database for " & vbNewLine & "  " & rCmpName.ToUpper
             retH = ShowCustomeMsgBoxJK(retH, "&Ok", "DataBase Parent Check", "", "1", JK_ModCustomeMsgBox.enmMsgBoxStyle.MsgWarning, 0, tStyle, Nothing, "", False, 3)
         End If
@@ -218,7 +218,7 @@ TYPEPASS:
         G_Con.Open(ADOStrcnn)
         EnsureSaleAllowExemptedProdForRegisterPartyPara("")
 
-        DorlelioUtl.OperatorAddStart()
+        PmsUtl.OperatorAddStart()
         G_con1 = New OleDb.OleDbConnection(ADOStrcnn)
         G_con1.Open()
         UseReportDateUniv = False
@@ -278,7 +278,7 @@ Err_Renamed:
 
 
                 ' A True result is treated as too little disk space, and the program ends.
-                If DorlelioUtl.FreeDriveSpace("") = True Then
+                If PmsUtl.FreeDriveSpace("") = True Then
                     MsgBox("Not Enough Disk Space " & vbCr & "Please Delete Extra Files than Restart Program ", MsgBoxStyle.OkOnly)
                     End
                 End If
@@ -387,7 +387,7 @@ Err_Renamed1:
                     End If
 
                     Dim masterdb As Dao.Database
-                    masterdb = DAODBEngine_definst.Workspaces(0).OpenDatabase("dorlelio.accdb", False, False, ";pwd=" & dorlelio.D_pwd)
+                    masterdb = DAODBEngine_definst.Workspaces(0).OpenDatabase("dorlelio.accdb", False, False, ";pwd=" & pms.D_pwd)
                     Dim Str() As String = Split(fileName, "\")
                     ' The master row is matched on a backslash followed by the last path segment
                     ' of fileName, with single quotes doubled for the SQL literal.

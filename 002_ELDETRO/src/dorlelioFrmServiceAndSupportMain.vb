@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Partial Public Class dorlelioFrmServiceAndSupportMain
+Partial Public Class pmsFrmServiceAndSupportMain
     Inherits System.Windows.Forms.Form
 
     Dim bit As Integer
@@ -16,18 +16,12 @@ Partial Public Class dorlelioFrmServiceAndSupportMain
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents lblTotalBills As System.Windows.Forms.Label
     Friend WithEvents btnSearch As System.Windows.Forms.Button
-    Friend WithEvents dtp2 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents dtp1 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents lblCrit As System.Windows.Forms.Label
     Friend WithEvents cmsCrit As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents lblChartType As System.Windows.Forms.Label
     Friend WithEvents Panel10 As System.Windows.Forms.Panel
     Friend WithEvents Panel11 As System.Windows.Forms.Panel
     Friend WithEvents flp As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents lblGraphMsg As System.Windows.Forms.Label
-    Friend WithEvents lblColorSet As System.Windows.Forms.Label
-    Public WithEvents lblGross As System.Windows.Forms.Label
-    Public WithEvents lblCredit As System.Windows.Forms.Label
 
     Private Sub asPrepairChartForSaleDashBoard()
         ' With On Error Resume Next, a failing Open or Fill leaves oDt with no rows, so the method

@@ -272,7 +272,7 @@ out:
         On Error Resume Next
         ' Each key is mapped through valid_Entry before the Enter test, so the test sees the
         ' mapped character.
-        eventArgs.KeyChar = ChrW(valid_Entry(Asc(eventArgs.KeyChar)))
+        eventArgs.KeyChar = ChrW(valid_Entry_1(Asc(eventArgs.KeyChar)))
         If Asc(eventArgs.KeyChar) = 13 Then
             ' Enter gets here after Text11_KeyDown has already run validation, and the line is
             ' added whatever that validation decided.

@@ -186,7 +186,7 @@ Friend Class kfrmToolBar
         ' Column alignments 6 to 8 are the MSHFlexGrid right-aligned settings. In those columns
         ' keystrokes go through valid_Entry unless K_Box.Tag holds text.
         If KGrid.get_ColAlignment(KGrid.Col) = 6 Or KGrid.get_ColAlignment(KGrid.Col) = 7 Or KGrid.get_ColAlignment(KGrid.Col) = 8 Then
-            If K_Box.Tag = "" Then KeyAscii = valid_Entry(KeyAscii)
+            If K_Box.Tag = "" Then KeyAscii = valid_Entry_1(KeyAscii)
         End If
         K_Edit_Hide(KeyAscii, KGrid, K_Box)
     End Sub

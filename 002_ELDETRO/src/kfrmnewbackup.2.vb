@@ -28,9 +28,9 @@ Partial Friend Class kfrmnewbackup
     ''' <summary>
     ''' ReadOnly, so the cloud target is fixed at Google Drive for the life of each form instance.
     ''' </summary>
-    Private ReadOnly _requestedCloudProvider As CloudSync.LocalSyncProviderKind = LocalSyncProviderKind.GoogleDrive
+    Private _requestedCloudProvider As LocalSyncProviderKind = LocalSyncProviderKind.GoogleDrive
 
-    Dim isCopied As Boolean = False
+    Friend isCopied As Boolean = False
 
     ''' <summary>
     ''' WithEvents lets Handles clauses bind to these controls, and assigning a new control to a

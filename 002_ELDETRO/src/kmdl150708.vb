@@ -112,7 +112,7 @@ Module kmdl150708
 
             Sqlstr = "select * from doctorprescription where sno='" & SqlText(JV_Sno) & "'"
 
-            K_dt = dorlelioFillDataTable(Sqlstr, ADOStrcnn)
+            K_dt = pmsFillDataTable(Sqlstr, ADOStrcnn)
             K_Exist_Rec = K_dt.Rows.Count
 
             ' An existing row with this sno means edit, otherwise insert. The same test picks the
@@ -272,7 +272,7 @@ Module kmdl150708
 
             SqlEecstr = "SELECT doctorprescription.* from doctorprescription where doctorprescription.sno='" & SqlText(Kno) & "'"
 
-            K_dt = dorlelioFillDataTable(SqlEecstr, ADOStrcnn)
+            K_dt = pmsFillDataTable(SqlEecstr, ADOStrcnn)
 
             If K_dt.Rows.Count > 0 Then
                 .Command1.Text = "&Modify"
@@ -325,7 +325,7 @@ Module kmdl150708
                 ' Looks up the doctor's name and registration number by the doctor number stored
                 ' in doctorname.
                 SqlStr = "select pname,regno from doctor where sno=" & K_dt.Rows(0).Item("doctorname")
-                K_dtMedName = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+                K_dtMedName = pmsFillDataTable(SqlStr, ADOStrcnn)
 
                 .Text16.Text = K_dtMedName.Rows(0).Item("pname")  'Doctor Name
                 .Text17.Text = Val(K_dt.Rows(0).Item("Doctorname").ToString)
@@ -338,7 +338,7 @@ Module kmdl150708
 
 
                 SqlStr = "select * from medicineRecommended where sno='" & SqlText(Kno) & "'"
-                MedRec_dta = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+                MedRec_dta = pmsFillDataTable(SqlStr, ADOStrcnn)
                 MedRecrecordcount = MedRec_dta.Rows.Count
 
                 If Val(MedRecrecordcount) > 0 Then
@@ -350,10 +350,10 @@ Module kmdl150708
                         .dg.Rows.Add()
                         Kdtfff = .dg.RowCount - 1
                         SqlStr = "select pname,pno1 from product where pno1=" & Val(K_Pro_Rw("medicinename").ToString)
-                        K_dtMedName = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+                        K_dtMedName = pmsFillDataTable(SqlStr, ADOStrcnn)
 
                         K_sqlStr = "select * from dosage where dosageno=" & Val(K_Pro_Rw("dosage").ToString)
-                        K_dtDosage = dorlelioFillDataTable(K_sqlStr, ADOStrcnn)
+                        K_dtDosage = pmsFillDataTable(K_sqlStr, ADOStrcnn)
 
                         .dg.Item(0, Kdtfff).Value = K_dtMedName.Rows(0).Item("pname")
                         .dg.Item(3, Kdtfff).Value = Val(K_Pro_Rw("medicinename").ToString)
@@ -525,7 +525,7 @@ Module kmdl150708
 
         With kfrm150708
             SqlStr = "SELECT doctorprescription.sno, doctorprescription.sdate, doctorprescription.nextvisitdate, doctorprescription.problem, doctorprescription.diagnosis, doctorprescription.prescription, doctor.pname, doctor.regno AS dregno, patient.patientname, patient.address, patient.city, patient.sex, patient.age, patient.weight, doctorprescription.regno FROM (doctorprescription LEFT JOIN doctor ON doctorprescription.doctorname = doctor.sno) LEFT JOIN patient ON doctorprescription.Patientname = patient.patientname WHERE ((([doctorprescription]![regno])='" & SqlText(.cmbregno.Text) & "'))"
-            K_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+            K_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
             rcds = K_dt.Rows.Count
             If Val(rcds) > 0 Then
             End If
@@ -559,7 +559,7 @@ Module kmdl150708
             KVchntype = "  /  /    "
 
             SQLStr = "select * from patient where regno = '" & SqlText(TmpSrch) & "'"
-            K_dt = dorlelioFillDataTable(SQLStr, ADOStrcnn)
+            K_dt = pmsFillDataTable(SQLStr, ADOStrcnn)
             rcds = K_dt.Rows.Count
             If rcds > 0 Then
                 If Not IsDBNull(K_dt.Rows(0).Item("presexpiredate")) Then
@@ -571,7 +571,7 @@ Module kmdl150708
             End If
 
             SQLStr = "SELECT sno,pname,regno,consultfees,validdays,addinformation,qualification,address1,address2,city,phone1, PrescriptionExpireDate FROM doctor WHERE sno=" & kk_doctorno & ""
-            K_dt1 = dorlelioFillDataTable(SQLStr, ADOStrcnn)
+            K_dt1 = pmsFillDataTable(SQLStr, ADOStrcnn)
             rcds = K_dt1.Rows.Count
             If rcds > 0 Then
 
@@ -790,7 +790,7 @@ Module kmdl150708
         With kfrm150708
             KPatientNo = Val(.Text6.Text)
             SqlStr = "SELECT * from patient where patientno=" & KPatientNo
-            K_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+            K_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
             rcds = K_dt.Rows.Count
             If rcds > 0 Then
                 If Not IsDBNull(K_dt.Rows(0).Item("patientname")) Then
@@ -959,7 +959,7 @@ Find:
             If Val(kfrm150708.Text22.Text) > 0 Then
                 sqlstradj = "select max(numberd) as numd from [money]"
                 dt1 = New DataTable
-                dt1 = dorlelioFillDataTable(sqlstradj, ADOStrcnn)
+                dt1 = pmsFillDataTable(sqlstradj, ADOStrcnn)
                 Dim GstChk As Double = IIf(IsDBNull(dt1.Rows(0).Item("numd")), 0, Val(dt1.Rows(0).Item("numd").ToString))
                 If GstChk > 0 Then
                     gk_No = 0
@@ -974,7 +974,7 @@ Find:
             ' to hit.
             Sqlstr1 = "Select * from [money] where mno='" & provisionno & "'"
             dt = New DataTable
-            dt = dorlelioFillDataTable(Sqlstr1, ADOStrcnn)
+            dt = pmsFillDataTable(Sqlstr1, ADOStrcnn)
             Total_row = dt.Rows.Count
             If Total_row = 0 Then
                 Sqlstr2 = "Insert Into [money](mno,numberd) Values('" & provisionno & "',0)"
@@ -1003,7 +1003,7 @@ Find:
             ' (tono) to its money number (fromno) and to the amount booked.
             sqlstradj = "select * from adjustvalue where tono ='" & SqlText(LTrim(pacc)) & "' and totype = '" & LTrim(RTrim("Prescription")) & "' and type =" & KVchntype & ""
             dt1 = New DataTable
-            dt1 = dorlelioFillDataTable(sqlstradj, ADOStrcnn)
+            dt1 = pmsFillDataTable(sqlstradj, ADOStrcnn)
             Dim GstChk As Integer = dt1.Rows.Count
 
 
@@ -1040,13 +1040,13 @@ Find:
 
             sqlstr2 = "Select * from [money] where mno='" & provisionno & "'"
             dt = New DataTable
-            dt = dorlelioFillDataTable(sqlstr2, ADOStrcnn)
+            dt = pmsFillDataTable(sqlstr2, ADOStrcnn)
             Total_row = dt.Rows.Count
             If Total_row > 0 Then
 
                 sqlstr1 = "select moneydetail.* from moneydetail where mno ='" & LTrim(provisionno) & "'"
                 dt1moneydetail = New DataTable
-                dt1moneydetail = dorlelioFillDataTable(sqlstr1, ADOStrcnn)
+                dt1moneydetail = pmsFillDataTable(sqlstr1, ADOStrcnn)
                 If dt1moneydetail.Rows.Count > 0 Then
 
                     ' Each old detail row's amounts are backed out of the patient's debit and
@@ -1057,7 +1057,7 @@ Find:
                         sql = "select * from patient where regno='" & SqlText(LTrim(RTrim(kfrm150708.Text14.Text))) & "'"
 
                         dt1patient = New DataTable
-                        dt1patient = dorlelioFillDataTable(sql, ADOStrcnn)
+                        dt1patient = pmsFillDataTable(sql, ADOStrcnn)
                         If dt1patient.Rows.Count > 0 Then
                             dtdt = New OleDb.OleDbCommand
 
@@ -1085,7 +1085,7 @@ NewMoney:
                 If Val(kfrm150708.Text22.Text) > 0 Then
                     sqlstradj = "select max(numberd) as numd from [money]"
                     dt1 = New DataTable
-                    dt1 = dorlelioFillDataTable(sqlstradj, ADOStrcnn)
+                    dt1 = pmsFillDataTable(sqlstradj, ADOStrcnn)
 
                     If Val(dt1.Rows(0).Item("numd").ToString) > 0 Then
                         gk_No = Val(dt1.Rows(0).Item("numd").ToString) + 1
@@ -1100,7 +1100,7 @@ NewMoney:
 
                 Sqlstr1 = "Select * from [money] where mno='" & Str(CDbl(LTrim(RTrim(gk_No)))) & "'"
                 dt = New DataTable
-                dt = dorlelioFillDataTable(Sqlstr1, ADOStrcnn)
+                dt = pmsFillDataTable(Sqlstr1, ADOStrcnn)
                 If dt.Rows.Count > 0 Then
 
                     dtdt = New OleDb.OleDbCommand
@@ -1125,7 +1125,7 @@ NewMoney:
 
             sqlstradj = "select adjustvalue.* from adjustvalue where tono ='" & SqlText(LTrim(PAccountno)) & "' and totype = 'Prescription' and type = 15"
             dt1 = New DataTable
-            dt1 = dorlelioFillDataTable(sqlstradj, ADOStrcnn)
+            dt1 = pmsFillDataTable(sqlstradj, ADOStrcnn)
             Dim GstChk As Integer = dt1.Rows.Count
             If GstChk > 0 Then
 
@@ -1133,7 +1133,7 @@ NewMoney:
                 Rd1money = dt1.Rows(0).Item("amount")
                 sqlstradj = "Select * from [money] where mno='" & provisionno & "'"
                 dt = New DataTable
-                dt = dorlelioFillDataTable(sqlstradj, ADOStrcnn)
+                dt = pmsFillDataTable(sqlstradj, ADOStrcnn)
                 Total_row = dt.Rows.Count
                 If Total_row > 0 Then
 
@@ -1167,12 +1167,12 @@ NewMoney:
                         ' deleted and the routine stops without rebooking.
                         sqlstr2 = "Select * from [money] where mno='" & provisionno & "'"
                         dt = New DataTable
-                        dt = dorlelioFillDataTable(sqlstr2, ADOStrcnn)
+                        dt = pmsFillDataTable(sqlstr2, ADOStrcnn)
                         If dt.Rows.Count > 0 Then
 
                             sqlstr1 = "select moneydetail.* from moneydetail where mno ='" & LTrim(provisionno) & "'"
                             dt1moneydetail = New DataTable
-                            dt1moneydetail = dorlelioFillDataTable(sqlstr1, ADOStrcnn)
+                            dt1moneydetail = pmsFillDataTable(sqlstr1, ADOStrcnn)
                             If dt1moneydetail.Rows.Count > 0 Then
 
                                 For Each myrow48 As DataRow In dt1moneydetail.Rows
@@ -1180,7 +1180,7 @@ NewMoney:
                                     sql = "select * from patient where  regno='" & SqlText(LTrim(RTrim(kfrm150708.Text14.Text))) & "'"
 
                                     dt1patient = New DataTable
-                                    dt1patient = dorlelioFillDataTable(sql, ADOStrcnn)
+                                    dt1patient = pmsFillDataTable(sql, ADOStrcnn)
                                     If dt1patient.Rows.Count > 0 Then
                                         dtdt = New OleDb.OleDbCommand
 
@@ -1239,7 +1239,7 @@ NewMoney:
 
         sqlstr2 = "select * from moneydetail where mno='" & provisionno & "'"
         dt = New DataTable
-        dt = dorlelioFillDataTable(sqlstr2, ADOStrcnn)
+        dt = pmsFillDataTable(sqlstr2, ADOStrcnn)
         Total_row = dt.Rows.Count
         ' The credit row against the patient's party code, and the matching rise in the patient's
         ' credit, are written only when the receipt has no detail rows yet.
@@ -1278,7 +1278,7 @@ NewMoney:
 
         Sqlstr1 = "select * from adjustvalue where tono='" & SqlText(kslno) & "' And totype='" & ininitials & "'"
         dt1 = New DataTable
-        dt1 = dorlelioFillDataTable(Sqlstr1, ADOStrcnn)
+        dt1 = pmsFillDataTable(Sqlstr1, ADOStrcnn)
         Total_row = dt1.Rows.Count
         ' The link row and the rise in paid and padjustment are added only when no link exists for
         ' this prescription, so the amount is not counted twice.
@@ -1332,7 +1332,7 @@ NewMoney:
             End If
             regno = LTrim(RTrim(kfrm150708.Text14.Text))
             str1 = "select * from patient where regno='" & SqlText(regno) & "'"
-            dt = dorlelioFillDataTable(str1, ADOStrcnn)
+            dt = pmsFillDataTable(str1, ADOStrcnn)
             rows = dt.Rows.Count
 
             If rows > 0 Then
@@ -1370,7 +1370,7 @@ NewMoney:
         Dim K_dt As New DataTable
 
         SqlStr = "select sno,regno,diagnosisName,diagnosisValue,diagnosisNo from prescriptionDiagnosisDetail where sno ='" & SqlText(sno) & "'"
-        K_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        K_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
 
         With kfrm150708
 
@@ -1466,7 +1466,7 @@ NewMoney:
         ' The problem frame is hidden only when Parameter2 has HidePrescriptionDetail set to 1.
         ' The frames below move up into its place, and Frame2 is stacked under frameOther.
         SqlStr = "select * from Parameter2 where FieldName1='HidePrescriptionDetail' and FieldValue1=1 "
-        K_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        K_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
 
         If K_dt.Rows.Count > 0 Then
             With kfrm150708
@@ -1510,7 +1510,7 @@ NewMoney:
 
 
         Sqlstr = "select * from party where pcode=" & Kpno & ""
-        dt2 = dorlelioFillDataTable(Sqlstr, ADOStrcnn)
+        dt2 = pmsFillDataTable(Sqlstr, ADOStrcnn)
         rcd = dt2.Rows.Count
 
         If rcd = 0 Then
@@ -1558,7 +1558,7 @@ NewMoney:
 
         SqlStr = "SELECT comp.compname FROM (product LEFT JOIN prodcompdetail  ON product.pno1 = prodcompdetail.pno) LEFT JOIN comp ON prodcompdetail.compno = comp.compno where product.pno1 = " & prdno & ""
         I = 1
-        K_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        K_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
         rt1 = K_dt.Rows.Count
         If rt1 > 0 Then
             For Each KrowR As DataRow In K_dt.Rows
@@ -1766,7 +1766,7 @@ GoSkip2:
 
         Dim kstr As String = "select sno,sname from " & K_tblMain
 
-        K_dt = dorlelioFillDataTable(kstr, ADOStrcnn)
+        K_dt = pmsFillDataTable(kstr, ADOStrcnn)
         LitMas.Items.Clear()
 
         If K_dt.Rows.Count > 0 Then
@@ -1809,7 +1809,7 @@ GoSkip2:
         Dim dt As New OleDb.OleDbCommand
         LastVchSrno = LTrim(RTrim(kfrm150708.Text14.Text))
         SqlStr = "select * from patient where regno='" & SqlText(LastVchSrno) & "'"
-        dt1 = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        dt1 = pmsFillDataTable(SqlStr, ADOStrcnn)
 
         With kfrm150708
 
@@ -1854,7 +1854,7 @@ GoSkip2:
                 ' A new patient gets one more than the highest patient number, or 1 when there is
                 ' none.
                 sqlst1 = "select max(Val(patientno)) as ptno from patient"
-                Dim dt14 As DataTable = dorlelioFillDataTable(sqlst1, ADOStrcnn)
+                Dim dt14 As DataTable = pmsFillDataTable(sqlst1, ADOStrcnn)
                 If IsDBNull(dt14.Rows(0).Item("ptno").ToString) Or Val(dt14.Rows(0).Item("ptno").ToString) = 0 Then
                     No = 1
                 Else
@@ -1908,7 +1908,7 @@ GoSkip2:
 
         SqlStr = "select patientname,doctorname from doctorprescription where regno='" & SqlText(k_regno) & "' order by sdate desc"
 
-        k_dt = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        k_dt = pmsFillDataTable(SqlStr, ADOStrcnn)
         Dim rcd As Integer = k_dt.Rows.Count
         If rcd <= 0 Then
             k_Name = ""
@@ -1920,7 +1920,7 @@ GoSkip2:
 nextstep:
 
         SqlStr = "select * from patient where patientname='" & SqlText(k_Name) & "' and regno='" & SqlText(k_regno) & "'"
-        k_dt1 = dorlelioFillDataTable(SqlStr, ADOStrcnn)
+        k_dt1 = pmsFillDataTable(SqlStr, ADOStrcnn)
 
         rcd = k_dt1.Rows.Count
         ' No matching patient clears the fields and defaults the sex to male.
@@ -2014,7 +2014,7 @@ nextstep:
                 ' matches that date in characters 1-2, 4-5 and 7-8, and takes the highest numeric
                 ' tail, which starts at character 10 just after the last dash.
                 sqlstr = "SELECT max(val(mid(regno,10))) From patient WHERE left(regno,2)='" & Format(a, "yy") & "' and mid(regno,4,2)='" & Format(a, "MM") & "' and  mid(regno,7,2)='" & Format(a, "dd") & "'"
-                rs = dorlelioFillDataTable(sqlstr, ADOStrcnn)
+                rs = pmsFillDataTable(sqlstr, ADOStrcnn)
                 ' When that date has no registration yet, or only a zero tail, the day starts at
                 ' "-001".
                 If IsDBNull(rs.Rows(0).Item(0)) Or Val(rs.Rows(0).Item(0).ToString) = 0 Then

@@ -355,7 +355,7 @@ Module kmdl310308
     ''' Shows the product's sale rate in Text16 with two decimals, so 12.5 gives "12.50". Text16 is
     ''' left as it was when the product is not found, and errors are not trapped here.
     ''' </summary>
-    Public Function K_Product_Read_RATE(ByRef Mform As kfrm310308, ByRef kpno)
+    Public Function K_Product_Read_RATE(ByRef Mform As kfrm310308, ByRef kpno As Object)
         Dim a As String = String.Empty
         Dim rs As New ADODB.Recordset
         a = "select * from product where pno1=" & Val(kpno)
@@ -370,7 +370,7 @@ Module kmdl310308
     ''' <summary>
     ''' Copies the product's saletax to Text27, or "" when the product does not exist.
     ''' </summary>
-    Public Function K_Product_Read_TAX(ByRef Mform As kfrm310308, ByRef kpno)
+    Public Function K_Product_Read_TAX(ByRef Mform As kfrm310308, ByRef kpno As Object)
         On Error Resume Next
         Dim a As String = String.Empty
         Dim rs As New ADODB.Recordset
@@ -387,7 +387,7 @@ Module kmdl310308
     End Function
     ''INTERFACE CODE---------------------------------
     ''KMDL 310308
-    Public Function K_Read_310308(ByRef Mform As kfrm310308, ByRef kno)
+    Public Function K_Read_310308(ByRef Mform As kfrm310308, ByRef kno As Object)
         ' Loads one party's details into the form. When a partydetail row exists Command1 reads
         ' "&Modify"; otherwise every field is blanked and it reads "&Accept", so the caption
         ' reflects whether a detail row exists.
@@ -844,7 +844,7 @@ Module kmdl310308
     ''' <summary>
     ''' True when target2 matches column 0 of any row, ignoring case and outer spaces.
     ''' </summary>
-    Public Function K_Duplicate_Group(ByRef target As AxMSHFlexGrid, ByRef target2) As Boolean
+    Public Function K_Duplicate_Group(ByRef target As AxMSHFlexGrid, ByRef target2 As Object) As Boolean
         On Error Resume Next
         Dim a As Integer
         K_Duplicate_Group = False
@@ -861,7 +861,7 @@ Module kmdl310308
     ''' <summary>
     ''' Same test as K_Duplicate_Group, against column 0 of the given grid.
     ''' </summary>
-    Public Function K_Duplicate_Product_MSHFlex2(ByRef target As AxMSHFlexGrid, ByRef target2) As Boolean
+    Public Function K_Duplicate_Product_MSHFlex2(ByRef target As AxMSHFlexGrid, ByRef target2 As Object) As Boolean
         On Error Resume Next
         Dim a As Integer
         K_Duplicate_Product_MSHFlex2 = False
@@ -878,7 +878,7 @@ Module kmdl310308
     ''' <summary>
     ''' Same test against column 1, which in MSHFlexGrid3 is the product name column.
     ''' </summary>
-    Public Function K_Duplicate_Product(ByRef target As AxMSHFlexGrid, ByRef target2) As Boolean
+    Public Function K_Duplicate_Product(ByRef target As AxMSHFlexGrid, ByRef target2 As Object) As Boolean
         On Error Resume Next
         Dim a As Integer
         K_Duplicate_Product = False
@@ -1027,7 +1027,7 @@ Module kmdl310308
     ''' and the Head Qtr label is blanked. If the party is not found, the labels keep their previous
     ''' text.
     ''' </summary>
-    Public Function K_Read_PARTY_CSTBST(ByRef Mform As kfrm310308, ByRef kno)
+    Public Function K_Read_PARTY_CSTBST(ByRef Mform As kfrm310308, ByRef kno As Object)
         On Error Resume Next
         Dim a As String = String.Empty
         Dim rs As New ADODB.Recordset

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports PMSWNET.pms
 Partial Module mdlReturnF5
-    Public Function Rk_ReturnDiscountMasterF5(ByVal InvoiceType As String, ByVal PartyCode, ByVal ProductCode) As Object
+    Public Function Rk_ReturnDiscountMasterF5(ByVal InvoiceType As String, ByVal PartyCode As Object, ByVal ProductCode As Object) As Object
         ' With On Error Resume Next, a failing statement is skipped and execution goes on with the
         ' next line, so no error reaches the caller.
         On Error Resume Next

@@ -254,13 +254,13 @@ Partial Module modexcel
                     ' ColWdA of 0 or 1 can give Left$ a negative length, which raises an error.
                     If P_Tgt.ColAlignment(ii) = 7 Then
                         If HdrLen >= ColWdA Then
-                            SubHdr = Space(1) & Left$(SubHD, ColWdA - 2) & Space(1)
+                            SubHdr = Space(1) & Strings.Left(SubHD, ColWdA - 2) & Space(1)
                         Else
                             SubHdr = Space(ColWdA - HdrLen - 1) & (SubHD) & Space(1)
                         End If
                     Else
                         If HdrLen >= ColWdA Then
-                            SubHdr = Left$(SubHD, ColWdA - 1) & Space(1)
+                            SubHdr = Strings.Left(SubHD, ColWdA - 1) & Space(1)
                         Else
                             SubHdr = (SubHD) & Space(ColWdA - HdrLen)
                         End If
@@ -342,14 +342,14 @@ Partial Module modexcel
 
                                 If P_Tgt.ColAlignment(ColNo) = 7 Then
                                     If HdrLen >= ColWdA Then
-                                        SubHdr = RG_FillSpace(1) & Left$(SubHD, ColWdA - 2) & RG_FillSpace(1)
+                                        SubHdr = RG_FillSpace(1) & Strings.Left(SubHD, ColWdA - 2) & RG_FillSpace(1)
                                     Else
                                         SubHdr = RG_FillSpace(ColWdA - HdrLen - 1) & (SubHD) & RG_FillSpace(1)
                                     End If
 
                                 Else
                                     If HdrLen >= ColWdA Then
-                                        SubHdr = Left$(SubHD, ColWdA - 1) & RG_FillSpace(1)
+                                        SubHdr = Strings.Left(SubHD, ColWdA - 1) & RG_FillSpace(1)
                                     Else
                                         SubHdr = (SubHD) & RG_FillSpace(ColWdA - HdrLen)
                                     End If
@@ -373,7 +373,7 @@ Partial Module modexcel
 
                                     If P_Tgt.ColAlignment(ColNo) = 7 Then
                                         If HdrLen >= ColWdA Then
-                                            SubHdr = RG_FillSpace(1) & Left$(SubHD, ColWdA - 2) & RG_FillSpace(1)
+                                            SubHdr = RG_FillSpace(1) & Strings.Left(SubHD, ColWdA - 2) & RG_FillSpace(1)
                                         Else
                                             ' HTML collapses runs of spaces, so padding is written
                                             ' as &nbsp; entities, one per character, e.g. 3 gives
@@ -383,7 +383,7 @@ Partial Module modexcel
                                         End If
                                     Else
                                         If HdrLen >= ColWdA Then
-                                            SubHdr = Left$(SubHD, ColWdA - 1) & RG_FillSpace(1)
+                                            SubHdr = Strings.Left(SubHD, ColWdA - 1) & RG_FillSpace(1)
                                         Else
                                             SubHdr = (SubHD) & StrDup(ColWdA - HdrLen, "&").Replace("&", "&nbsp;")
                                         End If
@@ -415,13 +415,13 @@ Partial Module modexcel
 
                                 If P_Tgt.ColAlignment(ColNo) = 7 Then
                                     If HdrLen >= ColWdA Then
-                                        SubHdr = RG_FillSpace(1) & Left$(SubHD, ColWdA - 2) & RG_FillSpace(1)
+                                        SubHdr = RG_FillSpace(1) & Strings.Left(SubHD, ColWdA - 2) & RG_FillSpace(1)
                                     Else
                                         SubHdr = StrDup(ColWdA - HdrLen - 1, "&").Replace("&", "&nbsp;") & (SubHD) & RG_FillSpace(1)
                                     End If
                                 Else
                                     If HdrLen >= ColWdA Then
-                                        SubHdr = Left$(SubHD, ColWdA - 1) & RG_FillSpace(1)
+                                        SubHdr = Strings.Left(SubHD, ColWdA - 1) & RG_FillSpace(1)
                                     Else
                                         SubHdr = (SubHD) & StrDup(ColWdA - HdrLen, "&").Replace("&", "&nbsp;")
                                     End If
@@ -442,7 +442,7 @@ Partial Module modexcel
                                         SubHD = LTrim(RTrim(P_Tgt.TextMatrix(SearchCol, ColNo)))
                                         HdrLen = Len(Trim$(SubHD))
                                         If HdrLen > HdrVal Then
-                                            SubHdr = Left$(SubHD, HdrVal - 1) & RG_FillSpace(1)
+                                            SubHdr = Strings.Left(SubHD, HdrVal - 1) & RG_FillSpace(1)
                                         Else
                                             SubHdr = SubHD & RG_FillSpace(HdrVal - HdrLen)
                                         End If
@@ -451,7 +451,7 @@ Partial Module modexcel
                                         Else
                                             V1 = Len(HdrClr)
                                             V2 = V1 - HdrVal
-                                            temp1 = Left$(HdrClr, V2)
+                                            temp1 = Strings.Left(HdrClr, V2)
                                             HdrClr = temp1 & SubHdr
                                         End If
                                         mRowSel = 5

@@ -84,13 +84,6 @@ Module ModCustomeInputBox
 
 #Region "Enum"
 
-    Enum enmMsgBoxStyle
-        MsgInfo
-        MsgWarning
-        MsgSuccess
-        MsgDanger
-        MsgTry
-    End Enum
 
 
 #End Region

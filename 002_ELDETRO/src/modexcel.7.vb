@@ -1,3 +1,4 @@
+Imports Microsoft.Office.Interop
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Partial Module modexcel
     Public Sub ExportToWord(Optional ByVal target As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid = Nothing)

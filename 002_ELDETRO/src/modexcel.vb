@@ -122,13 +122,13 @@ Module modexcel
     Private Function GetExcelCompanyField(ByVal FieldName As String) As String
         On Error Resume Next
 
-        If dorlelio.Mytable1000 Is Nothing Then
+        If pms.Mytable1000 Is Nothing Then
             Return String.Empty
         End If
 
         ' A field that is missing from the record raises an error, which is skipped here, so Value
         ' stays Nothing and an empty string is returned.
-        Dim Value As Object = dorlelio.Mytable1000.Fields(FieldName).Value
+        Dim Value As Object = pms.Mytable1000.Fields(FieldName).Value
 
         If IsNothing(Value) OrElse IsDBNull(Value) Then
             Return String.Empty

@@ -326,7 +326,7 @@ Partial Module Module10
         Dim datestr As String =
             (Year(Today).ToString.Trim() &
              Month(Today).ToString.Trim() &
-             Day(Today).ToString.Trim() &
+             DateAndTime.Day(Today).ToString.Trim() &
              Hour(TimeOfDay).ToString.Trim() &
              Minute(TimeOfDay).ToString.Trim() &
              Second(TimeOfDay).ToString.Trim())
@@ -389,11 +389,11 @@ Partial Module Module10
     Private Function JK_GetUniqueMdbArchivePath(ByVal baseFilePath As String) As String
         ' The parts are not zero-padded. For example, day 5, month 3, 14:07:09 gives "R531479".
         ' Clashes get "_1", "_2" and so on before ".dat".
-        Dim datestr As String = "R" + (Day(Today).ToString.Trim() + Month(Today).ToString.Trim() + Hour(TimeOfDay).ToString.Trim() + Minute(TimeOfDay).ToString.Trim() + Second(TimeOfDay).ToString.Trim())
+        Dim datestr As String = "R" + (DateAndTime.Day(Today).ToString.Trim() + Month(Today).ToString.Trim() + Hour(TimeOfDay).ToString.Trim() + Minute(TimeOfDay).ToString.Trim() + Second(TimeOfDay).ToString.Trim())
         Dim mdbbackupfile As String = baseFilePath + datestr + ".dat"
         Dim idx As Integer = 1
         While File.Exists(mdbbackupfile)
-            mdbbackupfile = baseFilePath + "R" + Day(Today).ToString.Trim() + Month(Today).ToString.Trim() + Hour(TimeOfDay).ToString.Trim() + Minute(TimeOfDay).ToString.Trim() + Second(TimeOfDay).ToString.Trim() + "_" + idx.ToString + ".dat"
+            mdbbackupfile = baseFilePath + "R" + DateAndTime.Day(Today).ToString.Trim() + Month(Today).ToString.Trim() + Hour(TimeOfDay).ToString.Trim() + Minute(TimeOfDay).ToString.Trim() + Second(TimeOfDay).ToString.Trim() + "_" + idx.ToString + ".dat"
             idx += 1
         End While
         Return mdbbackupfile

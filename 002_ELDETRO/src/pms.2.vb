@@ -21,6 +21,13 @@ Imports PMSWNET.pmsGST
 Imports PMSWNET.pmsRM
 Imports PMSWNET.pms
 Partial Module pms
+    ' Operation of a user-log line (WriteUserlog's EntryMode: 1 new, 2 edit, 3 delete).
+    Public Enum AuditLogOpr
+        opr_new = 1
+        opr_Updated = 2
+        opr_Deleted = 3
+    End Enum
+
     Enum enmTableTypeForInvoiceBreaking
         BreakInvoice_SALE
         BreakInvoice_TRANSFEROUT

@@ -50,7 +50,7 @@ Partial Module pms
         cnt = 0
         ' Returns the largest csno before the given day and the largest on that day. UNION drops
         ' identical rows, so when the day added no new highest number only one row comes back.
-        If Trim(BillSeries) <> "" Then
+        If Strings.Trim(BillSeries) <> "" Then
             ' The InvType literal gives each row a non-empty ITYPE when InvType is not empty. Its
             ' quotes are doubled so it can sit inside the SQL string literal.
             Str = " Select max(csno)  as csnono,'" & Microsoft.VisualBasic.Strings.Replace(InvType, "'", "''") & "' AS ITYPE" & _
@@ -70,7 +70,7 @@ Partial Module pms
 
         End If
         Cmd = New OleDb.OleDbCommand(Str, r_OleCon)
-        If Trim(BillSeries) <> "" Then
+        If Strings.Trim(BillSeries) <> "" Then
             Cmd.Parameters.AddWithValue("?", BillSeries)
             Cmd.Parameters.AddWithValue("?", BillSeries)
         End If
@@ -126,7 +126,7 @@ Partial Module pms
         While FstNo <> LstNo + 1
             Dim CreifExist As String = String.Empty
             ' The series followed by the number, upper-cased; for example, "b" and 12 give "B12".
-            CreifExist = Trim(UCase(Trim(BillSeries) & Microsoft.VisualBasic.Strings.Trim(FstNo)))
+            CreifExist = Strings.Trim(UCase(Strings.Trim(BillSeries) & Microsoft.VisualBasic.Strings.Trim(FstNo)))
             MisinvSno = InvType + CreifExist
             Str0 = "select invno from sale where invno=?"
             Cmd = New OleDb.OleDbCommand(Str0, r_OleCon)
@@ -214,12 +214,12 @@ Backtoreserve:
             csn = P_Prf
             pr = LTrim(RTrim(P_Prf)) + "%"
 
-            JK = Len(Trim(P_Prf))
+            JK = Len(Strings.Trim(P_Prf))
             JK = JK + 1
 
             Dim prs As String
             prs = LTrim(RTrim(Tbl)) + "%"
-            Qj = Len(Trim(Tbl))
+            Qj = Len(Strings.Trim(Tbl))
             Qj = JK + Qj
 
             Dim StrInv As String = String.Empty

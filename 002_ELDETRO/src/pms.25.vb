@@ -6,18 +6,6 @@ Imports pmsEnterprice.JK_Modprogress
 Imports System.IO
 
 Partial Module pms
-    Public Enum enmTableTypeForInvoiceBreaking
-        BreakInvoice_SALE
-        BreakInvoice_TRANSFEROUT
-        BreakInvoice_SAMPLE
-        BreakInvoice_SALE_CHALLAN
-        BreakInvoice_CREDIT
-        BreakInvoice_DEBIT
-        BreakInvoice_JOURNAL
-        BreakInvoice_MONEY_RECIEPT
-        BreakInvoice_VOUCHER
-        BreakInvoice_QUOTATION
-    End Enum
     ''' <summary>
     ''' Values 0, 1 and 2 are matched against the applicablefor column in dmValidateTaxPlan.
     ''' </summary>
@@ -487,7 +475,7 @@ CancelCopy:
     End Sub
     Public Sub asUpdateParameter2ForOrderAppFlat()
         Dim con As New OleDb.OleDbConnection
-        con.ConnectionString() = pmsEnterprice.KbModCommonForAll.ADOStrcnn
+        con.ConnectionString() = pms.ADOStrcnn
         con.Open()
         ' The select decides between insert and update, so repeated calls leave the flag at 1
         ' without adding rows. If duplicate rows exist, the update sets all of them.

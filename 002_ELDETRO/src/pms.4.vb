@@ -438,7 +438,7 @@ Partial Module pms
         Dim fileExtension As String = Path.GetExtension(filePath)
 
         ' Build the new file name with date and time appended
-        Dim newFileName As String = currentFileName & Year(Now).ToString("0000") & Month(Now).ToString("00") & Day(Now).ToString("00") & Hour(Now).ToString("00") & Minute(Now).ToString("00") & Second(Now).ToString("00") & Now.Millisecond.ToString("000") & fileExtension
+        Dim newFileName As String = currentFileName & Year(Now).ToString("0000") & Month(Now).ToString("00") & DateAndTime.Day(Now).ToString("00") & Hour(Now).ToString("00") & Minute(Now).ToString("00") & Second(Now).ToString("00") & Now.Millisecond.ToString("000") & fileExtension
 
         ' Get the directory of the file
         Dim directory As String = Path.GetDirectoryName(filePath)

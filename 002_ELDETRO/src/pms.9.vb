@@ -105,7 +105,7 @@ Partial Module pms
 
         ' Backup name uses unpadded day, month and time parts, so 5 March 14:07:09 gives "b" & dbn
         ' & "a531479.accdb".
-        db = WArea & "\" & "b" & dbn.Trim & "a" & Day(Today).ToString.Trim & Month(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & Second(TimeOfDay).ToString.Trim & ".accdb"
+        db = WArea & "\" & "b" & dbn.Trim & "a" & DateAndTime.Day(Today).ToString.Trim & Month(Today).ToString.Trim & Hour(TimeOfDay).ToString.Trim & Minute(TimeOfDay).ToString.Trim & Second(TimeOfDay).ToString.Trim & ".accdb"
         ' The original is renamed before the compacted copy takes its name, so it survives as the
         ' backup.
         Rename((fileName & ".accdb"), db)

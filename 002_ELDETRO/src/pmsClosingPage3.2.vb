@@ -5,6 +5,9 @@ Partial Public Class pmsClosingPage3
 
     Private Sub btnNext_Click_1(sender As Object, e As EventArgs)
         Dim Acode As String
+        Dim d1, d2 As Object
+        Dim g1 As String
+        Dim getMdb() As String
         If JK_CanRunServerDatabaseMaintenance("Financial Year Closing", True) = False Then
             Return
         End If

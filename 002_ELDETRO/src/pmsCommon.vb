@@ -1003,10 +1003,10 @@ L1:
         P_Mcol = P_Tgt.Col
         P_Mrow = P_Tgt.Row
 
-        P_Nbox.Top = Twips_To_Pixels_Y(P_Tgt.CellTop + 205)
-        P_Nbox.Left = Twips_To_Pixels_X(P_Tgt.CellLeft + 60)
-        P_Nbox.Height = Twips_To_Pixels_Y(P_Tgt.CellHeight - 100)
-        P_Nbox.Width = Twips_To_Pixels_X(P_Tgt.CellWidth)
+        P_Nbox.Top = VB6.TwipsToPixelsY(P_Tgt.CellTop + 205)
+        P_Nbox.Left = VB6.TwipsToPixelsX(P_Tgt.CellLeft + 60)
+        P_Nbox.Height = VB6.TwipsToPixelsY(P_Tgt.CellHeight - 100)
+        P_Nbox.Width = VB6.TwipsToPixelsX(P_Tgt.CellWidth)
         P_Nbox.Text = P_Tgt.get_TextMatrix(P_Mrow, P_Mcol)
 
         If P_Mcol = 4 Or P_Mcol = 5 Or P_Mcol = 6 Or P_Mcol = 7 Or P_Mcol = 8 Or P_Mcol = 9 Then

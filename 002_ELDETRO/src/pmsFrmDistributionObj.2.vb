@@ -388,7 +388,7 @@ Partial Friend Class pmsFrmDistributionObj
                         ' labour name lookup closed.
                         If KeyCode = Keys.F2 And Shift = 0 Or KeyCode = Keys.F2 And Shift = 2 Or KeyCode = Keys.F2 And Shift = 4 Or KeyCode = Keys.Insert And Shift = 0 Or KeyCode = Keys.D And Shift = 2 Then
                             labourFocus = True
-                            NMasterCall(eventArgs, Me, ActiveControl, txtGrd, txtGrd.SelectionStart, txtGrd.SelectionLength, "labourname", "purchaselabourdetail", "")
+                            NMasterCall(eventArgs, Me, ActiveControl, pms.G_Con, txtGrd.SelectionStart, txtGrd.SelectionLength, "labourname", "purchaselabourdetail", "")
                         End If
                     End If
                 End If
@@ -446,7 +446,7 @@ Partial Friend Class pmsFrmDistributionObj
                 ' Same chords as the column 14 rule, applied to column 7 on the other layouts.
                 If KeyCode = Keys.F2 And Shift = 0 Or KeyCode = Keys.F2 And Shift = 2 Or KeyCode = Keys.F2 And Shift = 4 Or KeyCode = Keys.Insert And Shift = 0 Or KeyCode = Keys.D And Shift = 2 Then
                     labourFocus = True
-                    NMasterCall(eventArgs, Me, ActiveControl, txtGrd, txtGrd.SelectionStart, txtGrd.SelectionLength, "labourname", "purchaselabourdetail", "")
+                    NMasterCall(eventArgs, Me, ActiveControl, pms.G_Con, txtGrd.SelectionStart, txtGrd.SelectionLength, "labourname", "purchaselabourdetail", "")
                 End If
             End If
         End If

@@ -18,6 +18,8 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         Dim mm As Integer
         Dim mOutPut As String
+        Dim mPCdeselect As String = String.Empty
+        Dim pmsDeliveryParty_ID As Double
         Dim mRs As ADODB.Recordset
         Dim mQry As String
         Dim mQry1 As String

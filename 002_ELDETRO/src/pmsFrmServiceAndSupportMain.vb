@@ -149,4 +149,19 @@ Partial Public Class pmsFrmServiceAndSupportMain
 
     End Sub
 
+    Private Sub lblColorSet_MouseClick(sender As Object, e As MouseEventArgs) Handles lblColorSet.MouseClick
+        On Error Resume Next
+        ' Only a left click opens the palette menu, at the click point.
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            cmsColorPalette.Show(lblColorSet, e.Location)
+        End If
+    End Sub
+
+    Private Sub cmsColorPalette_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles cmsColorPalette.ItemClicked
+        On Error Resume Next
+        ' Choosing a palette only relabels it. The chart is redrawn and the choice saved on the
+        ' next search.
+        lblColorSet.Text = e.ClickedItem.Text
+    End Sub
+
 End Class

@@ -10,7 +10,7 @@ Partial Module pmsModSale
     ''' Returns the ledger balance of account acc at the start of cdtt: debits minus credits from
     ''' the start of the year up to the day before cdtt. A positive result is a debit balance.
     ''' </summary>
-    Public Function ReturnBalance_Sql(ByRef acc As Short, ByRef cdtt As DateTime, ByVal g_Condr) As Double
+    Public Function ReturnBalance_Sql(ByRef acc As Short, ByRef cdtt As DateTime, ByVal g_Condr As Object) As Double
         ' Any failing query or conversion carries on silently, leaving that amount at its earlier
         ' value, usually 0. No error reaches the caller.
         On Error Resume Next

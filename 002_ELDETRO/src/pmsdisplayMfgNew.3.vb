@@ -247,10 +247,10 @@ Labelerr:
         UseDate1.Text = cdt1
         UseDate2.Text = cdt2
         'v6.0 resizing
-        If (Not ((PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / TwipsPerPixelX()) = 800) And Not (PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height) / TwipsPerPixelY() = 600)) Or (PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / TwipsPerPixelX() > 800) Then
+        If (Not ((VB6.PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / VB6.TwipsPerPixelX()) = 800) And Not (VB6.PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height) / VB6.TwipsPerPixelY() = 600)) Or (VB6.PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / VB6.TwipsPerPixelX() > 800) Then
             Dim currscreen, odscreen As Object
             Dim pctincrease As Double
-            currscreen = PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / TwipsPerPixelX()
+            currscreen = VB6.PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / VB6.TwipsPerPixelX()
             odscreen = 800
             pctincrease = currscreen * 100 / odscreen
             pctincrease = pctincrease - 100

@@ -104,7 +104,7 @@ internal sealed record StartupOptions(
             WorkflowId = WorkflowId.Trim(),
             ResultPath = output,
             OpenInNewTab = OpenInNewTab,
-            Fields = new Dictionary<string, string>(RequestFields, StringComparer.OrdinalIgnoreCase)
+            Fields = RequestFields.ToDictionary(pair => pair.Key, pair => pair.Value, StringComparer.OrdinalIgnoreCase)
         };
     }
 

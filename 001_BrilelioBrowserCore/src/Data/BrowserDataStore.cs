@@ -121,7 +121,7 @@ public sealed class BrowserDataStore : IAsyncDisposable
         var destinationPath = Path.Combine(
             directory,
             $"{DateTimeOffset.Now:yyyyMMdd-HHmmss-fff}_{safeRequestId}_{safeName}.json");
-        await using var source = new FileStream(
+        using var source = new FileStream(
             sourcePath,
             FileMode.Open,
             FileAccess.Read,
@@ -143,7 +143,7 @@ public sealed class BrowserDataStore : IAsyncDisposable
         source.Position = 0;
         // CreateNew throws if the name already exists, so two saves with the same request id and
         // source name in the same millisecond fail instead of overwriting each other.
-        await using var destination = new FileStream(
+        using var destination = new FileStream(
             destinationPath,
             FileMode.CreateNew,
             FileAccess.Write,

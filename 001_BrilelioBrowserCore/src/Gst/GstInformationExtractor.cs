@@ -62,6 +62,7 @@ public static partial class GstInformationExtractor
         // The first occurrence keeps its place in the order.
         GstTaxpayerInformation[] taxpayers = GstinPattern()
             .Matches(searchableText)
+            .Cast<Match>()
             .Select(match => match.Value.ToUpperInvariant())
             .Distinct(StringComparer.Ordinal)
             .Select(gstin => CreateTaxpayer(gstin, fields))
@@ -130,7 +131,7 @@ public static partial class GstInformationExtractor
             }
         }
 
-        string[] lines = page.Text.Split(["\r\n", "\n", "\r"], StringSplitOptions.RemoveEmptyEntries | StringSplitOptions.TrimEntries);
+        string[] lines = page.Text.Split(["\r\n", "\n", "\r"], StringSplitOptions.None).Select(line => line.Trim()).Where(line => line.Length > 0).ToArray();
         for (int index = 0; index < lines.Length; index++)
         {
             if (TrySplitLabelAndValue(lines[index], out string label, out string value))
@@ -180,7 +181,7 @@ public static partial class GstInformationExtractor
             PrincipalPlaceOfBusiness = GetValue(fields, "principalPlaceOfBusiness"),
             NatureOfBusinessActivities = GetValue(fields, "natureOfBusinessActivities"),
             AnnualAggregateTurnover = GetValue(fields, "annualAggregateTurnover"),
-            AdditionalFields = new Dictionary<string, string>(fields, StringComparer.OrdinalIgnoreCase),
+            AdditionalFields = fields.ToDictionary(pair => pair.Key, pair => pair.Value, StringComparer.OrdinalIgnoreCase),
             Confidence = Math.Round(Math.Min(confidence, 0.95), 2)
         };
     }

@@ -1,0 +1,120 @@
+-- Manufacturing side file pmsMN.accdb template (st_pmsM.accdb, PmsConMfg/DorlelioConMfg).
+-- SQLite schema of the Access template st_pmsM.accdb. Built from the table and column names the
+-- program's own SQL, DAO recordsets and Seek indexes use (not from the original template,
+-- which is not in the repository). The file keeps its .accdb name but holds SQLite:
+--   sqlite3 "$BIN/st_pmsM.accdb" < 002_ELDETRO/db/st_pmsM.sql
+-- Conventions: text columns TEXT COLLATE NOCASE; numbers DOUBLE (INT where the code's own DDL
+-- says integer); dates DATETIME, stored as 'yyyy-MM-dd HH:mm:ss'; Yes/No BOOLEAN (-1/0, as Jet stores them);
+-- AutoNumber INTEGER PRIMARY KEY. A DAO index named N on table T is the
+-- SQLite index "T_N" (Access index names are per table, SQLite's per file).
+
+CREATE TABLE ParentNode (
+  sno INT,
+  DbID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE batchtable (
+  batchtablename TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE,
+  BatchSizeUnit TEXT COLLATE NOCASE,
+  BatchSizeLt TEXT COLLATE NOCASE,
+  fnoofitems TEXT COLLATE NOCASE,
+  finout BOOLEAN,
+  snoofitems DOUBLE,
+  convchargeperunit DOUBLE,
+  aa TEXT COLLATE NOCASE,
+  ProductNo TEXT COLLATE NOCASE,
+  sinout TEXT COLLATE NOCASE
+);
+
+CREATE TABLE batchtabledetail1 (
+  Sno TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  batchtablename TEXT COLLATE NOCASE,
+  quantity DOUBLE
+);
+
+CREATE TABLE batchtabledetail2 (
+  Pno TEXT COLLATE NOCASE,
+  batchtablename TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  Unit DOUBLE
+);
+
+CREATE TABLE batchtabledetail3 (
+  Batchtablename TEXT COLLATE NOCASE,
+  Pno TEXT COLLATE NOCASE,
+  costpercentage TEXT COLLATE NOCASE,
+  Quantity DOUBLE
+);
+
+CREATE TABLE batchtabledetail4 (
+  Batchtablename TEXT COLLATE NOCASE,
+  Prodsno DOUBLE
+);
+
+CREATE TABLE bmrdetail (
+  Stepno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE bmrprocedure (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE bmrsteps (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mfgstockdetail (
+  Date DATETIME,
+  Protocol TEXT COLLATE NOCASE,
+  ConvQty DOUBLE,
+  Qty DOUBLE,
+  Sno TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE
+);
+
+CREATE TABLE processingchargedetail (
+  Processingname TEXT COLLATE NOCASE,
+  Chargeno DOUBLE,
+  Percent TEXT COLLATE NOCASE,
+  Amount TEXT COLLATE NOCASE
+);
+
+CREATE TABLE processingsdetail (
+  Processingname TEXT COLLATE NOCASE,
+  ProdSno DOUBLE,
+  Quantity DOUBLE
+);
+
+CREATE TABLE prodcharge (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE prodgrouptype (
+  Groupname TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE
+);
+
+CREATE TABLE prodsection (
+  ProdSname TEXT COLLATE NOCASE,
+  ProdSno DOUBLE
+);
+
+CREATE TABLE prodstart (
+  ProtocolName TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  Sno TEXT COLLATE NOCASE,
+  CompleteDate DATETIME,
+  Batchno TEXT COLLATE NOCASE,
+  BatchSize TEXT COLLATE NOCASE,
+  BMRNo TEXT COLLATE NOCASE,
+  CommDate DATETIME,
+  Expdate DATETIME,
+  Mfgdate DATETIME
+);
+

@@ -1,0 +1,5044 @@
+-- Company data file template (st_pmsw.accdb): copied by the Re-Arrange/CopyDb code; pms.accdb holds the same tables, and a new company pmsN.accdb is a copy of pms.accdb.
+-- SQLite schema of the Access template st_pmsw.accdb. Built from the table and column names the
+-- program's own SQL, DAO recordsets and Seek indexes use (not from the original template,
+-- which is not in the repository). The file keeps its .accdb name but holds SQLite:
+--   sqlite3 "$BIN/st_pmsw.accdb" < 002_ELDETRO/db/st_pmsw.sql
+-- Conventions: text columns TEXT COLLATE NOCASE; numbers DOUBLE (INT where the code's own DDL
+-- says integer); dates DATETIME, stored as 'yyyy-MM-dd HH:mm:ss'; Yes/No BOOLEAN (-1/0, as Jet stores them);
+-- AutoNumber INTEGER PRIMARY KEY. A DAO index named N on table T is the
+-- SQLite index "T_N" (Access index names are per table, SQLite's per file).
+
+CREATE TABLE adjustvalue (
+  fromno TEXT COLLATE NOCASE,
+  tono TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  type DOUBLE,
+  orderby DOUBLE,
+  Totype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE advancetax (
+  invtype TEXT COLLATE NOCASE,
+  MNO TEXT COLLATE NOCASE,
+  AccountNo DOUBLE,
+  TaxPercent DOUBLE,
+  OnAmount DOUBLE,
+  TaxAmount DOUBLE
+);
+
+CREATE TABLE area (
+  areano TEXT COLLATE NOCASE,
+  stateno TEXT COLLATE NOCASE,
+  Areaname TEXT COLLATE NOCASE,
+  creationdate DATETIME
+);
+
+CREATE TABLE asm (
+  asmno DOUBLE,
+  asmname TEXT COLLATE NOCASE,
+  rsmno DOUBLE,
+  dateofjoin DATETIME,
+  pcode DOUBLE,
+  accountstatus TEXT COLLATE NOCASE
+);
+CREATE INDEX "asm_asm1" ON asm (asmno);
+
+CREATE TABLE balancesheet (
+  gtype TEXT COLLATE NOCASE,
+  groupaccno DOUBLE,
+  groupunder DOUBLE,
+  clbalance DOUBLE
+);
+
+CREATE TABLE billadjustment (
+  Billdetails TEXT COLLATE NOCASE,
+  BillType TEXT COLLATE NOCASE,
+  BillAdjustments TEXT COLLATE NOCASE,
+  Type DOUBLE,
+  Billno TEXT COLLATE NOCASE,
+  Mop TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  Mno TEXT COLLATE NOCASE,
+  Collectedby DOUBLE,
+  TMno TEXT COLLATE NOCASE,
+  Billseries TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  CashAccount DOUBLE,
+  ChequeAccount DOUBLE,
+  DisAccount DOUBLE,
+  Pcode DOUBLE,
+  districtno DOUBLE,
+  Salespersonno DOUBLE,
+  Total DOUBLE,
+  Discount DOUBLE,
+  Gross DOUBLE,
+  Mopdate DATETIME,
+  Mopno TEXT COLLATE NOCASE,
+  Typedate DATETIME,
+  Billgross DOUBLE,
+  Billpaid DOUBLE,
+  ChqAmt DOUBLE,
+  Billdate DATETIME,
+  Cleardate TEXT COLLATE NOCASE,
+  TCLEARDATE DATETIME,
+  TMOP TEXT COLLATE NOCASE,
+  TMOPDATE DATETIME,
+  TMOPNO TEXT COLLATE NOCASE,
+  Todate DATETIME
+);
+
+CREATE TABLE BillSeries (
+  SeriesName TEXT COLLATE NOCASE,
+  BillType TEXT COLLATE NOCASE,
+  invoicetype DOUBLE,
+  PrintRecordName TEXT COLLATE NOCASE,
+  SeriesSize DOUBLE,
+  PrintRecordNameWin TEXT COLLATE NOCASE,
+  SerialNo TEXT COLLATE NOCASE,
+  isdefault DOUBLE,
+  retailUse DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  SeriesDese TEXT COLLATE NOCASE,
+  InterDosRecordName TEXT COLLATE NOCASE,
+  InterWinRecordName TEXT COLLATE NOCASE
+);
+CREATE INDEX "BillSeries_billseries1" ON BillSeries (SeriesName);
+
+CREATE TABLE billseriescompdetail (
+  Serialno TEXT COLLATE NOCASE,
+  companyno TEXT COLLATE NOCASE,
+  Seriesname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE billserieshqtrdetail (
+  Serialno TEXT COLLATE NOCASE,
+  districtno DOUBLE,
+  Seriesname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE breakage (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  expfromdate DATETIME,
+  expupto DATETIME,
+  gross DOUBLE,
+  noitem DOUBLE,
+  calculationon TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  total DOUBLE
+);
+CREATE INDEX "breakage_sale1" ON breakage (invno);
+
+CREATE TABLE breakagedetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  freequantity DOUBLE,
+  quantity DOUBLE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  rate DOUBLE,
+  amount DOUBLE,
+  ProductPos DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  status TEXT COLLATE NOCASE,
+  total DOUBLE
+);
+CREATE INDEX "breakagedetail_saledetail1" ON breakagedetail (invno);
+
+CREATE TABLE challan (
+  sno TEXT COLLATE NOCASE,
+  sdate DATETIME,
+  convert BOOLEAN,
+  con_inv TEXT COLLATE NOCASE,
+  cashdiscount DOUBLE,
+  cashdiscountper DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  challandate DATETIME,
+  duedate DATETIME,
+  lrdate DATETIME,
+  orderdate DATETIME,
+  frieght DOUBLE,
+  Con_InvType TEXT COLLATE NOCASE,
+  convert_tin BOOLEAN,
+  invdate DATETIME,
+  noofcases DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  rdpermitno TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  con_invTin TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  SalesManJrlNo TEXT COLLATE NOCASE,
+  TOTAL DOUBLE,
+  gross DOUBLE,
+  invoicetype DOUBLE,
+  cashdiscountamount DOUBLE,
+  proddis DATETIME,
+  prodtax DOUBLE,
+  roundedoff DOUBLE
+);
+CREATE INDEX "challan_purchase1" ON challan (sno);
+
+CREATE TABLE challandetail (
+  pno1 DOUBLE,
+  sno TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  qtybilled DOUBLE,
+  qtyfree DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  actualrate DOUBLE,
+  purchaserate DOUBLE,
+  mrp DOUBLE,
+  convqty DOUBLE,
+  discountper DOUBLE,
+  qtyrepl DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  productpos DOUBLE,
+  discountamount DOUBLE,
+  Expdate DATETIME,
+  falsescheme TEXT COLLATE NOCASE,
+  scheme TEXT COLLATE NOCASE,
+  AutoInc INTEGER PRIMARY KEY,
+  total DOUBLE,
+  Conv_Inv TEXT COLLATE NOCASE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  discount3 DOUBLE,
+  discount4 DOUBLE,
+  excise DOUBLE,
+  netrate DOUBLE,
+  salerate DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  cstsuffered TEXT COLLATE NOCASE,
+  excisecstamt DOUBLE,
+  fexcise TEXT COLLATE NOCASE,
+  instrate DOUBLE,
+  NetAmount DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  Pratewexcise DOUBLE,
+  schdis TEXT COLLATE NOCASE,
+  tax DOUBLE,
+  traderate DOUBLE,
+  orgmrp DOUBLE,
+  pcount DOUBLE
+);
+
+CREATE TABLE claim (
+  Claimno TEXT COLLATE NOCASE,
+  Claimdate DATETIME,
+  Pcode DOUBLE,
+  Settleddate DATETIME,
+  Total DOUBLE,
+  PSno TEXT COLLATE NOCASE,
+  Remarks TEXT COLLATE NOCASE,
+  SettledAmount DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  Settledmatter TEXT COLLATE NOCASE
+);
+
+CREATE TABLE claimdetail (
+  Claimno TEXT COLLATE NOCASE,
+  Pno1 DOUBLE,
+  Amount DOUBLE,
+  Matter TEXT COLLATE NOCASE
+);
+
+CREATE TABLE clear (
+  sno DOUBLE,
+  fromdate DATETIME,
+  sdate DATETIME,
+  todate DATETIME,
+  pcode DOUBLE
+);
+CREATE INDEX "clear_sno" ON clear (sno);
+
+CREATE TABLE cleardetail (
+  sno DOUBLE,
+  selection TEXT COLLATE NOCASE,
+  [no] TEXT COLLATE NOCASE,
+  Cleardate TEXT COLLATE NOCASE
+);
+CREATE INDEX "cleardetail_sno" ON cleardetail (sno);
+
+CREATE TABLE combodiscount (
+  plancode DOUBLE,
+  planname TEXT COLLATE NOCASE,
+  partycode DOUBLE,
+  fromdate DATETIME,
+  todate DATETIME,
+  fromtime DATETIME,
+  totime DATETIME,
+  isactive BOOLEAN,
+  dayname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE combodiscountdetail (
+  plancode DOUBLE,
+  pno1 DOUBLE,
+  qty DOUBLE,
+  prdtype DOUBLE
+);
+
+CREATE TABLE commission (
+  Salesman TEXT COLLATE NOCASE,
+  AcGroup TEXT COLLATE NOCASE,
+  doctor TEXT COLLATE NOCASE,
+  Pcode TEXT COLLATE NOCASE,
+  Todate DATETIME,
+  Sno TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  Fromdate DATETIME,
+  Noofitems DOUBLE
+);
+
+CREATE TABLE commissiondetail (
+  company DOUBLE,
+  Partycode DOUBLE,
+  pno1 DOUBLE,
+  gno DOUBLE,
+  Sno TEXT COLLATE NOCASE,
+  Commissionper DOUBLE,
+  FromAmt DOUBLE,
+  ToAmt DOUBLE,
+  Commissionperqty DOUBLE,
+  Fromqty DOUBLE,
+  ProdLevel4 DOUBLE,
+  Toqty DOUBLE
+);
+
+CREATE TABLE commtt (
+  commttno DOUBLE,
+  commttdate DATETIME,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  amount DOUBLE,
+  headqtr TEXT COLLATE NOCASE,
+  msrno DOUBLE
+);
+CREATE INDEX "commtt_commtt1" ON commtt (commttno);
+
+CREATE TABLE commttdetail (
+  commttno TEXT COLLATE NOCASE,
+  commttdate DATETIME,
+  commttdonedate DATETIME,
+  invdate DATETIME,
+  commttamt DOUBLE,
+  invamt DOUBLE,
+  outamt DOUBLE,
+  paidamt DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE comp (
+  Compno TEXT COLLATE NOCASE,
+  compname TEXT COLLATE NOCASE,
+  CompChno TEXT COLLATE NOCASE
+);
+CREATE INDEX "comp_composition1" ON comp (Compno);
+
+CREATE TABLE company (
+  name TEXT COLLATE NOCASE,
+  shortname TEXT COLLATE NOCASE,
+  companyinfo TEXT COLLATE NOCASE,
+  yearfrom DATETIME,
+  yearto DATETIME,
+  prodid DOUBLE,
+  statecode TEXT COLLATE NOCASE,
+  prefix TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  city TEXT COLLATE NOCASE,
+  phone1 TEXT COLLATE NOCASE,
+  pincode TEXT COLLATE NOCASE,
+  address1 TEXT COLLATE NOCASE,
+  bstno TEXT COLLATE NOCASE,
+  nature TEXT COLLATE NOCASE,
+  phone2 TEXT COLLATE NOCASE,
+  cstno TEXT COLLATE NOCASE,
+  dlno TEXT COLLATE NOCASE,
+  phone3 TEXT COLLATE NOCASE,
+  state TEXT COLLATE NOCASE,
+  email TEXT COLLATE NOCASE,
+  sectorid DOUBLE,
+  suffix TEXT COLLATE NOCASE,
+  faxno TEXT COLLATE NOCASE,
+  rdlog TEXT COLLATE NOCASE,
+  website TEXT COLLATE NOCASE,
+  partytype DOUBLE,
+  adharno TEXT COLLATE NOCASE,
+  agtrpreyear DOUBLE,
+  agtrtjun DOUBLE,
+  BAckupPath TEXT COLLATE NOCASE,
+  pancardno TEXT COLLATE NOCASE,
+  authorisedPerson TEXT COLLATE NOCASE,
+  Bakn1QrCodeImage TEXT COLLATE NOCASE,
+  Bakn2QrCodeImage TEXT COLLATE NOCASE,
+  businessPenNo TEXT COLLATE NOCASE,
+  digitalsignature TEXT COLLATE NOCASE,
+  orgnature TEXT COLLATE NOCASE,
+  sectorname TEXT COLLATE NOCASE,
+  appstyle DOUBLE,
+  baccountNo TEXT COLLATE NOCASE,
+  Bank1UPIID TEXT COLLATE NOCASE,
+  bbranchcode TEXT COLLATE NOCASE,
+  bbranchName TEXT COLLATE NOCASE,
+  bname TEXT COLLATE NOCASE,
+  gstintype DOUBLE,
+  IFSCCODE TEXT COLLATE NOCASE,
+  Regno TEXT COLLATE NOCASE,
+  TeleGram TEXT COLLATE NOCASE,
+  closing BOOLEAN,
+  Bank1AccountHolderName TEXT COLLATE NOCASE,
+  Bank2AccountHolderName TEXT COLLATE NOCASE,
+  Bank2AccountNo TEXT COLLATE NOCASE,
+  Bank2BankName TEXT COLLATE NOCASE,
+  Bank2BranchCode TEXT COLLATE NOCASE,
+  Bank2BranchName TEXT COLLATE NOCASE,
+  Bank2IFSCCode TEXT COLLATE NOCASE,
+  Bank2UPIID TEXT COLLATE NOCASE,
+  OldDataFile TEXT COLLATE NOCASE,
+  Pyearfrom TEXT COLLATE NOCASE,
+  Pyearto TEXT COLLATE NOCASE,
+  cname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE companyinvestmentsalesman (
+  CompanyPcode TEXT COLLATE NOCASE,
+  SalesmanPcode TEXT COLLATE NOCASE
+);
+
+CREATE TABLE companylist (
+  datafile TEXT COLLATE NOCASE,
+  companyno TEXT COLLATE NOCASE,
+  Appstyle DOUBLE,
+  name TEXT COLLATE NOCASE
+);
+
+CREATE TABLE companyorder (
+  sno TEXT COLLATE NOCASE,
+  date DATETIME,
+  CalculationOn TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  salespersonno DOUBLE,
+  narration TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  noofitem DOUBLE,
+  gross DOUBLE,
+  saleeffectivedate DATETIME,
+  proddis DOUBLE,
+  prodtax DOUBLE,
+  total DOUBLE,
+  otheradj DOUBLE,
+  footer TEXT COLLATE NOCASE,
+  header TEXT COLLATE NOCASE,
+  fromdate DATETIME,
+  todate DATETIME,
+  roundedoff DOUBLE,
+  totalsalesday DOUBLE,
+  totalstockday DOUBLE,
+  lrno TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  EntryTime DATETIME
+);
+CREATE INDEX "companyorder_companyorder1" ON companyorder (sno);
+
+CREATE TABLE companyorderbilldetails (
+  Sno TEXT COLLATE NOCASE,
+  Invno TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE
+);
+
+CREATE TABLE companyorderdetail (
+  pno1 DOUBLE,
+  sno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  free DOUBLE,
+  rate DOUBLE,
+  ReleaseQty DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  discountper DOUBLE,
+  amount DOUBLE,
+  discountamount DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  mrp DOUBLE,
+  netamount DOUBLE,
+  netrate DOUBLE,
+  TAX DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  ProductPos DOUBLE,
+  Actualrate DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  Ordergentype TEXT COLLATE NOCASE,
+  Packing TEXT COLLATE NOCASE
+);
+
+CREATE TABLE companyscheme (
+  sno TEXT COLLATE NOCASE,
+  header TEXT COLLATE NOCASE,
+  ToDate DATETIME,
+  footer TEXT COLLATE NOCASE,
+  FrmDate DATETIME,
+  narration TEXT COLLATE NOCASE,
+  date DATETIME,
+  noofitem DOUBLE,
+  calculationon TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  remarks2 TEXT COLLATE NOCASE
+);
+CREATE INDEX "companyscheme_companyscheme1" ON companyscheme (sno);
+
+CREATE TABLE companyschemedetail (
+  pno1 DOUBLE,
+  sno TEXT COLLATE NOCASE,
+  FirstPno1Qty DOUBLE,
+  free DOUBLE,
+  quantity DOUBLE,
+  SecondPno1Qty DOUBLE,
+  FirstPno1 TEXT COLLATE NOCASE,
+  fromdate DATETIME,
+  groupname TEXT COLLATE NOCASE,
+  SecondPno1 TEXT COLLATE NOCASE,
+  todate DATETIME
+);
+
+CREATE TABLE companysub (
+  cname TEXT COLLATE NOCASE,
+  dbname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE compindication (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE config (
+  sysName TEXT COLLATE NOCASE,
+  user DOUBLE,
+  diskid TEXT COLLATE NOCASE,
+  up1 TEXT COLLATE NOCASE,
+  up2 TEXT COLLATE NOCASE,
+  up3 TEXT COLLATE NOCASE,
+  up4 TEXT COLLATE NOCASE,
+  up5 TEXT COLLATE NOCASE,
+  diskid2 TEXT COLLATE NOCASE,
+  serialno TEXT COLLATE NOCASE
+);
+CREATE INDEX "config_sysname" ON config (sysName);
+
+CREATE TABLE contactbook (
+  contacttype TEXT COLLATE NOCASE,
+  partyno DOUBLE,
+  partyname TEXT COLLATE NOCASE,
+  name TEXT COLLATE NOCASE,
+  address TEXT COLLATE NOCASE,
+  city TEXT COLLATE NOCASE,
+  district TEXT COLLATE NOCASE,
+  state TEXT COLLATE NOCASE,
+  pincode TEXT COLLATE NOCASE,
+  phone1 TEXT COLLATE NOCASE,
+  phone2 TEXT COLLATE NOCASE,
+  mobile1 TEXT COLLATE NOCASE,
+  mobile2 TEXT COLLATE NOCASE,
+  fax TEXT COLLATE NOCASE,
+  email TEXT COLLATE NOCASE,
+  specialreminderdetailno DOUBLE,
+  operatorno DOUBLE,
+  contactno TEXT COLLATE NOCASE,
+  contactimage TEXT COLLATE NOCASE
+);
+
+CREATE TABLE contactlist (
+  mail TEXT COLLATE NOCASE,
+  pname TEXT COLLATE NOCASE,
+  mobile TEXT COLLATE NOCASE,
+  city TEXT COLLATE NOCASE,
+  SNO TEXT COLLATE NOCASE
+);
+
+CREATE TABLE coupondetail (
+  pno1 DOUBLE
+);
+
+CREATE TABLE cpaneldata (
+  itempos DOUBLE,
+  itemname TEXT COLLATE NOCASE,
+  itemcaption TEXT COLLATE NOCASE,
+  imageno DOUBLE,
+  itemstatus DOUBLE,
+  menuname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE cpanelmaster (
+  itempos DOUBLE,
+  itemname TEXT COLLATE NOCASE,
+  menuname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE credit (
+  creditno TEXT COLLATE NOCASE,
+  creditdate DATETIME,
+  postinginaccount BOOLEAN,
+  Gross DOUBLE,
+  pcode DOUBLE,
+  paid DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  cashdiscountamt DOUBLE,
+  freight DOUBLE,
+  roundedoff DOUBLE,
+  amount DOUBLE,
+  csno DOUBLE,
+  numberd DOUBLE,
+  lessdiscount DOUBLE,
+  prodtax DOUBLE,
+  noofitem DOUBLE,
+  transport TEXT COLLATE NOCASE,
+  IRN TEXT COLLATE NOCASE,
+  SERIESNAME TEXT COLLATE NOCASE,
+  AckDt TEXT COLLATE NOCASE,
+  AckNo TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  lrno TEXT COLLATE NOCASE,
+  address1 TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  adjustment DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  claimdate DATETIME,
+  nofcases DOUBLE,
+  PartyDistanceInKM TEXT COLLATE NOCASE,
+  privatemark TEXT COLLATE NOCASE,
+  salespersonno DOUBLE,
+  TransModeNo TEXT COLLATE NOCASE,
+  vehicleno DOUBLE
+);
+CREATE INDEX "credit_credit1" ON credit (creditno);
+
+CREATE TABLE creditdetail (
+  creditno DOUBLE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  amount DOUBLE,
+  quantityfree DOUBLE,
+  discount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  productpos DOUBLE,
+  Status TEXT COLLATE NOCASE,
+  rate1 DOUBLE,
+  retinvno TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  RetInvDate DATETIME,
+  mrp DOUBLE,
+  qtyrepl DOUBLE,
+  taxamount DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  Godownname TEXT COLLATE NOCASE,
+  rate2 DOUBLE,
+  discountper DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  orgmrp DOUBLE,
+  pcount DOUBLE,
+  orgrate DOUBLE,
+  SalesPersonNo DOUBLE
+);
+CREATE INDEX "creditdetail_creditdetail1" ON creditdetail (creditno);
+
+CREATE TABLE CreditEinvoice (
+  creditno TEXT COLLATE NOCASE,
+  IRN TEXT COLLATE NOCASE,
+  AckNo TEXT COLLATE NOCASE,
+  AckDt TEXT COLLATE NOCASE,
+  QrCode INT
+);
+
+CREATE TABLE customreport (
+  SNo TEXT COLLATE NOCASE,
+  PrintFileName TEXT COLLATE NOCASE,
+  ReportHeader BOOLEAN,
+  ReportName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE debit (
+  creditno TEXT COLLATE NOCASE,
+  creditdate DATETIME,
+  postinginaccount BOOLEAN,
+  Gross DOUBLE,
+  pcode DOUBLE,
+  Paid DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  roundedoff DOUBLE,
+  OtherAdj DOUBLE,
+  amount DOUBLE,
+  lessdiscount DOUBLE,
+  csno DOUBLE,
+  Transport TEXT COLLATE NOCASE,
+  IRN TEXT COLLATE NOCASE,
+  prodtax DOUBLE,
+  AckDt TEXT COLLATE NOCASE,
+  AckNo TEXT COLLATE NOCASE,
+  Lrdate DATETIME,
+  Lrno TEXT COLLATE NOCASE,
+  PartyDistanceInKM TEXT COLLATE NOCASE,
+  TransModeNo TEXT COLLATE NOCASE,
+  vehicleno DOUBLE,
+  noofitem DOUBLE,
+  seriesname TEXT COLLATE NOCASE
+);
+CREATE INDEX "debit_credit1" ON debit (creditno);
+
+CREATE TABLE debitdetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  creditno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  discount DOUBLE,
+  productpos DOUBLE,
+  Status TEXT COLLATE NOCASE,
+  rate1 DOUBLE,
+  mrp DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  taxamount DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  rate2 DOUBLE,
+  discountper DOUBLE,
+  retinvdate DATETIME,
+  retinvno TEXT COLLATE NOCASE,
+  orgmrp DOUBLE,
+  pcount DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  orgrate DOUBLE
+);
+
+CREATE TABLE debiteinvoice (
+  creditno TEXT COLLATE NOCASE,
+  QrCode TEXT COLLATE NOCASE
+);
+
+CREATE TABLE delerec (
+  Rectype TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  Recno TEXT COLLATE NOCASE,
+  Stime DATETIME,
+  RecnoFldtype DOUBLE,
+  Sno TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE,
+  Delby TEXT COLLATE NOCASE,
+  DFLD TEXT COLLATE NOCASE,
+  DFLDVAL TEXT COLLATE NOCASE,
+  DTBL TEXT COLLATE NOCASE,
+  DTBLNOFLD TEXT COLLATE NOCASE,
+  MFLD TEXT COLLATE NOCASE,
+  MFLDVAL TEXT COLLATE NOCASE,
+  MTBL TEXT COLLATE NOCASE,
+  RecnoFld TEXT COLLATE NOCASE,
+  StockBatchFld TEXT COLLATE NOCASE,
+  StockPnoFld TEXT COLLATE NOCASE,
+  StockQtyCal DOUBLE,
+  StockQtyFld DOUBLE,
+  SFLD TEXT COLLATE NOCASE,
+  SFLDVAL TEXT COLLATE NOCASE,
+  STBL TEXT COLLATE NOCASE
+);
+
+CREATE TABLE discount (
+  partycode DOUBLE,
+  companycode DOUBLE,
+  prodcode DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  ToAmt DOUBLE,
+  Statecode DOUBLE,
+  cash DOUBLE,
+  credit DOUBLE,
+  FromAmt DOUBLE,
+  lessby DOUBLE,
+  ordervalueDis BOOLEAN,
+  fromqty DOUBLE,
+  FromDt DATETIME,
+  ToDt DATETIME,
+  toqty DOUBLE,
+  QuantityValueRange BOOLEAN,
+  cash2 DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  cashdis DOUBLE,
+  credit2 DOUBLE,
+  credit3 DOUBLE,
+  credit4 DOUBLE,
+  credit5 DOUBLE,
+  disamt DOUBLE,
+  Level1no DOUBLE,
+  Level2no DOUBLE,
+  Level3no DOUBLE,
+  Level4no DOUBLE,
+  Rsdis DOUBLE,
+  remarks TEXT COLLATE NOCASE
+);
+
+CREATE TABLE discountsupp (
+  Partycode TEXT COLLATE NOCASE,
+  Prodcode TEXT COLLATE NOCASE,
+  companycode TEXT COLLATE NOCASE,
+  Taxplan DOUBLE,
+  cash DOUBLE,
+  credit DOUBLE,
+  lessby DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  cashdis DOUBLE,
+  credit2 DOUBLE,
+  Scheme TEXT COLLATE NOCASE
+);
+
+CREATE TABLE distributionpara (
+  recordname TEXT COLLATE NOCASE,
+  ProductPrintName BOOLEAN,
+  ProductPrintNameCol DOUBLE,
+  ProductPrintNamePrintSize DOUBLE,
+  Prodgroup BOOLEAN,
+  ProdgroupCol DOUBLE,
+  ProdgroupPrintsize DOUBLE,
+  Rack BOOLEAN,
+  RackCol DOUBLE,
+  RackPrintName TEXT COLLATE NOCASE,
+  productcodestyle DOUBLE,
+  mrpstyle DOUBLE,
+  MfgPrintStyle DOUBLE,
+  Getup BOOLEAN,
+  GetupCol DOUBLE,
+  GetupSize DOUBLE,
+  TaxCol DOUBLE,
+  CompositionPrintsize DOUBLE,
+  ProdCompPrintSize DOUBLE,
+  RplQtyAlign DOUBLE,
+  salerateprintsize DOUBLE,
+  FreeAmtPrintSize DOUBLE,
+  MrpTotal BOOLEAN,
+  saleratestyle DOUBLE,
+  excise BOOLEAN,
+  Productmultiline BOOLEAN,
+  RplQty BOOLEAN,
+  TotQty BOOLEAN,
+  Weight BOOLEAN,
+  FreeAmtType DOUBLE,
+  InstRate BOOLEAN,
+  FreeAmt BOOLEAN,
+  Godown BOOLEAN,
+  MrpTotalPrintSize DOUBLE,
+  salerateAlign DOUBLE,
+  traderateAlign DOUBLE,
+  traderatestyle DOUBLE,
+  TRateAmount BOOLEAN,
+  DiscountRsQty BOOLEAN,
+  DisForNet BOOLEAN,
+  ExcisePrintSize DOUBLE,
+  NetRateStyle DOUBLE,
+  RplQtyPrintSize DOUBLE,
+  TradeDisAmt BOOLEAN,
+  Composition BOOLEAN,
+  dispertot BOOLEAN,
+  exptoprint BOOLEAN,
+  InstRatePrintSize DOUBLE,
+  MarginAmt BOOLEAN,
+  MrpTotalWithFree BOOLEAN,
+  DiscountRsqtyprintsize DOUBLE,
+  DisForNetPrintSize DOUBLE,
+  ExcisePrint TEXT COLLATE NOCASE,
+  FreeAmtPrint DOUBLE,
+  GodownPrintName TEXT COLLATE NOCASE,
+  InstRatePrint DOUBLE,
+  MrpTotalCol DOUBLE,
+  MrpTotalPrint DOUBLE,
+  RplQtyPrint DOUBLE,
+  TotQtyPrint DOUBLE,
+  TRateAmountPrint DOUBLE,
+  TRateAmountPrintSize DOUBLE,
+  DSize BOOLEAN,
+  ProdComp BOOLEAN,
+  TotMarginAmt BOOLEAN,
+  DiscountRsQtyPrint DOUBLE,
+  DisForNetPrint TEXT COLLATE NOCASE,
+  FreeAmtCol DOUBLE,
+  GodownCol DOUBLE,
+  GodownPrintSize DOUBLE,
+  TotQtyCol DOUBLE,
+  TradeDisAmtPrintName TEXT COLLATE NOCASE,
+  traderateprintsize DOUBLE,
+  MrpTotalStyle DOUBLE,
+  dispertotSize DOUBLE,
+  ExciseCol DOUBLE,
+  NetAmountStyle DOUBLE,
+  RackPrintSize DOUBLE,
+  RplQtyCol DOUBLE,
+  TRateAmountCol DOUBLE,
+  WtCol DOUBLE,
+  InstRateCol DOUBLE,
+  QtyFormat DOUBLE,
+  CompositionPrintName TEXT COLLATE NOCASE,
+  DiscountRsQtyCol DOUBLE,
+  DisForNetCol DOUBLE,
+  dispertotPrintName TEXT COLLATE NOCASE,
+  DSizeCol DOUBLE,
+  DSizePrintSize DOUBLE,
+  exptoprintname TEXT COLLATE NOCASE,
+  MarginAmtPrintName TEXT COLLATE NOCASE,
+  MarginAmtStyle DOUBLE,
+  ProdCompPrintName TEXT COLLATE NOCASE,
+  TotMarginAmtPrintName TEXT COLLATE NOCASE,
+  TradeDisAmtCol DOUBLE,
+  WtPrintName TEXT COLLATE NOCASE,
+  WtPrintSize DOUBLE,
+  WtPrintStyle DOUBLE,
+  expToprintformat DOUBLE,
+  CompositionCol DOUBLE,
+  dispertotCol DOUBLE,
+  exptoprintcol DOUBLE,
+  MarginAmtCol DOUBLE,
+  MarginAmtSize DOUBLE,
+  ProdCompCol DOUBLE,
+  TotMarginAmtCol DOUBLE,
+  TotMarginAmtSize DOUBLE,
+  TradeDisAmtSize DOUBLE,
+  NetRatePrintSize DOUBLE,
+  ProdCompType DOUBLE,
+  CaseRateStyle DOUBLE,
+  PieceQtyStyle DOUBLE,
+  UnitStyle DOUBLE,
+  PRODUCT_HSN BOOLEAN,
+  CGST_TAX BOOLEAN,
+  CGST_TAXPER BOOLEAN,
+  IGST_TAX BOOLEAN,
+  IGST_TAXPER BOOLEAN,
+  salesman BOOLEAN,
+  salesmanPrintsize TEXT COLLATE NOCASE,
+  SGST_TAX BOOLEAN,
+  SGST_TAXPER BOOLEAN,
+  TAXABLE_AMT BOOLEAN,
+  CaseRate BOOLEAN,
+  PieceQty BOOLEAN,
+  UnitName TEXT COLLATE NOCASE,
+  CaseRateCol DOUBLE,
+  PieceQtyCol DOUBLE,
+  PRODUCT_HSN_COL TEXT COLLATE NOCASE,
+  PRODUCT_HSN_PRINTSIZE TEXT COLLATE NOCASE,
+  salesmanCol TEXT COLLATE NOCASE,
+  UnitNameCol TEXT COLLATE NOCASE,
+  CESS_TAX BOOLEAN,
+  CESS_TAXPER BOOLEAN,
+  DIS3_AMT BOOLEAN,
+  DIS3_PER BOOLEAN,
+  DIS4_AMT BOOLEAN,
+  DIS4_PER BOOLEAN,
+  SPECIFICCESS_PER BOOLEAN,
+  SPECIFICCESS_TAX BOOLEAN,
+  CaseRatePrintName TEXT COLLATE NOCASE,
+  CESS_TAX_COL DOUBLE,
+  CESS_TAXPER_COL DOUBLE,
+  CGST_TAX_COL DOUBLE,
+  CGST_TAXPER_COL DOUBLE,
+  DIS3_AMT_COL DOUBLE,
+  DIS3_PER_COL TEXT COLLATE NOCASE,
+  DIS4_AMT_COL DOUBLE,
+  DIS4_PER_COL TEXT COLLATE NOCASE,
+  IGST_TAX_COL DOUBLE,
+  IGST_TAXPER_COL DOUBLE,
+  PieceQtyPrintName TEXT COLLATE NOCASE,
+  PRODUCT_HSN_PRINTNAME TEXT COLLATE NOCASE,
+  salesmanPrintName TEXT COLLATE NOCASE,
+  SGST_TAX_COL DOUBLE,
+  SGST_TAXPER_COL DOUBLE,
+  SPECIFICCESS_COL TEXT COLLATE NOCASE,
+  SPECIFICCESS_TAX_COL DOUBLE,
+  TAXABLE_AMT_COL DOUBLE,
+  UnitNamePrintName TEXT COLLATE NOCASE
+);
+CREATE INDEX "distributionpara_distributionpara1" ON distributionpara (recordname);
+
+CREATE TABLE distributionparameter (
+  recordname TEXT COLLATE NOCASE,
+  RemarksStyle DOUBLE,
+  HeadLine10 TEXT COLLATE NOCASE,
+  InWordsPosition DOUBLE,
+  hlinestyle DOUBLE,
+  ProductOrder DOUBLE,
+  printcreditadj BOOLEAN,
+  customfooter BOOLEAN,
+  productheader BOOLEAN,
+  pheadertype DOUBLE,
+  bottomlinestyle DOUBLE,
+  Line10 DOUBLE,
+  Line11 DOUBLE,
+  Line12 DOUBLE,
+  Line13 DOUBLE,
+  Line14 DOUBLE,
+  Line15 DOUBLE,
+  page2 BOOLEAN,
+  snocol DOUBLE,
+  productprintsize DOUBLE,
+  pagelength DOUBLE,
+  hline BOOLEAN,
+  mfgprintsize DOUBLE,
+  qty BOOLEAN,
+  product BOOLEAN,
+  sno BOOLEAN,
+  line2 TEXT COLLATE NOCASE,
+  mrp BOOLEAN,
+  salerate BOOLEAN,
+  page2pos DOUBLE,
+  batch BOOLEAN,
+  mfg BOOLEAN,
+  productcol DOUBLE,
+  expdate BOOLEAN,
+  productcode BOOLEAN,
+  mfgdate BOOLEAN,
+  traderate BOOLEAN,
+  qtyalign DOUBLE,
+  footersize DOUBLE,
+  page2posline DOUBLE,
+  invoiceprintno DOUBLE,
+  productcodeprintsize DOUBLE,
+  qtycol DOUBLE,
+  expdateformat TEXT COLLATE NOCASE,
+  mrpprint DOUBLE,
+  line1 TEXT COLLATE NOCASE,
+  partynameprintsize TEXT COLLATE NOCASE,
+  mfgcol DOUBLE,
+  mrpcol DOUBLE,
+  pagewithoutheader DOUBLE,
+  saleratecol DOUBLE,
+  salerateprint DOUBLE,
+  batchcol DOUBLE,
+  productcodecol DOUBLE,
+  batchprintsize DOUBLE,
+  PageHeaderSize DOUBLE,
+  qtyfreelot DOUBLE,
+  traderatecol DOUBLE,
+  printmidstyle DOUBLE,
+  traderateprint DOUBLE,
+  Printtaxtype BOOLEAN,
+  netdiscvalue DOUBLE,
+  TaxPrintsize DOUBLE,
+  prodlinesize DOUBLE,
+  expdatecol DOUBLE,
+  mfgdatecol DOUBLE,
+  mfgprint TEXT COLLATE NOCASE,
+  expdateprint TEXT COLLATE NOCASE,
+  mfgdateprint TEXT COLLATE NOCASE,
+  taxalign DOUBLE,
+  ProductCodealign TEXT COLLATE NOCASE,
+  free BOOLEAN,
+  actualratescheme DOUBLE,
+  pack BOOLEAN,
+  PackQtyalign DOUBLE,
+  pagebreakline DOUBLE,
+  flatrateprint DOUBLE,
+  noofitemprint DOUBLE,
+  amountrate BOOLEAN,
+  packprintsize DOUBLE,
+  netsalerate BOOLEAN,
+  netsaleamount BOOLEAN,
+  RemarksPrint TEXT COLLATE NOCASE,
+  Qtywithpack BOOLEAN,
+  short BOOLEAN,
+  Customhead BOOLEAN,
+  netsaleamountcol DOUBLE,
+  BatchToPrint BOOLEAN,
+  casecalculation BOOLEAN,
+  companyhead BOOLEAN,
+  leakage BOOLEAN,
+  pagetotal DOUBLE,
+  taxrate BOOLEAN,
+  totalfree BOOLEAN,
+  totalqty BOOLEAN,
+  amountratecol DOUBLE,
+  amountrateprint DOUBLE,
+  netsaleamountprint DOUBLE,
+  privatemarkprint DOUBLE,
+  cases BOOLEAN,
+  DisALPrint BOOLEAN,
+  flatrate BOOLEAN,
+  Multimrp BOOLEAN,
+  Nettotal BOOLEAN,
+  PackQty BOOLEAN,
+  IntimationPrintName TEXT COLLATE NOCASE,
+  Productprint TEXT COLLATE NOCASE,
+  Snoprint TEXT COLLATE NOCASE,
+  discountamount BOOLEAN,
+  Vline BOOLEAN,
+  BatchToPrintAlign TEXT COLLATE NOCASE,
+  netsaleratecol DOUBLE,
+  noofitemcol DOUBLE,
+  packcol DOUBLE,
+  privatemark BOOLEAN,
+  Taxamount BOOLEAN,
+  totalcases BOOLEAN,
+  BatchToPrintNameSize DOUBLE,
+  casescol DOUBLE,
+  discountrate BOOLEAN,
+  discountratecol DOUBLE,
+  DiscountRs BOOLEAN,
+  ExtraLines DOUBLE,
+  footerline TEXT COLLATE NOCASE,
+  freecol DOUBLE,
+  headersize DOUBLE,
+  invoicedateprint TEXT COLLATE NOCASE,
+  invoicenoprint TEXT COLLATE NOCASE,
+  netsalerateprint DOUBLE,
+  packingprint TEXT COLLATE NOCASE,
+  PackQtyPrintSize DOUBLE,
+  PageB_FText TEXT COLLATE NOCASE,
+  PageC_FText TEXT COLLATE NOCASE,
+  Partynameprint TEXT COLLATE NOCASE,
+  ProductCodeprint TEXT COLLATE NOCASE,
+  qtysize DOUBLE,
+  shortcol DOUBLE,
+  Taxamountcol DOUBLE,
+  taxratecol DOUBLE,
+  Actualcases BOOLEAN,
+  Amountontax BOOLEAN,
+  beforeinvoicehead TEXT COLLATE NOCASE,
+  headrefby BOOLEAN,
+  interestdiscountbillprint BOOLEAN,
+  NetwithoutRS BOOLEAN,
+  PackInv BOOLEAN,
+  printoutstanding BOOLEAN,
+  printpaymentadj BOOLEAN,
+  amountprint DOUBLE,
+  bankprint TEXT COLLATE NOCASE,
+  batchprint TEXT COLLATE NOCASE,
+  BatchToPrintName TEXT COLLATE NOCASE,
+  bstnoprint TEXT COLLATE NOCASE,
+  casesprint TEXT COLLATE NOCASE,
+  challandateprint TEXT COLLATE NOCASE,
+  challannoprint TEXT COLLATE NOCASE,
+  cstprint TEXT COLLATE NOCASE,
+  discount1print DOUBLE,
+  discount2print DOUBLE,
+  discount3print DOUBLE,
+  discount4print DOUBLE,
+  discount5print DOUBLE,
+  discountbyprodprint DOUBLE,
+  DiscountRsPrintSize DOUBLE,
+  dlnoprint TEXT COLLATE NOCASE,
+  freeprint TEXT COLLATE NOCASE,
+  freightpaidprint DOUBLE,
+  grandtotalprint DOUBLE,
+  HeadLine1 TEXT COLLATE NOCASE,
+  HeadLine2 TEXT COLLATE NOCASE,
+  HeadLine3 TEXT COLLATE NOCASE,
+  HeadLine4 TEXT COLLATE NOCASE,
+  HeadLine5 TEXT COLLATE NOCASE,
+  HeadLine6 TEXT COLLATE NOCASE,
+  HeadLine7 TEXT COLLATE NOCASE,
+  HeadLine8 TEXT COLLATE NOCASE,
+  HeadLine9 TEXT COLLATE NOCASE,
+  invoicehead TEXT COLLATE NOCASE,
+  leakagecol DOUBLE,
+  leakageprint TEXT COLLATE NOCASE,
+  lessdiscountprint DOUBLE,
+  lrdateprint TEXT COLLATE NOCASE,
+  lrnoprint TEXT COLLATE NOCASE,
+  netpayableprint TEXT COLLATE NOCASE,
+  noofcasesprint TEXT COLLATE NOCASE,
+  orderdateprint TEXT COLLATE NOCASE,
+  ordernoprint TEXT COLLATE NOCASE,
+  otheradjprint TEXT COLLATE NOCASE,
+  PackInvPrint TEXT COLLATE NOCASE,
+  PackQtyPrint DOUBLE,
+  proddiscountpos DOUBLE,
+  qtyprint DOUBLE,
+  rdpermitprint TEXT COLLATE NOCASE,
+  roundedoffprint DOUBLE,
+  shortprint TEXT COLLATE NOCASE,
+  Taxamountprint DOUBLE,
+  taxrateprint DOUBLE,
+  throughprint TEXT COLLATE NOCASE,
+  VlineSize DOUBLE,
+  actualratecol DOUBLE,
+  Amounttotal BOOLEAN,
+  asmprint TEXT COLLATE NOCASE,
+  BatchToPrintCol DOUBLE,
+  cashcredit BOOLEAN,
+  compheadapp BOOLEAN,
+  Discount1printon BOOLEAN,
+  Discount1printper BOOLEAN,
+  discountamountprint DOUBLE,
+  Discountbeforetax BOOLEAN,
+  discountrateprint DOUBLE,
+  DiscountRsPrint DOUBLE,
+  Discounttotal BOOLEAN,
+  duedateprint TEXT COLLATE NOCASE,
+  forcompany BOOLEAN,
+  FullAddress BOOLEAN,
+  interestdiscountbillprintname TEXT COLLATE NOCASE,
+  lastline TEXT COLLATE NOCASE,
+  Lessnetpayable BOOLEAN,
+  Line3 TEXT COLLATE NOCASE,
+  Line4 TEXT COLLATE NOCASE,
+  Line5 TEXT COLLATE NOCASE,
+  Line6 TEXT COLLATE NOCASE,
+  Line7 TEXT COLLATE NOCASE,
+  Line8 TEXT COLLATE NOCASE,
+  Line9 TEXT COLLATE NOCASE,
+  msrprint TEXT COLLATE NOCASE,
+  PackQtyCol DOUBLE,
+  PageBreakLineChar TEXT COLLATE NOCASE,
+  pageend DOUBLE,
+  privatemarkauto BOOLEAN,
+  privatemarkcol DOUBLE,
+  ProdLineSpace DOUBLE,
+  SubTotalCashDis BOOLEAN,
+  Subtotalotheradj BOOLEAN,
+  Subtotalproddiscount BOOLEAN,
+  Subtotaltax BOOLEAN,
+  Subtotaltot BOOLEAN,
+  Taxtotal BOOLEAN,
+  TradeDiscountPrint DOUBLE,
+  asm BOOLEAN,
+  discountamountcol DOUBLE,
+  duedate BOOLEAN,
+  msr BOOLEAN,
+  TaxTotalCol DOUBLE,
+  TradeDiscount BOOLEAN,
+  DiscountRsCol DOUBLE,
+  IntimationType DOUBLE,
+  PackInvCol DOUBLE,
+  totalvaluepos DOUBLE,
+  TradeDiscountcol DOUBLE,
+  bottomstyle DOUBLE,
+  lastlinespace DOUBLE,
+  PageBreakStyle DOUBLE,
+  totalmidlinespace DOUBLE,
+  MrpTotalWithFree BOOLEAN,
+  lastlinesapace TEXT COLLATE NOCASE,
+  advance TEXT COLLATE NOCASE,
+  shortagecol TEXT COLLATE NOCASE,
+  GENERIC TEXT COLLATE NOCASE,
+  PANASONIC TEXT COLLATE NOCASE,
+  TVS TEXT COLLATE NOCASE
+);
+CREATE INDEX "distributionparameter_distributionparameter1" ON distributionparameter (recordname);
+
+CREATE TABLE district (
+  districtno TEXT COLLATE NOCASE,
+  districtname TEXT COLLATE NOCASE,
+  areano TEXT COLLATE NOCASE,
+  creationdate DATETIME
+);
+CREATE INDEX "district_district1" ON district (districtno);
+
+CREATE TABLE doctor (
+  sno DOUBLE,
+  pname TEXT COLLATE NOCASE,
+  AddInformation DOUBLE,
+  regno TEXT COLLATE NOCASE,
+  address1 TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  city TEXT COLLATE NOCASE,
+  phone1 TEXT COLLATE NOCASE,
+  qualification TEXT COLLATE NOCASE,
+  ConsultFees DOUBLE,
+  ValidDays DOUBLE,
+  specname TEXT COLLATE NOCASE,
+  PrescriptionExpireDate DATETIME,
+  DoctorPrintName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE downlm (
+  licno TEXT COLLATE NOCASE,
+  mobileno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE dsm (
+  dsmno DOUBLE,
+  dsmname TEXT COLLATE NOCASE,
+  dateofjoin DATETIME,
+  pcode DOUBLE,
+  accountstatus TEXT COLLATE NOCASE
+);
+
+CREATE TABLE einvoice (
+  gross DOUBLE,
+  invdate DATETIME,
+  invno TEXT COLLATE NOCASE,
+  IRN TEXT COLLATE NOCASE,
+  noitem DOUBLE,
+  pcode DOUBLE
+);
+
+CREATE TABLE emidetail (
+  jrlno TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  emino TEXT COLLATE NOCASE
+);
+
+CREATE TABLE EWayApiSetting (
+  GSTIN TEXT COLLATE NOCASE,
+  UserName TEXT COLLATE NOCASE,
+  Password TEXT COLLATE NOCASE,
+  AspUserId TEXT COLLATE NOCASE,
+  AspPassword TEXT COLLATE NOCASE,
+  AuthToken TEXT COLLATE NOCASE,
+  TokenExpiry DATETIME,
+  BackupUrl2 TEXT COLLATE NOCASE,
+  TrialMode BOOLEAN
+);
+
+CREATE TABLE EWayApiTestSetting (
+  GSTIN TEXT COLLATE NOCASE,
+  UserName TEXT COLLATE NOCASE,
+  Password TEXT COLLATE NOCASE,
+  AuthToken TEXT COLLATE NOCASE,
+  TokenExpiry DATETIME,
+  TrialMode BOOLEAN
+);
+
+CREATE TABLE factorymaster (
+  Sname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE footerdetail (
+  mdate DATETIME,
+  mno TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  cramount DOUBLE,
+  dramount DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  acctype TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  AutoInc INTEGER PRIMARY KEY,
+  Partycode DOUBLE,
+  OnAmount DOUBLE,
+  OnAmountPer DOUBLE
+);
+
+CREATE TABLE footerpartydetail (
+  Pcode TEXT COLLATE NOCASE,
+  Ftype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE formd11detail (
+  Invno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE fyear (
+  fdate DATETIME,
+  noofitems DOUBLE,
+  todate DATETIME
+);
+
+CREATE TABLE fyeardetail (
+  fdate DATETIME,
+  todate DATETIME,
+  month TEXT COLLATE NOCASE
+);
+
+CREATE TABLE godown (
+  godownname TEXT COLLATE NOCASE,
+  shop BOOLEAN,
+  GodownNo TEXT COLLATE NOCASE
+);
+CREATE INDEX "godown_godown2" ON godown (godownname);
+
+CREATE TABLE griddata (
+  CompanyHeader BOOLEAN,
+  Noofpages BOOLEAN,
+  PageFooter BOOLEAN,
+  Reportdatetime BOOLEAN,
+  ReportHeader BOOLEAN,
+  Sno DOUBLE,
+  Griddata TEXT COLLATE NOCASE,
+  Header TEXT COLLATE NOCASE,
+  ReportdatetimeLocation TEXT COLLATE NOCASE,
+  Field1 DATETIME,
+  Field2 TEXT COLLATE NOCASE,
+  Field3 TEXT COLLATE NOCASE,
+  Field4 TEXT COLLATE NOCASE,
+  Field5 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE [group] (
+  gno DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  SpecialRemarks TEXT COLLATE NOCASE,
+  billingon TEXT COLLATE NOCASE,
+  Grppos DOUBLE,
+  allownegativestock TEXT COLLATE NOCASE,
+  stopbilling TEXT COLLATE NOCASE
+);
+CREATE INDEX "group_group1" ON [group] (gno);
+CREATE INDEX "group_group2" ON [group] (groupname);
+
+CREATE TABLE groupaccount (
+  groupaccno DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  grouptype TEXT COLLATE NOCASE,
+  groupunder DOUBLE,
+  accountbook TEXT COLLATE NOCASE
+);
+CREATE INDEX "groupaccount_groupaccount1" ON groupaccount (groupaccno);
+CREATE INDEX "groupaccount_groupaccount2" ON groupaccount (groupname);
+
+CREATE TABLE hold (
+  invno DOUBLE,
+  invdate DATETIME,
+  postinginaccount DOUBLE,
+  postinginreport DOUBLE,
+  gross DOUBLE,
+  calculationon TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  noitem DOUBLE,
+  remarks2 TEXT COLLATE NOCASE,
+  total DOUBLE
+);
+CREATE INDEX "hold_sale1" ON hold (invno);
+
+CREATE TABLE holddetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  invno DOUBLE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  mrp DOUBLE,
+  productPos DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  pno2 DOUBLE
+);
+
+CREATE TABLE hsnmaster (
+  HSNNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE impexdata (
+  ExdataType TEXT COLLATE NOCASE,
+  ImportFrom TEXT COLLATE NOCASE,
+  ImportTo TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE,
+  Sno DOUBLE,
+  SourceTbl TEXT COLLATE NOCASE,
+  SourceTblFields TEXT COLLATE NOCASE,
+  ExtTable TEXT COLLATE NOCASE,
+  Planno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE impexdatadetail (
+  Sno DOUBLE,
+  add1 TEXT COLLATE NOCASE,
+  add2 TEXT COLLATE NOCASE,
+  ImpType TEXT COLLATE NOCASE,
+  OtherTable TEXT COLLATE NOCASE,
+  Relation TEXT COLLATE NOCASE,
+  SourceCol TEXT COLLATE NOCASE,
+  TargetCol TEXT COLLATE NOCASE,
+  NoDuplicate BOOLEAN
+);
+
+CREATE TABLE impexdataplan (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE invalidchar (
+  kchar TEXT COLLATE NOCASE
+);
+
+CREATE TABLE inventory (
+  inventoryno DOUBLE,
+  dateofinventory DATETIME,
+  Pcode DOUBLE,
+  Seconmasterrate BOOLEAN,
+  amount DOUBLE,
+  calculationon TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  quantity DOUBLE
+);
+CREATE INDEX "inventory_inventory1" ON inventory (inventoryno);
+
+CREATE TABLE inventorydetail (
+  pno DOUBLE,
+  inventoryno DOUBLE,
+  quantity DOUBLE,
+  rate DOUBLE,
+  closingquantity DOUBLE,
+  transitquantity DOUBLE,
+  CdtAmt DOUBLE,
+  CdtQty DOUBLE,
+  OpAmt DOUBLE,
+  OpQty DOUBLE,
+  PryAmt DOUBLE,
+  PryQty DOUBLE,
+  amount DOUBLE
+);
+
+CREATE TABLE inventorydetailtransitsale (
+  inventoryno DOUBLE,
+  transitinvno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE inventorydetailtransittout (
+  inventoryno DOUBLE,
+  transitinvno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE invmaxno (
+  Itype TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  SeriesN TEXT COLLATE NOCASE,
+  maxinvdate DATETIME
+);
+
+CREATE TABLE invprodwisetaxdetail (
+  INVNO TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  RECPOS DOUBLE,
+  cgstonamt DOUBLE,
+  cgsttaxper DOUBLE,
+  cgsttaxamt DOUBLE,
+  sgstonamt DOUBLE,
+  sgsttaxper DOUBLE,
+  sgsttaxamt DOUBLE,
+  igstonamt DOUBLE,
+  igsttaxper DOUBLE,
+  igsttaxamt DOUBLE,
+  cessonamt DOUBLE,
+  cesstaxper DOUBLE,
+  cesstaxamt DOUBLE,
+  tax1onamt DOUBLE,
+  tax1taxper DOUBLE,
+  tax1taxamt DOUBLE
+);
+
+CREATE TABLE invtaxdetail (
+  Invno TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE,
+  Account TEXT COLLATE NOCASE,
+  Accountname TEXT COLLATE NOCASE,
+  TaxOnAmt DOUBLE,
+  TaxAmt DOUBLE,
+  FreeSaleAmount DOUBLE,
+  MrpFreeValue DOUBLE,
+  MrpQtyFreeValue DOUBLE,
+  MrpValue DOUBLE,
+  NetAmount DOUBLE,
+  SaleAmount DOUBLE,
+  TotalFreeSaleAmount DOUBLE,
+  TotalMrpFreeValue DOUBLE,
+  TotalMrpQtyFreeValue DOUBLE,
+  TotalMrpValue DOUBLE,
+  TotalNetAmount DOUBLE,
+  TotalSaleAmount DOUBLE,
+  accountorder DOUBLE,
+  TaxPer TEXT COLLATE NOCASE,
+  bstno TEXT COLLATE NOCASE,
+  cstno TEXT COLLATE NOCASE,
+  Invdate DATETIME,
+  partyname TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  sdate DATETIME
+);
+
+CREATE TABLE jobstatusmaster (
+  JobStatusTypeNo DOUBLE,
+  Name TEXT COLLATE NOCASE,
+  SerialNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE journal (
+  mno TEXT COLLATE NOCASE,
+  mdate DATETIME,
+  narration TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  numberd DOUBLE,
+  fromwhere DOUBLE,
+  mop TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  cleardate TEXT COLLATE NOCASE,
+  mopbank TEXT COLLATE NOCASE,
+  mopdate DATETIME,
+  mopno TEXT COLLATE NOCASE,
+  moppay TEXT COLLATE NOCASE,
+  type TEXT COLLATE NOCASE,
+  autoinc INTEGER PRIMARY KEY
+);
+CREATE INDEX "journal_journal1" ON journal (mno);
+
+CREATE TABLE journaldetail (
+  mno TEXT COLLATE NOCASE,
+  dramount DOUBLE,
+  cramount DOUBLE,
+  pcode DOUBLE,
+  mdate DATETIME,
+  acctype TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  padjustment DOUBLE
+);
+CREATE INDEX "journaldetail_journaldetail1" ON journaldetail (mno);
+
+CREATE TABLE letter (
+  letterno DOUBLE,
+  lettername TEXT COLLATE NOCASE,
+  letterbody TEXT COLLATE NOCASE
+);
+CREATE INDEX "letter_letter1" ON letter (letterno);
+
+CREATE TABLE lettermaster (
+  letterno DOUBLE,
+  printheadqtr BOOLEAN,
+  lettername TEXT COLLATE NOCASE,
+  companyheader BOOLEAN,
+  currentdate DATETIME,
+  letterdate DATETIME,
+  reportheader BOOLEAN,
+  body1 TEXT COLLATE NOCASE,
+  body2 TEXT COLLATE NOCASE,
+  body3 TEXT COLLATE NOCASE,
+  subject TEXT COLLATE NOCASE,
+  thankingyou TEXT COLLATE NOCASE,
+  reportattach TEXT COLLATE NOCASE,
+  body1space DOUBLE,
+  body2space DOUBLE,
+  body3space DOUBLE,
+  subjectspace DOUBLE,
+  thankingyouspace DOUBLE,
+  totypeno TEXT COLLATE NOCASE,
+  totype TEXT COLLATE NOCASE
+);
+CREATE INDEX "lettermaster_lettermaster1" ON lettermaster (letterno);
+
+CREATE TABLE lettersenddetail (
+  letterno TEXT COLLATE NOCASE,
+  lettername TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  lettersentdate DATETIME,
+  defaultrefText TEXT COLLATE NOCASE,
+  refno TEXT COLLATE NOCASE,
+  refvalue DOUBLE,
+  fromdate DATETIME,
+  todate DATETIME
+);
+
+CREATE TABLE levelproducts (
+  Levelno DOUBLE,
+  pno1 DOUBLE
+);
+
+CREATE TABLE loyaltycardtype (
+  LoylityAc TEXT COLLATE NOCASE,
+  CardName TEXT COLLATE NOCASE,
+  CardTypeNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE loyaltyparty (
+  CvalidDate DATETIME,
+  CardType TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  CardNo TEXT COLLATE NOCASE,
+  CardNoText TEXT COLLATE NOCASE
+);
+
+CREATE TABLE LR (
+  Sno DOUBLE,
+  Sdate DATETIME,
+  Noofitems DOUBLE,
+  commttdate DATETIME,
+  commttno TEXT COLLATE NOCASE
+);
+CREATE INDEX "LR_commtt1" ON LR (Sno);
+
+CREATE TABLE lrDetail (
+  Sno TEXT COLLATE NOCASE,
+  Invno TEXT COLLATE NOCASE,
+  LRno TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  Type TEXT COLLATE NOCASE,
+  Transport TEXT COLLATE NOCASE,
+  DueDate DATETIME,
+  Frieght DOUBLE,
+  nofcases DOUBLE,
+  courierdate DATETIME,
+  invdate DATETIME,
+  permitno TEXT COLLATE NOCASE,
+  commttdate DATETIME,
+  commttno TEXT COLLATE NOCASE,
+  couriername TEXT COLLATE NOCASE,
+  courierno TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE,
+  noofcases DOUBLE
+);
+
+CREATE TABLE lrdispatchdetail (
+  commttno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mailsms (
+  smsurl TEXT COLLATE NOCASE,
+  smsfield TEXT COLLATE NOCASE,
+  smstomgt TEXT COLLATE NOCASE,
+  Attachtype TEXT COLLATE NOCASE,
+  sendfooter DOUBLE,
+  SMTPPort DOUBLE,
+  email_id TEXT COLLATE NOCASE,
+  Password TEXT COLLATE NOCASE,
+  SMTP_Server TEXT COLLATE NOCASE,
+  SSL DOUBLE,
+  defaultfooter TEXT COLLATE NOCASE,
+  defaultmailtext TEXT COLLATE NOCASE,
+  defaultsubject TEXT COLLATE NOCASE,
+  AuthoriseNoReplyMail DOUBLE,
+  POP_Server TEXT COLLATE NOCASE,
+  defsms DOUBLE,
+  comport TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mailsmssetting (
+  smstype TEXT COLLATE NOCASE,
+  smsformname TEXT COLLATE NOCASE,
+  smsoption TEXT COLLATE NOCASE,
+  smsmessagetext TEXT COLLATE NOCASE,
+  smsSentOption DOUBLE,
+  seriesname TEXT COLLATE NOCASE,
+  smstomgt TEXT COLLATE NOCASE,
+  Instantsms DOUBLE,
+  SenderName TEXT COLLATE NOCASE,
+  EntityId TEXT COLLATE NOCASE,
+  TemplateId TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mailtextsetting (
+  [transaction] TEXT COLLATE NOCASE,
+  mailsendoption TEXT COLLATE NOCASE,
+  subject TEXT COLLATE NOCASE,
+  mailtext TEXT COLLATE NOCASE,
+  footer TEXT COLLATE NOCASE,
+  sendfooter DOUBLE,
+  attachment DOUBLE,
+  active DOUBLE,
+  p_type DOUBLE,
+  printrecordname TEXT COLLATE NOCASE,
+  InstantMail DOUBLE
+);
+
+CREATE TABLE mdi_menu (
+  sale BOOLEAN,
+  accountgroup BOOLEAN,
+  accountmaster BOOLEAN,
+  backup BOOLEAN,
+  discount BOOLEAN,
+  [group] BOOLEAN,
+  journal BOOLEAN,
+  product BOOLEAN,
+  purchasechallan BOOLEAN,
+  purchaseinvoice BOOLEAN,
+  purchaseinvoiceentry BOOLEAN,
+  purchaseorder BOOLEAN,
+  purchaseremarks BOOLEAN,
+  purchasescheme BOOLEAN,
+  purchaseschemeentry BOOLEAN,
+  ratestockquery BOOLEAN,
+  repairdatabase BOOLEAN,
+  restore BOOLEAN,
+  rientry BOOLEAN,
+  roentry BOOLEAN,
+  saleinvoice BOOLEAN,
+  saleinvoiceEntry BOOLEAN,
+  salepacking BOOLEAN,
+  salepackingentry BOOLEAN,
+  salepackingtoinvoice BOOLEAN,
+  salesample BOOLEAN,
+  scheme BOOLEAN,
+  scrolling BOOLEAN,
+  settlement BOOLEAN,
+  settlementcredit BOOLEAN,
+  settlementcreditentry BOOLEAN,
+  settlementgodownbreakageexpiry BOOLEAN,
+  settlementreplacementin BOOLEAN,
+  settlementreplacementout BOOLEAN,
+  SettlementReturnToSupplier BOOLEAN,
+  settlementstockhold BOOLEAN,
+  settlementstockshortage BOOLEAN,
+  settlementstocksurplus BOOLEAN,
+  settlementtransferin BOOLEAN,
+  settlementtransferout BOOLEAN,
+  stientry BOOLEAN,
+  stoentry BOOLEAN,
+  Tax BOOLEAN,
+  unit BOOLEAN,
+  utility BOOLEAN,
+  voucher BOOLEAN
+);
+
+CREATE TABLE meeting (
+  Sno TEXT COLLATE NOCASE,
+  Narration TEXT COLLATE NOCASE,
+  Continue BOOLEAN,
+  mdate DATETIME,
+  Pcode TEXT COLLATE NOCASE,
+  Gno DOUBLE
+);
+
+CREATE TABLE message (
+  moneyremarks TEXT COLLATE NOCASE,
+  voucherremarks TEXT COLLATE NOCASE,
+  disremarks TEXT COLLATE NOCASE,
+  creditremarks TEXT COLLATE NOCASE,
+  sampleremarks TEXT COLLATE NOCASE,
+  journalremarks TEXT COLLATE NOCASE,
+  toutremarks TEXT COLLATE NOCASE,
+  vouchermessage TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mjournal (
+  mno TEXT COLLATE NOCASE,
+  mdate DATETIME,
+  Mop TEXT COLLATE NOCASE,
+  narration TEXT COLLATE NOCASE,
+  mopbank TEXT COLLATE NOCASE,
+  mopdate DATETIME,
+  mopno TEXT COLLATE NOCASE,
+  cleardate TEXT COLLATE NOCASE,
+  moppay TEXT COLLATE NOCASE,
+  isInterState DOUBLE,
+  isAdvancePayment DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  AdvanceAmount DOUBLE,
+  ProductCode DOUBLE,
+  StateOfSupply TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  ReverseChargeBasis DOUBLE,
+  AdvanceTaxAmount DOUBLE,
+  AdvanceTaxOnAmount DOUBLE,
+  PlaceOfSupply TEXT COLLATE NOCASE,
+  ProductDescription TEXT COLLATE NOCASE,
+  TaxPlanAdvance TEXT COLLATE NOCASE,
+  refundref TEXT COLLATE NOCASE,
+  RevTotalAmt DOUBLE,
+  ReverseChargeBasisAmount DOUBLE,
+  Remarks1 TEXT COLLATE NOCASE,
+  Remarks10 TEXT COLLATE NOCASE,
+  Remarks2 TEXT COLLATE NOCASE,
+  Remarks3 TEXT COLLATE NOCASE,
+  Remarks4 TEXT COLLATE NOCASE,
+  Remarks5 TEXT COLLATE NOCASE,
+  Remarks6 TEXT COLLATE NOCASE,
+  Remarks7 TEXT COLLATE NOCASE,
+  Remarks8 TEXT COLLATE NOCASE,
+  Remarks9 TEXT COLLATE NOCASE,
+  Revproddis DATETIME,
+  Revprodtax DOUBLE,
+  revroundedoff DOUBLE,
+  noofitem DOUBLE,
+  autoinc INTEGER PRIMARY KEY,
+  seriesname TEXT COLLATE NOCASE,
+  vouchertype TEXT COLLATE NOCASE
+);
+CREATE INDEX "mjournal_mjournal1" ON mjournal (mno);
+
+CREATE TABLE mjournaldetail (
+  mno TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  cramount DOUBLE,
+  Acctype TEXT COLLATE NOCASE,
+  dramount DOUBLE,
+  mdate DATETIME,
+  type TEXT COLLATE NOCASE,
+  Paid DOUBLE,
+  Adjustment DOUBLE,
+  padjustment DOUBLE
+);
+CREATE INDEX "mjournaldetail_mjournaldetail1" ON mjournaldetail (mno);
+
+CREATE TABLE mjournalrevchargedetail (
+  sno TEXT COLLATE NOCASE,
+  UIDNO DOUBLE,
+  pno1 DOUBLE,
+  CSNO DOUBLE,
+  discountamount DOUBLE,
+  purchaserate DOUBLE,
+  quantity DOUBLE,
+  UID DOUBLE,
+  discountper DOUBLE,
+  freequantity DOUBLE,
+  gstprodcategory DOUBLE,
+  invtype TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  onamt DOUBLE,
+  taxamt DOUBLE,
+  total DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  ProdPack TEXT COLLATE NOCASE,
+  Revdate DATETIME,
+  scheme TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  taxplan DOUBLE,
+  ProductPos DOUBLE
+);
+
+CREATE TABLE mledger (
+  Pcode DOUBLE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mledgerdetail (
+  pcode DOUBLE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE money (
+  mno TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  mdate DATETIME,
+  mop TEXT COLLATE NOCASE,
+  narration TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  numberd DOUBLE,
+  salespersonno DOUBLE,
+  fromwhere DOUBLE,
+  mopdate DATETIME,
+  mopbank TEXT COLLATE NOCASE,
+  moppay TEXT COLLATE NOCASE,
+  mopno TEXT COLLATE NOCASE,
+  type TEXT COLLATE NOCASE,
+  vouchertype TEXT COLLATE NOCASE,
+  MRecno TEXT COLLATE NOCASE,
+  netrate DOUBLE,
+  cleardate TEXT COLLATE NOCASE,
+  isInterState DOUBLE,
+  AdvanceAmount DOUBLE,
+  ProductCode DOUBLE,
+  Collectedby DOUBLE,
+  isAdvancePayment DOUBLE,
+  AdvanceTaxAmount DOUBLE,
+  AdvanceTaxOnAmount DOUBLE,
+  pamount DOUBLE,
+  StateOfSupply TEXT COLLATE NOCASE,
+  invtime DATETIME,
+  PlaceOfSupply TEXT COLLATE NOCASE,
+  ProductDescription TEXT COLLATE NOCASE,
+  TaxPlanAdvance TEXT COLLATE NOCASE,
+  asss TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE,
+  accinfoto DOUBLE,
+  autoinc INTEGER PRIMARY KEY,
+  SeriesName TEXT COLLATE NOCASE,
+  accinfofrom TEXT COLLATE NOCASE,
+  pcode DOUBLE
+);
+CREATE INDEX "money_money1" ON money (mno);
+CREATE INDEX "money_money2" ON money (csno);
+
+CREATE TABLE moneydetail (
+  mno TEXT COLLATE NOCASE,
+  mdate DATETIME,
+  acctype TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  dramount DOUBLE,
+  cramount DOUBLE,
+  paid DOUBLE,
+  padjustment DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  mOPdate DATETIME,
+  MOP TEXT COLLATE NOCASE,
+  mopBank TEXT COLLATE NOCASE,
+  mopno TEXT COLLATE NOCASE,
+  moppay TEXT COLLATE NOCASE,
+  pname TEXT COLLATE NOCASE,
+  unit DOUBLE,
+  mno2 TEXT COLLATE NOCASE,
+  commission DOUBLE,
+  flat TEXT COLLATE NOCASE,
+  instrate DOUBLE,
+  less DOUBLE,
+  maximum DOUBLE,
+  mfg TEXT COLLATE NOCASE,
+  minimum DOUBLE,
+  mrp DOUBLE,
+  msrrate DOUBLE,
+  noofcase DOUBLE,
+  pack1 DOUBLE,
+  pack2 DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  purchaserate DOUBLE,
+  purchasetax TEXT COLLATE NOCASE,
+  salerate DOUBLE,
+  saletax TEXT COLLATE NOCASE,
+  scheme1 TEXT COLLATE NOCASE,
+  scheme2 TEXT COLLATE NOCASE,
+  tintax DOUBLE,
+  touttax DOUBLE,
+  traderate DOUBLE
+);
+CREATE INDEX "moneydetail_moneydetail1" ON moneydetail (mno);
+
+CREATE TABLE monthlymgtdetail (
+  msrno DOUBLE,
+  Smonth DATETIME,
+  asmno DOUBLE,
+  dsmno DOUBLE,
+  rsmno DOUBLE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE mreceiptissue (
+  Seriesname TEXT COLLATE NOCASE,
+  Fromno TEXT COLLATE NOCASE,
+  Tono TEXT COLLATE NOCASE,
+  Issueno DOUBLE,
+  Issuedate DATETIME,
+  Pcode DOUBLE,
+  MRCancelNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE msr (
+  msrno DOUBLE,
+  msrname TEXT COLLATE NOCASE,
+  asmno DOUBLE,
+  dateofjoin DATETIME,
+  pcode DOUBLE,
+  accountstatus TEXT COLLATE NOCASE,
+  Msr TEXT COLLATE NOCASE
+);
+CREATE INDEX "msr_msr1" ON msr (msrno);
+
+CREATE TABLE msrgift (
+  msrno DOUBLE,
+  giftdate DATETIME,
+  Amount DOUBLE,
+  giftno DOUBLE
+);
+
+CREATE TABLE msrgiftdetail (
+  Giftmonth TEXT COLLATE NOCASE,
+  giftno DOUBLE,
+  Amount DOUBLE
+);
+
+CREATE TABLE msrtomsr (
+  Remarks TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  FromHqrno DOUBLE,
+  Frommsrno DOUBLE,
+  ToHqrno DOUBLE,
+  Tomsrno DOUBLE,
+  CollAmt DOUBLE,
+  CreditAmt DOUBLE,
+  SaleAmt DOUBLE,
+  SecAmt DOUBLE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE msrtomsrdetail (
+  Sno TEXT COLLATE NOCASE,
+  Pno1 DOUBLE,
+  CreditAmt DOUBLE,
+  CreditQty DOUBLE,
+  Rate DOUBLE,
+  SaleAmt DOUBLE,
+  SaleQty DOUBLE,
+  SecAmt DOUBLE,
+  SecQty DOUBLE
+);
+
+CREATE TABLE nmaster (
+  Fname TEXT COLLATE NOCASE,
+  Ndetail TEXT COLLATE NOCASE,
+  Lname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE,
+  SOPFile TEXT COLLATE NOCASE
+);
+
+CREATE TABLE nmasterlong (
+  FName TEXT COLLATE NOCASE,
+  LName TEXT COLLATE NOCASE,
+  Ndetail TEXT COLLATE NOCASE,
+  NdetailLong TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE openingbalance (
+  no1 TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE,
+  Paid DOUBLE,
+  dramount DOUBLE,
+  date DATETIME,
+  cramount DOUBLE,
+  pcode DOUBLE,
+  lrdispatch BOOLEAN,
+  consgno TEXT COLLATE NOCASE,
+  couriername TEXT COLLATE NOCASE,
+  consgdate DATETIME,
+  salespersonno DOUBLE,
+  narration TEXT COLLATE NOCASE,
+  duedate DATETIME
+);
+CREATE INDEX "openingbalance_openingbalance1" ON openingbalance (no1);
+
+CREATE TABLE operator (
+  sno INT,
+  username TEXT COLLATE NOCASE,
+  Date DATETIME,
+  password TEXT COLLATE NOCASE,
+  [group] INT,
+  ActiveLogin BOOLEAN,
+  Lastmodify BOOLEAN,
+  ViewRecords BOOLEAN,
+  IdleOutTime DATETIME,
+  ActiveFromCurDate DATETIME,
+  ActiveFromInvDate DATETIME,
+  LastDaysmodify BOOLEAN,
+  pcode DOUBLE,
+  NoOfDays DOUBLE,
+  LockF5Return TEXT COLLATE NOCASE
+);
+CREATE INDEX "operator_sno" ON operator (sno);
+CREATE INDEX "operator_username" ON operator (username);
+
+CREATE TABLE operatorgroup (
+  sno INT,
+  groupname TEXT COLLATE NOCASE
+);
+CREATE INDEX "operatorgroup_operatorgroup1" ON operatorgroup (sno);
+
+CREATE TABLE operatorgroupright (
+  sno INT,
+  formname TEXT COLLATE NOCASE,
+  rights TEXT COLLATE NOCASE
+);
+CREATE INDEX "operatorgroupright_sno" ON operatorgroupright (sno);
+
+CREATE TABLE operatorright (
+  sno INT,
+  MenuName TEXT COLLATE NOCASE,
+  Rights TEXT COLLATE NOCASE,
+  FormName TEXT COLLATE NOCASE
+);
+CREATE INDEX "operatorright_sno" ON operatorright (sno);
+
+CREATE TABLE operatorwisecreditlimit (
+  pcode DOUBLE,
+  CreditLimit DOUBLE,
+  OperatorNo DOUBLE
+);
+
+CREATE TABLE orderdetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ordergentemp (
+  Odate DATETIME,
+  Pno1 DOUBLE,
+  Ordered BOOLEAN,
+  Qty DOUBLE,
+  Remarks TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE orderin (
+  sno TEXT COLLATE NOCASE,
+  date DATETIME,
+  pcode DOUBLE,
+  calculationon TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  total DOUBLE,
+  gross DOUBLE,
+  narration TEXT COLLATE NOCASE,
+  Validdate DATETIME,
+  refno TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  salespersonno DOUBLE,
+  footer TEXT COLLATE NOCASE,
+  header TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  otheradj DOUBLE,
+  prodwisediscount DOUBLE,
+  prodwisetax DOUBLE,
+  roundedoff DOUBLE
+);
+CREATE INDEX "orderin_companyorder1" ON orderin (sno);
+
+CREATE TABLE orderindetail (
+  sno DOUBLE,
+  pno1 DOUBLE,
+  quantity DOUBLE,
+  rate DOUBLE,
+  amount DOUBLE,
+  NetRate DOUBLE,
+  NetAmount DOUBLE,
+  free DOUBLE,
+  ReleaseQty DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  taxper TEXT COLLATE NOCASE,
+  discountper DOUBLE,
+  actualrate DOUBLE,
+  discount DOUBLE,
+  mrp DOUBLE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  discount1 DOUBLE,
+  discount1Amt DOUBLE,
+  discount2 DOUBLE,
+  discount2Amt DOUBLE,
+  discount3 DOUBLE,
+  discount3Amt DOUBLE,
+  discount4 DOUBLE,
+  discount4Amt DOUBLE,
+  FactoryNo DOUBLE,
+  ProductPos DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  AutoInc INTEGER PRIMARY KEY,
+  tax DOUBLE,
+  VehicleNo DOUBLE,
+  batchtoprint2 TEXT COLLATE NOCASE,
+  GodownName TEXT COLLATE NOCASE,
+  Packing TEXT COLLATE NOCASE
+);
+
+CREATE TABLE pack (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  pcode DOUBLE,
+  invoicetype DOUBLE,
+  convert BOOLEAN,
+  gross DOUBLE,
+  con_inv TEXT COLLATE NOCASE,
+  convert_tout BOOLEAN,
+  con_invTout TEXT COLLATE NOCASE,
+  frieght DOUBLE,
+  salespersonno DOUBLE,
+  numberd DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  noitem DOUBLE,
+  prodwisediscount DOUBLE,
+  prodwisetax DOUBLE,
+  duedate DATETIME,
+  cashdiscount DOUBLE,
+  Con_InvType TEXT COLLATE NOCASE,
+  cashdiscountper DOUBLE,
+  lrno TEXT COLLATE NOCASE,
+  total DOUBLE,
+  address1 TEXT COLLATE NOCASE,
+  invtime DATETIME,
+  transport TEXT COLLATE NOCASE,
+  roundedoff DOUBLE,
+  bank TEXT COLLATE NOCASE,
+  Doctorno DOUBLE,
+  HName TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  nofcases DOUBLE,
+  privatemark TEXT COLLATE NOCASE,
+  rdpermit TEXT COLLATE NOCASE,
+  RefbyName TEXT COLLATE NOCASE,
+  Ward TEXT COLLATE NOCASE,
+  billingon TEXT COLLATE NOCASE,
+  cnoofitem DOUBLE,
+  address2 TEXT COLLATE NOCASE,
+  cproddiscount DATETIME,
+  DELIVERYSTATE TEXT COLLATE NOCASE,
+  mastertax DOUBLE,
+  challantype DOUBLE,
+  camount DOUBLE,
+  cashdiscounton DOUBLE,
+  cgross DATETIME,
+  cprodtax DOUBLE,
+  masterdis TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  STATECODE TEXT COLLATE NOCASE,
+  STATECODESUPPLY TEXT COLLATE NOCASE,
+  quotinvno TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE,
+  openloc BOOLEAN,
+  ADDRESSOFDELIVERY TEXT COLLATE NOCASE,
+  ADDRESSOFSUPPLY TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  bstno TEXT COLLATE NOCASE,
+  challandate DATETIME,
+  challanno TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  dstring2 TEXT COLLATE NOCASE,
+  GSTINTYPE DOUBLE,
+  Intactcase DOUBLE,
+  nonintactcase DOUBLE,
+  orderdate DATETIME,
+  orderno TEXT COLLATE NOCASE,
+  phone1 TEXT COLLATE NOCASE,
+  PLACEOFDELIVERY TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  rmdate DATETIME,
+  rmtime DATETIME,
+  sorderby TEXT COLLATE NOCASE,
+  SalesManJrlNo TEXT COLLATE NOCASE,
+  SUPDELIVERYISSAME DOUBLE,
+  entrytype DOUBLE,
+  poldariamt DOUBLE
+);
+CREATE INDEX "pack_sale1" ON pack (invno);
+
+CREATE TABLE packdetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  rate DOUBLE,
+  EntryType DOUBLE,
+  convqty DOUBLE,
+  mrp DOUBLE,
+  Conv_InvType TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  discountper DOUBLE,
+  ProductPos DOUBLE,
+  repqty DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  Conv_Inv TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  tax DOUBLE,
+  orgrate DOUBLE,
+  netrate DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  NetAmount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  PRODUCTNAME TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  excise DOUBLE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  pno2 DOUBLE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  discount1Amt DOUBLE,
+  discount2Amt DOUBLE,
+  discount3 DOUBLE,
+  discount3Amt DOUBLE,
+  discount4 DOUBLE,
+  discount4Amt DOUBLE,
+  RecPos DOUBLE,
+  flatrate DOUBLE,
+  batchtoprint2 TEXT COLLATE NOCASE,
+  HSNCODE TEXT COLLATE NOCASE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE,
+  plantaxdis DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE,
+  quotinvno TEXT COLLATE NOCASE,
+  orderno TEXT COLLATE NOCASE,
+  orderqty DOUBLE,
+  discountrs DOUBLE,
+  orgmrp DOUBLE,
+  Con_InvType TEXT COLLATE NOCASE,
+  pcount DOUBLE
+);
+
+CREATE TABLE packreturndetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  creditno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  status TEXT COLLATE NOCASE,
+  Godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  Mrp DOUBLE,
+  rate1 DOUBLE,
+  amount DOUBLE,
+  convqty DOUBLE,
+  discount DOUBLE,
+  taxamount DOUBLE
+);
+
+CREATE TABLE parameter (
+  barcodeactive DOUBLE,
+  diststock DOUBLE,
+  showcurrencybox DOUBLE,
+  multidiscount BOOLEAN,
+  salespersonshow DOUBLE,
+  negativebilling BOOLEAN,
+  productprintname BOOLEAN,
+  scrollexpiry BOOLEAN,
+  BillSeriesSize DOUBLE,
+  godown BOOLEAN,
+  invoiceformatselection BOOLEAN,
+  AutoSchemeSaleFrom DOUBLE,
+  hotinfo BOOLEAN,
+  tdiststock DOUBLE,
+  useexpdate BOOLEAN,
+  nearexpirydays DOUBLE,
+  RoundedValue DOUBLE,
+  comboascdsc BOOLEAN,
+  saleprofitcontrol DOUBLE,
+  toutreportword TEXT COLLATE NOCASE,
+  productorder DOUBLE,
+  tinreportword TEXT COLLATE NOCASE,
+  defaultprintdestination DOUBLE,
+  scrolldata DOUBLE,
+  prodselection DOUBLE,
+  freecalculationinfraction BOOLEAN,
+  usepartydetail DOUBLE,
+  defaultmboxcancel BOOLEAN,
+  showcurrentbal DOUBLE,
+  LocalTaxName TEXT COLLATE NOCASE,
+  saledefpcode DOUBLE,
+  schemeautosale BOOLEAN,
+  BookMultiDiscount BOOLEAN,
+  Godnegative BOOLEAN,
+  LockInvNo DOUBLE,
+  opstockvalue DOUBLE,
+  partytaxretailconv BOOLEAN,
+  MrpChangeonScheme DOUBLE,
+  saleautoshowqtyf2 BOOLEAN,
+  clstockvalue DOUBLE,
+  marginmessage TEXT COLLATE NOCASE,
+  LockSaleRate DOUBLE,
+  stoponrate BOOLEAN,
+  decimalupto DOUBLE,
+  Bookno DOUBLE,
+  vvipurchasediscount BOOLEAN,
+  vvischeme BOOLEAN,
+  DefaultCashcredit BOOLEAN,
+  DistLock DOUBLE,
+  salestoponbatch BOOLEAN,
+  stoponbatchtoprint BOOLEAN,
+  stoponbillingon BOOLEAN,
+  stoponmaster BOOLEAN,
+  Stoponrsdisinsale BOOLEAN,
+  vvidiffsaletopurchase BOOLEAN,
+  vvipurchasenet BOOLEAN,
+  vvipurchaserate BOOLEAN,
+  vvisalefalsescheme BOOLEAN,
+  AllowBkDateInvoice BOOLEAN,
+  toutautoshowqtyf2 BOOLEAN,
+  batchprintname TEXT COLLATE NOCASE,
+  msgboxonschemerni BOOLEAN,
+  SaleReportWord TEXT COLLATE NOCASE,
+  salesextrafield BOOLEAN,
+  ShowKot BOOLEAN,
+  stoponcashcredit BOOLEAN,
+  stoponfree BOOLEAN,
+  stoponmastertax BOOLEAN,
+  stoponpartyaddress BOOLEAN,
+  stoponreplace BOOLEAN,
+  stopontax BOOLEAN,
+  vvidiffmrptosale BOOLEAN,
+  vvipurchasenetdis BOOLEAN,
+  PurrateStyle DOUBLE,
+  Apprateshowautoonqty BOOLEAN,
+  LockSaleDiscount DOUBLE,
+  minimummargin DOUBLE,
+  Roundedvaluepur DOUBLE,
+  AdjustCheck BOOLEAN,
+  AdjustLock DOUBLE,
+  AppBillSlipDeleteafterconv BOOLEAN,
+  Appdefbillslip BOOLEAN,
+  AppShowbillslipoption BOOLEAN,
+  AppShowCashDiscount BOOLEAN,
+  AppShowdiscountRs BOOLEAN,
+  AutoAdjustment BOOLEAN,
+  AutoselectionMR BOOLEAN,
+  AutoselectionVR BOOLEAN,
+  Challanshowbillslipoption BOOLEAN,
+  defaultcashcredittout BOOLEAN,
+  masterlock BOOLEAN,
+  Pageejectreport BOOLEAN,
+  Partyprintname BOOLEAN,
+  PAutonetcalculation BOOLEAN,
+  pstoponpurchaserate BOOLEAN,
+  purchasestoponrate BOOLEAN,
+  Purmastcheck BOOLEAN,
+  purstoponexp BOOLEAN,
+  Setfocusoninvno BOOLEAN,
+  showsalemargin BOOLEAN,
+  showsalepurchasedetail BOOLEAN,
+  showsalepurchasedis BOOLEAN,
+  showsalepurchasenetdis BOOLEAN,
+  StoponAppbillSlip BOOLEAN,
+  stoponcompanypurchase BOOLEAN,
+  stoponcompanytin BOOLEAN,
+  stoponorderqty BOOLEAN,
+  stoponpurchasetax BOOLEAN,
+  stoponsaleaddress BOOLEAN,
+  stopontransferintax BOOLEAN,
+  tearoff BOOLEAN,
+  TearoffReport BOOLEAN,
+  threediscount BOOLEAN,
+  tinpostinginaccount BOOLEAN,
+  tinpostinginreport BOOLEAN,
+  tinstoponexp BOOLEAN,
+  touthotinfo BOOLEAN,
+  toutpostinginaccount BOOLEAN,
+  toutpostinginreport BOOLEAN,
+  toutstoponbatch BOOLEAN,
+  transferinstoponrate BOOLEAN,
+  tstopnonreplace BOOLEAN,
+  tstoponbatchtoprint BOOLEAN,
+  tstoponcashcredit BOOLEAN,
+  tstoponextrafield BOOLEAN,
+  tstoponfree BOOLEAN,
+  tstoponmaster BOOLEAN,
+  tstoponmastertax BOOLEAN,
+  tstoponrate BOOLEAN,
+  tstoponremarks BOOLEAN,
+  tstopontax BOOLEAN,
+  tstopontinrate BOOLEAN,
+  vvidiffmrptotrade BOOLEAN,
+  vvidiffsalenettopurchasenet BOOLEAN,
+  vvidifftradetosale BOOLEAN,
+  vvimarginamount BOOLEAN,
+  vvimargininper BOOLEAN,
+  vvisalenet BOOLEAN,
+  AppBatchChar TEXT COLLATE NOCASE,
+  BatchtoPrint TEXT COLLATE NOCASE,
+  ProdCasesName TEXT COLLATE NOCASE,
+  ProdDpackName TEXT COLLATE NOCASE,
+  ProdUnitSizeName TEXT COLLATE NOCASE,
+  Purchasereportword TEXT COLLATE NOCASE,
+  discountontotal BOOLEAN,
+  Notearspace DOUBLE,
+  outstandingage1 DOUBLE,
+  outstandingage2 DOUBLE,
+  outstandingage3 DOUBLE,
+  poutstandingdays DOUBLE,
+  PvtMarkAuto DOUBLE,
+  saleshownetrate DOUBLE,
+  saleshowpurchaserate DOUBLE,
+  ShowRsAmtDis DOUBLE,
+  ShowRsCalAmt DOUBLE,
+  tearspacereport DOUBLE,
+  vat DOUBLE,
+  appautoconversion DOUBLE,
+  Challanautoconversion DOUBLE,
+  defaultprintmode DOUBLE,
+  ShowProdQty DOUBLE,
+  ProductSelectionGrid BOOLEAN,
+  showCurrentBalance DOUBLE,
+  DisplayInfoBar DOUBLE,
+  nonpharma DOUBLE,
+  Showtoutsalesperson DOUBLE,
+  StoponPurexcise DOUBLE,
+  Appbillslipmultiwindow BOOLEAN,
+  customheadreport BOOLEAN,
+  diststoponscheme BOOLEAN,
+  Multiuser BOOLEAN,
+  nonmovingproduct BOOLEAN,
+  showprinteditmode BOOLEAN,
+  tautonetcalculation BOOLEAN,
+  UseRegFrm DOUBLE,
+  centraltaxname TEXT COLLATE NOCASE,
+  Discount1printname TEXT COLLATE NOCASE,
+  Medicinecode TEXT COLLATE NOCASE,
+  ReportFilepath TEXT COLLATE NOCASE,
+  crstockvalue DOUBLE,
+  discount1total DOUBLE,
+  discount2total DOUBLE,
+  discount3total DOUBLE,
+  discount4total DOUBLE,
+  discount5total DOUBLE,
+  drstockvalue DOUBLE,
+  reportLessDis DOUBLE,
+  Impproductpath TEXT COLLATE NOCASE
+);
+
+CREATE TABLE parameter2 (
+  fieldname1 TEXT COLLATE NOCASE,
+  FieldValue1 DOUBLE,
+  FiledValue2 TEXT COLLATE NOCASE,
+  FIELDVALUE3 TEXT COLLATE NOCASE,
+  FiledUsedName TEXT COLLATE NOCASE,
+  fieldvalue11 DOUBLE
+);
+
+CREATE TABLE ParentDb (
+  DB_Name TEXT COLLATE NOCASE
+);
+
+CREATE TABLE party (
+  pcode DOUBLE,
+  pname TEXT COLLATE NOCASE,
+  address1 TEXT COLLATE NOCASE,
+  city TEXT COLLATE NOCASE,
+  accounttype DOUBLE,
+  odate DATETIME,
+  cdate TEXT COLLATE NOCASE,
+  status TEXT COLLATE NOCASE,
+  billingon TEXT COLLATE NOCASE,
+  bstno TEXT COLLATE NOCASE,
+  partydistrict DOUBLE,
+  address2 TEXT COLLATE NOCASE,
+  state TEXT COLLATE NOCASE,
+  debit DOUBLE,
+  credit DOUBLE,
+  phone1 TEXT COLLATE NOCASE,
+  STATECODE TEXT COLLATE NOCASE,
+  email TEXT COLLATE NOCASE,
+  dlno TEXT COLLATE NOCASE,
+  pincode TEXT COLLATE NOCASE,
+  cstno TEXT COLLATE NOCASE,
+  contactperson TEXT COLLATE NOCASE,
+  Phone2 TEXT COLLATE NOCASE,
+  Phone3 TEXT COLLATE NOCASE,
+  mno TEXT COLLATE NOCASE,
+  faxno TEXT COLLATE NOCASE,
+  address3 TEXT COLLATE NOCASE,
+  prefby TEXT COLLATE NOCASE,
+  StaffPerson DOUBLE,
+  autoinc INTEGER PRIMARY KEY,
+  transport TEXT COLLATE NOCASE,
+  cropening DOUBLE,
+  dropening DOUBLE,
+  bname TEXT COLLATE NOCASE,
+  Supplier BOOLEAN,
+  creditlimit DOUBLE,
+  msrno DOUBLE,
+  printname TEXT COLLATE NOCASE,
+  creditdays DOUBLE,
+  billwisedetail DOUBLE,
+  afterbefore DOUBLE,
+  less DOUBLE,
+  percent DOUBLE,
+  dlno2 TEXT COLLATE NOCASE,
+  GSTINTYPE DOUBLE,
+  fax TEXT COLLATE NOCASE,
+  PLACEOFDELIVERY TEXT COLLATE NOCASE,
+  pancardno TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  Aadhaarno TEXT COLLATE NOCASE,
+  SEZTYPE TEXT COLLATE NOCASE,
+  Validupto1 TEXT COLLATE NOCASE,
+  Validupto2 TEXT COLLATE NOCASE,
+  billsforlock TEXT COLLATE NOCASE,
+  LockingDays DOUBLE,
+  monthlygross DOUBLE,
+  taxsur DOUBLE,
+  cramount DOUBLE,
+  dramount DOUBLE,
+  FoodLicenceNo TEXT COLLATE NOCASE,
+  FoodLicenseExpDate DATETIME,
+  prodRateYesNo DOUBLE,
+  acctype TEXT COLLATE NOCASE,
+  dl2valid TEXT COLLATE NOCASE,
+  partytype DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  defaultcashcredit TEXT COLLATE NOCASE,
+  fieldvalue1 DOUBLE,
+  interestrate DOUBLE,
+  invdate DATETIME,
+  mdate DATETIME,
+  p1 TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  taxname TEXT COLLATE NOCASE,
+  type TEXT COLLATE NOCASE,
+  compNameYesNo TEXT COLLATE NOCASE,
+  extraAdjYesNo TEXT COLLATE NOCASE,
+  groupProdTaxYesNo DOUBLE,
+  oprCreditLimitYesNo TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+CREATE INDEX "party_party1" ON party (pcode);
+CREATE INDEX "party_party2" ON party (pname);
+CREATE INDEX "party_party3" ON party (pname);
+
+CREATE TABLE partycreditdetail (
+  Pcode TEXT COLLATE NOCASE,
+  monthlygross DOUBLE,
+  Seriesno DOUBLE,
+  Qty DOUBLE,
+  DailyMonthlyWise DOUBLE,
+  Creditlimit DOUBLE,
+  Creditdays DOUBLE,
+  Lockingdays DOUBLE,
+  billsforlocking DOUBLE,
+  stype DOUBLE
+);
+
+CREATE TABLE partydetail (
+  pcode DOUBLE,
+  bankadd1 TEXT COLLATE NOCASE,
+  bankadd2 TEXT COLLATE NOCASE,
+  bankcity TEXT COLLATE NOCASE,
+  bankpincode TEXT COLLATE NOCASE,
+  cadd1 TEXT COLLATE NOCASE,
+  cadd2 TEXT COLLATE NOCASE,
+  Commissionerate DOUBLE,
+  cpincode TEXT COLLATE NOCASE,
+  destination TEXT COLLATE NOCASE,
+  division TEXT COLLATE NOCASE,
+  ecc TEXT COLLATE NOCASE,
+  partyrange TEXT COLLATE NOCASE,
+  ccity TEXT COLLATE NOCASE,
+  saletype TEXT COLLATE NOCASE,
+  billseries TEXT COLLATE NOCASE,
+  cashdiscount DOUBLE,
+  dob TEXT COLLATE NOCASE,
+  impdate DATETIME,
+  tinno1 TEXT COLLATE NOCASE,
+  p_cases TEXT COLLATE NOCASE,
+  p_invno TEXT COLLATE NOCASE,
+  p_mark TEXT COLLATE NOCASE
+);
+
+CREATE TABLE partydetailcompanyforprod (
+  pcode DOUBLE,
+  PcompanyNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE partydetailextraadj (
+  pcode DOUBLE,
+  Perc TEXT COLLATE NOCASE,
+  Amount DOUBLE,
+  Account DOUBLE
+);
+
+CREATE TABLE partydetailrate (
+  pcode DOUBLE,
+  product DOUBLE,
+  rate DOUBLE
+);
+
+CREATE TABLE partydetailtax (
+  tax DOUBLE,
+  pcode DOUBLE,
+  product DOUBLE,
+  groupname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE partyprodrate (
+  disamt DOUBLE,
+  disonpcs DOUBLE,
+  Pcode DOUBLE,
+  Rate DOUBLE,
+  FromAmt DOUBLE,
+  FromQty DOUBLE,
+  Pno1 DOUBLE,
+  ToAmt DOUBLE,
+  ToQty DOUBLE
+);
+
+CREATE TABLE partyshare (
+  Sno DOUBLE,
+  totalper DOUBLE,
+  noitem DOUBLE,
+  Sdate DATETIME,
+  pcode DOUBLE
+);
+CREATE INDEX "partyshare_partyshare1" ON partyshare (Sno);
+
+CREATE TABLE partysharedetail (
+  Sdate DATETIME,
+  msrno DOUBLE,
+  Sno DOUBLE,
+  msrper DOUBLE,
+  partycode DOUBLE
+);
+
+CREATE TABLE pcopymaster (
+  pcopyno DOUBLE,
+  printcopy DOUBLE
+);
+
+CREATE TABLE processing (
+  processingname TEXT COLLATE NOCASE,
+  dateofprocessing DATETIME,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE processingindetail (
+  processingname TEXT COLLATE NOCASE,
+  inpno1 DOUBLE,
+  inpno1qty DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  arno DOUBLE,
+  rate DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE processingoutdetail (
+  processingname TEXT COLLATE NOCASE,
+  outpno1 DOUBLE,
+  outpno1qty DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  GodownName TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE prodcompdetail (
+  pno DOUBLE,
+  Compno TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  Invdate DATETIME,
+  Pno1 DOUBLE,
+  Sdate DATETIME,
+  Batchno TEXT COLLATE NOCASE,
+  Party TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  compname TEXT COLLATE NOCASE,
+  Amt DOUBLE,
+  Company DOUBLE,
+  Invno TEXT COLLATE NOCASE,
+  Mrp DOUBLE,
+  Pack1 DOUBLE,
+  Pack2 DOUBLE,
+  Prate DOUBLE,
+  Qty DOUBLE,
+  Rack TEXT COLLATE NOCASE,
+  SQty DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  Product DOUBLE
+);
+
+CREATE TABLE prodlevel1 (
+  Sname TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE prodlevel2 (
+  Sname TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  LEVEL1NO DOUBLE
+);
+
+CREATE TABLE prodlevel3 (
+  Sname TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  LEVEL2NO DOUBLE
+);
+
+CREATE TABLE prodlevel4 (
+  Sno DOUBLE,
+  Sname TEXT COLLATE NOCASE,
+  LEVEL3NO DOUBLE
+);
+
+CREATE TABLE prodselection (
+  ProductStr TEXT COLLATE NOCASE,
+  ProdCount TEXT COLLATE NOCASE
+);
+
+CREATE TABLE prodstockopening (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  traderate DOUBLE,
+  instrate DOUBLE,
+  Mrp DOUBLE,
+  salerate DOUBLE,
+  Purchaserate DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  Excise DOUBLE,
+  Netrate DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  SALETAX TEXT COLLATE NOCASE,
+  ToutTax DOUBLE,
+  PURCHASETAX TEXT COLLATE NOCASE,
+  TinTax DOUBLE,
+  batchdisplayname TEXT COLLATE NOCASE,
+  bSIZE TEXT COLLATE NOCASE,
+  bColor TEXT COLLATE NOCASE,
+  pWeight DOUBLE,
+  bLength TEXT COLLATE NOCASE,
+  bDesc1 TEXT COLLATE NOCASE,
+  bDesc2 TEXT COLLATE NOCASE,
+  bDesc3 TEXT COLLATE NOCASE,
+  bDesc4 TEXT COLLATE NOCASE,
+  bDesc5 TEXT COLLATE NOCASE,
+  bImage TEXT COLLATE NOCASE,
+  openingdate DATETIME,
+  Quantitystrip DOUBLE,
+  Quantitytab DOUBLE,
+  suppcode DOUBLE,
+  pinvno TEXT COLLATE NOCASE,
+  PRATEWEXCISE DOUBLE,
+  mfgdate DATETIME,
+  msrrate DOUBLE,
+  oldmrp DOUBLE
+);
+
+CREATE TABLE prodsupplier (
+  Pcode DOUBLE,
+  Company DOUBLE,
+  Pno1 DOUBLE
+);
+
+CREATE TABLE product (
+  pno1 DOUBLE,
+  pname TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  pack2 DOUBLE,
+  pack1 DOUBLE,
+  company DOUBLE,
+  groupname TEXT COLLATE NOCASE,
+  Purchasetax TEXT COLLATE NOCASE,
+  saletax TEXT COLLATE NOCASE,
+  prodpack TEXT COLLATE NOCASE,
+  unit DOUBLE,
+  noofcase DOUBLE,
+  mfg TEXT COLLATE NOCASE,
+  gstProdCategory DOUBLE,
+  Rack TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  salerate DOUBLE,
+  ProductPrintName TEXT COLLATE NOCASE,
+  producttype TEXT COLLATE NOCASE,
+  purchaserate DOUBLE,
+  minimum DOUBLE,
+  maximum DOUBLE,
+  sno TEXT COLLATE NOCASE,
+  touttax DOUBLE,
+  NoDiscount DOUBLE,
+  instrate DOUBLE,
+  traderate DOUBLE,
+  weight DOUBLE,
+  Getup TEXT COLLATE NOCASE,
+  prdblock BOOLEAN,
+  packing DOUBLE,
+  ImgProductPath TEXT COLLATE NOCASE,
+  saletaxRetail DOUBLE,
+  dpack DOUBLE,
+  Level4no DOUBLE,
+  saleable BOOLEAN,
+  sampletax DOUBLE,
+  SALECONDITION TEXT COLLATE NOCASE,
+  tintax DOUBLE,
+  TOUTTAXRETAIL DOUBLE,
+  mbatch TEXT COLLATE NOCASE,
+  pmargin TEXT COLLATE NOCASE,
+  Loose DOUBLE,
+  opening BOOLEAN,
+  saleableno DOUBLE,
+  sampledetail BOOLEAN,
+  ScheduleH DOUBLE,
+  scheme1 TEXT COLLATE NOCASE,
+  scheme2 TEXT COLLATE NOCASE,
+  ITC DOUBLE,
+  PURTAXRETAIL DOUBLE,
+  status DOUBLE,
+  msrrate DOUBLE,
+  commission DOUBLE,
+  DEEMEDEXPORT DOUBLE,
+  less DOUBLE,
+  edate DATETIME,
+  TINTAXRETAIL DOUBLE,
+  averagefromdate DATETIME,
+  averagetodate DATETIME,
+  maximumdatefrom DATETIME,
+  maximumdateto DATETIME,
+  minimumdatefrom DATETIME,
+  minimumdateto DATETIME,
+  showonline DOUBLE,
+  msrno DOUBLE,
+  STAXCHARGEWISE DOUBLE,
+  STAXRETAILCHARGEWISE DOUBLE,
+  Cspoint DOUBLE,
+  flat TEXT COLLATE NOCASE,
+  SALERATECHARGE DOUBLE,
+  sampleconvfactor DOUBLE,
+  Potancil TEXT COLLATE NOCASE,
+  PPlan TEXT COLLATE NOCASE,
+  ProductGrading TEXT COLLATE NOCASE,
+  sdate DATETIME,
+  SPlan TEXT COLLATE NOCASE,
+  viewonly TEXT COLLATE NOCASE,
+  average DOUBLE,
+  discount2 DOUBLE,
+  compdetail TEXT COLLATE NOCASE,
+  gno DOUBLE,
+  kotmaster TEXT COLLATE NOCASE,
+  msrper DOUBLE,
+  currentcaserate DOUBLE,
+  currentcaseratePur DOUBLE,
+  currentdpackrate DOUBLE,
+  currentdpackratePur DOUBLE,
+  currentpackrate DOUBLE,
+  currentpackratePur DOUBLE,
+  invdate DATETIME,
+  ac_cd TEXT COLLATE NOCASE,
+  pdcode TEXT COLLATE NOCASE
+);
+CREATE INDEX "product_product1" ON product (pno1);
+CREATE INDEX "product_product3" ON product (pname);
+CREATE INDEX "product_product4" ON product (pno);
+
+CREATE TABLE productbillingon (
+  pno1 DOUBLE,
+  FromQty DOUBLE,
+  ToQty DOUBLE,
+  billingon TEXT COLLATE NOCASE
+);
+
+CREATE TABLE productdetaildescription (
+  RecordType TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  Description TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  ProductPos DOUBLE,
+  ShortDescription TEXT COLLATE NOCASE
+);
+
+CREATE TABLE productserve (
+  ITEMNO DOUBLE,
+  ITEMNAME TEXT COLLATE NOCASE,
+  prodpack TEXT COLLATE NOCASE,
+  RATE DOUBLE,
+  TAXPLAN DOUBLE,
+  gstProdCategory DOUBLE
+);
+
+CREATE TABLE propertybill (
+  sno TEXT COLLATE NOCASE,
+  sdate DATETIME,
+  blockno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  flatno TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE
+);
+
+CREATE TABLE propertybilldetails (
+  sno TEXT COLLATE NOCASE,
+  PropertyNo TEXT COLLATE NOCASE,
+  BillTo DOUBLE,
+  BillToWhon TEXT COLLATE NOCASE,
+  MobileNo TEXT COLLATE NOCASE,
+  MonthDate DATETIME,
+  Size TEXT COLLATE NOCASE,
+  Gross DOUBLE,
+  InvNo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE propertybillproductdetails (
+  sno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  QTYType DOUBLE,
+  QTY DOUBLE,
+  Rate DOUBLE,
+  saletax TEXT COLLATE NOCASE
+);
+
+CREATE TABLE propertyblockmaster (
+  sno TEXT COLLATE NOCASE,
+  PropertyBlockName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE propertyflattypemaster (
+  sno TEXT COLLATE NOCASE,
+  PropertyBlockName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE propertymaster (
+  sno TEXT COLLATE NOCASE,
+  onwercode TEXT COLLATE NOCASE,
+  propertyname TEXT COLLATE NOCASE,
+  rentercode TEXT COLLATE NOCASE,
+  BILLTO DOUBLE,
+  propertysize TEXT COLLATE NOCASE
+);
+
+CREATE TABLE purchase (
+  sno TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE,
+  sdate DATETIME,
+  pcode DOUBLE,
+  Gross DOUBLE,
+  invdate DATETIME,
+  paid DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  invamt DOUBLE,
+  total DOUBLE,
+  cashdiscountamount DOUBLE,
+  Frieght DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  Roundedoff DOUBLE,
+  challandate DATETIME,
+  duedate DATETIME,
+  orderdate DATETIME,
+  proddis DATETIME,
+  orderno TEXT COLLATE NOCASE,
+  prodtax DOUBLE,
+  noofcases DOUBLE,
+  exciseamt DOUBLE,
+  noitem DOUBLE,
+  rdpermitno TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  cashdiscountper DOUBLE,
+  otheradj DOUBLE,
+  cashdiscount DOUBLE,
+  invoicetype DOUBLE,
+  autoinc INTEGER PRIMARY KEY,
+  challanno TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  cashdiscounton DOUBLE,
+  ReverseChargeBasis DOUBLE,
+  kotamt DOUBLE,
+  TransModeNo TEXT COLLATE NOCASE,
+  datafile TEXT COLLATE NOCASE,
+  PPlan TEXT COLLATE NOCASE,
+  bstno TEXT COLLATE NOCASE,
+  camount DOUBLE,
+  Intactcase DOUBLE,
+  invnature TEXT COLLATE NOCASE,
+  NonIntactcase DOUBLE,
+  STATECODE TEXT COLLATE NOCASE,
+  STATECODESUPPLY TEXT COLLATE NOCASE,
+  appstyle DOUBLE,
+  DefaultCompany BOOLEAN,
+  message DOUBLE,
+  ADDRESSOFDELIVERY TEXT COLLATE NOCASE,
+  adjustment DOUBLE,
+  bank TEXT COLLATE NOCASE,
+  cgross DATETIME,
+  cnoofitem DOUBLE,
+  companyno TEXT COLLATE NOCASE,
+  cproddiscount DATETIME,
+  cprodtax DOUBLE,
+  DELIVERYPARTYCODE TEXT COLLATE NOCASE,
+  DELIVERYPARTYGSTIN TEXT COLLATE NOCASE,
+  DELIVERYSTATE TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  dstring2 TEXT COLLATE NOCASE,
+  invamtother DOUBLE,
+  name TEXT COLLATE NOCASE,
+  numberd DOUBLE,
+  PartyDistanceInKM TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  Pname TEXT COLLATE NOCASE,
+  pp TEXT COLLATE NOCASE,
+  privatemark TEXT COLLATE NOCASE,
+  PurType TEXT COLLATE NOCASE,
+  revcashdiscountamount DOUBLE,
+  Revcashdiscounton DOUBLE,
+  Revcashdiscountper DOUBLE,
+  ReverseChargeBasisamount DOUBLE,
+  RevExciseAmt DOUBLE,
+  revfrieght DOUBLE,
+  revotheradj TEXT COLLATE NOCASE,
+  Revproddis DATETIME,
+  Revprodtax DOUBLE,
+  revroundedoff DOUBLE,
+  RevTotalAmt DOUBLE,
+  RmDate DATETIME,
+  RmTime DATETIME,
+  SOrderBy TEXT COLLATE NOCASE,
+  VehicleNo DOUBLE
+);
+CREATE INDEX "purchase_purchase" ON purchase (invno);
+CREATE INDEX "purchase_purchase1" ON purchase (sno);
+
+CREATE TABLE purchasedetail (
+  sno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  Netrate DOUBLE,
+  qtyfree DOUBLE,
+  qtybilled DOUBLE,
+  purchaserate DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  discountamount DOUBLE,
+  productpos DOUBLE,
+  total DOUBLE,
+  discountper DOUBLE,
+  qtyrepl DOUBLE,
+  salerate DOUBLE,
+  tax DOUBLE,
+  expdate DATETIME,
+  scheme TEXT COLLATE NOCASE,
+  actualrate DOUBLE,
+  excise DOUBLE,
+  GodownName TEXT COLLATE NOCASE,
+  instrate DOUBLE,
+  traderate DOUBLE,
+  PackNo DOUBLE,
+  PRateWExcise DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  ExciseCstAmt DOUBLE,
+  CstSuffered TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  leakage TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  quantityactual DOUBLE,
+  SchDis TEXT COLLATE NOCASE,
+  short TEXT COLLATE NOCASE,
+  netamount DOUBLE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  discount3 DOUBLE,
+  discount4 DOUBLE,
+  FExcise TEXT COLLATE NOCASE,
+  orgmrp DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  discount1Amt DOUBLE,
+  discount2Amt DOUBLE,
+  discount3Amt DOUBLE,
+  discount4Amt DOUBLE,
+  mfgdate DATETIME,
+  FalseScheme TEXT COLLATE NOCASE,
+  mfgby TEXT COLLATE NOCASE,
+  pcount DOUBLE
+);
+CREATE INDEX "purchasedetail_purchasedetail1" ON purchasedetail (sno);
+
+CREATE TABLE purchaselabourdetail (
+  sno TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  qty DOUBLE,
+  unloadingToPay DOUBLE,
+  labourName TEXT COLLATE NOCASE,
+  loadingType TEXT COLLATE NOCASE,
+  prodPos DOUBLE,
+  loadingdirectqty DOUBLE,
+  loadingindirectqty DOUBLE,
+  ratedirect DOUBLE,
+  rateindirect DOUBLE,
+  shortageQty DOUBLE,
+  surplusQty DOUBLE,
+  totalQty DOUBLE,
+  unloadingRate DOUBLE,
+  PCODE DOUBLE
+);
+
+CREATE TABLE purchaseplan (
+  calactualpurrate DOUBLE,
+  Instratetype DOUBLE,
+  Instratetypecal DOUBLE,
+  Saleratetype DOUBLE,
+  Saleratetypecal DOUBLE,
+  Traderatetype DOUBLE,
+  Traderatetypecal DOUBLE,
+  Instratetypeper DOUBLE,
+  saleratetypeper DOUBLE,
+  Traderatetypeper DOUBLE,
+  disc4 DOUBLE,
+  calInst DOUBLE,
+  calsales DOUBLE,
+  caltrade DOUBLE,
+  Kot TEXT COLLATE NOCASE,
+  disc3 DOUBLE,
+  Mrpratetype DOUBLE,
+  MrpRateTypeCal DOUBLE,
+  calMrp DOUBLE,
+  MrpRateTypePer DOUBLE,
+  disc2 DOUBLE,
+  Discplan DOUBLE,
+  name TEXT COLLATE NOCASE,
+  Stopondis BOOLEAN,
+  Stoponexcise BOOLEAN,
+  Stoponexpdate DATETIME,
+  Stoponextrafields BOOLEAN,
+  Stoponfalsescheme BOOLEAN,
+  StoponFExcise BOOLEAN,
+  StoponInstrate BOOLEAN,
+  Stoponremarks BOOLEAN,
+  StoponRpl BOOLEAN,
+  StoponSdis BOOLEAN,
+  StoponSrate BOOLEAN,
+  Stopontaxplan BOOLEAN,
+  Stopontrate BOOLEAN,
+  disc1 DOUBLE,
+  AmountPos DOUBLE,
+  Batchpos DOUBLE,
+  Cstsuffpos DOUBLE,
+  Disper2pos DOUBLE,
+  Disperpos DOUBLE,
+  Excisepos DOUBLE,
+  Expdatepos DOUBLE,
+  Falseschemepos DOUBLE,
+  Fexcisepos DOUBLE,
+  Freepos DOUBLE,
+  Instratepos DOUBLE,
+  Kotmasterpos DOUBLE,
+  kotpos DOUBLE,
+  Mfgdatepos DOUBLE,
+  MRPpos DOUBLE,
+  Pratepos DOUBLE,
+  Qtypos DOUBLE,
+  Rplpos DOUBLE,
+  SdisPos DOUBLE,
+  SRatepos DOUBLE,
+  Taxplanpos DOUBLE,
+  TRatepos DOUBLE
+);
+
+CREATE TABLE purchaseplancompany (
+  Pcode DOUBLE,
+  Name TEXT COLLATE NOCASE,
+  PlanName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE purchaseplandetail (
+  planname TEXT COLLATE NOCASE,
+  CmpCode DOUBLE,
+  GroupName TEXT COLLATE NOCASE,
+  InstRateName TEXT COLLATE NOCASE,
+  InstRatePer DOUBLE,
+  SRateName TEXT COLLATE NOCASE,
+  SRatePer DOUBLE,
+  TrateName TEXT COLLATE NOCASE,
+  TratePer DOUBLE,
+  MrpRateName TEXT COLLATE NOCASE,
+  MrpRatePer DOUBLE
+);
+
+CREATE TABLE purchasetype (
+  Sno TEXT COLLATE NOCASE,
+  PurchaseType TEXT COLLATE NOCASE
+);
+
+CREATE TABLE purreturndetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  creditno TEXT COLLATE NOCASE,
+  STATUS TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  ProductPos DOUBLE,
+  Mrp DOUBLE,
+  rate1 DOUBLE,
+  discount DOUBLE,
+  pcount DOUBLE,
+  discountper DOUBLE,
+  taxamount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  recpos DOUBLE
+);
+
+CREATE TABLE purrevchargedetail (
+  sno TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  taxplan DOUBLE,
+  purchaserate DOUBLE,
+  discountamount DOUBLE,
+  mrp DOUBLE,
+  quantity DOUBLE,
+  discountper DOUBLE,
+  freequantity DOUBLE,
+  ProductPos DOUBLE,
+  total DOUBLE,
+  ProdPack TEXT COLLATE NOCASE,
+  scheme TEXT COLLATE NOCASE,
+  taxamt DOUBLE,
+  UID DOUBLE,
+  UIDNO DOUBLE
+);
+
+CREATE TABLE qcentry (
+  Sno TEXT COLLATE NOCASE,
+  QCType DOUBLE,
+  Pcode DOUBLE,
+  Sdate DATETIME
+);
+
+CREATE TABLE qcentrydetail (
+  IndValue DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  Indheading TEXT COLLATE NOCASE,
+  Indno TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE qcentrygriddetail (
+  IndcellValue DOUBLE,
+  IndCol TEXT COLLATE NOCASE,
+  Indno TEXT COLLATE NOCASE,
+  Indrow TEXT COLLATE NOCASE,
+  Indcolhead TEXT COLLATE NOCASE,
+  Indheading TEXT COLLATE NOCASE,
+  Indrowhead TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE qcmaster (
+  Sno TEXT COLLATE NOCASE,
+  Prefix TEXT COLLATE NOCASE,
+  Startno TEXT COLLATE NOCASE,
+  Reportfilename TEXT COLLATE NOCASE,
+  Formname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Quotation (
+  invno TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  invdate DATETIME,
+  gross DOUBLE,
+  invoicetype DOUBLE,
+  convertedinvno TEXT COLLATE NOCASE,
+  Orderno TEXT COLLATE NOCASE,
+  convertedtype TEXT COLLATE NOCASE,
+  frieght DOUBLE,
+  lrdate DATETIME,
+  prodwisediscount DOUBLE,
+  prodwisetax DOUBLE,
+  salespersonno DOUBLE,
+  transport TEXT COLLATE NOCASE,
+  DELIVERYSTATE TEXT COLLATE NOCASE,
+  nofcases DOUBLE,
+  noitem DOUBLE,
+  STATECODESUPPLY TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  PartyJrlNo TEXT COLLATE NOCASE,
+  rdpermit TEXT COLLATE NOCASE,
+  cashdiscountper DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  bank TEXT COLLATE NOCASE,
+  invtype DOUBLE,
+  SUPDELIVERYISSAME DOUBLE,
+  total DOUBLE,
+  ADDRESSOFDELIVERY TEXT COLLATE NOCASE,
+  ADDRESSOFSUPPLY TEXT COLLATE NOCASE,
+  cashdiscount DOUBLE,
+  challandate DATETIME,
+  orderdate DATETIME,
+  PLACEOFDELIVERY TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  rmdate DATETIME,
+  rmtime DATETIME,
+  address1 TEXT COLLATE NOCASE,
+  privatemark TEXT COLLATE NOCASE,
+  roundedoff DOUBLE,
+  duedate DATETIME,
+  Intactcase DOUBLE,
+  nonintactcase DOUBLE,
+  SeriesName TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  dstring2 TEXT COLLATE NOCASE,
+  otheradj DOUBLE,
+  sorderby TEXT COLLATE NOCASE,
+  cnoofitem DOUBLE,
+  amount DOUBLE,
+  billingon TEXT COLLATE NOCASE,
+  cashdiscounton DOUBLE,
+  challanno TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  invnature TEXT COLLATE NOCASE,
+  mastertax DOUBLE,
+  sPlan TEXT COLLATE NOCASE,
+  camount DOUBLE,
+  cgross DATETIME,
+  cproddiscount DATETIME,
+  cprodtax DOUBLE,
+  masterdis TEXT COLLATE NOCASE,
+  statecode TEXT COLLATE NOCASE,
+  CSNO DOUBLE,
+  GSTINTYPE DOUBLE,
+  bstno TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  remarks2 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE QuotationDetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  freequantity DOUBLE,
+  quantity DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  taxper TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  discount DOUBLE,
+  discountper DOUBLE,
+  ProductPos DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  discount1 DOUBLE,
+  discount1Amt DOUBLE,
+  discount2 DOUBLE,
+  discount2Amt DOUBLE,
+  discount3 DOUBLE,
+  discount3Amt DOUBLE,
+  discount4 DOUBLE,
+  discount4Amt DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  repqty DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  discountrs DOUBLE,
+  NetAmount DOUBLE,
+  NetRate DOUBLE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  tax DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  disqty DOUBLE,
+  orgrate DOUBLE,
+  expdate DATETIME,
+  HSNCODE TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  PRODUCTNAME TEXT COLLATE NOCASE,
+  packno DOUBLE,
+  ReleaseQty DOUBLE,
+  orgmrp DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE,
+  ProductDetailDescription TEXT COLLATE NOCASE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE,
+  flatrate DOUBLE,
+  plantaxdis DOUBLE,
+  PackReleaseQty DOUBLE,
+  cashdis DOUBLE,
+  recpos DOUBLE
+);
+
+CREATE TABLE Quotreturndetail (
+  status TEXT COLLATE NOCASE,
+  creditno TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  amount DOUBLE,
+  discount DOUBLE,
+  discountper DOUBLE,
+  mrp DOUBLE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  rate2 DOUBLE,
+  taxamount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  rate1 DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  taxtype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE readytodispatchdetail (
+  pno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE [release] (
+  invno DOUBLE,
+  invdate DATETIME,
+  postinginaccount BOOLEAN,
+  calculationon TEXT COLLATE NOCASE,
+  gross DOUBLE,
+  noitem DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  total DOUBLE
+);
+CREATE INDEX "release_sale1" ON [release] (invno);
+
+CREATE TABLE releasedetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  invno DOUBLE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  Mrp DOUBLE,
+  pno2 DOUBLE,
+  ProductPos DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE
+);
+
+CREATE TABLE replacein (
+  creditno TEXT COLLATE NOCASE,
+  pcode TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  Creditdate DATETIME,
+  amount DOUBLE,
+  noofitem DOUBLE,
+  lessdiscount DOUBLE,
+  prodtax DOUBLE,
+  Gross DOUBLE,
+  Nofcases DOUBLE,
+  Lrno TEXT COLLATE NOCASE,
+  Lrdate DATETIME,
+  Transport TEXT COLLATE NOCASE,
+  Privatemark TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  calculationon TEXT COLLATE NOCASE,
+  Refno TEXT COLLATE NOCASE,
+  roundedoff DOUBLE,
+  numberd DOUBLE,
+  mrptomrp DOUBLE,
+  Claimdate DATETIME,
+  CompSupplierWise DOUBLE,
+  Rploutno DOUBLE,
+  Frieght DOUBLE,
+  lessdiscounton DOUBLE,
+  lessdiscountper DOUBLE,
+  totaltax DOUBLE
+);
+CREATE INDEX "replacein_credit1" ON replacein (creditno);
+
+CREATE TABLE replaceindetail (
+  creditno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  taxamount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  godownname TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE,
+  rate2 DOUBLE,
+  rate1 DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  batchno TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  discountper DOUBLE,
+  mrp DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  ProdDetail TEXT COLLATE NOCASE,
+  ProductPos DOUBLE,
+  CompSupplierWise BOOLEAN,
+  AutoInc INTEGER PRIMARY KEY,
+  Netrate DOUBLE
+);
+
+CREATE TABLE replaceout (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  pcode DOUBLE,
+  transport TEXT COLLATE NOCASE,
+  gross DOUBLE,
+  Lrno TEXT COLLATE NOCASE,
+  Challandate DATETIME,
+  Lrdate DATETIME,
+  remarks TEXT COLLATE NOCASE,
+  Challanno TEXT COLLATE NOCASE,
+  invoicetype DOUBLE,
+  nofcases DOUBLE,
+  frieght DOUBLE,
+  INVMODE TEXT COLLATE NOCASE,
+  postinginaccount BOOLEAN,
+  Rplinno DOUBLE,
+  roundedoff DOUBLE,
+  cashdiscount DOUBLE,
+  cashdiscountper DOUBLE,
+  noitem DOUBLE,
+  prodwisediscount DOUBLE,
+  prodwisetax DOUBLE,
+  duedate DATETIME,
+  orderdate DATETIME,
+  paid DOUBLE,
+  remarks2 TEXT COLLATE NOCASE,
+  CompSupplierWise BOOLEAN,
+  TotalFixQty DOUBLE,
+  TotalFixRate DOUBLE,
+  bank TEXT COLLATE NOCASE,
+  calculationon TEXT COLLATE NOCASE,
+  rdpermit TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  Cashdiscounton DOUBLE,
+  address1 TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  Creditdate DATETIME,
+  orderno TEXT COLLATE NOCASE,
+  total DOUBLE,
+  adjustment DOUBLE,
+  postinginreport BOOLEAN,
+  Claimdate DATETIME,
+  Pvtmark TEXT COLLATE NOCASE,
+  refno TEXT COLLATE NOCASE
+);
+CREATE INDEX "replaceout_sale1" ON replaceout (invno);
+
+CREATE TABLE replaceoutdetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  freequantity DOUBLE,
+  quantity DOUBLE,
+  expdate DATETIME,
+  rate DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  discount DOUBLE,
+  orgrate DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  discountper DOUBLE,
+  ProductPos DOUBLE,
+  amount DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  tax DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  batchtoprint TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  FixQty DOUBLE,
+  FixRate DOUBLE,
+  repqty DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE
+);
+CREATE INDEX "replaceoutdetail_saledetail1" ON replaceoutdetail (invno);
+
+CREATE TABLE report (
+  reportname TEXT COLLATE NOCASE,
+  DefColPos DOUBLE,
+  DefColWidth TEXT COLLATE NOCASE,
+  Defaultapply TEXT COLLATE NOCASE,
+  xreportname TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE reportf6_menu (
+  Report DOUBLE
+);
+
+CREATE TABLE reportf7_menu (
+  MasterCreation DOUBLE
+);
+
+CREATE TABLE reportname (
+  report_name TEXT COLLATE NOCASE,
+  RemarksStyle TEXT COLLATE NOCASE
+);
+
+CREATE TABLE rscollectiondetail (
+  invno TEXT COLLATE NOCASE,
+  Invtype TEXT COLLATE NOCASE,
+  mno TEXT COLLATE NOCASE,
+  CAmount DOUBLE,
+  amtreceived DOUBLE,
+  transdetail TEXT COLLATE NOCASE,
+  amtrefund DOUBLE,
+  defacc TEXT COLLATE NOCASE,
+  Detail TEXT COLLATE NOCASE,
+  DetailRefund TEXT COLLATE NOCASE,
+  mopdate DATETIME
+);
+
+CREATE TABLE rsm (
+  rsmno DOUBLE,
+  rsmname TEXT COLLATE NOCASE,
+  dsmno DOUBLE,
+  dateofjoin DATETIME,
+  pcode DOUBLE,
+  accountstatus TEXT COLLATE NOCASE
+);
+
+CREATE TABLE sale (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  pcode DOUBLE,
+  gross DOUBLE,
+  roundedoff DOUBLE,
+  invoicetype DOUBLE,
+  paid DOUBLE,
+  noitem DOUBLE,
+  total DOUBLE,
+  prodwisetax DOUBLE,
+  invtime DATETIME,
+  billingon TEXT COLLATE NOCASE,
+  PHONE1 TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  prodwisediscount DOUBLE,
+  cashdiscount DOUBLE,
+  salespersonno DOUBLE,
+  frieght DOUBLE,
+  numberd DOUBLE,
+  duedate DATETIME,
+  address1 TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  lrdate DATETIME,
+  cashdiscountper DOUBLE,
+  lrno TEXT COLLATE NOCASE,
+  autoinc INTEGER PRIMARY KEY,
+  cashdiscounton DOUBLE,
+  nofcases DOUBLE,
+  bank TEXT COLLATE NOCASE,
+  challanno TEXT COLLATE NOCASE,
+  Doctorno DOUBLE,
+  HName TEXT COLLATE NOCASE,
+  PrintCopy DOUBLE,
+  refbyname TEXT COLLATE NOCASE,
+  Ward TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  challandate DATETIME,
+  privatemark TEXT COLLATE NOCASE,
+  bookno DOUBLE,
+  invtype TEXT COLLATE NOCASE,
+  lrdispatch BOOLEAN,
+  rdpermit TEXT COLLATE NOCASE,
+  consgno TEXT COLLATE NOCASE,
+  couriername TEXT COLLATE NOCASE,
+  camount DOUBLE,
+  statecode TEXT COLLATE NOCASE,
+  cgross DATETIME,
+  consgdate DATETIME,
+  cproddiscount DATETIME,
+  cprodtax DOUBLE,
+  IRN TEXT COLLATE NOCASE,
+  Cancel TEXT COLLATE NOCASE,
+  Cnoofitem DOUBLE,
+  PACKNO DOUBLE,
+  otheradj DOUBLE,
+  Croundedoff DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  quotinvno TEXT COLLATE NOCASE,
+  cMrpRpl DOUBLE,
+  AckDt TEXT COLLATE NOCASE,
+  AckNo TEXT COLLATE NOCASE,
+  ADDRESSOFDELIVERY TEXT COLLATE NOCASE,
+  ADDRESSOFSUPPLY TEXT COLLATE NOCASE,
+  adjustment DOUBLE,
+  bstno TEXT COLLATE NOCASE,
+  cotheradj TEXT COLLATE NOCASE,
+  DELIVERYSTATE TEXT COLLATE NOCASE,
+  excisevalue DOUBLE,
+  gstintype DOUBLE,
+  Intactcase DOUBLE,
+  invnature TEXT COLLATE NOCASE,
+  masterdis TEXT COLLATE NOCASE,
+  mastertax DOUBLE,
+  maxinv TEXT COLLATE NOCASE,
+  nonintactcase DOUBLE,
+  orderdate DATETIME,
+  PLACEOFDELIVERY TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  quotationno TEXT COLLATE NOCASE,
+  sorderby TEXT COLLATE NOCASE,
+  STATECODESUPPLY TEXT COLLATE NOCASE,
+  PartyDistanceInKM TEXT COLLATE NOCASE,
+  qrcode TEXT COLLATE NOCASE,
+  TransModeNo TEXT COLLATE NOCASE,
+  type TEXT COLLATE NOCASE,
+  vehicleno DOUBLE
+);
+CREATE INDEX "sale_sale1" ON sale (invno);
+
+CREATE TABLE saledetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  mrp DOUBLE,
+  rate DOUBLE,
+  orgrate DOUBLE,
+  discountper DOUBLE,
+  discount DOUBLE,
+  amount DOUBLE,
+  tax DOUBLE,
+  NetRate DOUBLE,
+  NetAmount DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  cashdis DOUBLE,
+  ProductPos DOUBLE,
+  recpos DOUBLE,
+  repqty DOUBLE,
+  discountrs DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  DisForNet DOUBLE,
+  packno DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  discount3 DOUBLE,
+  discount4 DOUBLE,
+  pno2 DOUBLE,
+  discount3Amt DOUBLE,
+  discount4Amt DOUBLE,
+  discount1Amt DOUBLE,
+  discount2Amt DOUBLE,
+  disqty DOUBLE,
+  orgmrp DOUBLE,
+  HSNCODE TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  PRODUCTNAME TEXT COLLATE NOCASE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  batchtoprint2 TEXT COLLATE NOCASE,
+  orderqty DOUBLE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE,
+  excise DOUBLE,
+  flatrate DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  pcount DOUBLE,
+  RsCalAmt DOUBLE,
+  RsCalAmtDis DOUBLE,
+  SalesPersonNo DOUBLE,
+  lessby DOUBLE,
+  DisRate DOUBLE,
+  plantaxdis DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE,
+  schemeparentprodpos DOUBLE,
+  doinclusivediscount DOUBLE,
+  packingrate DOUBLE,
+  poldari DOUBLE,
+  quotinvno TEXT COLLATE NOCASE
+);
+CREATE INDEX "saledetail_saledetail1" ON saledetail (invno);
+
+CREATE TABLE saleEinvoice (
+  invno TEXT COLLATE NOCASE,
+  IRN TEXT COLLATE NOCASE,
+  AckNo TEXT COLLATE NOCASE,
+  AckDt TEXT COLLATE NOCASE,
+  QrCode INT
+);
+
+CREATE TABLE saleotherinfo (
+  Invno TEXT COLLATE NOCASE,
+  invtype TEXT COLLATE NOCASE,
+  otherinfo TEXT COLLATE NOCASE
+);
+
+CREATE TABLE saleplan (
+  name TEXT COLLATE NOCASE,
+  taxplan DOUBLE,
+  Saleratetype DOUBLE,
+  Saleratetypecal DOUBLE,
+  saleratetypeper DOUBLE,
+  disc1 DOUBLE,
+  disc2 DOUBLE,
+  disc3 DOUBLE,
+  disc4 DOUBLE
+);
+
+CREATE TABLE salesreturndetail (
+  creditno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  NetRate DOUBLE,
+  NetAmount DOUBLE,
+  taxamount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  godownname TEXT COLLATE NOCASE,
+  status TEXT COLLATE NOCASE,
+  rate2 DOUBLE,
+  expdate DATETIME,
+  rate1 DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  discountper DOUBLE,
+  mrp DOUBLE,
+  salesmanno TEXT COLLATE NOCASE,
+  ProductPos DOUBLE,
+  pno1 DOUBLE,
+  pcount DOUBLE,
+  refund DOUBLE,
+  recpos DOUBLE
+);
+CREATE INDEX "salesreturndetail_creditdetail1" ON salesreturndetail (creditno);
+
+CREATE TABLE saletype (
+  saletype TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE sample (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  pcode DOUBLE,
+  headqtr TEXT COLLATE NOCASE,
+  invoicetype DOUBLE,
+  lrno TEXT COLLATE NOCASE,
+  gross DOUBLE,
+  postinginaccount BOOLEAN,
+  address1 TEXT COLLATE NOCASE,
+  address2 TEXT COLLATE NOCASE,
+  bank TEXT COLLATE NOCASE,
+  billingon TEXT COLLATE NOCASE,
+  challandate DATETIME,
+  challanno TEXT COLLATE NOCASE,
+  duedate DATETIME,
+  frieght DOUBLE,
+  lrdate DATETIME,
+  nofcases DOUBLE,
+  noitem DOUBLE,
+  orderdate DATETIME,
+  orderno TEXT COLLATE NOCASE,
+  paid DOUBLE,
+  privatemark TEXT COLLATE NOCASE,
+  promocycle TEXT COLLATE NOCASE,
+  rdpermit TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  remarks2Memo TEXT COLLATE NOCASE,
+  remarksMemo TEXT COLLATE NOCASE,
+  total DOUBLE,
+  transport TEXT COLLATE NOCASE,
+  adjustment DOUBLE,
+  cashdiscount DOUBLE,
+  cashdiscountper DOUBLE,
+  prodwisediscount DOUBLE,
+  prodwisetax DOUBLE
+);
+CREATE INDEX "sample_sale1" ON sample (invno);
+
+CREATE TABLE sampledetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  taxper TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  mrp DOUBLE,
+  Expdate DATETIME,
+  repqty DOUBLE,
+  discountper DOUBLE,
+  discount DOUBLE,
+  RecPos DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  orgrate DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  ProdDetail TEXT COLLATE NOCASE,
+  tax DOUBLE,
+  orgmrp DOUBLE,
+  pno2 DOUBLE,
+  ProductPos DOUBLE
+);
+CREATE INDEX "sampledetail_saledetail1" ON sampledetail (invno);
+
+CREATE TABLE scheme (
+  Scheme1 TEXT COLLATE NOCASE,
+  pnoon DOUBLE,
+  scheme2 TEXT COLLATE NOCASE,
+  [to] DATETIME,
+  pnofrom DOUBLE,
+  pnofrom1 DOUBLE,
+  scheme3 TEXT COLLATE NOCASE,
+  Pcode DOUBLE,
+  orderby DOUBLE,
+  [from] DATETIME
+);
+
+CREATE TABLE sdatadetail (
+  Sno TEXT COLLATE NOCASE,
+  Stype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE servicestatus (
+  DbStatus DOUBLE
+);
+
+CREATE TABLE sezlist (
+  recpos DOUBLE,
+  sezname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE shortage (
+  invno TEXT COLLATE NOCASE,
+  Invdate DATETIME,
+  calculationon TEXT COLLATE NOCASE,
+  gross DOUBLE,
+  noitem DOUBLE
+);
+CREATE INDEX "shortage_sale1" ON shortage (invno);
+
+CREATE TABLE shortagedetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  freequantity DOUBLE,
+  quantity DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  Godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  Mrp DOUBLE,
+  rate DOUBLE
+);
+
+CREATE TABLE sizedata (
+  rno TEXT COLLATE NOCASE,
+  recordof TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  Autono TEXT COLLATE NOCASE,
+  RecPos DOUBLE,
+  s1 TEXT COLLATE NOCASE,
+  s10 TEXT COLLATE NOCASE,
+  s11 TEXT COLLATE NOCASE,
+  s12 TEXT COLLATE NOCASE,
+  s13 TEXT COLLATE NOCASE,
+  s14 TEXT COLLATE NOCASE,
+  s15 TEXT COLLATE NOCASE,
+  s2 TEXT COLLATE NOCASE,
+  s3 TEXT COLLATE NOCASE,
+  s4 TEXT COLLATE NOCASE,
+  s5 TEXT COLLATE NOCASE,
+  s6 TEXT COLLATE NOCASE,
+  s7 TEXT COLLATE NOCASE,
+  s8 TEXT COLLATE NOCASE,
+  s9 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE sizemaster (
+  size TEXT COLLATE NOCASE
+);
+
+CREATE TABLE smsmessagetextsetting (
+  type TEXT COLLATE NOCASE,
+  transactions TEXT COLLATE NOCASE,
+  p_type DOUBLE
+);
+
+CREATE TABLE smsshortcode (
+  description TEXT COLLATE NOCASE,
+  type DOUBLE,
+  InvoiceType DOUBLE,
+  shortcode TEXT COLLATE NOCASE
+);
+
+CREATE TABLE specialreminder (
+  OperatorNo TEXT COLLATE NOCASE,
+  OperatorRightView TEXT COLLATE NOCASE
+);
+
+CREATE TABLE specialreminderdetail (
+  OperatorNo TEXT COLLATE NOCASE,
+  RDate DATETIME,
+  Sno TEXT COLLATE NOCASE,
+  Address TEXT COLLATE NOCASE,
+  ContactNo TEXT COLLATE NOCASE,
+  Message DOUBLE,
+  Name TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ssaversetting (
+  isActive BOOLEAN,
+  StateWise BOOLEAN,
+  DateWise DATETIME,
+  ReligionWise BOOLEAN,
+  FromDate DATETIME,
+  ToDate DATETIME,
+  isPriority BOOLEAN,
+  allPriority DOUBLE,
+  Religion TEXT COLLATE NOCASE,
+  State TEXT COLLATE NOCASE,
+  WaitTime DATETIME
+);
+
+CREATE TABLE state (
+  stateno TEXT COLLATE NOCASE,
+  statename TEXT COLLATE NOCASE,
+  creationdate DATETIME,
+  user DOUBLE
+);
+
+CREATE TABLE stock (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  expdate DATETIME,
+  quantity DOUBLE,
+  traderate DOUBLE,
+  instrate DOUBLE,
+  mrp DOUBLE,
+  salerate DOUBLE,
+  purchaserate DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  excise DOUBLE,
+  netrate DOUBLE,
+  entdate DATETIME,
+  SALETAX TEXT COLLATE NOCASE,
+  TOUTTAX DOUBLE,
+  purchasetax TEXT COLLATE NOCASE,
+  TinTax DOUBLE,
+  batchdisplayname TEXT COLLATE NOCASE,
+  bSIZE TEXT COLLATE NOCASE,
+  bColor TEXT COLLATE NOCASE,
+  pWeight DOUBLE,
+  bLength TEXT COLLATE NOCASE,
+  bDesc1 TEXT COLLATE NOCASE,
+  bDesc2 TEXT COLLATE NOCASE,
+  bDesc3 TEXT COLLATE NOCASE,
+  bDesc4 TEXT COLLATE NOCASE,
+  bDesc5 TEXT COLLATE NOCASE,
+  bImage TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  mfgdate DATETIME,
+  ProductPos DOUBLE,
+  PRateWExcise DOUBLE,
+  freequantity DOUBLE,
+  InvNo TEXT COLLATE NOCASE,
+  msrrate DOUBLE,
+  quantityfree DOUBLE,
+  qtybilled DOUBLE,
+  creditno TEXT COLLATE NOCASE,
+  fquantity DOUBLE,
+  ActualRate DOUBLE,
+  Quantitystrip DOUBLE,
+  Quantitytab DOUBLE,
+  repqty DOUBLE,
+  qtyrepl DOUBLE,
+  qtyfree DOUBLE,
+  sno TEXT COLLATE NOCASE,
+  stkDt DATETIME,
+  FalseScheme TEXT COLLATE NOCASE,
+  oldmrp DOUBLE
+);
+CREATE INDEX "stock_stock1" ON stock (pno1, batchno);
+
+CREATE TABLE stockgodown (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  entdate DATETIME,
+  quantity DOUBLE,
+  mrp DOUBLE,
+  godownname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE StockTransfer (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  Sdate DATETIME,
+  transferno DOUBLE,
+  FromGno TEXT COLLATE NOCASE,
+  ToGno TEXT COLLATE NOCASE,
+  SalesManJrlNo TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  ProductPos DOUBLE,
+  Charge TEXT COLLATE NOCASE,
+  DriverName TEXT COLLATE NOCASE,
+  driverNo TEXT COLLATE NOCASE,
+  FareChargePerQty DOUBLE,
+  lbcharge TEXT COLLATE NOCASE,
+  lbdrpcode TEXT COLLATE NOCASE,
+  lbJrlNo TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  Remarks TEXT COLLATE NOCASE,
+  TotalFarechargeperqtyamt DOUBLE
+);
+
+CREATE TABLE surplus (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  calculationon TEXT COLLATE NOCASE,
+  noitem DOUBLE,
+  gross DOUBLE,
+  postinginaccount DOUBLE,
+  postinginreport DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  total DOUBLE,
+  remarks2 TEXT COLLATE NOCASE
+);
+CREATE INDEX "surplus_sale1" ON surplus (invno);
+
+CREATE TABLE surplusdetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  rate DOUBLE,
+  mrp DOUBLE,
+  amount DOUBLE,
+  productPos DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  batchtoprint TEXT COLLATE NOCASE,
+  pno2 DOUBLE
+);
+CREATE INDEX "surplusdetail_saledetail1" ON surplusdetail (invno);
+
+CREATE TABLE tallygroupaccount (
+  groupaccno DOUBLE,
+  TallyGroupName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE target (
+  targetno TEXT COLLATE NOCASE,
+  msrno DOUBLE,
+  targetmonth DATETIME
+);
+
+CREATE TABLE targetdetail (
+  groupname TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  amount DOUBLE,
+  targetno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE taxplan (
+  taxname TEXT COLLATE NOCASE,
+  orderby DOUBLE,
+  applicablefor DOUBLE,
+  percent DOUBLE,
+  account DOUBLE,
+  TaxOnRate TEXT COLLATE NOCASE,
+  taxsur DOUBLE,
+  LessPerOnAmt DOUBLE,
+  CalculateOn TEXT COLLATE NOCASE,
+  afterbefore DOUBLE,
+  reimbursable DOUBLE,
+  TaxOnFree BOOLEAN,
+  taxplanaccount DOUBLE,
+  printname TEXT COLLATE NOCASE,
+  ExciseOnMrp DOUBLE,
+  InclusiveInSaleRate BOOLEAN,
+  InclusiveInMrp BOOLEAN,
+  doinclusiveafterdiscount DOUBLE,
+  Schemewisetaxplan DOUBLE,
+  MrpExcisePer DOUBLE,
+  TAXINQTY DOUBLE,
+  interstatetax DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+CREATE INDEX "taxplan_taxplan1" ON taxplan (taxname);
+
+CREATE TABLE taxplanstructure (
+  StructureName TEXT COLLATE NOCASE,
+  AccountNo DOUBLE,
+  GSTTYPE DOUBLE
+);
+
+CREATE TABLE taxsaledetail (
+  asss TEXT COLLATE NOCASE
+);
+
+CREATE TABLE [temp] (
+  dstring TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  DDOUBLE DOUBLE,
+  dlong DOUBLE,
+  dinteger DOUBLE,
+  DDOUBLE1 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE temp1 (
+  dstring TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  ddouble DOUBLE,
+  dinteger DOUBLE,
+  dinteger1 DOUBLE,
+  dlong DOUBLE,
+  dlong1 TEXT COLLATE NOCASE,
+  dstring2 TEXT COLLATE NOCASE,
+  dstring3 TEXT COLLATE NOCASE,
+  dstring4 TEXT COLLATE NOCASE,
+  dstring5 TEXT COLLATE NOCASE,
+  dstring10 DOUBLE,
+  dstring11 DOUBLE,
+  dstring6 TEXT COLLATE NOCASE,
+  dstring7 TEXT COLLATE NOCASE,
+  dstring8 TEXT COLLATE NOCASE,
+  dstring9 TEXT COLLATE NOCASE,
+  dstring12 TEXT COLLATE NOCASE,
+  dstring13 TEXT COLLATE NOCASE,
+  pdouble10 TEXT COLLATE NOCASE,
+  pdouble11 TEXT COLLATE NOCASE,
+  pdouble12 TEXT COLLATE NOCASE,
+  pdouble13 TEXT COLLATE NOCASE,
+  pdouble14 TEXT COLLATE NOCASE,
+  pdouble3 TEXT COLLATE NOCASE,
+  pdouble4 TEXT COLLATE NOCASE,
+  pdouble5 TEXT COLLATE NOCASE,
+  pdouble6 TEXT COLLATE NOCASE,
+  pdouble9 TEXT COLLATE NOCASE,
+  ddouble1 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE temp3 (
+  InvNo TEXT COLLATE NOCASE,
+  accname TEXT COLLATE NOCASE,
+  acconamt DOUBLE,
+  acctax DOUBLE,
+  totalontaxamt DOUBLE,
+  totaltaxamt DOUBLE,
+  pcode DOUBLE,
+  curbal TEXT COLLATE NOCASE,
+  AdjBillno TEXT COLLATE NOCASE,
+  AdjBillDate DATETIME,
+  adjbillgross DOUBLE,
+  adjamt DOUBLE,
+  adjbalance DOUBLE,
+  extraadjaccount TEXT COLLATE NOCASE,
+  ExtraAdjOnAmount DOUBLE,
+  extraadjonamountper DOUBLE,
+  extraadjamount DOUBLE,
+  extraadjremarks TEXT COLLATE NOCASE,
+  amtinwords DOUBLE,
+  double2 DOUBLE,
+  double1 DOUBLE,
+  double3 DOUBLE,
+  string1 TEXT COLLATE NOCASE,
+  string2 TEXT COLLATE NOCASE,
+  double4 DOUBLE,
+  rate DOUBLE,
+  double5 DOUBLE,
+  qty DOUBLE,
+  amount DOUBLE,
+  AdjBillsDate DATETIME,
+  string5 TEXT COLLATE NOCASE,
+  string8 TEXT COLLATE NOCASE,
+  string3 TEXT COLLATE NOCASE,
+  string4 TEXT COLLATE NOCASE,
+  string6 TEXT COLLATE NOCASE,
+  string7 TEXT COLLATE NOCASE,
+  string9 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE temp333 (
+  dstring TEXT COLLATE NOCASE,
+  ddate1 TEXT COLLATE NOCASE,
+  ddate2 TEXT COLLATE NOCASE,
+  mfg TEXT COLLATE NOCASE,
+  NetRate DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  dinteger DOUBLE,
+  barcodepno TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  Barcodewithbatch TEXT COLLATE NOCASE,
+  Barcodewithmrp TEXT COLLATE NOCASE,
+  dstring1 TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  ddouble DOUBLE,
+  ddouble1 TEXT COLLATE NOCASE,
+  instrate DOUBLE,
+  PurchaseRate DOUBLE,
+  TradeRate DOUBLE
+);
+
+CREATE TABLE temp4 (
+  InvNo TEXT COLLATE NOCASE,
+  string1 TEXT COLLATE NOCASE,
+  string2 TEXT COLLATE NOCASE,
+  string3 TEXT COLLATE NOCASE,
+  string4 TEXT COLLATE NOCASE,
+  string5 TEXT COLLATE NOCASE,
+  string6 TEXT COLLATE NOCASE,
+  string7 TEXT COLLATE NOCASE,
+  string8 TEXT COLLATE NOCASE,
+  string9 TEXT COLLATE NOCASE,
+  string10 TEXT COLLATE NOCASE,
+  string11 TEXT COLLATE NOCASE,
+  double1 DOUBLE,
+  double2 DOUBLE,
+  double3 DOUBLE,
+  double4 DOUBLE,
+  double5 DOUBLE,
+  double6 TEXT COLLATE NOCASE,
+  double7 TEXT COLLATE NOCASE,
+  double8 TEXT COLLATE NOCASE,
+  double9 TEXT COLLATE NOCASE,
+  double10 TEXT COLLATE NOCASE,
+  double11 TEXT COLLATE NOCASE,
+  double12 TEXT COLLATE NOCASE,
+  double13 TEXT COLLATE NOCASE,
+  double14 TEXT COLLATE NOCASE
+);
+
+CREATE TABLE tempinvoice (
+  invno TEXT COLLATE NOCASE,
+  itype TEXT COLLATE NOCASE
+);
+
+CREATE TABLE tempinvoicetout (
+  itype TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE tinreturndetail (
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  creditno TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  Expdate DATETIME,
+  ProductPos DOUBLE,
+  Mrp DOUBLE,
+  rate1 DOUBLE,
+  discount DOUBLE,
+  pcount DOUBLE,
+  discountper DOUBLE,
+  taxamount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  recpos DOUBLE
+);
+
+CREATE TABLE toutreturndetail (
+  creditno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  quantityfree DOUBLE,
+  amount DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  netrate DOUBLE,
+  netamount DOUBLE,
+  taxamount DOUBLE,
+  taxtype TEXT COLLATE NOCASE,
+  godownname TEXT COLLATE NOCASE,
+  status TEXT COLLATE NOCASE,
+  rate2 DOUBLE,
+  expdate DATETIME,
+  rate1 DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  batchno TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  discountper DOUBLE,
+  mrp DOUBLE,
+  salesmanno TEXT COLLATE NOCASE,
+  ProductPos DOUBLE,
+  pno1 DOUBLE,
+  pcount DOUBLE,
+  refund DOUBLE,
+  recpos DOUBLE
+);
+CREATE INDEX "toutreturndetail_creditdetail1" ON toutreturndetail (creditno);
+
+CREATE TABLE transferin (
+  sno TEXT COLLATE NOCASE,
+  invno TEXT COLLATE NOCASE,
+  sdate DATETIME,
+  postinginaccount BOOLEAN,
+  pcode DOUBLE,
+  invdate DATETIME,
+  Gross DOUBLE,
+  paid DOUBLE,
+  postinginreport BOOLEAN,
+  remarks TEXT COLLATE NOCASE,
+  invamt DOUBLE,
+  cashdiscountamount DOUBLE,
+  Type TEXT COLLATE NOCASE,
+  Frieght DOUBLE,
+  Roundedoff DOUBLE,
+  total DOUBLE,
+  duedate DATETIME,
+  proddis DATETIME,
+  autoinc INTEGER PRIMARY KEY,
+  invoicetype DOUBLE,
+  adjustment DOUBLE,
+  prodtax DOUBLE,
+  challandate DATETIME,
+  exciseamt DOUBLE,
+  kotamt DOUBLE,
+  lrdate DATETIME,
+  noitem DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  challanno TEXT COLLATE NOCASE,
+  lrno TEXT COLLATE NOCASE,
+  noofcases DOUBLE,
+  padjustment DOUBLE,
+  rdpermitno TEXT COLLATE NOCASE,
+  transport TEXT COLLATE NOCASE,
+  camount DOUBLE,
+  cashdiscounton DOUBLE,
+  cashdiscountper DOUBLE,
+  message DOUBLE,
+  otheradj DOUBLE,
+  cashdiscount DOUBLE,
+  cgross DATETIME,
+  cnoofitem DOUBLE,
+  cproddiscount DATETIME,
+  cprodtax DOUBLE,
+  invamtother DOUBLE,
+  INVNATURE TEXT COLLATE NOCASE,
+  orderdate DATETIME,
+  PPlan TEXT COLLATE NOCASE,
+  PurType TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE
+);
+CREATE INDEX "transferin_purchase" ON transferin (invno);
+CREATE INDEX "transferin_purchase1" ON transferin (sno);
+
+CREATE TABLE transferindetail (
+  sno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  Netrate DOUBLE,
+  qtyfree DOUBLE,
+  qtybilled DOUBLE,
+  purchaserate DOUBLE,
+  discountper DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  discountamount DOUBLE,
+  productpos DOUBLE,
+  qtyrepl DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  excise DOUBLE,
+  total DOUBLE,
+  pratewexcise DOUBLE,
+  expdate DATETIME,
+  godownname TEXT COLLATE NOCASE,
+  tax DOUBLE,
+  mfgdate DATETIME,
+  salerate DOUBLE,
+  instrate DOUBLE,
+  traderate DOUBLE,
+  AutoInc INTEGER PRIMARY KEY,
+  batchtoprint TEXT COLLATE NOCASE,
+  actualrate DOUBLE,
+  orgmrp DOUBLE,
+  ExciseCstAmt DOUBLE,
+  FalseScheme TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  CstSuffered TEXT COLLATE NOCASE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  discount3 DOUBLE,
+  discount4 DOUBLE,
+  mfgby TEXT COLLATE NOCASE,
+  pno2 DOUBLE,
+  schdis TEXT COLLATE NOCASE,
+  BatchToPrint2 TEXT COLLATE NOCASE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  discount1Amt DOUBLE,
+  discount2Amt DOUBLE,
+  discount3Amt DOUBLE,
+  discount4Amt DOUBLE,
+  fexcise TEXT COLLATE NOCASE,
+  HSNCODE TEXT COLLATE NOCASE,
+  kot TEXT COLLATE NOCASE,
+  kotamount DOUBLE,
+  kotmaster TEXT COLLATE NOCASE,
+  leakage TEXT COLLATE NOCASE,
+  LessPerExcise TEXT COLLATE NOCASE,
+  netamount DOUBLE,
+  newmrp DOUBLE,
+  newsalerate DOUBLE,
+  pcount DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE,
+  quantityactual DOUBLE,
+  saleTax TEXT COLLATE NOCASE,
+  short TEXT COLLATE NOCASE,
+  toutTax DOUBLE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE
+);
+CREATE INDEX "transferindetail_purchasedetail1" ON transferindetail (sno);
+
+CREATE TABLE transferout (
+  invno TEXT COLLATE NOCASE,
+  invdate DATETIME,
+  gross DOUBLE,
+  postinginaccount BOOLEAN,
+  pcode DOUBLE,
+  paid DOUBLE,
+  frieght DOUBLE,
+  Roundedoff DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  salespersonno DOUBLE,
+  invoicetype DOUBLE,
+  duedate DATETIME,
+  postinginreport BOOLEAN,
+  nofcases DOUBLE,
+  lrdate DATETIME,
+  transport TEXT COLLATE NOCASE,
+  cashdiscount DOUBLE,
+  lrno TEXT COLLATE NOCASE,
+  seriesname TEXT COLLATE NOCASE,
+  total DOUBLE,
+  noitem DOUBLE,
+  PHONE1 TEXT COLLATE NOCASE,
+  prodwisetax DOUBLE,
+  address1 TEXT COLLATE NOCASE,
+  challandate DATETIME,
+  csno DOUBLE,
+  privatemark TEXT COLLATE NOCASE,
+  prodwisediscount DOUBLE,
+  invtime DATETIME,
+  challanno TEXT COLLATE NOCASE,
+  invtype DOUBLE,
+  cashdiscountper DOUBLE,
+  address2 TEXT COLLATE NOCASE,
+  DELIVERYSTATE TEXT COLLATE NOCASE,
+  bank TEXT COLLATE NOCASE,
+  numberd DOUBLE,
+  rdpermit TEXT COLLATE NOCASE,
+  cashdiscounton DOUBLE,
+  billingon TEXT COLLATE NOCASE,
+  STATECODESUPPLY TEXT COLLATE NOCASE,
+  lrdispatch BOOLEAN,
+  SUPDELIVERYISSAME DOUBLE,
+  ADDRESSOFDELIVERY TEXT COLLATE NOCASE,
+  ADDRESSOFSUPPLY TEXT COLLATE NOCASE,
+  consgno TEXT COLLATE NOCASE,
+  couriername TEXT COLLATE NOCASE,
+  orderdate DATETIME,
+  PLACEOFDELIVERY TEXT COLLATE NOCASE,
+  PLACEOFSUPPLY TEXT COLLATE NOCASE,
+  rmtime DATETIME,
+  amount DOUBLE,
+  camount DOUBLE,
+  excisevalue DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  permitNo TEXT COLLATE NOCASE,
+  rmdate DATETIME,
+  cgross DATETIME,
+  cMrpRpl DOUBLE,
+  consgdate DATETIME,
+  cproddiscount DATETIME,
+  csrpostinginaccount BOOLEAN,
+  GSTINTYPE DOUBLE,
+  Intactcase DOUBLE,
+  nonintactcase DOUBLE,
+  bstno TEXT COLLATE NOCASE,
+  cprodtax DOUBLE,
+  invnature TEXT COLLATE NOCASE,
+  sorderby TEXT COLLATE NOCASE,
+  statecode TEXT COLLATE NOCASE,
+  cnoofitem DOUBLE,
+  dstring1 TEXT COLLATE NOCASE,
+  dstring2 TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  quotationno TEXT COLLATE NOCASE,
+  adjustment DOUBLE,
+  cotheradj TEXT COLLATE NOCASE,
+  HName TEXT COLLATE NOCASE,
+  Pdetail TEXT COLLATE NOCASE,
+  pname TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  refbyname TEXT COLLATE NOCASE,
+  refundamt DOUBLE,
+  Ward TEXT COLLATE NOCASE,
+  autoinc INTEGER PRIMARY KEY,
+  masterdis TEXT COLLATE NOCASE,
+  mastertax DOUBLE,
+  mop TEXT COLLATE NOCASE,
+  totQty DOUBLE,
+  type TEXT COLLATE NOCASE
+);
+CREATE INDEX "transferout_sale1" ON transferout (invno);
+
+CREATE TABLE transferoutdetail (
+  invno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  quantity DOUBLE,
+  freequantity DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  repqty DOUBLE,
+  mrp DOUBLE,
+  taxper TEXT COLLATE NOCASE,
+  discount DOUBLE,
+  ProductPos DOUBLE,
+  discountper DOUBLE,
+  amount DOUBLE,
+  godownname TEXT COLLATE NOCASE,
+  discountrs DOUBLE,
+  expdate DATETIME,
+  netrate DOUBLE,
+  packno DOUBLE,
+  tax DOUBLE,
+  orgrate DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  scheme TEXT COLLATE NOCASE,
+  netamount DOUBLE,
+  DisForNet DOUBLE,
+  pno2 DOUBLE,
+  recpos DOUBLE,
+  discount1 DOUBLE,
+  discount2 DOUBLE,
+  discount3 DOUBLE,
+  discount4 DOUBLE,
+  disqty DOUBLE,
+  discount1Amt DOUBLE,
+  discount2Amt DOUBLE,
+  discount3Amt DOUBLE,
+  discount4Amt DOUBLE,
+  HSNCODE TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  batchtoprint2 TEXT COLLATE NOCASE,
+  Dis1Conv DOUBLE,
+  Dis2Conv DOUBLE,
+  Dis3Conv DOUBLE,
+  Dis4Conv DOUBLE,
+  PRODUCTNAME TEXT COLLATE NOCASE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE,
+  orgmrp DOUBLE,
+  flaterate DOUBLE,
+  rscalamt DOUBLE,
+  rscalamtDis DOUBLE,
+  salespersonno DOUBLE,
+  DisRate DOUBLE,
+  excise DOUBLE,
+  ExpToPrint DATETIME,
+  lessby DOUBLE,
+  cashdis DOUBLE,
+  orderno TEXT COLLATE NOCASE,
+  packingrate DOUBLE,
+  pcount DOUBLE,
+  poldari TEXT COLLATE NOCASE,
+  ProdDetail TEXT COLLATE NOCASE,
+  schemeparentprodpos DOUBLE
+);
+
+CREATE TABLE transitdetail (
+  pno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE transportmaster (
+  TransPortName TEXT COLLATE NOCASE,
+  transId TEXT COLLATE NOCASE,
+  TransGstin TEXT COLLATE NOCASE
+);
+
+CREATE TABLE unit (
+  unitno DOUBLE,
+  unitname TEXT COLLATE NOCASE,
+  subhead1 TEXT COLLATE NOCASE,
+  subhead2 TEXT COLLATE NOCASE,
+  subhead3 TEXT COLLATE NOCASE,
+  subhead4 TEXT COLLATE NOCASE,
+  subhead5 TEXT COLLATE NOCASE
+);
+CREATE INDEX "unit_unit1" ON unit (unitno);
+CREATE INDEX "unit_unit2" ON unit (unitname);
+
+CREATE TABLE unitdetail (
+  unitno DOUBLE,
+  unitNameNo DOUBLE,
+  FACTOR TEXT COLLATE NOCASE,
+  factorValue DOUBLE,
+  primaryUnit DOUBLE,
+  batchFactor TEXT COLLATE NOCASE,
+  packFactor TEXT COLLATE NOCASE,
+  unitPos DOUBLE
+);
+
+CREATE TABLE unitname (
+  sno DOUBLE,
+  unitname TEXT COLLATE NOCASE
+);
+
+CREATE TABLE updaterate (
+  cdate DATETIME,
+  ctime TEXT COLLATE NOCASE,
+  saletax TEXT COLLATE NOCASE,
+  mrp DOUBLE,
+  salerate DOUBLE,
+  traderate DOUBLE,
+  instrate DOUBLE,
+  hsn TEXT COLLATE NOCASE,
+  newtax TEXT COLLATE NOCASE
+);
+
+CREATE TABLE vchcrtypedetail (
+  Sno TEXT COLLATE NOCASE,
+  Account DOUBLE
+);
+
+CREATE TABLE vchdrtypedetail (
+  Sno TEXT COLLATE NOCASE,
+  Account DOUBLE
+);
+
+CREATE TABLE vchtype (
+  VchName TEXT COLLATE NOCASE,
+  Entype TEXT COLLATE NOCASE,
+  prefix TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE,
+  AskMop BOOLEAN,
+  sno TEXT COLLATE NOCASE,
+  startno TEXT COLLATE NOCASE,
+  Shortcut TEXT COLLATE NOCASE
+);
+
+CREATE TABLE voucher (
+  mno TEXT COLLATE NOCASE,
+  mdate DATETIME,
+  MOP TEXT COLLATE NOCASE,
+  noofitem DOUBLE,
+  SalesPersonNo DOUBLE,
+  fromwhere DOUBLE,
+  csno DOUBLE,
+  narration TEXT COLLATE NOCASE,
+  voucherstate DOUBLE,
+  numberd DOUBLE,
+  mopdate DATETIME,
+  cleardate TEXT COLLATE NOCASE,
+  mopno TEXT COLLATE NOCASE,
+  mopbank TEXT COLLATE NOCASE,
+  moppay TEXT COLLATE NOCASE,
+  ReverseChargeBasis DOUBLE,
+  type TEXT COLLATE NOCASE,
+  ReverseChargeBasisamount DOUBLE,
+  isInterState DOUBLE,
+  AdvanceAmount DOUBLE,
+  ProductCode DOUBLE,
+  vouchertype TEXT COLLATE NOCASE,
+  Proddis DATETIME,
+  Revprodtax DOUBLE,
+  Revproddis DATETIME,
+  AdvanceTaxAmount DOUBLE,
+  AdvanceTaxOnAmount DOUBLE,
+  CreditInput DOUBLE,
+  isAdvancePayment DOUBLE,
+  RevonAmt DOUBLE,
+  RevTotalAmt DOUBLE,
+  Roundedoff DOUBLE,
+  StateOfSupply TEXT COLLATE NOCASE,
+  TotalAmt DOUBLE,
+  Vamt DOUBLE,
+  PlaceOfSupply TEXT COLLATE NOCASE,
+  ProductDescription TEXT COLLATE NOCASE,
+  revroundedoff DOUBLE,
+  TaxPlanAdvance TEXT COLLATE NOCASE,
+  asss TEXT COLLATE NOCASE,
+  headqtradj BOOLEAN,
+  PRINTCOPY DOUBLE,
+  autoinc INTEGER PRIMARY KEY
+);
+CREATE INDEX "voucher_mjournal1" ON voucher (mno);
+CREATE INDEX "voucher_voucher1" ON voucher (mno);
+
+CREATE TABLE voucherdetail (
+  mno TEXT COLLATE NOCASE,
+  mdate DATETIME,
+  acctype TEXT COLLATE NOCASE,
+  pcode DOUBLE,
+  cramount DOUBLE,
+  dramount DOUBLE,
+  paid DOUBLE,
+  mno2 TEXT COLLATE NOCASE,
+  padjustment DOUBLE
+);
+CREATE INDEX "voucherdetail_mjournaldetail1" ON voucherdetail (mno);
+CREATE INDEX "voucherdetail_voucherdetail1" ON voucherdetail (mno);
+
+CREATE TABLE voucherheadadj (
+  mno TEXT COLLATE NOCASE,
+  districtno DOUBLE,
+  headper DOUBLE
+);
+
+CREATE TABLE voucherrevchargedetail (
+  sno TEXT COLLATE NOCASE,
+  discountamount DOUBLE,
+  pno1 DOUBLE,
+  total DOUBLE,
+  gstProdCategory DOUBLE,
+  purchaserate DOUBLE,
+  quantity DOUBLE,
+  UID DOUBLE,
+  UIDNO DOUBLE,
+  freequantity DOUBLE,
+  mrp DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  CSNO DOUBLE,
+  discountper DOUBLE,
+  invtype TEXT COLLATE NOCASE,
+  taxplan DOUBLE,
+  onamt DOUBLE,
+  Revdate DATETIME,
+  taxamt DOUBLE,
+  ProdPack TEXT COLLATE NOCASE,
+  ProductPos DOUBLE,
+  scheme TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE weborder (
+  fordate DATETIME,
+  pcode DOUBLE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE weeklyholiday (
+  Fromdate DATETIME,
+  Todate DATETIME,
+  Weekday TEXT COLLATE NOCASE
+);
+
+CREATE TABLE weeklyholidaydetail (
+  Type TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  Remarks TEXT COLLATE NOCASE,
+  Date DATETIME
+);
+
+CREATE TABLE wholesale (
+  invdate DATETIME,
+  invno TEXT COLLATE NOCASE,
+  gross DOUBLE,
+  pcode DOUBLE,
+  duedate DATETIME,
+  paid DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  prodwisediscount DOUBLE,
+  total DOUBLE,
+  cashdiscount DOUBLE,
+  frieght DOUBLE,
+  roundedoff DOUBLE
+);
+
+CREATE TABLE wholesaledetail (
+  pno1 DOUBLE,
+  freequantity DOUBLE,
+  repqty DOUBLE,
+  amount DOUBLE,
+  discount DOUBLE,
+  invno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  orgrate DOUBLE
+);
+
+CREATE TABLE xxx (
+  Sno TEXT COLLATE NOCASE,
+  [No] TEXT COLLATE NOCASE,
+  Name TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  Date DATETIME,
+  Time DATETIME,
+  loggedinuser TEXT COLLATE NOCASE,
+  loggedindatetime DATETIME,
+  windowid TEXT COLLATE NOCASE,
+  exeprocid DOUBLE
+);
+
+-- Rows the program expects in a fresh company (TryCreateInitialAdministrator refuses to make the
+-- first login without the admin group 1; the rest it makes itself).
+INSERT INTO operatorgroup (sno, groupname) VALUES (1, 'PMS Admin');

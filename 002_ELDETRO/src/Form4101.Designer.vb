@@ -1,0 +1,146 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Friend Class Form4101
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Public WithEvents Check1 As System.Windows.Forms.CheckBox
+    Public WithEvents Combo5 As System.Windows.Forms.ComboBox
+    Public WithEvents Combo8 As System.Windows.Forms.ComboBox
+    Public WithEvents Command2 As System.Windows.Forms.Button
+    Public WithEvents Command4 As System.Windows.Forms.Button
+    Public WithEvents dg As System.Windows.Forms.DataGridView
+    Public WithEvents Label40 As System.Windows.Forms.Label
+    Public WithEvents Text1 As System.Windows.Forms.TextBox
+    Public WithEvents Text2 As System.Windows.Forms.TextBox
+    Public WithEvents Text5 As System.Windows.Forms.TextBox
+    Public WithEvents Text6 As System.Windows.Forms.TextBox
+    Public WithEvents Text7 As System.Windows.Forms.TextBox
+    Public WithEvents Text9 As System.Windows.Forms.TextBox
+    Public WithEvents Text10 As System.Windows.Forms.TextBox
+    Public WithEvents text11 As System.Windows.Forms.TextBox
+    Public WithEvents Text12 As System.Windows.Forms.TextBox
+    Public WithEvents Text13 As System.Windows.Forms.TextBox
+    Public WithEvents text14 As System.Windows.Forms.TextBox
+    Public WithEvents Text16 As System.Windows.Forms.TextBox
+    Public WithEvents Text17 As System.Windows.Forms.TextBox
+    Public WithEvents Text18 As System.Windows.Forms.TextBox
+    Public WithEvents Text19 As System.Windows.Forms.TextBox
+    Public WithEvents text21 As System.Windows.Forms.TextBox
+    Public WithEvents Text22 As System.Windows.Forms.TextBox
+    Public WithEvents Text25 As System.Windows.Forms.TextBox
+    Public WithEvents Text28 As System.Windows.Forms.TextBox
+    Public WithEvents Text29 As System.Windows.Forms.TextBox
+    Public WithEvents Text30 As System.Windows.Forms.TextBox
+    Public WithEvents Text31 As System.Windows.Forms.TextBox
+    Public WithEvents Text32 As System.Windows.Forms.TextBox
+    Public WithEvents Text33 As System.Windows.Forms.TextBox
+    Public WithEvents TextParty As System.Windows.Forms.TextBox
+    Public WithEvents textprd As System.Windows.Forms.TextBox
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.Check1 = New System.Windows.Forms.CheckBox()
+        Me.Combo5 = New System.Windows.Forms.ComboBox()
+        Me.Combo8 = New System.Windows.Forms.ComboBox()
+        Me.Command2 = New System.Windows.Forms.Button()
+        Me.Command4 = New System.Windows.Forms.Button()
+        Me.dg = New System.Windows.Forms.DataGridView()
+        Me.Label40 = New System.Windows.Forms.Label()
+        Me.Text1 = New System.Windows.Forms.TextBox()
+        Me.Text2 = New System.Windows.Forms.TextBox()
+        Me.Text5 = New System.Windows.Forms.TextBox()
+        Me.Text6 = New System.Windows.Forms.TextBox()
+        Me.Text7 = New System.Windows.Forms.TextBox()
+        Me.Text9 = New System.Windows.Forms.TextBox()
+        Me.Text10 = New System.Windows.Forms.TextBox()
+        Me.text11 = New System.Windows.Forms.TextBox()
+        Me.Text12 = New System.Windows.Forms.TextBox()
+        Me.Text13 = New System.Windows.Forms.TextBox()
+        Me.text14 = New System.Windows.Forms.TextBox()
+        Me.Text16 = New System.Windows.Forms.TextBox()
+        Me.Text17 = New System.Windows.Forms.TextBox()
+        Me.Text18 = New System.Windows.Forms.TextBox()
+        Me.Text19 = New System.Windows.Forms.TextBox()
+        Me.text21 = New System.Windows.Forms.TextBox()
+        Me.Text22 = New System.Windows.Forms.TextBox()
+        Me.Text25 = New System.Windows.Forms.TextBox()
+        Me.Text28 = New System.Windows.Forms.TextBox()
+        Me.Text29 = New System.Windows.Forms.TextBox()
+        Me.Text30 = New System.Windows.Forms.TextBox()
+        Me.Text31 = New System.Windows.Forms.TextBox()
+        Me.Text32 = New System.Windows.Forms.TextBox()
+        Me.Text33 = New System.Windows.Forms.TextBox()
+        Me.TextParty = New System.Windows.Forms.TextBox()
+        Me.textprd = New System.Windows.Forms.TextBox()
+        CType(Me.dg, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        Me.Check1.Name = "Check1"
+        Me.Combo5.Name = "Combo5"
+        Me.Combo8.Name = "Combo8"
+        Me.Command2.Name = "Command2"
+        Me.Command4.Name = "Command4"
+        Me.dg.Name = "dg"
+        Me.Label40.Name = "Label40"
+        Me.Text1.Name = "Text1"
+        Me.Text2.Name = "Text2"
+        Me.Text5.Name = "Text5"
+        Me.Text6.Name = "Text6"
+        Me.Text7.Name = "Text7"
+        Me.Text9.Name = "Text9"
+        Me.Text10.Name = "Text10"
+        Me.text11.Name = "text11"
+        Me.Text12.Name = "Text12"
+        Me.Text13.Name = "Text13"
+        Me.text14.Name = "text14"
+        Me.Text16.Name = "Text16"
+        Me.Text17.Name = "Text17"
+        Me.Text18.Name = "Text18"
+        Me.Text19.Name = "Text19"
+        Me.text21.Name = "text21"
+        Me.Text22.Name = "Text22"
+        Me.Text25.Name = "Text25"
+        Me.Text28.Name = "Text28"
+        Me.Text29.Name = "Text29"
+        Me.Text30.Name = "Text30"
+        Me.Text31.Name = "Text31"
+        Me.Text32.Name = "Text32"
+        Me.Text33.Name = "Text33"
+        Me.TextParty.Name = "TextParty"
+        Me.textprd.Name = "textprd"
+        Me.Check1.Text = "Check1"
+        Me.Command2.Text = "Command2"
+        Me.Command4.Text = "Command4"
+        ' Plain layout: the entry controls six to a row, the grids full width below them.
+        Dim entry() As System.Windows.Forms.Control = {Me.Check1, Me.Combo5, Me.Combo8, Me.Command2, Me.Command4, Me.Label40, Me.Text1, Me.Text2, Me.Text5, Me.Text6, Me.Text7, Me.Text9, Me.Text10, Me.text11, Me.Text12, Me.Text13, Me.text14, Me.Text16, Me.Text17, Me.Text18, Me.Text19, Me.text21, Me.Text22, Me.Text25, Me.Text28, Me.Text29, Me.Text30, Me.Text31, Me.Text32, Me.Text33, Me.TextParty, Me.textprd}
+        For i As Integer = 0 To entry.Length - 1
+            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
+            entry(i).TabIndex = i
+        Next
+        Me.dg.SetBounds(8, 164, 890, 180)
+        Me.dg.TabIndex = 32
+        Me.dg.ColumnCount = 21
+        Me.AutoScroll = True
+        Me.ClientSize = New System.Drawing.Size(910, 360)
+        Me.Controls.AddRange(entry)
+        Me.Controls.Add(Me.dg)
+        Me.KeyPreview = True
+        Me.Name = "Form4101"
+        Me.Text = "Replacement In"
+        CType(Me.dg, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+End Class

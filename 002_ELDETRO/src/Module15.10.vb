@@ -1,0 +1,28 @@
+Option Strict Off
+Option Explicit On
+Partial Module Module15
+    ''' <summary>
+    ''' Opens the purchase order screen (Form1001). Menu1001 picks the mode (1001 new, 1002 modify,
+    ''' 1003 delete). showForm = 1 shows the form (from the menu); 0 only resets it (from the form).
+    ''' </summary>
+    Public Sub CompanyOrderLoad(ByVal showForm As Integer, Optional ByVal frm As Form1001 = Nothing)
+        On Error Resume Next
+        If frm Is Nothing Then frm = Form1001
+        If Menu1001 = 1002 Then
+            frm.Text = "Purchase Order Edit"
+            frm.Command2.Text = "&Modify"
+        ElseIf Menu1001 = 1003 Then
+            frm.Text = "Purchase Order Delete"
+            frm.Command2.Text = "&Delete"
+        Else
+            frm.Text = "Purchase Order Entry"
+            frm.Command2.Text = "&Accept"
+        End If
+        If showForm = 1 Then
+            Call CompanyOrderClear(frm)
+            frm.Show()
+            frm.BringToFront()
+        End If
+        frm.Text1.Focus()
+    End Sub
+End Module

@@ -1,0 +1,31 @@
+Option Strict Off
+Option Explicit On
+Partial Module Module15000
+    ''' <summary>
+    ''' Opens the purchase invoice screen. Menu2 picks the mode (105 new, 102 modify, 103 delete);
+    ''' dmCreateGridStructurePUR lays out the item grid, GridClearPurchase empties it and P_CompAdd
+    ''' fills the cash/credit list. The callers pass Nothing for the two info forms; they are not used here.
+    ''' </summary>
+    Public Sub PurchaseLoad(ByVal frmpur As Object, Optional ByVal pmsFrmOInfoPUR As Object = Nothing, Optional ByVal entType As String = "", Optional ByVal pmsFrmPURDocInfo As Object = Nothing)
+        On Error Resume Next
+        If frmpur Is Nothing Then frmpur = Form2
+        Call dmCreateGridStructurePUR(frmpur)
+        Call GridClearPurchase(frmpur)
+        Call P_CompAdd(frmpur)
+        If Menu2 = 102 Then
+            frmpur.Text = "Purchase Edit"
+            frmpur.Command2.Text = "&Modify"
+        ElseIf Menu2 = 103 Then
+            frmpur.Text = "Purchase Delete"
+            frmpur.Command2.Text = "&Delete"
+        Else
+            frmpur.Text = "Purchase Entry"
+            frmpur.Command2.Text = "&Accept"
+            frmpur.Text6.Text = Format(Today, "dd/MM/yyyy")
+            frmpur.Text29.Text = frmpur.Text6.Text
+        End If
+        frmpur.Show()
+        frmpur.BringToFront()
+        frmpur.Text6.Focus()
+    End Sub
+End Module

@@ -1,0 +1,23 @@
+using Brilelio.Browser.Core.Extraction;
+
+namespace BrilelioBrowser.Tests;
+
+internal static class TestPages
+{
+    public static string PathOf(string name) => Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Pages", name);
+
+    public static PageExtraction Text(string name, string url) => new()
+    {
+        Url = url,
+        Host = new Uri(url).Host,
+        Title = "test page",
+        Text = File.ReadAllText(PathOf(name))
+    };
+
+    public static string NewFolder()
+    {
+        var path = Path.Combine(Path.GetTempPath(), "brilelio-tests-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(path);
+        return path;
+    }
+}
