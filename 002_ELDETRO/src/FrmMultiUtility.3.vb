@@ -132,7 +132,7 @@ Partial Public Class FrmMultiUtility
             FrmProgress.Unload_Pro(0)
         End If
 
-        blnIsFailed = Repair_MultiUtility()
+        Call Repair_MultiUtility()
         If FrmProgress <> "" Then
             FrmProgress.EmpLoadMain(ADOStrcnn2, CStr(blnIsFailed), LoginOperator, G_Con.ConnectionString, fileName, D_pwd)
         End If

@@ -130,7 +130,7 @@ Partial Module ModDos
 		HalfPageHeadGraphics = countlines
 	End Function
 	'===========================================================================
-	Public Function CreditPrintDosGeneral4444HalfPageHead_SReturn(InP As String, ByRef Tabs() As Integer, ByRef tval() As String, MyTemp900 As ADODB.Recordset) As Integer
+	Public Function CreditPrintDosGeneral4444HalfPageHead_SReturn(InP As String, ByRef Tabs() As Integer, ByRef tval() As String, MyTemp900 As Object) As Integer
 		Dim tab2 As Object
 		Dim comma As Object
 		Dim t As Object

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Partial Module Module3105
+    Public pmsessgballShortage As New pmsEssGbNetAll
     ''' <summary>
     ''' Opens the stock shortage screen (Form3105) like SurplusLoad does for the surplus screen:
     ''' with no form handed in, a new form (multi-window) or the default instance is shown.

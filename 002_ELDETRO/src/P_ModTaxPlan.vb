@@ -104,7 +104,7 @@ Module P_ModTaxPlan
                 Dim MyAccCode As Integer = 0
 
                 For counter = 0 To .DgTaxPlan.Rows.Count - 1
-                    If TaxAccode = Val(.DgTaxPlan.Item(9, AddIndex).Value) Then
+                    If TaxAccode = Val(.DgTaxPlan.Item(10, counter).Value) Then
                         msg = "The Tax Account you want to add in allready exist in current taxplan: " & Msgp & ("." & vbCr & "Can not Add Duplicate Tax Account.")
                         MsgBox(msg, MsgBoxStyle.ApplicationModal + MsgBoxStyle.Exclamation, "Duplicate Tax Account")
                         Exit Sub
