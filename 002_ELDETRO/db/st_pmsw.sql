@@ -4091,8 +4091,14 @@ CREATE TABLE shortagedetail (
   Godownname TEXT COLLATE NOCASE,
   Expdate DATETIME,
   Mrp DOUBLE,
-  rate DOUBLE
+  rate DOUBLE,
+  amount DOUBLE,
+  productPos DOUBLE,
+  packing TEXT COLLATE NOCASE,
+  batchtoprint TEXT COLLATE NOCASE,
+  pno2 DOUBLE
 );
+CREATE INDEX "shortagedetail_saledetail1" ON shortagedetail (invno);
 
 CREATE TABLE sizedata (
   rno TEXT COLLATE NOCASE,

@@ -1075,7 +1075,7 @@ Partial Module P_ModMoney
             ' collection row exists.
             If incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CASH" Or incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CREDIT" Or Not incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CASH" Then
                 Dim SKModInvAmnt As New SK_ModInvAmnt
-                paidAmt = SKModInvAmnt.pmsShowCurrencyBox(G_Con, Trim(frmMoney.Text1.Text), Val(frmMoney.Text6.Text), CInt(Mytable328.Fields("showCurrencyBox").Value), "money", paidAmt, Val(MnoUniqVou), IIf(frmMoney.Command1.Text = "&Accept", True, False), PnoNo, SCode, MnoUniq, "", False)
+                paidAmt = SKModInvAmnt.pmsShowCurrencyBox(G_Con, Trim(frmMoney.Text1.Text), Val(frmMoney.Text6.Text), CInt(Mytable328.Fields("showCurrencyBox").Value), "money", paidAmt, Val(MnoUniqVou), "", IIf(frmMoney.Command1.Text = "&Accept", True, False), PnoNo, SCode, MnoUniq, "", False)
                 If PnoNo > 0 Then
                     If SCode > 0 Then
                         ' DuesDetails is sent back as "PnoNo*SCode*MnoUniq", e.g. "3*7*X", and

@@ -9,7 +9,7 @@ Imports Newtonsoft.Json.Linq
 Partial Public Class SK_FrmInvCamnt
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form_Load()
+    Private Sub Form_Load() Handles MyBase.Load
         ' On Error Resume Next
         Dim qur, sRecCt
         Dim dt As New DataTable

@@ -13,10 +13,10 @@ Partial Public Class SK_FrmInvCamnt
     ''' </summary>
     Dim focusFlagCur As Boolean
     ''' <summary>
-    ''' This and class1_ hold Nothing until assigned; calling a member before then throws
-    ''' NullReferenceException.
+    ''' modinvamt is the payment logic the window runs on itself. class1_ holds Nothing until
+    ''' assigned; calling a member before then throws NullReferenceException.
     ''' </summary>
-    Dim modinvamt As SK_ModInvAmnt
+    Dim modinvamt As New SK_ModInvAmnt
     Dim class1_ As DateFormatDll.Class1
     ''' <summary>
     ''' These fields lack WithEvents, so no Handles clause can bind to them. Handlers for these

@@ -581,10 +581,10 @@ Namespace MSHierarchicalFlexGridLib
             End Set
         End Property
 
-        Public Property ColAlignmentFixed(ByVal index As Integer) As Short
+        Public Property ColAlignmentFixed(Optional ByVal index As Integer = -1) As Short
             Get
-                Dim a As Short = m_ColInfo(index).AlignmentFixed
-                Return If(a < 0, m_ColInfo(index).Alignment, a)
+                Dim ci As ColInfo = m_ColInfo(Math.Max(index, 0))
+                Return If(ci.AlignmentFixed < 0, ci.Alignment, ci.AlignmentFixed)
             End Get
             Set(ByVal value As Short)
                 If index = -1 Then

@@ -1,0 +1,739 @@
+Partial Class Form3107
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.Text8 = New System.Windows.Forms.TextBox()
+        Me.Text43 = New System.Windows.Forms.TextBox()
+        Me.Text19 = New System.Windows.Forms.TextBox()
+        Me.Text13 = New System.Windows.Forms.TextBox()
+        Me.Text23 = New System.Windows.Forms.TextBox()
+        Me.MSHFlexGrid1 = New AxMSHierarchicalFlexGridLib.AxMSHFlexGrid()
+        Me.ListGrid = New AxMSHierarchicalFlexGridLib.AxMSHFlexGrid()
+        Me.Text7 = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label46 = New System.Windows.Forms.Label()
+        Me.Label44 = New System.Windows.Forms.Label()
+        Me.Label53 = New System.Windows.Forms.Label()
+        Me.Label47 = New System.Windows.Forms.Label()
+        Me.Label27 = New System.Windows.Forms.Label()
+        Me.Label23 = New System.Windows.Forms.Label()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.Label28 = New System.Windows.Forms.Label()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.Frame5 = New System.Windows.Forms.GroupBox()
+        Me.Check1 = New System.Windows.Forms.CheckBox()
+        Me.Check2 = New System.Windows.Forms.CheckBox()
+        Me.Frame7 = New System.Windows.Forms.GroupBox()
+        Me.Command5 = New System.Windows.Forms.Button()
+        Me.Command3 = New System.Windows.Forms.Button()
+        Me.Command4 = New System.Windows.Forms.Button()
+        Me.Command2 = New System.Windows.Forms.Button()
+        Me.Frame6 = New System.Windows.Forms.Panel()
+        Me.cmdAddlInfo = New System.Windows.Forms.Button()
+        Me.Text4 = New System.Windows.Forms.TextBox()
+        Me.Text3 = New System.Windows.Forms.TextBox()
+        Me.Text37 = New System.Windows.Forms.RichTextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.Frame2 = New System.Windows.Forms.GroupBox()
+        Me.Text11 = New System.Windows.Forms.TextBox()
+        Me.MSHFlexGrid2 = New AxMSHierarchicalFlexGridLib.AxMSHFlexGrid()
+        Me.Command7 = New System.Windows.Forms.Button()
+        Me.Command6 = New System.Windows.Forms.Button()
+        Me.Text10 = New System.Windows.Forms.TextBox()
+        Me.Check9 = New System.Windows.Forms.CheckBox()
+        Me.Text70 = New System.Windows.Forms.TextBox()
+        Me.TextPrd = New System.Windows.Forms.TextBox()
+        Me.Check8 = New System.Windows.Forms.CheckBox()
+        Me.Text21 = New System.Windows.Forms.MaskedTextBox()
+        Me.Text51 = New System.Windows.Forms.TextBox()
+        Me.List12 = New System.Windows.Forms.ListBox()
+        Me.Text1 = New System.Windows.Forms.TextBox()
+        Me.Text14 = New System.Windows.Forms.TextBox()
+        Me.Text12 = New System.Windows.Forms.TextBox()
+        Me.Text20 = New System.Windows.Forms.TextBox()
+        Me.Command1 = New System.Windows.Forms.Button()
+        Me.Text9 = New System.Windows.Forms.TextBox()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.Check5 = New System.Windows.Forms.CheckBox()
+        Me.Check10 = New System.Windows.Forms.CheckBox()
+        Me.Check7 = New System.Windows.Forms.CheckBox()
+        Me.Check4 = New System.Windows.Forms.CheckBox()
+        Me.Check3 = New System.Windows.Forms.CheckBox()
+        Me.Text6 = New System.Windows.Forms.MaskedTextBox()
+        Me.Text78 = New System.Windows.Forms.TextBox()
+        Me.Text5 = New System.Windows.Forms.TextBox()
+        Me.DTPicker1 = New AxMSComCtl2.AxDTPicker()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Frame9 = New System.Windows.Forms.GroupBox()
+        Me.PmsUCMultiUnit1 = New pmsUCMultiUnit()
+        Me.lblUnitNo = New System.Windows.Forms.Label()
+        Me.lblPack = New System.Windows.Forms.Label()
+        Me.txtStripBoxLocation = New System.Windows.Forms.TextBox()
+        Me.txtProdPos = New System.Windows.Forms.TextBox()
+        CType(Me.MSHFlexGrid1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ListGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.MSHFlexGrid2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DTPicker1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Text8
+        '
+        Me.Text8.Location = New System.Drawing.Point(12, 12)
+        Me.Text8.Size = New System.Drawing.Size(110, 20)
+        Me.Text8.Name = "Text8"
+        Me.Text8.TabIndex = 0
+        '
+        'Text43
+        '
+        Me.Text43.Location = New System.Drawing.Point(132, 12)
+        Me.Text43.Size = New System.Drawing.Size(110, 20)
+        Me.Text43.Name = "Text43"
+        Me.Text43.TabIndex = 1
+        '
+        'Text19
+        '
+        Me.Text19.Location = New System.Drawing.Point(252, 12)
+        Me.Text19.Size = New System.Drawing.Size(110, 20)
+        Me.Text19.Name = "Text19"
+        Me.Text19.TabIndex = 2
+        '
+        'Text13
+        '
+        Me.Text13.Location = New System.Drawing.Point(372, 12)
+        Me.Text13.Size = New System.Drawing.Size(110, 20)
+        Me.Text13.Name = "Text13"
+        Me.Text13.TabIndex = 3
+        '
+        'Text23
+        '
+        Me.Text23.Location = New System.Drawing.Point(492, 12)
+        Me.Text23.Size = New System.Drawing.Size(110, 20)
+        Me.Text23.Name = "Text23"
+        Me.Text23.TabIndex = 4
+        '
+        'MSHFlexGrid1
+        '
+        Me.MSHFlexGrid1.Name = "MSHFlexGrid1"
+        Me.MSHFlexGrid1.TabIndex = 5
+        '
+        'ListGrid
+        '
+        Me.ListGrid.Name = "ListGrid"
+        Me.ListGrid.TabIndex = 6
+        Me.ListGrid.Cols = 13
+        '
+        'Text7
+        '
+        Me.Text7.Location = New System.Drawing.Point(612, 12)
+        Me.Text7.Size = New System.Drawing.Size(110, 20)
+        Me.Text7.Name = "Text7"
+        Me.Text7.TabIndex = 7
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(12, 40)
+        Me.Label2.Size = New System.Drawing.Size(110, 20)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Text = "Label2"
+        '
+        'Label46
+        '
+        Me.Label46.Location = New System.Drawing.Point(132, 40)
+        Me.Label46.Size = New System.Drawing.Size(110, 20)
+        Me.Label46.Name = "Label46"
+        Me.Label46.Text = "Label46"
+        '
+        'Label44
+        '
+        Me.Label44.Location = New System.Drawing.Point(252, 40)
+        Me.Label44.Size = New System.Drawing.Size(110, 20)
+        Me.Label44.Name = "Label44"
+        Me.Label44.Text = "Label44"
+        '
+        'Label53
+        '
+        Me.Label53.Location = New System.Drawing.Point(372, 40)
+        Me.Label53.Size = New System.Drawing.Size(110, 20)
+        Me.Label53.Name = "Label53"
+        Me.Label53.Text = "Label53"
+        '
+        'Label47
+        '
+        Me.Label47.Location = New System.Drawing.Point(492, 40)
+        Me.Label47.Size = New System.Drawing.Size(110, 20)
+        Me.Label47.Name = "Label47"
+        Me.Label47.Text = "Label47"
+        '
+        'Label27
+        '
+        Me.Label27.Location = New System.Drawing.Point(612, 40)
+        Me.Label27.Size = New System.Drawing.Size(110, 20)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Text = "Label27"
+        '
+        'Label23
+        '
+        Me.Label23.Location = New System.Drawing.Point(12, 68)
+        Me.Label23.Size = New System.Drawing.Size(110, 20)
+        Me.Label23.Name = "Label23"
+        Me.Label23.Text = "Label23"
+        '
+        'Label10
+        '
+        Me.Label10.Location = New System.Drawing.Point(132, 68)
+        Me.Label10.Size = New System.Drawing.Size(110, 20)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Text = "Label10"
+        '
+        'Label18
+        '
+        Me.Label18.Location = New System.Drawing.Point(252, 68)
+        Me.Label18.Size = New System.Drawing.Size(110, 20)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Text = "Label18"
+        '
+        'Label17
+        '
+        Me.Label17.Location = New System.Drawing.Point(372, 68)
+        Me.Label17.Size = New System.Drawing.Size(110, 20)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Text = "Label17"
+        '
+        'Label14
+        '
+        Me.Label14.Location = New System.Drawing.Point(492, 68)
+        Me.Label14.Size = New System.Drawing.Size(110, 20)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Text = "Label14"
+        '
+        'Label16
+        '
+        Me.Label16.Location = New System.Drawing.Point(612, 68)
+        Me.Label16.Size = New System.Drawing.Size(110, 20)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Text = "Label16"
+        '
+        'Label28
+        '
+        Me.Label28.Location = New System.Drawing.Point(12, 96)
+        Me.Label28.Size = New System.Drawing.Size(110, 20)
+        Me.Label28.Name = "Label28"
+        Me.Label28.Text = "Label28"
+        '
+        'Label21
+        '
+        Me.Label21.Location = New System.Drawing.Point(132, 96)
+        Me.Label21.Size = New System.Drawing.Size(110, 20)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Text = "Label21"
+        '
+        'Label15
+        '
+        Me.Label15.Location = New System.Drawing.Point(252, 96)
+        Me.Label15.Size = New System.Drawing.Size(110, 20)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Text = "Label15"
+        '
+        'Label13
+        '
+        Me.Label13.Location = New System.Drawing.Point(372, 96)
+        Me.Label13.Size = New System.Drawing.Size(110, 20)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Text = "Label13"
+        '
+        'Frame5
+        '
+        Me.Frame5.Location = New System.Drawing.Point(492, 96)
+        Me.Frame5.Size = New System.Drawing.Size(110, 60)
+        Me.Frame5.Name = "Frame5"
+        Me.Frame5.Text = "Frame5"
+        '
+        'Check1
+        '
+        Me.Check1.Location = New System.Drawing.Point(612, 96)
+        Me.Check1.Size = New System.Drawing.Size(110, 20)
+        Me.Check1.Name = "Check1"
+        Me.Check1.TabIndex = 8
+        Me.Check1.Text = "Check1"
+        '
+        'Check2
+        '
+        Me.Check2.Location = New System.Drawing.Point(12, 124)
+        Me.Check2.Size = New System.Drawing.Size(110, 20)
+        Me.Check2.Name = "Check2"
+        Me.Check2.TabIndex = 9
+        Me.Check2.Text = "Check2"
+        '
+        'Frame7
+        '
+        Me.Frame7.Location = New System.Drawing.Point(132, 124)
+        Me.Frame7.Size = New System.Drawing.Size(110, 60)
+        Me.Frame7.Name = "Frame7"
+        Me.Frame7.Text = "Frame7"
+        '
+        'Command5
+        '
+        Me.Command5.Location = New System.Drawing.Point(252, 124)
+        Me.Command5.Size = New System.Drawing.Size(110, 20)
+        Me.Command5.Name = "Command5"
+        Me.Command5.TabIndex = 10
+        Me.Command5.Text = "Command5"
+        '
+        'Command3
+        '
+        Me.Command3.Location = New System.Drawing.Point(372, 124)
+        Me.Command3.Size = New System.Drawing.Size(110, 20)
+        Me.Command3.Name = "Command3"
+        Me.Command3.TabIndex = 11
+        Me.Command3.Text = "Command3"
+        '
+        'Command4
+        '
+        Me.Command4.Location = New System.Drawing.Point(492, 124)
+        Me.Command4.Size = New System.Drawing.Size(110, 20)
+        Me.Command4.Name = "Command4"
+        Me.Command4.TabIndex = 12
+        Me.Command4.Text = "Command4"
+        '
+        'Command2
+        '
+        Me.Command2.Location = New System.Drawing.Point(612, 124)
+        Me.Command2.Size = New System.Drawing.Size(110, 20)
+        Me.Command2.Name = "Command2"
+        Me.Command2.TabIndex = 13
+        Me.Command2.Text = "Command2"
+        '
+        'Frame6
+        '
+        Me.Frame6.Location = New System.Drawing.Point(12, 152)
+        Me.Frame6.Size = New System.Drawing.Size(110, 60)
+        Me.Frame6.Name = "Frame6"
+        '
+        'cmdAddlInfo
+        '
+        Me.cmdAddlInfo.Location = New System.Drawing.Point(132, 152)
+        Me.cmdAddlInfo.Size = New System.Drawing.Size(110, 20)
+        Me.cmdAddlInfo.Name = "cmdAddlInfo"
+        Me.cmdAddlInfo.TabIndex = 14
+        Me.cmdAddlInfo.Text = "cmdAddlInfo"
+        '
+        'Text4
+        '
+        Me.Text4.Location = New System.Drawing.Point(252, 152)
+        Me.Text4.Size = New System.Drawing.Size(110, 20)
+        Me.Text4.Name = "Text4"
+        Me.Text4.TabIndex = 15
+        '
+        'Text3
+        '
+        Me.Text3.Location = New System.Drawing.Point(372, 152)
+        Me.Text3.Size = New System.Drawing.Size(110, 20)
+        Me.Text3.Name = "Text3"
+        Me.Text3.TabIndex = 16
+        '
+        'Text37
+        '
+        Me.Text37.Location = New System.Drawing.Point(492, 152)
+        Me.Text37.Size = New System.Drawing.Size(200, 60)
+        Me.Text37.Name = "Text37"
+        Me.Text37.TabIndex = 17
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(12, 220)
+        Me.Label1.Size = New System.Drawing.Size(110, 20)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Text = "Label1"
+        '
+        'Label11
+        '
+        Me.Label11.Location = New System.Drawing.Point(132, 220)
+        Me.Label11.Size = New System.Drawing.Size(110, 20)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Text = "Label11"
+        '
+        'Frame2
+        '
+        Me.Frame2.Location = New System.Drawing.Point(252, 220)
+        Me.Frame2.Size = New System.Drawing.Size(110, 60)
+        Me.Frame2.Name = "Frame2"
+        Me.Frame2.Text = "Frame2"
+        '
+        'Text11
+        '
+        Me.Text11.Location = New System.Drawing.Point(372, 220)
+        Me.Text11.Size = New System.Drawing.Size(110, 20)
+        Me.Text11.Name = "Text11"
+        Me.Text11.TabIndex = 18
+        '
+        'MSHFlexGrid2
+        '
+        Me.MSHFlexGrid2.Name = "MSHFlexGrid2"
+        Me.MSHFlexGrid2.TabIndex = 19
+        '
+        'Command7
+        '
+        Me.Command7.Location = New System.Drawing.Point(492, 220)
+        Me.Command7.Size = New System.Drawing.Size(110, 20)
+        Me.Command7.Name = "Command7"
+        Me.Command7.TabIndex = 20
+        Me.Command7.Text = "Command7"
+        '
+        'Command6
+        '
+        Me.Command6.Location = New System.Drawing.Point(612, 220)
+        Me.Command6.Size = New System.Drawing.Size(110, 20)
+        Me.Command6.Name = "Command6"
+        Me.Command6.TabIndex = 21
+        Me.Command6.Text = "Command6"
+        '
+        'Text10
+        '
+        Me.Text10.Location = New System.Drawing.Point(12, 248)
+        Me.Text10.Size = New System.Drawing.Size(110, 20)
+        Me.Text10.Name = "Text10"
+        Me.Text10.TabIndex = 22
+        '
+        'Check9
+        '
+        Me.Check9.Location = New System.Drawing.Point(132, 248)
+        Me.Check9.Size = New System.Drawing.Size(110, 20)
+        Me.Check9.Name = "Check9"
+        Me.Check9.TabIndex = 23
+        Me.Check9.Text = "Check9"
+        '
+        'Text70
+        '
+        Me.Text70.Location = New System.Drawing.Point(252, 248)
+        Me.Text70.Size = New System.Drawing.Size(110, 20)
+        Me.Text70.Name = "Text70"
+        Me.Text70.TabIndex = 24
+        '
+        'TextPrd
+        '
+        Me.TextPrd.Location = New System.Drawing.Point(372, 248)
+        Me.TextPrd.Size = New System.Drawing.Size(110, 20)
+        Me.TextPrd.Name = "TextPrd"
+        Me.TextPrd.TabIndex = 25
+        '
+        'Check8
+        '
+        Me.Check8.Location = New System.Drawing.Point(492, 248)
+        Me.Check8.Size = New System.Drawing.Size(110, 20)
+        Me.Check8.Name = "Check8"
+        Me.Check8.TabIndex = 26
+        Me.Check8.Text = "Check8"
+        '
+        'Text21
+        '
+        Me.Text21.Location = New System.Drawing.Point(612, 248)
+        Me.Text21.Size = New System.Drawing.Size(110, 20)
+        Me.Text21.Name = "Text21"
+        Me.Text21.TabIndex = 27
+        '
+        'Text51
+        '
+        Me.Text51.Location = New System.Drawing.Point(12, 276)
+        Me.Text51.Size = New System.Drawing.Size(110, 20)
+        Me.Text51.Name = "Text51"
+        Me.Text51.TabIndex = 28
+        '
+        'List12
+        '
+        Me.List12.Location = New System.Drawing.Point(132, 276)
+        Me.List12.Size = New System.Drawing.Size(200, 60)
+        Me.List12.Name = "List12"
+        Me.List12.TabIndex = 29
+        '
+        'Text1
+        '
+        Me.Text1.Location = New System.Drawing.Point(342, 276)
+        Me.Text1.Size = New System.Drawing.Size(110, 20)
+        Me.Text1.Name = "Text1"
+        Me.Text1.TabIndex = 30
+        '
+        'Text14
+        '
+        Me.Text14.Location = New System.Drawing.Point(462, 276)
+        Me.Text14.Size = New System.Drawing.Size(110, 20)
+        Me.Text14.Name = "Text14"
+        Me.Text14.TabIndex = 31
+        '
+        'Text12
+        '
+        Me.Text12.Location = New System.Drawing.Point(582, 276)
+        Me.Text12.Size = New System.Drawing.Size(110, 20)
+        Me.Text12.Name = "Text12"
+        Me.Text12.TabIndex = 32
+        '
+        'Text20
+        '
+        Me.Text20.Location = New System.Drawing.Point(12, 304)
+        Me.Text20.Size = New System.Drawing.Size(110, 20)
+        Me.Text20.Name = "Text20"
+        Me.Text20.TabIndex = 33
+        '
+        'Command1
+        '
+        Me.Command1.Location = New System.Drawing.Point(132, 304)
+        Me.Command1.Size = New System.Drawing.Size(110, 20)
+        Me.Command1.Name = "Command1"
+        Me.Command1.TabIndex = 34
+        Me.Command1.Text = "Command1"
+        '
+        'Text9
+        '
+        Me.Text9.Location = New System.Drawing.Point(252, 304)
+        Me.Text9.Size = New System.Drawing.Size(110, 20)
+        Me.Text9.Name = "Text9"
+        Me.Text9.TabIndex = 35
+        '
+        'Check5
+        '
+        Me.Check5.Location = New System.Drawing.Point(372, 304)
+        Me.Check5.Size = New System.Drawing.Size(110, 20)
+        Me.Check5.Name = "Check5"
+        Me.Check5.TabIndex = 36
+        Me.Check5.Text = "Check5"
+        '
+        'Check10
+        '
+        Me.Check10.Location = New System.Drawing.Point(492, 304)
+        Me.Check10.Size = New System.Drawing.Size(110, 20)
+        Me.Check10.Name = "Check10"
+        Me.Check10.TabIndex = 37
+        Me.Check10.Text = "Check10"
+        '
+        'Check7
+        '
+        Me.Check7.Location = New System.Drawing.Point(612, 304)
+        Me.Check7.Size = New System.Drawing.Size(110, 20)
+        Me.Check7.Name = "Check7"
+        Me.Check7.TabIndex = 38
+        Me.Check7.Text = "Check7"
+        '
+        'Check4
+        '
+        Me.Check4.Location = New System.Drawing.Point(12, 332)
+        Me.Check4.Size = New System.Drawing.Size(110, 20)
+        Me.Check4.Name = "Check4"
+        Me.Check4.TabIndex = 39
+        Me.Check4.Text = "Check4"
+        '
+        'Check3
+        '
+        Me.Check3.Location = New System.Drawing.Point(132, 332)
+        Me.Check3.Size = New System.Drawing.Size(110, 20)
+        Me.Check3.Name = "Check3"
+        Me.Check3.TabIndex = 40
+        Me.Check3.Text = "Check3"
+        '
+        'Text6
+        '
+        Me.Text6.Location = New System.Drawing.Point(252, 332)
+        Me.Text6.Size = New System.Drawing.Size(110, 20)
+        Me.Text6.Name = "Text6"
+        Me.Text6.TabIndex = 41
+        '
+        'Text78
+        '
+        Me.Text78.Location = New System.Drawing.Point(372, 332)
+        Me.Text78.Size = New System.Drawing.Size(110, 20)
+        Me.Text78.Name = "Text78"
+        Me.Text78.TabIndex = 42
+        '
+        'Text5
+        '
+        Me.Text5.Location = New System.Drawing.Point(492, 332)
+        Me.Text5.Size = New System.Drawing.Size(110, 20)
+        Me.Text5.Name = "Text5"
+        Me.Text5.TabIndex = 43
+        '
+        'DTPicker1
+        '
+        Me.DTPicker1.Location = New System.Drawing.Point(612, 332)
+        Me.DTPicker1.Size = New System.Drawing.Size(110, 20)
+        Me.DTPicker1.Name = "DTPicker1"
+        Me.DTPicker1.TabIndex = 44
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(12, 360)
+        Me.Label4.Size = New System.Drawing.Size(110, 20)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Text = "Label4"
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(132, 360)
+        Me.Label5.Size = New System.Drawing.Size(110, 20)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Text = "Label5"
+        '
+        'Frame9
+        '
+        Me.Frame9.Location = New System.Drawing.Point(252, 360)
+        Me.Frame9.Size = New System.Drawing.Size(110, 60)
+        Me.Frame9.Name = "Frame9"
+        Me.Frame9.Text = "Frame9"
+        '
+        'PmsUCMultiUnit1
+        '
+        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(372, 360)
+        Me.PmsUCMultiUnit1.Size = New System.Drawing.Size(200, 60)
+        Me.PmsUCMultiUnit1.Name = "PmsUCMultiUnit1"
+        Me.PmsUCMultiUnit1.TabIndex = 45
+        '
+        'lblUnitNo
+        '
+        Me.lblUnitNo.Location = New System.Drawing.Point(582, 360)
+        Me.lblUnitNo.Size = New System.Drawing.Size(110, 20)
+        Me.lblUnitNo.Name = "lblUnitNo"
+        Me.lblUnitNo.Text = "lblUnitNo"
+        '
+        'lblPack
+        '
+        Me.lblPack.Location = New System.Drawing.Point(12, 388)
+        Me.lblPack.Size = New System.Drawing.Size(110, 20)
+        Me.lblPack.Name = "lblPack"
+        Me.lblPack.Text = "lblPack"
+        '
+        'txtStripBoxLocation
+        '
+        Me.txtStripBoxLocation.Location = New System.Drawing.Point(132, 388)
+        Me.txtStripBoxLocation.Size = New System.Drawing.Size(110, 20)
+        Me.txtStripBoxLocation.Name = "txtStripBoxLocation"
+        Me.txtStripBoxLocation.TabIndex = 46
+        '
+        'txtProdPos
+        '
+        Me.txtProdPos.Location = New System.Drawing.Point(252, 388)
+        Me.txtProdPos.Size = New System.Drawing.Size(110, 20)
+        Me.txtProdPos.Name = "txtProdPos"
+        Me.txtProdPos.TabIndex = 47
+        '
+        'MSHFlexGrid1
+        '
+        Me.MSHFlexGrid1.Location = New System.Drawing.Point(12, 428)
+        Me.MSHFlexGrid1.Size = New System.Drawing.Size(760, 180)
+        '
+        'ListGrid
+        '
+        Me.ListGrid.Location = New System.Drawing.Point(12, 618)
+        Me.ListGrid.Size = New System.Drawing.Size(760, 180)
+        '
+        'MSHFlexGrid2
+        '
+        Me.MSHFlexGrid2.Location = New System.Drawing.Point(12, 808)
+        Me.MSHFlexGrid2.Size = New System.Drawing.Size(760, 180)
+        '
+        'DTPicker1
+        '
+        Me.DTPicker1.Location = New System.Drawing.Point(12, 998)
+        Me.DTPicker1.Size = New System.Drawing.Size(110, 20)
+        '
+        'Form3107
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(790, 1036)
+        Me.Controls.Add(Me.DTPicker1)
+        Me.Controls.Add(Me.MSHFlexGrid2)
+        Me.Controls.Add(Me.ListGrid)
+        Me.Controls.Add(Me.MSHFlexGrid1)
+        Me.Controls.Add(Me.txtProdPos)
+        Me.Controls.Add(Me.txtStripBoxLocation)
+        Me.Controls.Add(Me.lblPack)
+        Me.Controls.Add(Me.lblUnitNo)
+        Me.Controls.Add(Me.PmsUCMultiUnit1)
+        Me.Controls.Add(Me.Frame9)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Text5)
+        Me.Controls.Add(Me.Text78)
+        Me.Controls.Add(Me.Text6)
+        Me.Controls.Add(Me.Check3)
+        Me.Controls.Add(Me.Check4)
+        Me.Controls.Add(Me.Check7)
+        Me.Controls.Add(Me.Check10)
+        Me.Controls.Add(Me.Check5)
+        Me.Controls.Add(Me.Text9)
+        Me.Controls.Add(Me.Command1)
+        Me.Controls.Add(Me.Text20)
+        Me.Controls.Add(Me.Text12)
+        Me.Controls.Add(Me.Text14)
+        Me.Controls.Add(Me.Text1)
+        Me.Controls.Add(Me.List12)
+        Me.Controls.Add(Me.Text51)
+        Me.Controls.Add(Me.Text21)
+        Me.Controls.Add(Me.Check8)
+        Me.Controls.Add(Me.TextPrd)
+        Me.Controls.Add(Me.Text70)
+        Me.Controls.Add(Me.Check9)
+        Me.Controls.Add(Me.Text10)
+        Me.Controls.Add(Me.Command6)
+        Me.Controls.Add(Me.Command7)
+        Me.Controls.Add(Me.Text11)
+        Me.Controls.Add(Me.Frame2)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Text37)
+        Me.Controls.Add(Me.Text3)
+        Me.Controls.Add(Me.Text4)
+        Me.Controls.Add(Me.cmdAddlInfo)
+        Me.Controls.Add(Me.Frame6)
+        Me.Controls.Add(Me.Command2)
+        Me.Controls.Add(Me.Command4)
+        Me.Controls.Add(Me.Command3)
+        Me.Controls.Add(Me.Command5)
+        Me.Controls.Add(Me.Frame7)
+        Me.Controls.Add(Me.Check2)
+        Me.Controls.Add(Me.Check1)
+        Me.Controls.Add(Me.Frame5)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.Label28)
+        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.Label17)
+        Me.Controls.Add(Me.Label18)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.Label23)
+        Me.Controls.Add(Me.Label27)
+        Me.Controls.Add(Me.Label47)
+        Me.Controls.Add(Me.Label53)
+        Me.Controls.Add(Me.Label44)
+        Me.Controls.Add(Me.Label46)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Text7)
+        Me.Controls.Add(Me.Text23)
+        Me.Controls.Add(Me.Text13)
+        Me.Controls.Add(Me.Text19)
+        Me.Controls.Add(Me.Text43)
+        Me.Controls.Add(Me.Text8)
+        Me.AutoScroll = True
+        Me.Name = "Form3107"
+        Me.Text = "Hold"
+        CType(Me.MSHFlexGrid1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ListGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MSHFlexGrid2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DTPicker1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class
