@@ -2577,6 +2577,11 @@ CREATE TABLE ParentDb (
   DB_Name TEXT COLLATE NOCASE
 );
 
+CREATE TABLE ParentMaster (
+  sno INT,
+  DbID TEXT COLLATE NOCASE
+);
+
 CREATE TABLE party (
   pcode DOUBLE,
   pname TEXT COLLATE NOCASE,
