@@ -10,7 +10,7 @@ Namespace Global.PmsEssReportNet
     Public Class ReportEssNet
 
         ' Sources: sale bills, sale lines, purchase bills and lines, returns, packs, orders, stock.
-        Private Const SaleBal As String = "(sale.gross - IIf(sale.paid Is Null, 0, sale.paid))"
+        Private Const SaleBal As String = Global.ELDETRO.ReportLibraryBuilders.SaleBal
         Private Const SaleBills As String = "(sale LEFT JOIN party ON sale.pcode = party.pcode)"
         Private Const SaleBillsHq As String = "((sale LEFT JOIN party ON sale.pcode = party.pcode) LEFT JOIN district ON party.partydistrict = district.districtno)"
         Private Const SaleBillsArea As String = "(((sale LEFT JOIN party ON sale.pcode = party.pcode) LEFT JOIN district ON party.partydistrict = district.districtno) LEFT JOIN area ON district.areano = area.areano)"
@@ -37,8 +37,6 @@ Namespace Global.PmsEssReportNet
         Private Const SaleQtyOfProduct As String = "(SELECT SUM(saledetail.quantity) FROM saledetail INNER JOIN sale ON saledetail.invno = sale.invno WHERE saledetail.pno1 = product.pno1 AND sale.invdate BETWEEN ? AND ?)"
         Private Const StockOfProduct As String = "(SELECT SUM(stock.quantity) FROM stock WHERE stock.pno1 = product.pno1)"
         ' Age buckets of the outstanding balance at the period end: A, B, C are the end less 31, 61, 91 days.
-        Private Const AgeValues As String = "SUM(IIf(sale.invdate > ?, " & SaleBal & ", 0))|SUM(IIf(sale.invdate <= ? AND sale.invdate > ?, " & SaleBal & ", 0))|SUM(IIf(sale.invdate <= ? AND sale.invdate > ?, " & SaleBal & ", 0))|SUM(IIf(sale.invdate <= ?, " & SaleBal & ", 0))|SUM(" & SaleBal & ")"
-        Private Const AgeHeads As String = "0-30 Days|31-60 Days|61-90 Days|Above 90 Days|Outstanding"
 
         Private Shared ReadOnly Reports As New Dictionary(Of String, Global.ELDETRO.ReportDefinition)(StringComparer.OrdinalIgnoreCase)
 
@@ -235,39 +233,15 @@ Namespace Global.PmsEssReportNet
                 widths.Add(If(c(i).EndsWith(".pname"), "3000", "1300"))
             Next
             If totals = "" Then totals = CStr(c.Length - 1)
-            Return Define(title, "SELECT " & String.Join(", ", c) & " FROM " & source & WhereClause(dateCol, where) & " ORDER BY " & orderBy, If(dateCol = "", "", "FT") & whereKinds, heads, String.Join("|", widths), totals)
+            Return Define(title, "SELECT " & String.Join(", ", c) & " FROM " & source & Global.ELDETRO.ReportLibraryBuilders.PeriodWhere(dateCol, where) & " ORDER BY " & orderBy, If(dateCol = "", "", "FT") & whereKinds, heads, String.Join("|", widths), totals)
         End Function
 
-        ''' <summary>Rows of source in the period grouped by the keys, the values totalled per group and in a closing row.</summary>
         Private Shared Function Grouped(ByVal title As String, ByVal keys As String, ByVal keyHeads As String, ByVal source As String, ByVal dateCol As String, ByVal values As String, ByVal valueHeads As String, Optional ByVal where As String = "", Optional ByVal whereKinds As String = "") As Global.ELDETRO.ReportDefinition
-            Dim k() As String = keys.Split("|"c)
-            Dim v() As String = values.Split("|"c)
-            Dim widths As New List(Of String)
-            Dim totals As New List(Of String)
-            For i As Integer = 0 To k.Length - 1
-                widths.Add(If(k(i).EndsWith(".pname") OrElse k(i).EndsWith("name"), "3000", "1300"))
-            Next
-            For i As Integer = 0 To v.Length - 1
-                widths.Add("1400")
-                totals.Add(CStr(k.Length + i))
-            Next
-            Dim keyList As String = String.Join(", ", k)
-            Return Define(title, "SELECT " & keyList & ", " & String.Join(", ", v) & " FROM " & source & WhereClause(dateCol, where) & " GROUP BY " & keyList & " ORDER BY " & keyList, If(dateCol = "", "", "FT") & whereKinds, keyHeads & "|" & valueHeads, String.Join("|", widths), String.Join(",", totals))
+            Return Global.ELDETRO.ReportLibraryBuilders.GroupedReport(title, keys, keyHeads, source, dateCol, values, valueHeads, where, whereKinds)
         End Function
 
-        ''' <summary>Outstanding balance at the period end by key, in 30-day age buckets.</summary>
         Private Shared Function Aged(ByVal title As String, ByVal key As String, ByVal keyHead As String, ByVal source As String) As Global.ELDETRO.ReportDefinition
-            Dim def As Global.ELDETRO.ReportDefinition = Grouped(title, key, keyHead, source, "", AgeValues, AgeHeads, SaleBal & " > 0 AND sale.invdate <= ?", "T")
-            ' The bucket bounds in the SELECT come before the WHERE's period end.
-            def.ParamKinds = "AABBCC" & def.ParamKinds
-            Return def
-        End Function
-
-        Private Shared Function WhereClause(ByVal dateCol As String, ByVal where As String) As String
-            If dateCol <> "" AndAlso where <> "" Then Return " WHERE " & dateCol & " BETWEEN ? AND ? AND " & where
-            If dateCol <> "" Then Return " WHERE " & dateCol & " BETWEEN ? AND ?"
-            If where <> "" Then Return " WHERE " & where
-            Return ""
+            Return Global.ELDETRO.ReportLibraryBuilders.AgedReport(title, key, keyHead, source)
         End Function
 
         ' The reports the windows call. Each takes (window, connection, universal-date flag, from, to, DispStack,

@@ -291,10 +291,7 @@ Namespace Global.PmsMGTReportNet4
         End Sub
 
         Private Shared Function WhereClause(ByVal dateCol As String, ByVal where As String) As String
-            Dim parts As New List(Of String)
-            If dateCol <> "" Then parts.Add(dateCol & " BETWEEN ? AND ?")
-            If where <> "" Then parts.Add(where)
-            Return If(parts.Count = 0, "", " WHERE " & String.Join(" AND ", parts))
+            Return Global.ELDETRO.ReportLibraryBuilders.PeriodWhere(dateCol, where)
         End Function
 
         ''' <summary>Rows of source in the period (dateCol BETWEEN from AND to), with an optional extra condition; totals: the
