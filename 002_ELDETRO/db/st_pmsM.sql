@@ -118,3 +118,85 @@ CREATE TABLE prodstart (
   Mfgdate DATETIME
 );
 
+-- Manufacturing masters that the program names only by screen (a guess: code and name).
+CREATE TABLE eqmaster (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE eqissue (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE bmreqdetail (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE bmrmfgrecord (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE prodstartbmrdetail (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE protocolbmrdetail (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE islip (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE islipprodgroup (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE isliptype (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rqtable (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rqtabletype (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rqreturn (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rqreturntype (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rordertype (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE freqmaster (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE prodanalysismaster (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE packprodanalysis (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE rawprodanalysis (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE finprodanalysis (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE waterprodanalysis (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE wateranalysis (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE dailymfgwater (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE wasting (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE dailyconsumption (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE planning (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+CREATE TABLE prodcomposition (Sno TEXT COLLATE NOCASE, Sname TEXT COLLATE NOCASE);
+
+-- st_pmsw.sql holds only a short form of them; these are the columns the code reads and writes.
+CREATE TABLE processing (
+  processingname TEXT COLLATE NOCASE,
+  dateofprocessing DATETIME,
+  sno TEXT COLLATE NOCASE,
+  BatchNo TEXT COLLATE NOCASE,
+  BatchSizeLt TEXT COLLATE NOCASE,
+  BatchSizeUnit TEXT COLLATE NOCASE,
+  mfgdate DATETIME,
+  expdate DATETIME,
+  RNoRM TEXT COLLATE NOCASE,
+  RNoPM TEXT COLLATE NOCASE,
+  planforprocessing TEXT COLLATE NOCASE,
+  WorkMan DOUBLE,
+  inquantity DOUBLE,
+  outquantity DOUBLE,
+  inqty DOUBLE,
+  FromAmount DOUBLE,
+  outqty DOUBLE,
+  ToAmount DOUBLE,
+  naration TEXT COLLATE NOCASE,
+  remarks TEXT COLLATE NOCASE,
+  ProdLoss DOUBLE,
+  RejQty DOUBLE,
+  rejrate DOUBLE,
+  psqty DOUBLE,
+  MfgCost DOUBLE,
+  OtherCost DOUBLE,
+  othercostper DOUBLE,
+  TotalCost DOUBLE,
+  totalhrs DOUBLE,
+  Prodno DOUBLE,
+  QCQty DOUBLE,
+  MfgStockConv DOUBLE
+);
+CREATE TABLE processingindetail (
+  processingname TEXT COLLATE NOCASE,
+  inpno1 DOUBLE,
+  inpno1qty DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  arno DOUBLE,
+  rate DOUBLE,
+  Godownname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+CREATE TABLE processingoutdetail (
+  processingname TEXT COLLATE NOCASE,
+  outpno1 DOUBLE,
+  outpno1qty DOUBLE,
+  batchno TEXT COLLATE NOCASE,
+  rate DOUBLE,
+  GodownName TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);

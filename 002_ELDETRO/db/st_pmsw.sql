@@ -619,7 +619,38 @@ CREATE TABLE credit (
   privatemark TEXT COLLATE NOCASE,
   salespersonno DOUBLE,
   TransModeNo TEXT COLLATE NOCASE,
-  vehicleno DOUBLE
+  vehicleno DOUBLE,
+  reasonofreturn TEXT COLLATE NOCASE,
+  pregst DOUBLE,
+  cashdiscounton DOUBLE,
+  cashdiscountper DOUBLE,
+  rmdate DATETIME,
+  rmtime DATETIME,
+  challanno TEXT COLLATE NOCASE,
+  challandate DATETIME,
+  bank TEXT COLLATE NOCASE,
+  orderno TEXT COLLATE NOCASE,
+  orderdate DATETIME,
+  sorderby TEXT COLLATE NOCASE,
+  intactcase DOUBLE,
+  nonintactcase DOUBLE,
+  rdpermit TEXT COLLATE NOCASE,
+  placeofsupply TEXT COLLATE NOCASE,
+  addressofsupply TEXT COLLATE NOCASE,
+  statecodesupply TEXT COLLATE NOCASE,
+  supdeliveryissame DOUBLE,
+  placeofdelivery TEXT COLLATE NOCASE,
+  addressofdelivery TEXT COLLATE NOCASE,
+  deliverystate TEXT COLLATE NOCASE,
+  hname TEXT COLLATE NOCASE,
+  ward TEXT COLLATE NOCASE,
+  refbyname TEXT COLLATE NOCASE,
+  doctorno DOUBLE,
+  invtype DOUBLE,
+  bstno TEXT COLLATE NOCASE,
+  gstintype DOUBLE,
+  refno TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE
 );
 CREATE INDEX "credit_credit1" ON credit (creditno);
 
@@ -649,7 +680,12 @@ CREATE TABLE creditdetail (
   orgmrp DOUBLE,
   pcount DOUBLE,
   orgrate DOUBLE,
-  SalesPersonNo DOUBLE
+  SalesPersonNo DOUBLE,
+  batchtoprint TEXT COLLATE NOCASE,
+  batchtoprint2 TEXT COLLATE NOCASE,
+  packing TEXT COLLATE NOCASE,
+  hsncode TEXT COLLATE NOCASE,
+  typeofhsncode TEXT COLLATE NOCASE
 );
 CREATE INDEX "creditdetail_creditdetail1" ON creditdetail (creditno);
 
@@ -1280,7 +1316,9 @@ CREATE TABLE einvoice (
 CREATE TABLE emidetail (
   jrlno TEXT COLLATE NOCASE,
   paid DOUBLE,
-  emino TEXT COLLATE NOCASE
+  emino TEXT COLLATE NOCASE,
+  MONTHNO DOUBLE,
+  EMIMONTH DATETIME
 );
 
 CREATE TABLE EWayApiSetting (
@@ -3852,7 +3890,8 @@ CREATE TABLE sale (
   qrcode TEXT COLLATE NOCASE,
   TransModeNo TEXT COLLATE NOCASE,
   type TEXT COLLATE NOCASE,
-  vehicleno DOUBLE
+  vehicleno DOUBLE,
+  mobileno TEXT COLLATE NOCASE
 );
 CREATE INDEX "sale_sale1" ON sale (invno);
 
@@ -5048,6 +5087,157 @@ CREATE TABLE xxx (
   loggedindatetime DATETIME,
   windowid TEXT COLLATE NOCASE,
   exeprocid DOUBLE
+);
+
+-- Tables read by the master screens of PmsConversionNet4 and the account group heads.
+-- Where the program's own SQL does not name a master's table, the table is named after the screen
+-- (a guess): number (code) and name.
+
+CREATE TABLE VehicleMaster (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+CREATE TABLE godownstructure (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE,
+  GodownNo TEXT COLLATE NOCASE
+);
+CREATE TABLE placemaster (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+CREATE TABLE targetplan (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE,
+  Amount DOUBLE
+);
+CREATE TABLE productmsrrate (
+  Sno TEXT COLLATE NOCASE,
+  pno1 DOUBLE,
+  msrno DOUBLE,
+  Rate DOUBLE
+);
+CREATE TABLE chequereceive (
+  Sno TEXT COLLATE NOCASE,
+  ChequeNo TEXT COLLATE NOCASE,
+  ChequeDate DATETIME,
+  BankName TEXT COLLATE NOCASE,
+  Pcode DOUBLE,
+  Amount DOUBLE
+);
+CREATE TABLE chequeissue (
+  Sno TEXT COLLATE NOCASE,
+  ChequeNo TEXT COLLATE NOCASE,
+  ChequeDate DATETIME,
+  BankName TEXT COLLATE NOCASE,
+  Pcode DOUBLE,
+  Amount DOUBLE
+);
+CREATE TABLE bankinterestrate (
+  Sno TEXT COLLATE NOCASE,
+  Pcode DOUBLE,
+  FromDate DATETIME,
+  Rate DOUBLE
+);
+CREATE TABLE ecommercecolour (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+CREATE TABLE ecommerceproduct (
+  Sno TEXT COLLATE NOCASE,
+  prdid TEXT COLLATE NOCASE,
+  Colour TEXT COLLATE NOCASE,
+  Description TEXT COLLATE NOCASE
+);
+-- ACCOUNTGROUPHEAD / ACCOUNTGROUPHEADDETAILS are named in pmsClosingPage3.3 (tables kept through closing).
+CREATE TABLE ACCOUNTGROUPHEAD (
+  Sno TEXT COLLATE NOCASE,
+  Sname TEXT COLLATE NOCASE
+);
+CREATE TABLE ACCOUNTGROUPHEADDETAILS (
+  VchType TEXT COLLATE NOCASE,
+  VchNo TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  Amount DOUBLE
+);
+CREATE INDEX "ACCOUNTGROUPHEADDETAILS_vch" ON ACCOUNTGROUPHEADDETAILS (VchType, VchNo);
+
+-- The EMI of an invoice or party (columns as asMdlSMSPartyOutstanding.6 reads them)
+CREATE TABLE EMI (
+  EMINO DOUBLE,
+  CREATEDATE DATETIME,
+  INVTYPE TEXT COLLATE NOCASE,
+  INVNO TEXT COLLATE NOCASE,
+  PARTYNAME TEXT COLLATE NOCASE,
+  MOBILENO TEXT COLLATE NOCASE,
+  PCODE DOUBLE,
+  EMIDUEDATEDAY DOUBLE,
+  EMISTARTDATE DATETIME,
+  NOIFEMI DOUBLE,
+  LOANAMOUNT DOUBLE,
+  PROCESSINGFEE DOUBLE,
+  TOTALEMIAMOUNT DOUBLE,
+  EMIAMOUNTMONTHLY DOUBLE
+);
+
+-- The doctor/patient screens (kfrmpatient, kfrm150708, kmdl150708)
+-- reach these tables through G_Con/ADOStrcnn, the company connection; st_pmsur.sql holds the same tables.
+CREATE TABLE patient (
+  patientno TEXT COLLATE NOCASE,
+  patientname TEXT COLLATE NOCASE,
+  fatherhusbandname TEXT COLLATE NOCASE,
+  address TEXT COLLATE NOCASE,
+  age DOUBLE,
+  city TEXT COLLATE NOCASE,
+  weight DOUBLE,
+  regno TEXT COLLATE NOCASE,
+  presexpiredate DATETIME,
+  ageText TEXT COLLATE NOCASE,
+  sex TEXT COLLATE NOCASE,
+  dob TEXT COLLATE NOCASE,
+  credit DOUBLE,
+  debit DOUBLE,
+  pcode DOUBLE
+);
+
+CREATE TABLE DiagDoneMaster (
+  sname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+CREATE TABLE PrecautionMaster (
+  sname TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE
+);
+
+-- and read by Sk_ModPartyQCEntry.Sk_GetQCTypedetail.
+CREATE TABLE QCmasterdetail (
+  Sno TEXT COLLATE NOCASE,
+  Type TEXT COLLATE NOCASE,
+  Designtext TEXT COLLATE NOCASE,
+  Viewtext TEXT COLLATE NOCASE,
+  "Left" DOUBLE,
+  Top DOUBLE,
+  Height DOUBLE,
+  Width DOUBLE,
+  Tabindex DOUBLE,
+  Alignment DOUBLE,
+  CmbTable TEXT COLLATE NOCASE,
+  CmbLinkFld TEXT COLLATE NOCASE,
+  CmbViewFld TEXT COLLATE NOCASE,
+  "Rows" DOUBLE,
+  Cols DOUBLE,
+  Fixedrows DOUBLE,
+  Fixedcols DOUBLE,
+  Gridno DOUBLE
+);
+CREATE TABLE QCMastergriddata (
+  Sno TEXT COLLATE NOCASE,
+  Gridno DOUBLE,
+  Grow DOUBLE,
+  Gcol DOUBLE,
+  Gtext TEXT COLLATE NOCASE,
+  Gwidth DOUBLE
 );
 
 -- Rows the program expects in a fresh company (TryCreateInitialAdministrator refuses to make the

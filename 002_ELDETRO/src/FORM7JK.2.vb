@@ -175,11 +175,11 @@ Partial Friend Class Form7JK
                 VoucherPrintDosGeneral(retFuncValue, pd)
             End If
         Else
-            pmsShowPrintDialog("VOUCHER", "", "VOUCHER", retFuncValue, "00")
+            dorlelioShowPrintDialog("VOUCHER", "", "VOUCHER", retFuncValue, "00")
         End If
 
         If cbAdvancePayment.Checked = False And Raddexpense.Checked = True = True And LblGstinNo.Text.Trim = "" Then
-            pmsShowPrintDialog("VOUCHER", "", "VOUCHER", PrintPayValue, "00")
+            dorlelioShowPrintDialog("VOUCHER", "", "VOUCHER", PrintPayValue, "00")
         End If
 
         ' Both child forms are closed and recreated so the next voucher starts from empty forms.

@@ -286,7 +286,7 @@ Partial Friend Class Form1001
                         End Select
                     End If
                 Else
-                    Call pmsShowPrintDialog("ORDERFORM", "ORDERFORM", "ORDERFORM", tmisg, "00", "", "", False)
+                    Call dorlelioShowPrintDialog("ORDERFORM", "ORDERFORM", "ORDERFORM", tmisg, "00", "", "", False)
                 End If
 
                 If Menu1001 = 1002 Then

@@ -137,7 +137,7 @@ Partial Friend Class Form1003
             If GetParameterDataTable("invoiceformatselection", False, 0) = False Then
                 CompanySchemePrint(Me)
             Else
-                Module3.pmsShowPrintDialog("SCHEMECIRCULAR", "", "SCHEMECIRCULAR", xMasterName, "00", "", "", False)
+                Module3.dorlelioShowPrintDialog("SCHEMECIRCULAR", "", "SCHEMECIRCULAR", xMasterName, "00", "", "", False)
             End If
             ' The list is reloaded after printing so that the saved circular appears in it.
             CompanySchemeLoad(Me, 0)

@@ -284,7 +284,7 @@ Partial Friend Class Form12
 
                     ' This check runs before any field is filled. If a credit note already exists
                     ' for the invoice, the form is left unchanged and focus goes back to the grid.
-                    If dm_validateSALEandTOUT_CreditNoteEntry(Me, Row) Then
+                    If rKvalidateSALEandTOUTCreditNoteEntry(Me, Row) Then
                         VB.MsgBox("Credit Note already created for selected Invno.")
                         Grid1.Focus()
                         Exit Sub
@@ -355,7 +355,7 @@ Partial Friend Class Form12
                     ' In the layout without expiry, the invoice header is at column 9. The same
                     ' duplicate check must run here before columns 9 and 10 are copied.
                     If Grid1.get_TextMatrix(0, 9).Trim = "Inv No." Then
-                        If dm_validateSALEandTOUT_CreditNoteEntry(Me, Row) Then
+                        If rKvalidateSALEandTOUTCreditNoteEntry(Me, Row) Then
                             VB.MsgBox("Credit Note already created for selected Invno.")
                             Grid1.Focus()
                             Exit Sub

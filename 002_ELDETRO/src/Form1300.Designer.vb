@@ -43,7 +43,7 @@ Partial Friend Class Form1300
     Public WithEvents Text9 As System.Windows.Forms.TextBox
     Public WithEvents Text10 As System.Windows.Forms.TextBox
     Public WithEvents Text11 As System.Windows.Forms.TextBox
-    Public WithEvents Text12 As System.Windows.Forms.TextBox
+    Public WithEvents Text12 As System.Windows.Forms.MaskedTextBox
     Public WithEvents Text13 As System.Windows.Forms.TextBox
     Public WithEvents Text14 As System.Windows.Forms.TextBox
     Public WithEvents Text16 As System.Windows.Forms.TextBox
@@ -70,8 +70,8 @@ Partial Friend Class Form1300
     Public WithEvents Text40 As System.Windows.Forms.TextBox
     Public WithEvents Text43 As System.Windows.Forms.TextBox
     Public WithEvents Text48 As System.Windows.Forms.TextBox
-    Public WithEvents Text49 As System.Windows.Forms.TextBox
-    Public WithEvents Text50 As System.Windows.Forms.TextBox
+    Public WithEvents Text49 As System.Windows.Forms.MaskedTextBox
+    Public WithEvents Text50 As System.Windows.Forms.MaskedTextBox
     Public WithEvents Text55 As System.Windows.Forms.TextBox
     Public WithEvents Text78 As System.Windows.Forms.TextBox
     Public WithEvents txtNetrate As System.Windows.Forms.TextBox
@@ -130,7 +130,7 @@ Partial Friend Class Form1300
         Me.Text9 = New System.Windows.Forms.TextBox()
         Me.Text10 = New System.Windows.Forms.TextBox()
         Me.Text11 = New System.Windows.Forms.TextBox()
-        Me.Text12 = New System.Windows.Forms.TextBox()
+        Me.Text12 = New System.Windows.Forms.MaskedTextBox()
         Me.Text13 = New System.Windows.Forms.TextBox()
         Me.Text14 = New System.Windows.Forms.TextBox()
         Me.Text16 = New System.Windows.Forms.TextBox()
@@ -157,8 +157,8 @@ Partial Friend Class Form1300
         Me.Text40 = New System.Windows.Forms.TextBox()
         Me.Text43 = New System.Windows.Forms.TextBox()
         Me.Text48 = New System.Windows.Forms.TextBox()
-        Me.Text49 = New System.Windows.Forms.TextBox()
-        Me.Text50 = New System.Windows.Forms.TextBox()
+        Me.Text49 = New System.Windows.Forms.MaskedTextBox()
+        Me.Text50 = New System.Windows.Forms.MaskedTextBox()
         Me.Text55 = New System.Windows.Forms.TextBox()
         Me.Text78 = New System.Windows.Forms.TextBox()
         Me.txtNetrate = New System.Windows.Forms.TextBox()

@@ -413,7 +413,7 @@ L0:
         Try
             ' dmRunMFPFunction runs on a thread-pool thread, so it must not touch controls.
             ' Everything after the await runs back on the UI thread.
-            dd = Await Task.Run(Function() dmRunMFPFunction(partyCode))
+            dd = Await Task.Run(Function() objQtyF2.asLoadSaleQtyF2DataTable("SALE", partyCode, productCode, multiDiscountLevel, True, True, criteria))
             ' Drop the result if the form is closing, a newer request was queued, or the party or
             ' product on screen is no longer the one that was asked about.
             If isFormClosing OrElse requestVersion <> autoQtyF2RequestVersion Then Exit Sub

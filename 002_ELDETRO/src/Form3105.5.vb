@@ -290,7 +290,7 @@ Partial Friend Class Form3105
         L_Ret = asBrowsProduct("SHORTAGE", P_ProdForm, TextPrd, Text70, Text13, Text13, P_PrdCount, 1, True, "", "SHORTAGE", "", 0, P_ProdFormNet, "")
         ' Batch browsing only follows when asBrowsProduct returns 0.
         If L_Ret = 0 Then
-            Call asBatchBrowsingShortage(Me, "SHORTAGE", Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
+            Call asBatchBrowsing(Me, "SHORTAGE", Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
         End If
 
     End Sub
@@ -320,7 +320,7 @@ Partial Friend Class Form3105
             str = ""
             L_Ret = asBrowsProduct("SHORTAGE", P_ProdForm, TextPrd, Text70, Text13, Text13, P_PrdCount, 1, True, "", "SHORTAGE", "", 0, P_ProdFormNet, "")
             If L_Ret = 0 Then
-                Call asBatchBrowsingShortage(Me, "SHORTAGE", Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
+                Call asBatchBrowsing(Me, "SHORTAGE", Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
             End If
 
             Check9.CheckState = System.Windows.Forms.CheckState.Checked
@@ -359,12 +359,12 @@ Partial Friend Class Form3105
                 L_Ret = asBrowsProduct("SHORTAGE", P_ProdForm, TextPrd, Text70, Text13, Text13, P_PrdCount, 1, True, "", "SHORTAGE", "", 0, P_ProdFormNet, "")
                 L_Ret = pms.ProductShowPno1PNameFindTxt(TextPrd, False)
                 l_desc = "SHORTAGE"
-                Call asBatchBrowsingShortage(Me, l_desc, Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
+                Call asBatchBrowsing(Me, l_desc, Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
 
             Else
                 l_desc = "SHORTAGE"
                 L_Ret = pms.ProductShowPno1PNameFindTxt(TextPrd, False)
-                Call asBatchBrowsingShortage(Me, l_desc, CInt(Val(Text70.Text)), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
+                Call asBatchBrowsing(Me, l_desc, CInt(Val(Text70.Text)), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
 
 
             End If

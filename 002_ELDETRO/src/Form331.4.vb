@@ -348,7 +348,7 @@ err_handler:
             ' does not complete.
             WriteUserlog(Me.Text, BILLNOW, "", "", "", "", "", "", Nothing, 1, 0)
             CommittAdd(Me)
-            pmsShowPrintDialog("COMMITMENT", "", "COMMITMENT", BILLNOW, "00", "", "", False)
+            dorlelioShowPrintDialog("COMMITMENT", "", "COMMITMENT", BILLNOW, "00", "", "", False)
             ' When Menu331 is 102 the same bill stays loaded. Setting Text to an unchanged value
             ' raises no TextChanged event, so the handler is called directly to refresh the
             ' fields.

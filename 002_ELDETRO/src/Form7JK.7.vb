@@ -236,7 +236,7 @@ Partial Friend Class Form7JK
 							End If
 						End If
 
-						Call DORLELIOModMailSMS.asSendSMSFromInvoices(SK_ModAdjustBill.ADJ_TYPE.ADJ_VHR, bPartyCode, Ip_Mno, bModule, BillNo _
+						Call PMSModMailSMS.asSendSMSFromInvoices(SK_ModAdjustBill.ADJ_TYPE.ADJ_VHR, bPartyCode, Ip_Mno, bModule, BillNo _
 													, BillDate, BillTime, bRefBillNo _
 													, bPartyName, aMRP, aNetRate, aAmount _
 													, aDiscPer, aDiscAmount, CShort(aFreeQty), "" _

@@ -210,7 +210,7 @@ Partial Friend Class Form8
                 End If
             Else
                 ' With the parameter on, the print dialog handles the receipt number saved above.
-                pmsShowPrintDialog("MONEYRECEIPT", "",
+                dorlelioShowPrintDialog("MONEYRECEIPT", "",
                                    "MONEYRECEIPT", snostr, "00", "", "", False)
             End If
             ' Both buttons are disabled while the form is reset for the next entry.

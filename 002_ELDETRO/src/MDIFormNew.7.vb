@@ -78,7 +78,7 @@ Partial Friend Class MDIFormNew
         ElseIf M_result = 2 Then
             Dim m As String = InputBox("New Printing Parameter is coming soon." + vbCrLf + "For trial check, enter password.", "Password Required")
             If m = "csconly" Then
-                With New Sk_FrmDistributionPara
+                With Sk_FrmDistributionPara
                     .MdiParent = Me
                     .Show()
                 End With

@@ -725,7 +725,7 @@ Partial Module ModDos
             ' Any name not listed above is passed unchanged, with d4 and MyTempSale, to the next
             ' resolver. A Case added here therefore takes precedence over any handling of the same
             ' name there.
-            Case Else : ParameterValueNextSecond = ParameterValueNextThird(d1, d4, MyTempSale)
+            Case Else : ParameterValueNextSecond = ParameterValueNextFour(d1, d4, MyTempSale)
         End Select
     End Function
 

@@ -481,9 +481,9 @@ Partial Module Module1300
         Dim objMultiUnit As New pmsClsMultiUnit_UC
         ' The third argument is 0 when accepting a new note and 1 otherwise.
         If frmdbt.Command2.Text = "&Accept" Then
-            objMultiUnit.dmAcceptMultiUnit(frmdbt.dtMUnitdbt, frmdbt.Text6.Text, 0, Actions.Add, 1, False)
+            objMultiUnit.dmAcceptMultiUnit(frmdbt.dtMUnitdbt, frmdbt.Text6.Text, 0, 31301, 1, False)
         Else
-            objMultiUnit.dmAcceptMultiUnit(frmdbt.dtMUnitdbt, frmdbt.Text6.Text, 1, Actions.Add, 1, False)
+            objMultiUnit.dmAcceptMultiUnit(frmdbt.dtMUnitdbt, frmdbt.Text6.Text, 1, 31301, 1, False)
         End If
 
         '*************************************************************************************************

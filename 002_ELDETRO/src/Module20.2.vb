@@ -159,7 +159,7 @@ Partial Module Module20
 				pms.Mytable8.Delete()
 
 				' The last argument is 2 for delete, 1 for add and 3 for modify.
-				Call Sk_ModSelection.Sk_RefreshProdSelRsdDAO(pms.Db, pno1, 2)
+				Call Sk_RefreshProdSelRsd(pno1, 2)
 				Exit Sub
 
 			Else
@@ -810,9 +810,9 @@ Partial Module Module20
 		Dim OldCodeProd As String = pno1.ToString.Trim
 
 		If pms.Menu4 = 501 Then
-			Call Sk_ModSelection.Sk_RefreshProdSelRsdDAO(pms.Db, pno1, 1)
+			Call Sk_RefreshProdSelRsd(pno1, 1)
 		ElseIf pms.Menu4 = 502 Then
-			Call Sk_ModSelection.Sk_RefreshProdSelRsdDAO(pms.Db, pno1, 3)
+			Call Sk_RefreshProdSelRsd(pno1, 3)
 		End If
 
 		' The billing tiers are replaced entirely on every add or modify. These statements go

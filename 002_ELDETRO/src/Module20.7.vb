@@ -428,7 +428,7 @@ Err_:
 
             pms.Mytable8.Delete()
 
-            Call Sk_RefreshProdSelRsdDAO(pms.Db, pno, 2)
+            Call Sk_RefreshProdSelRsd(pno, 2)
         Else
             MsgBox("Record not found")
         End If

@@ -1075,7 +1075,7 @@ Partial Module P_ModMoney
             ' collection row exists.
             If incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CASH" Or incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CREDIT" Or Not incldamn And UCase(Trim(frmMoney.Combo1.Text)) = "CASH" Then
                 Dim SKModInvAmnt As New SK_ModInvAmnt
-                paidAmt = SKModInvAmnt.pmsShowCurrencyBox(G_Con, Trim(frmMoney.Text1.Text), Val(frmMoney.Text6.Text), CInt(Mytable328.Fields("showCurrencyBox").Value), "money", paidAmt, Val(MnoUniqVou), "", IIf(frmMoney.Command1.Text = "&Accept", True, False), PnoNo, SCode, MnoUniq, "", False)
+                paidAmt = SKModInvAmnt.pmsShowCurrencyBox(G_Con, Trim(frmMoney.Text1.Text), Val(frmMoney.Text6.Text), CInt(Mytable328.Fields("showCurrencyBox").Value), "money", paidAmt, Val(MnoUniqVou), "", IIf(frmMoney.Command1.Text = "&Accept", True, False), PnoNo, SCode, MnoUniq, False)
                 If PnoNo > 0 Then
                     If SCode > 0 Then
                         ' DuesDetails is sent back as "PnoNo*SCode*MnoUniq", e.g. "3*7*X", and
@@ -1593,6 +1593,17 @@ Partial Module P_ModMoney
     End Sub
 
     Private Delegate Sub mpOperationLoad(obj As Object)
+
+    Private Sub mpLoad_operationMoneyAccept(ByVal sender As Object)
+        On Error Resume Next
+        ' After an accept the form is loaded again for the next entry, on the form's own thread.
+        If sender.InvokeRequired Then
+            sender.Invoke(New mpOperationLoadAccept(AddressOf mpLoad_operationMoneyAccept), New Object() {sender})
+        Else
+            MoneyLoad(sender, , "Entry")
+            Application.DoEvents()
+        End If
+    End Sub
 
     Public Function DisplayAlertPartyAdjustBal()
         On Error Resume Next

@@ -214,7 +214,7 @@ Partial Module PmsBarcode
         ElseIf Val(Bar_Print) = 3 Then
             BarCodePrintLabelPurchase301Product(Shtname, LevelNo, PointerY, Lbl_Select, Lbllist)
         ElseIf Val(Bar_Print) = 4 Then
-            BarCodePrintLabelPurchase302Product(Shtname, LevelNo, PointerY, Lbl_Select, Lbllist)
+            BarCodePrintLabelPurchase301Product(Shtname, LevelNo, PointerY, Lbl_Select, Lbllist)
         ElseIf Val(Bar_Print) = 5 Then
             BarCodePrintLabelPurchase305Product(Shtname, LevelNo, PointerY, Lbl_Select)
         ElseIf Val(Bar_Print) = 6 Then

@@ -8,8 +8,7 @@ Imports DAO = Microsoft.Office.Interop.Access.Dao
 ' manufacturing file's connection string and the Mytable328 recordset, then ask it to open a screen.
 ' The settings are kept for the whole library (Shared), because callers such as Form3.8 set them on one
 ' Main and then open a library form that never sees that object.
-' Only the screens that are in this program are opened here; the library's own screens (godown, unit,
-' composition, banking, target, production and the other masters) are not in the source and are not made up.
+' The master screens Main opens are in PmsConversionNet4.2.vb.
 Namespace Global.PmsConversionNet4
 
     Public Class Main

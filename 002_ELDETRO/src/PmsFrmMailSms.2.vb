@@ -478,7 +478,7 @@ CheckError:
         mkm_mailsetting()
         rkMgtLoadInGrid()
 
-        mkm_getmailsetting()
+        synemex_getmailsetting()
         MailDefault()
         ' With CausesValidation off, Command5 can be clicked without raising Validating on the
         ' control that has focus.
@@ -494,7 +494,7 @@ CheckError:
     Private Sub invoicetypeComboBox_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles invoicetypeComboBox.SelectedIndexChanged
         On Error Resume Next
         mkm_getRecordName()
-        mkm_getmailsetting()
+        synemex_getmailsetting()
     End Sub
     ''' <summary>
     ''' Enter moves focus along the mail fields in order: invoice type, mail option, record name,

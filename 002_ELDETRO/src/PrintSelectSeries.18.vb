@@ -19,15 +19,15 @@ Partial Friend Class PrintSelectSeries
             ' The type text is upper-cased before each comparison, so the match ignores case. A
             ' type not listed leaves the text empty, but the box still shows.
             If (cmb_PrintType.Text.ToUpper = "SALE") Then
-                msgReportToDisplay = PMSModEinvDinvCommon.asSMSForSale(SiriesName, True, 0)
+                msgReportToDisplay = asSMSForSale(SiriesName, True, 0)
             ElseIf (cmb_PrintType.Text.ToUpper = "MONEY") Then
                 msgReportToDisplay = asSMSForMoney(SiriesName, True, 0)
             ElseIf (cmb_PrintType.Text.ToUpper = "TRANSFER OUT") Then
-                msgReportToDisplay = PMSModEinvDinvCommon.asSMSForTOUT(SiriesName, True, 0)
+                msgReportToDisplay = asSMSForTOUT(SiriesName, True, 0)
             ElseIf (cmb_PrintType.Text.ToUpper = "CREDIT NOTE") Then
-                msgReportToDisplay = PMSModEinvDinvCommon.asSMSForCredit(SiriesName, True, 0)
+                msgReportToDisplay = asSMSForCredit(SiriesName, True, 0)
             ElseIf (cmb_PrintType.Text.ToUpper = "QUOTATION") Then
-                msgReportToDisplay = PMSModEinvDinvCommon.asSMSForQuotation(SiriesName, True, 0)
+                msgReportToDisplay = asSMSForQuotation(SiriesName, True, 0)
 
             ElseIf (cmb_PrintType.Text.ToUpper = "VOUCHER") Then
                 msgReportToDisplay = asSMSForVoucher(SiriesName, True, 0)

@@ -168,7 +168,7 @@ Partial Class SK_FrmMultiVoucher
                     strFpath = pms.Mytable900.Fields("invoiceprintno").Value
                 End If
             Else
-                    pmsShowPrintDialog("MJOURNAL", "", "MJOURNAL", strRetValue, "00", "", "", False)
+                    dorlelioShowPrintDialog("MJOURNAL", "", "MJOURNAL", strRetValue, "00", "", "", False)
             End If
 
 			' An "&Accept" caption means new-entry mode, so a fresh series number is fetched;

@@ -28,6 +28,7 @@ Partial Class SK_FrmMulticolSelection
         Dim col As Integer = CInt(Val(Label9.Text))
         If MSHFlexGrid1.Rows > MSHFlexGrid1.FixedRows AndAlso row >= MSHFlexGrid1.FixedRows AndAlso col < MSHFlexGrid1.Cols Then
             Text1.Text = MSHFlexGrid1.TextMatrix(row, col)
+            pms.Sk_MultiColSelectionRow = Enumerable.Range(0, MSHFlexGrid1.Cols).Select(Function(c) MSHFlexGrid1.TextMatrix(row, c)).ToArray()
         Else
             Text1.Text = ""
         End If

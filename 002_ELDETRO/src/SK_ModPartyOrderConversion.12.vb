@@ -652,7 +652,7 @@ Optional ByRef SMObject As Object = Nothing, Optional ByRef SMObjectnO As Object
                                 P_ListGrid.set_TextMatrix(recrows1, 0, partyName)
                                 P_ListGrid.Col = 0
                                 P_ListGrid.Row = recrows1
-                                P_ListGrid.ColAlignment = 1
+                                P_ListGrid.ColAlignment(0) = 1
                                 ' Unless Check1 was ticked, the rate comes from the batch's
                                 ' asBillingOn column, falling back to SaleRate when that is 0.
                                 If tchkall = False Then

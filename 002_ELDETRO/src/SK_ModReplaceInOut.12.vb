@@ -220,7 +220,7 @@ Partial Module SK_ModReplaceInOut
             wBottomBox = wleft + MulColForm.Width
             wRightBox = wTop + MulColForm.Height
             If wleft > PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) Then
-                wleft = Wright - SK_FrmProdSelection.Width
+                wleft = Wright - MulColForm.Width
             End If
             If wRightBox > PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height) Then
                 wTop = wbottom - MulColForm.Height

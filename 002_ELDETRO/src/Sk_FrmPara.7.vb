@@ -98,7 +98,7 @@ Partial Friend Class Sk_FrmPara
                     Label87(2).Text = ""
                 End If
                 KeyStr = Rk_FlexGrid1.Col
-                Call Sk_ResetgridtextMultiColWnd(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
+                Call SK_ResetgridtextMultiColWnd_ListGrid(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
                 ' After Backspace the Tag keeps the shortened text. After a typed character the
                 ' Tag is cleared instead.
                 Label87(2).Tag = Label87(2).Text
@@ -111,7 +111,7 @@ Partial Friend Class Sk_FrmPara
                 If Label87(2).Text.Trim = "" Then
                     Label87(2).Text = ""
                 End If
-                Call Sk_ResetgridtextMultiColWnd(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
+                Call SK_ResetgridtextMultiColWnd_ListGrid(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
                 Label87(2).Tag = ""
         End Select
         KeyStr = 0

@@ -107,7 +107,7 @@ Partial Friend Class Sk_FrmParaNew
                 ' Text made only of spaces is emptied, so the search never runs on blanks.
                 If Label87(2).Text.Trim = "" Then Label87(2).Text = ""
                 RS = Rk_FlexGrid1.Col
-                Call SK_ResetgridtextMultiColWnd(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
+                Call SK_ResetgridtextMultiColWnd_ListGrid(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
                 Label87(2).Tag = Label87(2).Text
 
             Case Else
@@ -120,7 +120,7 @@ Partial Friend Class Sk_FrmParaNew
                 If Label87(2).Text.Trim = "" Then Label87(2).Text = ""
                 ' The search is rerun with the whole buffer on the current column after every
                 ' keystroke, not only on the new character.
-                Call SK_ResetgridtextMultiColWnd(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
+                Call SK_ResetgridtextMultiColWnd_ListGrid(Rk_FlexGrid1, Label87(2), Rk_FlexGrid1.Col, Label87(3))
                 Label87(2).Tag = ""
         End Select
         RS = 0

@@ -121,7 +121,7 @@ Partial Friend Class Sk_FrmProdStockOpening
     Private Sub Command12_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command12.Click
         On Error Resume Next
         On Error Resume Next
-        SK_G_Mod_Globalfunction.SK_MasterForm(Me.Text1, SK_frmProductMAST, 1)
+        SK_G_Mod_Globalfunction.SK_MasterForm(Me.Text1, Sk_FrmProduct, 1)
     End Sub
 	Private Sub Command12_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command12.Enter
         On Error Resume Next

@@ -396,9 +396,9 @@ errHandler:
         ' it run only once it closes.
         If eventArgs.shift = 4 And eventArgs.keyCode = System.Windows.Forms.Keys.K Then
             If MSHFlexGrid1.Col = 0 Then
-                VB6.ShowForm(SK_frmProductMAST, VB6.FormShowConstants.Modal, Nothing)
+                VB6.ShowForm(Sk_FrmProduct, VB6.FormShowConstants.Modal, Nothing)
 
-                ELDETRO.SK_ModProdStockOpening.RkNewProductAddInGrid(Me, SK_frmProductMAST.Text1.Text)
+                ELDETRO.SK_ModProdStockOpening.RkNewProductAddInGrid(Me, Sk_FrmProduct.Text1.Text)
                 ' A product number left in pms.rKProductPno is added too: by number alone in
                 ' product-modification mode, with stock rows otherwise.
                 If pms.rKProductPno <> 0 Then

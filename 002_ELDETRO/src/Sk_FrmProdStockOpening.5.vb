@@ -281,7 +281,7 @@ H1:
     End Sub
     Private Sub Text1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.DoubleClick
         On Error Resume Next
-        Sk_ProdSelectionWndForStockOp(Text1, Text11, G_Con, Text2, 1, Val(Text20.Text))
+        Sk_ProdSelectionWindowUnv_Optional(Nothing, Text1, Text11, G_Con, Text2, 1)
     End Sub
     ''' <summary>
     ''' A name handed over in NewProductNameFromMasterCalling is used once and then cleared, so

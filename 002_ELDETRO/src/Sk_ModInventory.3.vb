@@ -99,7 +99,7 @@ Partial Module Sk_ModInventory
                 HelpVal = "INV NO,DATE,N.ITEMS,GROSS,REMARKS"
                 ImeiWidths = "1800,1000,1000,1500,4000"
                 ImeiFlags = "1,1,7,7,1"
-                Sk_MultiColMultiSelectionWindow(P_Nbox, SStr, pms.G_Con, P_Nbox, HelpVal, ImeiWidths, ImeiFlags, 3, 2, ShelpStr1, False)
+                Sk_MultiColMultiSelectionWindowPurOrder(P_Nbox, SStr, pms.G_Con, P_Nbox, HelpVal, ImeiWidths, ImeiFlags, 3, 2, ShelpStr1, False)
 
 
                 ' P_Nbox is read back as a comma-separated list of picked bill numbers.

@@ -157,7 +157,7 @@ Partial Module Sk_ModInventory
                         iAns = MsgBox("Accept ???" & vbCr & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                         If iAns = MsgBoxResult.Yes Then
 
-                            pmsShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
+                            dorlelioShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
 
                             ' The next free serial number comes from the Inventory table, checked
                             ' against the entered date.
@@ -166,7 +166,7 @@ Partial Module Sk_ModInventory
                         End If
                     Else
 
-                        pmsShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
+                        dorlelioShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
 
                         .Text1.Text = SK_NewMultiIntSNo("inventoryno", "Inventory", G_Con, .MaskEdBox1.Text, "dateofinventory")
                         .Text2.Focus()
@@ -179,13 +179,13 @@ Partial Module Sk_ModInventory
                             If iAns = MsgBoxResult.Yes Then
                                 .Text1.Focus()
 
-                                pmsShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
+                                dorlelioShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
 
                             End If
                         End If
                     Else
 
-                        pmsShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
+                        dorlelioShowPrintDialog("INVENTORY", "", "INVENTORY", Act, "00", "", "", False)
 
                         .Text1.Focus()
                     End If

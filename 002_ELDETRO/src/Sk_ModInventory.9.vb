@@ -120,7 +120,7 @@ Getallsourcedata:
         End If
         If P_Type = 0 Then
             FrmReport.Sk_CViewer.Zoom(1)
-            Dialog.ShowDialog()
+            FrmReport.ShowDialog()
         Else
             ' The export name follows the pattern "INVENTORY-1234".
             Pgst = "INVENTORY" & "-" & P_Invno

@@ -206,9 +206,9 @@ Partial Module Sk_Mod_Req_Globalfunction
 
         ' The product number is filled in only when one was passed, so the form keeps its own
         ' value otherwise.
-        If pno <> "" Then SK_frmProductMAST.Txtpno.Text = pno
+        If pno <> "" Then Sk_FrmProduct.Text1.Text = pno
 
-        SK_frmProductMAST.ShowDialog()
+        Sk_FrmProduct.ShowDialog()
 
     End Sub
     Public Function pmsExeModifiedDate()

@@ -446,7 +446,7 @@ Module asMdlPackToDistribution
             If Trim(BillSeries) = "" Then
                 ' A blank series reserves from the default sale sequence. The reserved number
                 ' comes back in the text of YY.
-                Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(YY, , VB.Format(dateOfInvoice, "dd/MM/yyyy"), "", , MDIForm1.Handle.ToInt32)
+                Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(YY, "", VB.Format(dateOfInvoice, "dd/MM/yyyy"), "", , MDIForm1.Handle.ToInt32)
             Else
                 Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(YY, BillSeries, VB.Format(dateOfInvoice, "dd/MM/yyyy"), "", , MDIForm1.Handle.ToInt32)
             End If
@@ -826,9 +826,9 @@ Module asMdlPackToDistribution
             If Trim(BillSeries) = "" Then
                 ' Without a series, numbers follow invno in transferout. With a series they follow
                 ' csno within that series.
-                Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y, , VB.Format(xDateInvoice, "dd/MM/yyyy"), , "transferout", "invno", "invdate", False, 0, MDIForm1.Handle.ToInt32)
+                Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y, "", VB.Format(xDateInvoice, "dd/MM/yyyy"), "", "transferout", "invno", "invdate", False, 0, MDIForm1.Handle.ToInt32)
             Else
-                Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y, BillSeries, VB.Format(xDateInvoice, "dd/MM/yyyy"), , "transferout", "csno", "invdate", True, 0, MDIForm1.Handle.ToInt32)
+                Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y, BillSeries, VB.Format(xDateInvoice, "dd/MM/yyyy"), "", "transferout", "csno", "invdate", True, 0, MDIForm1.Handle.ToInt32)
             End If
             asInvNoList = Y.Text
             ' The number is accepted before the detail rows use it.
@@ -1174,10 +1174,10 @@ Module asMdlPackToDistribution
         Dim Y As New TextBox
 
         If Trim(BillSeries) = "" Then
-            Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(Y, , VB.Format(DateOfInv, "dd/MM/yyyy"), , , MDIForm1.Handle.ToInt32)
+            Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(Y, "", VB.Format(DateOfInv, "dd/MM/yyyy"), "", , MDIForm1.Handle.ToInt32)
 
         Else
-            Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(Y, BillSeries, VB.Format(DateOfInv, "dd/MM/yyyy"), , , MDIForm1.Handle.ToInt32)
+            Call pmsessgb.JK_NewMultiSeriesNo_SeriesSALE(Y, BillSeries, VB.Format(DateOfInv, "dd/MM/yyyy"), "", , MDIForm1.Handle.ToInt32)
 
         End If
 
@@ -1897,9 +1897,9 @@ Module asMdlPackToDistribution
         Dim Y1 As New TextBox
 
         If Trim(BillSeries) = "" Then
-            Call Module1101.pmsessgballTransferout.JK_NewMultiSeriesNo_All(Y1, , VB.Format(DateOfInv, "dd/MM/yyyy"), , "transferout", "invno", "invdate", False, 0, MDIForm1.Handle.ToInt32)
+            Call Module1101.pmsessgballTransferout.JK_NewMultiSeriesNo_All(Y1, "", VB.Format(DateOfInv, "dd/MM/yyyy"), "", "transferout", "invno", "invdate", False, 0, MDIForm1.Handle.ToInt32)
         Else
-            Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y1, BillSeries, VB.Format(DateOfInv, "dd/MM/yyyy"), , "transferout", "csno", "invdate", True, 0, MDIForm1.Handle.ToInt32)
+            Call pmsessgballTransferoutMenu.JK_NewMultiSeriesNo_All(Y1, BillSeries, VB.Format(DateOfInv, "dd/MM/yyyy"), "", "transferout", "csno", "invdate", True, 0, MDIForm1.Handle.ToInt32)
         End If
 
         ' One transfer-out number serves the whole merged invoice and is accepted before any line
@@ -2303,7 +2303,7 @@ err_Renamed:
 
         ' The receipt number is taken with today's date, while every row written below is dated
         ' InvoiceDate.
-        Call objmoneyno.JK_NewMultiSeriesNo_All(ZZ, , VB.Format(VB.Now, "dd/MM/yyyy"), 0, "[money]", "mno", "mdate", , , MDIForm1.Handle.ToInt32)
+        Call objmoneyno.JK_NewMultiSeriesNo_All(ZZ, "", VB.Format(VB.Now, "dd/MM/yyyy"), 0, "[money]", "mno", "mdate", False, , MDIForm1.Handle.ToInt32)
 
 
         retmoneyno = ZZ.Text
@@ -2366,7 +2366,7 @@ err_Renamed:
         qry = "update RsCollectionDetail set mno='" & retmoneyno & "' where invno='" & InvoiceNo & "' and invtype='SALE'"
         G_Con.Execute(qry)
         ' After the rows are written, the XXX entry held for this receipt number is cleared.
-        Call SK_CheckMultiStrSno_No(retmoneyno, retmoneyno, "mno", , "[money]", pms.G_Con)
+        Call SK_CheckMultiStrSno_No(retmoneyno, retmoneyno, "mno", "", "[money]", pms.G_Con)
         qry = "delete from xxx where sno='[Money]" & retmoneyno & "'"
         pms.G_Con.Execute(qry)
 

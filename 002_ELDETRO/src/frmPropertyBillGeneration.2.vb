@@ -452,7 +452,7 @@ Partial Public Class frmPropertyBillGeneration
                 ' The saved serial is kept in ZZ because txtSno is replaced with the next serial
                 ' below. Printing and the user log both need the saved one.
                 ZZ = txtSno.Text
-                pmsShowPrintDialog("RENTALBILLING", "", "RENTALBILLING", ZZ, "00", "", "", False)
+                dorlelioShowPrintDialog("RENTALBILLING", "", "RENTALBILLING", ZZ, "00", "", "", False)
                 txtSno.Text = CStr(SK_NewMultiIntSNo("sno", "PropertyBill", pms.G_Con, Nothing, ""))
                 Label9.Visible = False
                 Label10.Visible = False

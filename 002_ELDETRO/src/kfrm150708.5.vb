@@ -157,7 +157,7 @@ Partial Friend Class kfrm150708
             End If
             ' Form_Load_1 runs only after Accept; after Modify the entered values stay on screen.
             If Command1.Text = "&Accept" Then
-                Call Form_Load_1()
+                Call kfrm150708_Load(Me, New System.EventArgs())
             End If
             ' Restores the caption changed by the deletion cases so the screen returns to
             ' modification mode.
@@ -450,7 +450,7 @@ Partial Friend Class kfrm150708
 
             ' Form_Load_1 runs after printing so the dialog still sees this entry.
             If Command1.Text = "&Accept" Then
-                Call Form_Load_1()
+                Call kfrm150708_Load(Me, New System.EventArgs())
             End If
 
             Text12.Focus()

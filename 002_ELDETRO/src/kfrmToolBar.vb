@@ -22,6 +22,13 @@ Friend Class kfrmToolBar
     ''' </summary>
     Dim gg As Byte
 
+    ''' <summary>The window that holds KGrid: myfrm, else the grid's own form.</summary>
+    Private ReadOnly Property KGridForm As Form
+        Get
+            Return If(myfrm, KGrid.FindForm)
+        End Get
+    End Property
+
     Public Sub chart_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chart.Click
         On Error Resume Next
         Dim a, b, c, d As Object

@@ -726,7 +726,7 @@ Friend Class kfrmclear
                 ' The entry number was taken before saving and reloading, so the print gets the
                 ' number shown when the button was pressed. The reload runs only after the print
                 ' dialog returns.
-                pmsShowPrintDialog("VOUCHERCLEARDATE", "", "VOUCHERCLEARDATE", TmpPrintStr, "00", "", "", False)
+                dorlelioShowPrintDialog("VOUCHERCLEARDATE", "", "VOUCHERCLEARDATE", TmpPrintStr, "00", "", "", False)
                 kfrmclear_Load(Me, New System.EventArgs())
                 Text1.Focus()
             End If
@@ -734,7 +734,7 @@ Friend Class kfrmclear
             Msg = "Modify !!!" & Chr(13) & "Are You Sure ?"
             If MsgBox(Msg, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 K_EditAdd_Clear()
-                pmsShowPrintDialog("VOUCHERCLEARDATE", "", "VOUCHERCLEARDATE", TmpPrintStr, "00", "", "", False)
+                dorlelioShowPrintDialog("VOUCHERCLEARDATE", "", "VOUCHERCLEARDATE", TmpPrintStr, "00", "", "", False)
                 kfrmclear_Load(Me, New System.EventArgs())
                 Text1.Focus()
             End If

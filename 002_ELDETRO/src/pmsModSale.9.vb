@@ -135,7 +135,7 @@ Partial Module pmsModSale
             Dim L_CdTmp As New Collections.Specialized.ListDictionary
             ' The results are read from the keys of the returned dictionary, not from the
             ' variables passed in.
-            L_CdTmp = Sk_BillAdjustmentDetail(L_Invno(i), 1, CN, L_AdjBillNo, L_AdjBillDate, L_AdjBillGross, L_AdjAmt, L_AdjBalance, Nothing, Nothing)
+            L_CdTmp = Sk_BillAdjustmentDetail_Sql(L_Invno(i), 1, CN, L_AdjBillNo, L_AdjBillDate, L_AdjBillGross, L_AdjAmt, L_AdjBalance, Nothing, Nothing)
             L_AdjBillNo = L_CdTmp("P_AdjNo")
             L_AdjBillDate = L_CdTmp("P_AdjDate")
             L_AdjBillGross = L_CdTmp("P_AdjGross")

@@ -12,6 +12,10 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         AltMask = 4
     End Enum
 
+    Public Enum CtrlConstants As Short
+        CtrlMask = 2
+    End Enum
+
     Public Enum MouseButtonConstants As Short
         LeftButton = 1
         RightButton = 2
