@@ -5180,35 +5180,6 @@ CREATE TABLE EMI (
   EMIAMOUNTMONTHLY DOUBLE
 );
 
--- The doctor/patient screens (kfrmpatient, kfrm150708, kmdl150708)
--- reach these tables through G_Con/ADOStrcnn, the company connection; st_pmsur.sql holds the same tables.
-CREATE TABLE patient (
-  patientno TEXT COLLATE NOCASE,
-  patientname TEXT COLLATE NOCASE,
-  fatherhusbandname TEXT COLLATE NOCASE,
-  address TEXT COLLATE NOCASE,
-  age DOUBLE,
-  city TEXT COLLATE NOCASE,
-  weight DOUBLE,
-  regno TEXT COLLATE NOCASE,
-  presexpiredate DATETIME,
-  ageText TEXT COLLATE NOCASE,
-  sex TEXT COLLATE NOCASE,
-  dob TEXT COLLATE NOCASE,
-  credit DOUBLE,
-  debit DOUBLE,
-  pcode DOUBLE
-);
-
-CREATE TABLE DiagDoneMaster (
-  sname TEXT COLLATE NOCASE,
-  sno TEXT COLLATE NOCASE
-);
-
-CREATE TABLE PrecautionMaster (
-  sname TEXT COLLATE NOCASE,
-  sno TEXT COLLATE NOCASE
-);
 
 -- and read by Sk_ModPartyQCEntry.Sk_GetQCTypedetail.
 CREATE TABLE QCmasterdetail (

@@ -291,7 +291,7 @@ Partial Friend Class Extra1
     ''' Salesman sales report; same steps as the expense report. It has no Handles clause, so it
     ''' runs only when called or attached with AddHandler.
     ''' </summary>
-    Public Sub mnurptallsalesman_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesman_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesman.Click
         On Error Resume Next
         Dim CDT1, CDT2 As Date
 

@@ -10,7 +10,7 @@ Partial Friend Class Extra1
     ''' Runs the salesman-wise sales report for the period in cdt1 and cdt2, copies the returned
     ''' grid into DispRecord, then stores the period the report ended on back in cdt1 and cdt2.
     ''' </summary>
-    Public Sub mnurptallsalesmanbysalesman_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanbysalesman_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanbysalesman.Click
         On Error Resume Next
         Dim i, j, k As Object
         Dim TmpNewDt1, TmpNewDt2 As Date
@@ -68,7 +68,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the salesman-wise sales report, for salesman collections.
     ''' </summary>
-    Public Sub mnurptallsalesmanbysalesmancollection_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanbysalesmancollection_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanbysalesmancollection.Click
         On Error Resume Next
         Dim i, j, k As Object
         Dim TmpNewDt1, TmpNewDt2 As Date
@@ -112,7 +112,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the salesman-wise sales report, for company sales by salesman.
     ''' </summary>
-    Public Sub mnurptallsalesmanbysalesmancompanysale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanbysalesmancompanysale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanbysalesmancompanysale.Click
         On Error Resume Next
         Dim i, j, k As Object
         Dim TmpNewDt1, TmpNewDt2 As Date
@@ -155,7 +155,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the salesman-wise sales report, for outstanding balances by salesman.
     ''' </summary>
-    Public Sub mnurptallsalesmanbysalesmanoutstanding_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanbysalesmanoutstanding_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanbysalesmanoutstanding.Click
         On Error Resume Next
         Dim i, j, k As Object
         Dim TmpNewDt1, TmpNewDt2 As Date
@@ -198,7 +198,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the salesman-wise sales report, for product challans.
     ''' </summary>
-    Public Sub mnurptallsalesmanchallanformat_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanchallanformat_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanchallanformat.Click
         On Error Resume Next
         Dim i, j, k As Object
         Dim TmpNewDt1, TmpNewDt2 As Date

@@ -10,7 +10,7 @@ Partial Friend Class Extra1
     ''' Shows bill-wise profit sales. The four handlers below repeat this flow with a different
     ''' report call.
     ''' </summary>
-    Public Sub mnurptallsalesmanchallanformatsalesexe_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanchallanformatsalesexe_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanchallanformatsalesexe.Click
         ' A failing line is skipped. If a date cannot be read, T1 and T2 keep the range read on
         ' entry, and pms.CDt1 and pms.CDt2 are written back unchanged.
         On Error Resume Next
@@ -163,7 +163,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the bill-wise profit handler, for the salesperson analysis report.
     ''' </summary>
-    Public Sub mnurptallsalesmanchallanformatsalespanalysis_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptallsalesmanchallanformatsalespanalysis_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptallsalesmanchallanformatsalespanalysis.Click
         On Error Resume Next
 
         Dim i As Object

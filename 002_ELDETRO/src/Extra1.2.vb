@@ -15,7 +15,7 @@ Partial Friend Class Extra1
 	Public WithEvents UseDate2 As System.Windows.Forms.MaskedTextBox
 	Public WithEvents UseDate1 As System.Windows.Forms.MaskedTextBox
 
-    Private Sub Extra1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Extra1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = Keys.F12 Then
             MenuDisp = 20000
@@ -48,7 +48,7 @@ Partial Friend Class Extra1
             Return
         End If
     End Sub
-    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List1.KeyDown
         On Error Resume Next
         Dim ii As Object
         ' Shift+F3 clears all items, plain F3 checks all, and Ctrl+F3 inverts each one.
@@ -77,12 +77,12 @@ Partial Friend Class Extra1
             Next ii
         End If
     End Sub
-    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List1.KeyPress
         On Error Resume Next
         ' A null character is swallowed so it never reaches the list.
         If Asc(eventArgs.KeyChar) = 0 Then eventArgs.Handled = True
     End Sub
-    Private Sub Extra1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Extra1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         On Error Resume Next
         MDIForm1.Text = My.Application.Info.Title & " ( " + Mytable1000.Fields("companyinfo").Value + " )"
         Me.Text = My.Application.Info.Title & " ( " & Mytable1000.Fields("companyinfo").Value & " )"
@@ -126,14 +126,14 @@ Partial Friend Class Extra1
             Me.PopupMenuOpenNewExtra1.Checked = False
         End If
     End Sub
-    Private Sub Extra1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Extra1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim X As Single = VB6.FromPixelsUserX(eventArgs.X, 0, 676985, 472)
         Dim Y As Single = VB6.FromPixelsUserY(eventArgs.Y, 0, 5638680, 355)
         On Error Resume Next
     End Sub
-    Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List2.KeyDown
         On Error Resume Next
         Dim ii As Object
         If eventArgs.KeyCode = Keys.F3 And eventArgs.Shift Then

@@ -289,7 +289,7 @@ Partial Friend Class Extra1
     ''' Salesman payment report. It is filled and its period read back in the same way as the
     ''' reports above.
     ''' </summary>
-    Public Sub mnurptsalesmanwisebillpay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwisebillpay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisebillpay.Click
         On Error Resume Next
         Dim HoF1 As Object
         Dim HoF2 As Object
@@ -376,7 +376,7 @@ Partial Friend Class Extra1
     ''' Product ledger by salesman, filled and its period read back in the same way as the reports
     ''' above.
     ''' </summary>
-    Public Sub mnurptsalesmanwisebycompiled_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwisebycompiled_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisebycompiled.Click
         On Error Resume Next
         Dim HoF1 As Object
         Dim HoF2 As Object

@@ -8,7 +8,7 @@ Partial Friend Class Extra1
     ''' into this form's grid. It then copies the result into DispRecord and takes the report's date
     ''' range from it for the display board.
     ''' </summary>
-    Public Sub mnurptsalesmanwisebyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwisebyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisebyproduct.Click
         ' With On Error Resume Next a failing step is skipped. If the report call fails, retval2
         ' keeps its earlier value, so the date lookup below can read an older result.
         On Error Resume Next
@@ -73,7 +73,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the sales-by-product handler, for the salesman-wise collection report.
     ''' </summary>
-    Public Sub mnurptsalesmanwisecoll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwisecoll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisecoll.Click
         On Error Resume Next
         Dim REc, RRT, CCT
         Dim Frqdt, Todt As Date
@@ -121,7 +121,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the sales-by-product handler, for the salesman daily report.
     ''' </summary>
-    Public Sub mnurptsalesmanwisedailyreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwisedailyreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisedailyreport.Click
         On Error Resume Next
         Dim REc, RRT, CCT
         Dim Frqdt, Todt As Date
@@ -180,7 +180,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the sales-by-product handler, for the bill-wise route report.
     ''' </summary>
-    Public Sub mnurptsalesmanwiseroutebillwise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwiseroutebillwise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwiseroutebillwise.Click
         On Error Resume Next
         Dim REc, RRT, CCT
         Dim Frqdt, Todt As Date
@@ -228,7 +228,7 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Same flow as the sales-by-product handler, for the route outstandings analysis.
     ''' </summary>
-    Public Sub mnurptsalesmanwiserouteoutstanding_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalesmanwiserouteoutstanding_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwiserouteoutstanding.Click
         On Error Resume Next
         Dim REc, RRT, CCT
         Dim Frqdt, Todt As Date

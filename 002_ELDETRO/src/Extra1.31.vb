@@ -13,7 +13,7 @@ Partial Friend Class Extra1
 	''' Runs the salesman party/product report for the period cdt1 to cdt2, copies its grid data
 	''' into DispRecord and keeps the period the report ends with for the next report.
 	''' </summary>
-	Public Sub mnurptsalesmanwisesaleshqtrpartyprod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsalesmanwisesaleshqtrpartyprod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisesaleshqtrpartyprod.Click
 		
 		' Every failing step is skipped and the next one runs, so a missing key in retval2 or a
 		' short split string does not stop the handler.
@@ -194,7 +194,7 @@ Partial Friend Class Extra1
 	''' <summary>
 	''' Same flow as the party/product report, calling FreeRplDiscountReport_MAIN.
 	''' </summary>
-	Public Sub mnurptsalesmanwiseschemeledger_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsalesmanwiseschemeledger_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwiseschemeledger.Click
 		
 		On Error Resume Next
 		Dim RetArray As Object
@@ -249,7 +249,7 @@ Partial Friend Class Extra1
 	''' <summary>
 	''' Same flow as the party/product report, calling SK_SchemeLedger_MAIN.
 	''' </summary>
-	Public Sub mnurptsalesmanwiseschemeledgerbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsalesmanwiseschemeledgerbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwiseschemeledgerbill.Click
 		
 		On Error Resume Next
 		Dim RetArray As Object

@@ -8,7 +8,7 @@ Partial Friend Class Extra1
     ''' a party, and last as "PREFIX - number" naming an entry. The first match wins, so a party or
     ''' prefix text that is also a group account name always opens the trial balance.
     ''' </summary>
-    Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.DblClick
 
         ' Any failing statement is skipped and the next one runs. Each branch pushes its
         ' DispRecord entry before opening the target, so the entry stays pushed even when the open

@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Extra1
     Inherits System.Windows.Forms.Form
 
-    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid1.KeyDownEvent
         On Error Resume Next
         Dim plength, cntr, PrevValue, MinLength, CurrGridX, GridRows As Object
         ' Shift = 2 means Ctrl alone, so Ctrl+D sizes the current column but Ctrl+Shift+D does
@@ -32,7 +32,7 @@ Partial Friend Class Extra1
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent)
+    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles MSHFlexGrid1.KeyPressEvent
         On Error Resume Next
         Dim clickCount, k, j As Object
         If eventArgs.keyAscii = 13 Then
@@ -75,7 +75,7 @@ Partial Friend Class Extra1
         End If
     End Sub
 
-    Public Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.LeaveCell
         On Error Resume Next
         ' Turns only lime back to white, undoing the SelChange highlight; rows 0 and 1 are never
         ' touched.
@@ -86,7 +86,7 @@ Partial Friend Class Extra1
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_MouseDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseDownEvent)
+    Private Sub MSHFlexGrid1_MouseDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseDownEvent) Handles MSHFlexGrid1.MouseDownEvent
         On Error Resume Next
         ' A left-button press on header row 0 starts a copy drag carrying the column index as
         ' text; the index is also kept in intDragColumn.
@@ -97,7 +97,7 @@ Partial Friend Class Extra1
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_SelChange(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_SelChange(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.SelChange
         On Error Resume Next
         ' Only white cells in rows below 1 turn lime, so the header, row 1 and red or magenta
         ' marks keep their colour.
@@ -145,13 +145,13 @@ Partial Friend Class Extra1
         MSHFlexGrid1.FixedCols = 0
     End Sub
 
-    Private Sub UseDate1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.TextChanged
         On Error Resume Next
         ' Selecting all text on each change means the next keystroke replaces the whole date.
         UseDate1.SelectAll()
     End Sub
 
-    Private Sub UseDate2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate2.TextChanged
         On Error Resume Next
         UseDate2.SelectAll()
     End Sub
@@ -174,7 +174,7 @@ Partial Friend Class Extra1
         End With
     End Sub
 
-    Private Sub SchemeCircularToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SchemeCircularToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SchemeCircularToolStripMenuItem.Click
         On Error Resume Next
         Dim DispArray As Object
         Dim rIndex, cIndex As Object
@@ -243,13 +243,13 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         UseDate1.Text = VB6.Format(cdt1, "dd/MM/yyyy")
         UseDate2.Text = VB6.Format(cdt2, "dd/MM/yyyy")
 
     End Sub
-    Private Sub LoyaltyPartywiseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoyaltyPartywiseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoyaltyPartywiseToolStripMenuItem.Click
         On Error Resume Next
         Dim DispArray, rIndex, cIndex As Object
         Dim sp() As String
@@ -299,7 +299,7 @@ Partial Friend Class Extra1
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
 
-    Private Sub ExtractRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExtractRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExtractRegisterToolStripMenuItem.Click
         On Error Resume Next
         Dim DispArray, rIndex, cIndex As Object
         Dim sp() As String

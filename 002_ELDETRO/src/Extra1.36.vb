@@ -10,7 +10,7 @@ Partial Friend Class Extra1
     Public WithEvents SettingMakeDefault As System.Windows.Forms.CheckBox
     Public WithEvents ColReportSavedBox As System.Windows.Forms.CheckedListBox
 
-    Private Sub LCRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LCRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LCRegisterToolStripMenuItem.Click
         ' Every step below runs under On Error Resume Next, so a failing call or lookup is skipped
         ' and the handler continues.
         On Error Resume Next
@@ -81,7 +81,7 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub GPDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GPDetailToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GPDetailToolStripMenuItem.Click
         On Error Resume Next
         Dim IArrData As Object
         Dim IAvl As Object
@@ -134,7 +134,7 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub StockRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StockRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockRegisterToolStripMenuItem.Click
         On Error Resume Next
         Dim IArrData As Object
         Dim IAvl As Object
@@ -187,7 +187,7 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub GSTIOOnSaleBasisToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GSTIOOnSaleBasisToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GSTIOOnSaleBasisToolStripMenuItem.Click
         On Error Resume Next
         Dim IArrData As Object
         Dim IAvl As Object
@@ -240,7 +240,7 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub DayWiseStockReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DayWiseStockReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DayWiseStockReportToolStripMenuItem.Click
         On Error Resume Next
         Dim IArrData As Object
         Dim IAvl As Object
@@ -293,7 +293,7 @@ Partial Friend Class Extra1
 
     End Sub
 
-    Private Sub ColReportSavedBox_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub ColReportSavedBox_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ColReportSavedBox.ItemCheck
         'if state unchecked then disable somesetting check box
         If e.NewValue = CheckState.Checked Then
             SettingMakeDefault.Enabled = True
@@ -309,7 +309,7 @@ Partial Friend Class Extra1
         End If
     End Sub
 
-    Private Sub SettingMakeDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SettingMakeDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingMakeDefault.Click
         On Error Resume Next
         Dim savesettingWhenExitForm As Boolean = False
         Dim Chk As Integer = 0

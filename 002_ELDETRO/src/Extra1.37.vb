@@ -6,7 +6,7 @@ Partial Friend Class Extra1
 
 	Public WithEvents SettingBox As System.Windows.Forms.GroupBox
 
-	Private Sub DelSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub DelSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DelSetting.Click
 		On Error Resume Next
 		Dim UncheckedName As String
 		Dim CurInt As Integer
@@ -55,7 +55,7 @@ Partial Friend Class Extra1
 		End If
 	End Sub
 
-	Private Sub Extra1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Extra1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.TextChanged
 		On Error Resume Next
 
 		ColReportSavedBox.Items.Clear()
@@ -64,7 +64,7 @@ Partial Friend Class Extra1
 		ColReportSavedBox.Enabled = True
 	End Sub
 
-	Private Sub MSHFlexGrid1_OLEDragOver(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragOverEvent)
+	Private Sub MSHFlexGrid1_OLEDragOver(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragOverEvent) Handles MSHFlexGrid1.OLEDragOver
 		On Error Resume Next
 		' Both branches set the same effect, so a drag is accepted whatever data format it
 		' carries.
@@ -78,14 +78,14 @@ Partial Friend Class Extra1
 		End With
 	End Sub
 
-	Private Sub MSHFlexGrid1_OLEDragDrop(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragDropEvent)
+	Private Sub MSHFlexGrid1_OLEDragDrop(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragDropEvent) Handles MSHFlexGrid1.OLEDragDrop
 		On Error Resume Next
 		' intDragColumn is set outside this handler. The dragged column moves to the column under
 		' the mouse at drop time.
 		MSHFlexGrid1.set_ColPosition(intDragColumn, MSHFlexGrid1.MouseCol)
 	End Sub
 
-	Private Sub HeadWisePaymentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub HeadWisePaymentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeadWisePaymentToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date
@@ -105,7 +105,7 @@ Partial Friend Class Extra1
 		RG_PrintFunction.MR_PaymentMjournalPreview()
 	End Sub
 
-	Private Sub HeadWiseReceiptReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub HeadWiseReceiptReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeadWiseReceiptReportToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date
@@ -121,7 +121,7 @@ Partial Friend Class Extra1
 		RG_PrintFunction.MR_PaymentMjournalReceiptPreview()
 	End Sub
 
-	Private Sub SToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date
@@ -137,7 +137,7 @@ Partial Friend Class Extra1
 		RG_PrintFunction.MR_MonthlyExpensePreview()
 	End Sub
 
-	Private Sub SaleOutstandingReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SaleOutstandingReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaleOutstandingReportToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date
@@ -153,7 +153,7 @@ Partial Friend Class Extra1
 		RG_PrintFunction.MR_SaleOutstandingHqtrPartyPreview()
 	End Sub
 
-	Private Sub DateWiseBillWiseExpenseDetailReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub DateWiseBillWiseExpenseDetailReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateWiseBillWiseExpenseDetailReportToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date
@@ -169,7 +169,7 @@ Partial Friend Class Extra1
 		RG_PrintFunction.MR_DateWiseExpenseDetailPreview()
 	End Sub
 
-	Private Sub IncomeAndExpenseReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub IncomeAndExpenseReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncomeAndExpenseReportToolStripMenuItem.Click
 		On Error Resume Next
 		Dim StartDt As Date
 		Dim EndDt As Date

@@ -146,18 +146,18 @@ Partial Friend Class Extra1New
         End If
     End Sub
 
-    Sub PopupMenuUnfreezeExtra1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub PopupMenuUnfreezeExtra1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuUnfreeze.Click
         On Error Resume Next
 
         MSHFlexGrid1.FixedCols = 0
     End Sub
-    Private Sub UseDate1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.TextChanged
         On Error Resume Next
 
         UseDate1.SelectAll()
     End Sub
 
-    Private Sub UseDate2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate2.TextChanged
         On Error Resume Next
 
         UseDate2.SelectAll()
@@ -182,7 +182,7 @@ Partial Friend Class Extra1New
 
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' Keeps both date boxes showing the shared report period pms.cdt1 to pms.cdt2 as
         ' day/month/year.
@@ -268,7 +268,7 @@ Partial Friend Class Extra1New
         End If
     End Sub
 
-    Private Sub Extra1New__TextChanged(sender As Object, e As EventArgs)
+    Private Sub Extra1New__TextChanged(sender As Object, e As EventArgs) Handles Me.TextChanged
         On Error Resume Next
         ' Saved layouts are keyed by the window caption, so a new caption empties the list and
         ' turns off the default option.

@@ -33,7 +33,7 @@ Partial Friend Class Extra1New
     ''' While Combo2 is visible, any key here only moves focus to Combo2. Enter is handled only when
     ''' Combo2 is hidden.
     ''' </summary>
-    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If Combo2.Visible = True Then
@@ -177,7 +177,7 @@ Partial Friend Class Extra1New
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -255,7 +255,7 @@ Partial Friend Class Extra1New
         PrintDialog1.BringToFront()
         PrintDialog1.Show()
     End Sub
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
         ' The check stops the grid from shrinking by the toolbar width again each time this runs.
         If ToolStripContainer1.RightToolStripPanel.Visible = False Then
@@ -265,7 +265,7 @@ Partial Friend Class Extra1New
             MSHFlexGrid1.Focus()
         End If
     End Sub
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         Dim j As Object
         Dim k As Short
@@ -296,7 +296,7 @@ Partial Friend Class Extra1New
         MSHFlexGrid1.Sort = k
     End Sub
 
-    Private Sub Extra1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Extra1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         ' Ctrl+Shift+A is tested first and exits, so it never reaches the F-key shortcuts below.
@@ -334,7 +334,7 @@ Partial Friend Class Extra1New
             FrmCalc.ShowDialog()
         End If
     End Sub
-    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List1.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim i As Object
@@ -364,7 +364,7 @@ Partial Friend Class Extra1New
             Next
         End If
     End Sub
-    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then

@@ -190,7 +190,7 @@ Partial Friend Class Extra1New
             PopupMenuCurrentReportPeriod.Checked = False
         End If
     End Sub
-    Private Sub Extra1New_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Extra1New_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         On Error Resume Next
         ' Keeps the check mark in step with UseReportDateUniv on every repaint.
         If UseReportDateUniv Then

@@ -13,7 +13,7 @@ Partial Friend Class Extra1New
 	Public WithEvents UseDate1 As System.Windows.Forms.MaskedTextBox
 #End Region
 
-	Private Sub Extra1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Extra1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
 		' Any failing step is skipped, and the remaining setup still runs.
 		On Error Resume Next
 		Call LoadMenujk()
@@ -170,7 +170,7 @@ Partial Friend Class Extra1New
 		End If
 	End Sub
 
-	Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List2.KeyDown
 		On Error Resume Next
 
 		Dim i

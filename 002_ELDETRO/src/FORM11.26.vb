@@ -115,7 +115,7 @@ Partial Friend Class Form11
 	''' <summary>
 	''' Same flow, for the district-wise bill sales report.
 	''' </summary>
-	Public Sub mnurptheadbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptheadbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadbill.Click
 		On Error Resume Next
 		Dim a, b, c As Object
 		Dim f As Date
@@ -162,7 +162,7 @@ Partial Friend Class Form11
 	''' <summary>
 	''' Same flow, for district-wise product sales from the second report library.
 	''' </summary>
-	Public Sub mnurptheadproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptheadproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadproduct.Click
 		On Error Resume Next
 		Dim a, b, c As Object
 		Dim f As Date
@@ -209,7 +209,7 @@ Partial Friend Class Form11
 	''' <summary>
 	''' Same flow, for the company-wise product sales detail report.
 	''' </summary>
-	Public Sub mnurptheadproductcompanywisedetail_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptheadproductcompanywisedetail_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadproductcompanywisedetail.Click
 		On Error Resume Next
 		Dim a, b, c As Object
 		Dim f As Date

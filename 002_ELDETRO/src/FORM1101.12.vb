@@ -13,7 +13,7 @@ Partial Class Form1101
     Public WithEvents Frame8 As System.Windows.Forms.GroupBox
     Public WithEvents Textprddetail As System.Windows.Forms.TextBox
 
-    Private Sub MaskEdBox1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MaskEdBox1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -22,7 +22,7 @@ Partial Class Form1101
         ' KeyChar is read again after KeyF, so any change KeyF made to it is kept.
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub MaskEdBox1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub MaskEdBox1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MaskEdBox1.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim Blank As Boolean
         On Error Resume Next
@@ -112,7 +112,7 @@ Partial Class Form1101
             TempCtrl.Focus()
         End If
     End Sub
-    Private Sub MSHFlexGrid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub MSHFlexGrid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid2.KeyDownEvent
         Dim KeyCode As Short = eventArgs.keyCode
 
         On Error Resume Next
@@ -416,18 +416,18 @@ Partial Class Form1101
         Text13.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Text14_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text14_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text14.TextChanged
         On Error Resume Next
         asCheckInvNatureTout(Me)
     End Sub
-    Private Sub Text14_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text14_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text14.Enter
         On Error Resume Next
         ' With Text14 zero or blank, entering it neither selects the text nor recalculates.
         If Val(Text14.Text) = 0 Then Exit Sub
         TextSelect(Text14)
         TransferOutCalTotal(Me)
     End Sub
-    Private Sub Text14_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text14_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text14.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         On Error Resume Next
         If KeyCode = System.Windows.Forms.Keys.PageUp And eventArgs.Shift Then
@@ -440,7 +440,7 @@ Partial Class Form1101
             Keyb(eventArgs)
         End If
     End Sub
-    Private Sub Text14_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text14_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text14.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -448,7 +448,7 @@ Partial Class Form1101
         End If
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text14_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text14_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text14.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         On Error Resume Next
         If Not IsNumeric(Text14.Text) Then

@@ -6,7 +6,7 @@ Partial Friend Class Form3
     Public WithEvents txtEditText As TextBox
     Public WithEvents ConvGrid As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
     Public WithEvents Frame2 As Panel
-    Private Sub Form3_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form3_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         On Error Resume Next
         Dim rs As ADODB.Recordset = New ADODB.Recordset
         Dim rowscash As Short
@@ -94,7 +94,7 @@ Partial Friend Class Form3
             asShowFavouritMenu(Me, "Sale Entry", "mnusaleent_Click", "MDI")
         End If
     End Sub
-    Private Sub Form3_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form3_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         ' Set first so dmPrepareHotInformation and dmLoadHotInformationNow exit at once from here
         ' on.
@@ -157,7 +157,7 @@ Partial Friend Class Form3
 
 
     End Sub
-    Private Sub Form3_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Form3_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         On Error Resume Next
         DisposeFlotingReportDispatcher()
         pmsessgb.JK_RejectSale(Text5.Text, Combo17.Text, CStr(Handle.ToInt32), 1, "")
@@ -324,7 +324,7 @@ Partial Friend Class Form3
     ''' Hides the panel only. A pending delay tick still calls dmPrepareHotInformation, which shows
     ''' Frame2 again.
     ''' </summary>
-    Private Sub Frame2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Frame2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Frame2.Click
         On Error Resume Next
         Frame2.Visible = False
     End Sub

@@ -238,7 +238,7 @@ Partial Friend Class Form11
 	''' This handler has no Handles clause, so it runs only when attached with AddHandler or called
 	''' directly.
 	''' </summary>
-	Public Sub mnuanalysisprofitcommission_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnuanalysisprofitcommission_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuanalysisprofitcommission.Click
 		On Error Resume Next
 		Dim xArr As Object
 		Dim xI As Object

@@ -13,7 +13,7 @@ Partial Friend Class Form11
     ''' Fills the grid with profit by invoice head for the period from cdt1 to cdt2, then stores the
     ''' period the report used.
     ''' </summary>
-    Public Sub mnuanalysisprofitinvoicehead_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuanalysisprofitinvoicehead_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuanalysisprofitinvoicehead.Click
 		Dim PartyDate As Object
         Dim RowNum As Integer
         Dim Arr() As String

@@ -14,7 +14,7 @@ Imports System.Data.SqlClient
 Partial Friend Class Form11
     Inherits System.Windows.Forms.Form
 
-    Public Sub mnuanalysisprofitorderinrpt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuanalysisprofitorderinrpt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuanalysisprofitorderinrpt.Click
         ' Any failing statement is skipped and execution continues. If no row below is marked,
         ' retval2 keeps whatever it held before, and the lines after the If block still run on it.
         On Error Resume Next
@@ -148,7 +148,7 @@ Partial Friend Class Form11
 
     End Sub
 
-    Public Sub mnuanalysisprofitorderinrptpartysummarygenorder_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuanalysisprofitorderinrptpartysummarygenorder_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuanalysisprofitorderinrptpartysummarygenorder.Click
         On Error Resume Next
         Dim x As Object
         Dim i, j As Object

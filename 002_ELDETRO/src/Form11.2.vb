@@ -9,7 +9,7 @@ Partial Friend Class Form11
     Public WithEvents ColReportSavedBox As System.Windows.Forms.CheckedListBox
     Public WithEvents DelSetting As System.Windows.Forms.Button
 
-    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Errors are ignored from here on, so a failed clear or grid call is skipped and the rest
         ' of the handler still runs.
@@ -73,7 +73,7 @@ Partial Friend Class Form11
     End Sub
 
 
-    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -102,7 +102,7 @@ Partial Friend Class Form11
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub Combo3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo3.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -122,7 +122,7 @@ Partial Friend Class Form11
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         Dim b11 As New System.Text.StringBuilder
         b11.Append("Closing 1" & vbNewLine)
         Dim Flag As Boolean = False
@@ -169,7 +169,7 @@ Partial Friend Class Form11
 
     End Sub
 
-    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         On Error Resume Next
         pms.MenuDisp = 100
         Dim K1, K2 As Integer
@@ -190,7 +190,7 @@ Partial Friend Class Form11
         obj.Show()
     End Sub
 
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
         Dim obj As New kfrmToolBar
         pms.ToChild(CInt(Me.Handle), CInt(obj.Handle))
@@ -200,7 +200,7 @@ Partial Friend Class Form11
         MSHFlexGrid1.Focus()
     End Sub
 
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         Dim x As Object
         Dim a As Short

@@ -8,7 +8,7 @@ Partial Friend Class Form11
     ''' Runs the order report into this form or a new one. It then takes the report's date range as
     ''' the current period.
     ''' </summary>
-    Sub mnuhqtrsalesper_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuhqtrsalesper_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuhqtrsalesper.Click
         ' Errors are ignored, so every later step still runs after a failed report call or a bad
         ' header. A failed call leaves retval2 holding what it held before.
         On Error Resume Next

@@ -109,7 +109,7 @@ Partial Friend Class Form11
         cdt2 = tmpcdt2
         JK_SettingDisplayBoard(Me)
     End Sub
-    Sub mnurptdailycompanywise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptdailycompanywise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailycompanywise.Click
         On Error Resume Next
 
         Dim tmpdispdata1, ndx1, ndx2 As Object
@@ -157,7 +157,7 @@ Partial Friend Class Form11
         cdt2 = tmpcdt2
         JK_SettingDisplayBoard(Me)
     End Sub
-    Sub mnurptdailyparty_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptdailyparty_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailyparty.Click
         On Error Resume Next
 
         Dim tmpdispdata1, ndx1, ndx2 As Object
@@ -204,7 +204,7 @@ Partial Friend Class Form11
         cdt2 = tmpcdt2
         JK_SettingDisplayBoard(Me)
     End Sub
-    Sub mnurptdailysalecomp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptdailysalecomp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailysalecomp.Click
         On Error Resume Next
 
         Dim tmpdispdata1, ndx1, ndx2 As Object

@@ -5,7 +5,7 @@ Imports Microsoft.Office.Interop
 Partial Friend Class Form11
     Inherits System.Windows.Forms.Form
 
-    Sub mnurptheadproductcompanywisesummary_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptheadproductcompanywisesummary_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadproductcompanywisesummary.Click
 
         ' Under On Error Resume Next, a failing step is skipped and the lines after it still run.
         On Error Resume Next

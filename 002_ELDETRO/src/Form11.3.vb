@@ -23,7 +23,7 @@ Partial Friend Class Form11
     ''' The branch order matters. Shift+F4 must be tested before plain F4, and Shift+F2 is kept out
     ''' of the F2 branch. F3 and F4 ignore Ctrl, so Ctrl+F3 also saves the column layout.
     ''' </summary>
-    Private Sub Form11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Because of Resume Next, a failing step, such as a missing Mytable1000 field, is skipped
         ' and the key still counts as handled.
         On Error Resume Next
@@ -85,7 +85,7 @@ err_Renamed:
         Resume Next
     End Sub
 
-    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List1.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         ' Keys modifiers sit above bit 16: Shift &H10000 gives 1, Ctrl &H20000 gives 2, Alt
         ' &H40000 gives 4. Combinations add up, so Shift = 1 means Shift alone.
@@ -119,7 +119,7 @@ err_Renamed:
             Next l
         End If
     End Sub
-    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 
         On Error Resume Next
@@ -131,7 +131,7 @@ err_Renamed:
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then eventArgs.Handled = True
     End Sub
-    Private Sub Form11_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Form11_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         On Error Resume Next
         pms.MDIForm1.Text = My.Application.Info.Title & " ( " + pms.Mytable1000.Fields("companyinfo").Value + " )"
         Me.Text = My.Application.Info.Title & " ( " & pms.Mytable1000.Fields("companyinfo").Value & " )"
@@ -208,7 +208,7 @@ err_Renamed:
         End If
     End Sub
 
-    Private Sub Form11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' MouseButtons values sit above bit 20: Left &H100000 gives 1, Right gives 2, Middle gives
         ' 4.
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -217,7 +217,7 @@ err_Renamed:
         Dim Y As Single = VB6.FromPixelsUserY(eventArgs.Y, 0, 31396400, 469)
         On Error Resume Next
     End Sub
-    Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 

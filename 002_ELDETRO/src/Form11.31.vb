@@ -77,7 +77,7 @@ Partial Friend Class Form11
     ''' equal the locals at call time because the locals were just copied from them. This Sub has no
     ''' Handles clause, so it runs only where it is wired up or called elsewhere.
     ''' </summary>
-    Public Sub mnurptsalebill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalebill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalebill.Click
         On Error Resume Next
         Dim cdt1 As Date = pms.cdt1
         Dim cdt2 As Date = pms.cdt2

@@ -136,7 +136,7 @@ Partial Friend Class Form11
     ''' Party-wise bill report. It resets the range from the result like the others, but ends
     ''' without a display board refresh.
     ''' </summary>
-    Public Sub mnurptsalepartybill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) 
+    Public Sub mnurptsalepartybill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartybill.Click 
 		' On Error Resume Next
 		Dim cdtFrom As Date = cdt1
 		Dim cdtTo As Date = cdt2
@@ -191,7 +191,7 @@ Partial Friend Class Form11
     ''' <summary>
     ''' Group-wise party sales report. It follows the same clear, run, copy and reset-range steps.
     ''' </summary>
-    Public Sub mnurptsalepartygroup_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) 
+    Public Sub mnurptsalepartygroup_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartygroup.Click 
 		' On Error Resume Next
 		Dim cdtFrom As Date = cdt1
 		Dim cdtTo As Date = cdt2
@@ -250,7 +250,7 @@ Partial Friend Class Form11
     ''' Party product report. It runs AnalysisSalesPayment_Main because flagstring is set to 2 just
     ''' below.
     ''' </summary>
-    Public Sub mnurptsalepartyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalepartyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartyproduct.Click
         ' On Error Resume Next
         Dim flagstring As Object
         Dim cdtFrom As Date = cdt1
@@ -317,7 +317,7 @@ Partial Friend Class Form11
     ''' Runs PartyCounterExpiry directly on this form. Nothing is cleared first and no result is
     ''' copied into DispRecord.
     ''' </summary>
-    Public Sub mnurptsalepartyproductbillvspayment_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) 
+    Public Sub mnurptsalepartyproductbillvspayment_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartyproductbillvspayment.Click 
 		' On Error Resume Next
 		Dim cdtFrom As Date = cdt1
 		Dim cdtTo As Date = cdt2

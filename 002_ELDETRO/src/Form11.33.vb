@@ -110,7 +110,7 @@ Partial Friend Class Form11
         SK_FrmCusparty.Close()
 
 	End Sub
-	Public Sub mnurptsaleproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsaleproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsaleproduct.Click
 		On Error Resume Next
 		Dim mlst As Object
 		Dim dd As Object

@@ -11,7 +11,7 @@ Partial Friend Class Form11
 	''' PREFIX-NUMBER. Each successful branch pushes one entry onto DispStack/DispRecord. A cell
 	''' that matches none of the three does nothing and leaves the stack unchanged.
 	''' </summary>
-	Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.DblClick
         ' Any runtime error is skipped and the next statement runs. So a failed query, a missing
         ' field or a form that throws while loading does not stop the handler, and the later steps
         ' run with whatever values were set before the error.

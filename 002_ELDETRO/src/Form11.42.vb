@@ -9,7 +9,7 @@ Imports System.Drawing.Text
 Partial Friend Class Form11
     Inherits System.Windows.Forms.Form
 
-    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid1.KeyDownEvent
         On Error Resume Next
         Dim strLen, intCol, intHolder, Counter, strHolder
         ' Ctrl+D (shift mask 2, Ctrl alone) sizes the current column to its longest trimmed
@@ -68,7 +68,7 @@ Partial Friend Class Form11
         End If
 
     End Sub
-    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent)
+    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles MSHFlexGrid1.KeyPressEvent
         On Error Resume Next
         Dim Count, Counter, ColCount, RowCount, mark, mark1
         If eventArgs.keyAscii = 13 Then
@@ -106,7 +106,7 @@ Partial Friend Class Form11
         End If
 
     End Sub
-    Public Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.LeaveCell
         On Error Resume Next
         ' Rows 0 and 1 are skipped so the header and the row-1 marks keep their colour. Only
         ' lime goes back to white.
@@ -115,7 +115,7 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_MouseDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseDownEvent)
+    Private Sub MSHFlexGrid1_MouseDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseDownEvent) Handles MSHFlexGrid1.MouseDownEvent
         On Error Resume Next
 
         ' A left-button press on header row 0 starts a drag of that column, with its index as
@@ -127,7 +127,7 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_SelChange(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_SelChange(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.SelChange
         On Error Resume Next
         If MSHFlexGrid1.Row > 1 Then
             ' Only white cells are highlighted lime, so red and magenta marks keep their
@@ -167,7 +167,7 @@ Partial Friend Class Form11
         MSHFlexGrid1.FixedCols = 0
     End Sub
 
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' Each tick overwrites both boxes with the shared period, so they follow pms.cdt1 and
         ' pms.cdt2 whenever those change.
@@ -175,12 +175,12 @@ Partial Friend Class Form11
         Me.UseDate2.Text = VB6.Format(pms.cdt2, "dd/MM/yyyy")
     End Sub
 
-    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Enter
         On Error Resume Next
         DateFormatDllClass1_definst.TextSelect(Me.ActiveControl)
     End Sub
 
-    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' Enter moves focus on like Tab. The key is still passed to the box.
@@ -194,7 +194,7 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Leave
         On Error Resume Next
         Dim tempdate As Object
         Dim RsDateFinderDateFrom As Object
@@ -220,12 +220,12 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate2.Enter
         On Error Resume Next
         DateFormatDllClass1_definst.TextSelect(Me.ActiveControl)
     End Sub
 
-    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles UseDate2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         ' Modifier bits sit above the low word of KeyData, so dividing by &H10000 gives 1 for
         ' Shift, 2 for Ctrl and 4 for Alt. Ctrl+Enter (&H2000D) gives 2.
@@ -274,7 +274,7 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then

@@ -191,7 +191,7 @@ Partial Class Form11
     ''' Saved layouts are listed per report title, so a new title starts with an empty, hidden
     ''' settings panel.
     ''' </summary>
-    Private Sub Form11_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form11_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.TextChanged
         On Error Resume Next
         ColReportSavedBox.Items.Clear()
         SettingBox.Visible = False

@@ -355,7 +355,7 @@ Partial Friend Class Form11
         JK_SettingDisplayBoard(Me, 0)
     End Sub
 
-    Private Sub MSHFlexGrid1_OLEDragOver(ByVal sender As Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragOverEvent)
+    Private Sub MSHFlexGrid1_OLEDragOver(ByVal sender As Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragOverEvent) Handles MSHFlexGrid1.OLEDragOver
         On Error Resume Next
         ' Both branches set the same effect, so the result does not depend on the offered data
         ' format.
@@ -366,7 +366,7 @@ Partial Friend Class Form11
         End If
     End Sub
 
-    Private Sub MSHFlexGrid1_OLEDragDrop(ByVal sender As Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragDropEvent)
+    Private Sub MSHFlexGrid1_OLEDragDrop(ByVal sender As Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_OLEDragDropEvent) Handles MSHFlexGrid1.OLEDragDrop
         On Error Resume Next
         ' Places the column indexed by intDragColumn at the position of the column under the
         ' pointer.

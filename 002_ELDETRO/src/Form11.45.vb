@@ -55,7 +55,7 @@ Partial Class Form11
         Call JK_SettingDisplayBoard(Me, 0)
     End Sub
 
-    Private Sub Form11_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form11_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         With MDIForm1
             .MainMenu1.Visible = True
@@ -99,7 +99,7 @@ Partial Class Form11
 
     End Sub
 
-    Private Sub Form11_Shown(sender As Object, e As EventArgs)
+    Private Sub Form11_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         On Error Resume Next
         If AllowDwnPrgImg Then
             ShowPrgCustomImage()

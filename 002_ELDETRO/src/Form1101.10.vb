@@ -127,7 +127,7 @@ Partial Friend Class Form1101
         Next Cnt1
         Cnt1 = Nothing : g = Nothing : loopcount = Nothing
     End Function
-    Private Sub Frame10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Frame10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Frame10.Click
         On Error Resume Next
         Frame10.Visible = False
     End Sub
@@ -150,11 +150,11 @@ Partial Friend Class Form1101
         End If
         lsGroup = Nothing
     End Sub
-    Private Sub FText_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FText_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FText.Enter
         On Error Resume Next
         TextSelect((FText))
     End Sub
-    Private Sub FText_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub FText_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles FText.KeyDown
         On Error Resume Next
         Dim KeyDatacancel As Boolean
         Dim X As Integer
@@ -170,7 +170,7 @@ Partial Friend Class Form1101
         End If
         KeyDatacancel = Nothing : X = Nothing
     End Sub
-    Private Sub FText_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub FText_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles FText.KeyPress
         On Error Resume Next
         Dim X As Integer
         Dim KeyDatacancel As Boolean

@@ -82,7 +82,7 @@ Partial Friend Class Form1101
             Grid1.CellBackColor = Color.Lime
         End If
     End Sub
-    Private Sub Grid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub Grid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles Grid2.KeyDownEvent
 
         On Error Resume Next
 
@@ -93,7 +93,7 @@ Partial Friend Class Form1101
         End If
 
     End Sub
-    Private Sub Grid2_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent)
+    Private Sub Grid2_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles Grid2.KeyPressEvent
         On Error Resume Next
         Dim l_LoopI As Integer
         Dim l_Packing As Integer
@@ -555,7 +555,7 @@ Partial Friend Class Form1101
         End If
         l_Col = 0
     End Sub
-    Private Sub MaskEdBox1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox1.Enter
         On Error Resume Next
         Dim l_MaskLen As Integer
         l_MaskLen = MaskEdBox1.Text.Trim.Length
@@ -566,7 +566,7 @@ Partial Friend Class Form1101
         End If
         l_MaskLen = 0
     End Sub
-    Private Sub MaskEdBox1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub MaskEdBox1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox1.KeyDown
         On Error Resume Next
         ' Key code 38 is the Up arrow, handed to Keyb in DateFormatDll.
         If eventArgs.KeyCode = 38 Then DateFormatDll.Module1.Keyb(eventArgs)

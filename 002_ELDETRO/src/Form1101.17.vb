@@ -127,7 +127,7 @@ EventExitSubLine:
 
     End Sub
 
-    Private Sub Text5_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text5_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text5.TextChanged
         On Error Resume Next
         Dim intMUser As Integer
         ' An AccessibleDescription of "1" is used as a flag; in Accept mode a number already in
@@ -300,7 +300,7 @@ EventExitSubLine:
         End If
     End Sub
 
-    Private Sub Text5_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text5_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text5.KeyDown
         On Error Resume Next
         Dim intc As Integer
         If eventArgs.KeyCode = Keys.Escape Then
@@ -337,7 +337,7 @@ EventExitSubLine:
         intc = 0
     End Sub
 
-    Private Sub Text5_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text5_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text5.KeyPress
         On Error Resume Next
         ''Note:- Convert All Character To Capital While Typing
         If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then

@@ -1,7 +1,7 @@
 Partial Friend Class Form1101
     Inherits System.Windows.Forms.Form
 
-	Public Sub Text5_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Public Sub Text5_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text5.KeyUp
 		' Any failing statement is skipped and the lines after it still run, so a failed query or
 		' call here shows no error.
 		On Error Resume Next
@@ -99,7 +99,7 @@ Partial Friend Class Form1101
     ''' a query. A pending product name from the master screen skips both and moves focus to
     ''' TextPrd.
     ''' </summary>
-    Private Sub Text5_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text5_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text5.Leave
         On Error Resume Next
         Dim aspsql As String = String.Empty
 
@@ -135,7 +135,7 @@ Partial Friend Class Form1101
         End If
         aspsql = Nothing
     End Sub
-    Private Sub Text5_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text5_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text5.Validating
         On Error Resume Next
         Dim aspsql As String = String.Empty
 
@@ -280,12 +280,12 @@ Partial Friend Class Form1101
         On Error Resume Next
         Text52.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text53_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text53_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text53.Enter
         On Error Resume Next
         DateFormatDll.Module1.TextSelect(Text53)
         Text53.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text53_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text53_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text53.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
@@ -293,11 +293,11 @@ Partial Friend Class Form1101
             DateFormatDll.Module1.Keyb(eventArgs)
         End If
     End Sub
-    Private Sub Text53_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text53_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text53.Leave
         On Error Resume Next
         Text53.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text53_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text53_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text53.MouseMove
         On Error Resume Next
         Dim astooltiptext As String = String.Empty
         If TextPrd.Text <> "" Then
@@ -401,13 +401,13 @@ EventExitSub:
             Text55.Text = Format(Val(Text55.Text), "########0.00##")
         End If
     End Sub
-    Private Sub Text56_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text56_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text56.Enter
         On Error Resume Next
         DateFormatDll.Module1.TextSelect(Text56)
         Call pmsStopRepeatedExecutionDoubleType(Text56, True, False)
         Text56.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text56_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text56_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text56.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
@@ -444,7 +444,7 @@ EventExitSub:
         pexcise = Nothing
         pqty = Nothing
     End Sub
-    Private Sub Text56_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text56_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text56.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             DateFormatDll.Module1.KeyF(eventArgs)

@@ -13,7 +13,7 @@ Partial Friend Class Form1101
 	Public WithEvents Text68 As System.Windows.Forms.TextBox
 	Public WithEvents Text56 As System.Windows.Forms.TextBox
 	
-	Private Sub Text56_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text56_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text56.Leave
 
         On Error Resume Next
 
@@ -26,7 +26,7 @@ Partial Friend Class Form1101
 
         TransferOutCalTotal(Me)
     End Sub
-    Public Sub Text56_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Public Sub Text56_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text56.Validating
         On Error Resume Next
         ' Blank text passes, and other non-numeric text cancels and keeps focus. Unlike most
         ' amount fields here, negatives are accepted. Numbers get two decimals, so 1234.5 becomes
@@ -129,7 +129,7 @@ Partial Friend Class Form1101
             End If
         End If
     End Sub
-    Private Sub Text6_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text6_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text6.TextChanged
 
         On Error Resume Next
 
@@ -139,10 +139,10 @@ Partial Friend Class Form1101
             ToolTip1.SetToolTip(Text6, Format(CDate(Text6.Text), "dd/MM/yyyy"))
         End If
     End Sub
-    Private Sub Text6_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text6_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text6.KeyDown
         Call DateFormatDLL.Module1.Keyb(eventArgs)
     End Sub
-    Private Sub Text6_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text6_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text6.KeyPress
 
         On Error Resume Next
 
@@ -152,13 +152,13 @@ Partial Friend Class Form1101
 
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text6_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text6_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text6.Leave
 
         On Error Resume Next
 
         Text6.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text6_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text6_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text6.Validating
         On Error Resume Next
 
         Dim LocW_String As String = String.Empty
@@ -400,13 +400,13 @@ Partial Friend Class Form1101
 
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text68_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text68_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text68.Enter
 
         On Error Resume Next
 
         DateFormatDLL.Module1.TextSelect(Text68)
     End Sub
-    Private Sub Text68_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text68_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text68.KeyDown
 
         On Error Resume Next
 
@@ -414,7 +414,7 @@ Partial Friend Class Form1101
             Call DateFormatDLL.Module1.Keyb(eventArgs)
         End If
     End Sub
-    Private Sub Text68_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text68_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text68.KeyPress
 
         On Error Resume Next
 

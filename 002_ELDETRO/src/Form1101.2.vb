@@ -80,7 +80,7 @@ Partial Friend Class Form1101
         ' The layout follows visibility, so space is opened only while the panel is shown.
         asApplyPatientInfoLayoutForTOUT(showInfo)
     End Sub
-    Private Sub Check1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Check1_KeyDown(sender As Object, e As KeyEventArgs) Handles Check1.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             Frame5.Enabled = True
@@ -88,7 +88,7 @@ Partial Friend Class Form1101
             Command2.Focus()
         End If
     End Sub
-    Private Sub Check2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Check2_KeyDown(sender As Object, e As KeyEventArgs) Handles Check2.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             Frame5.Enabled = True
@@ -96,32 +96,32 @@ Partial Friend Class Form1101
             Command2.Focus()
         End If
     End Sub
-    Private Sub Check1_KeyPress(sender As Object, EventArgs As KeyPressEventArgs)
+    Private Sub Check1_KeyPress(sender As Object, EventArgs As KeyPressEventArgs) Handles Check1.KeyPress
         On Error Resume Next
         ' Keys.Enter is 13, the carriage return character that Enter produces in KeyPress.
         If Asc(EventArgs.KeyChar) = System.Windows.Forms.Keys.Enter Then
             KeyF(EventArgs)
         End If
     End Sub
-    Private Sub Check2_KeyPress(sender As Object, EventArgs As KeyPressEventArgs)
+    Private Sub Check2_KeyPress(sender As Object, EventArgs As KeyPressEventArgs) Handles Check2.KeyPress
         On Error Resume Next
         If Asc(EventArgs.KeyChar) = System.Windows.Forms.Keys.Enter Then
             KeyF(EventArgs)
         End If
     End Sub
-    Private Sub cmbSeriesName_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub cmbSeriesName_Enter(eventSender As Object, eventArgs As EventArgs) Handles cmbSeriesName.Enter
         On Error Resume Next
         cmbSeriesName.SelectAll()
         cmbSeriesName.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub cmbSeriesName_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs)
+    Private Sub cmbSeriesName_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles cmbSeriesName.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = System.Windows.Forms.Keys.Enter Then
             KeyF(eventArgs)
         End If
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub cmdAddlInfo_Click(eventSender As Object, eventArgs As EventArgs)
+    Private Sub cmdAddlInfo_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdAddlInfo.Click
         On Error Resume Next
         pmsFrmOtherInfoTout = New ELDETRO.JK_FrmSaleOtherInfo
         cmdAddlInfo.TabStop = True
@@ -479,7 +479,7 @@ Partial Friend Class Form1101
         End If
         cancel = False
     End Sub
-    Private Sub Combo16_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Combo16_Enter(eventSender As Object, eventArgs As EventArgs) Handles Combo16.Enter
         On Error Resume Next
         Dim i As Integer
         Dim cnt As Integer
@@ -523,7 +523,7 @@ Partial Friend Class Form1101
         mqry = Nothing
         mqry1 = Nothing
     End Sub
-    Private Sub Combo16_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs)
+    Private Sub Combo16_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles Combo16.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = System.Windows.Forms.Keys.Enter Then
             KeyF(eventArgs)

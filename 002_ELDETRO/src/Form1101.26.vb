@@ -68,13 +68,13 @@ Partial Friend Class Form1101
         End If
         Arec = Nothing : KeywordR = Nothing : StopCount = Nothing : stopsale = Nothing : pcode = Nothing : A = Nothing : SW_RetKey = Nothing : Asql = Nothing
     End Sub
-	Private Sub Textprddetail_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Textprddetail_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Textprddetail.Enter
 		On Error Resume Next
         Textprddetail.BackColor = System.Drawing.Color.Lime
 		Textprddetail.AccessibleDescription = 0
 	End Sub
 
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		On Error Resume Next
 		Randomize()
         ' Colors are compared as OLE values because Color equality also compares names, so a known
@@ -90,7 +90,7 @@ Partial Friend Class Form1101
             Command5.BackColor = System.Drawing.Color.Red
         End If
 	End Sub
-	Private Sub Timer3_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Timer3_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer3.Tick
 		On Error Resume Next
         ' The clock runs only while Command2 reads "&Accept". With any other caption the shown
         ' time stays frozen.
@@ -165,13 +165,13 @@ Partial Friend Class Form1101
         End If
         Index = Nothing
     End Sub
-    Private Sub txtDisAmt_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtDisAmt_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDisAmt.Enter
         On Error Resume Next
         Call TextSelect(txtDisAmt)
         Call pmsStopRepeatedExecutionDoubleType(txtDisAmt, True, False)
         txtDisAmt.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtDisAmt_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtDisAmt_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtDisAmt.KeyDown
         On Error Resume Next
         Dim KeywordR As Double
         Dim KeywordS As Double
@@ -210,13 +210,13 @@ Partial Friend Class Form1101
         KeywordTd = Nothing
         KeywordC = Nothing
     End Sub
-    Private Sub txtDisAmt_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDisAmt_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtDisAmt.KeyPress
         On Error Resume Next
         ' Enter is passed to KeyF to move on.
         If Asc(eventArgs.KeyChar) = 13 Then Call KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub txtDisAmt_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtDisAmt_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDisAmt.Leave
         On Error Resume Next
         txtDisAmt.BackColor = System.Drawing.Color.White
         ' The helper was armed on Enter. When it returns True, the total is not recalculated.
@@ -224,7 +224,7 @@ Partial Friend Class Form1101
         TransferOutCalTotal(Me)
     End Sub
 
-    Private Sub txtDisAmt_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub txtDisAmt_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtDisAmt.Validating
 
         On Error Resume Next
         ' A blank box may be left. Non-numeric text blocks leaving. A number is normalised to two
@@ -239,13 +239,13 @@ Partial Friend Class Form1101
 
         End If
     End Sub
-    Private Sub txtDiscCode_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtDiscCode_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDiscCode.Enter
         On Error Resume Next
 
         Call TextSelect(txtDiscCode)
         txtDiscCode.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtDiscCode_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDiscCode_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtDiscCode.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             ' Tag holds the index of the discount box to return to. An empty Tag returns to box 0.
@@ -254,13 +254,13 @@ Partial Friend Class Form1101
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
-    Private Sub txtDiscCode_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtDiscCode_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtDiscCode.KeyUp
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
             txtDiscCommon.Item(CShort(Val(txtDiscCode.Tag))).Focus()
         End If
     End Sub
-    Private Sub txtDiscCode_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtDiscCode_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDiscCode.Leave
         On Error Resume Next
         ' A blank or 0 code means no code, and nothing is saved.
         If Val(txtDiscCode.Text) = 0 Then Exit Sub
@@ -272,7 +272,7 @@ Partial Friend Class Form1101
         pms.G_Con.Execute("delete from parameter2 where FieldName1 = 'MultiDiscConvCode'")
         pms.G_Con.Execute("insert into parameter2 (FieldName1,FieldValue1) values ('MultiDiscConvCode'," & Val(txtDiscCode.Text) & ")")
     End Sub
-    Private Sub txtDiscCode_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub txtDiscCode_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtDiscCode.Validating
         On Error Resume Next
         ' Leave shows the same range message but only refocuses. Here the focus change is
         ' cancelled.

@@ -394,24 +394,24 @@ Partial Friend Class Form1101
 		Index = 0
 	End Sub
 
-	Private Sub txtExcise_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub txtExcise_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtExcise.Enter
 		On Error Resume Next
         DateFormatDll.Module1.TextSelect(txtExcise)
         txtExcise.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtExcise_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExcise_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtExcise.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
-    Private Sub txtExcise_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExcise_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtExcise.Leave
         On Error Resume Next
         txtExcise.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub txtExcise_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub txtExcise_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtExcise.Validating
         On Error Resume Next
         ' Blank is allowed and left as it is. Negative values are rejected, and any other number
         ' is reformatted to 2 to 4 decimals.
@@ -426,18 +426,18 @@ Partial Friend Class Form1101
         End If
     End Sub
 
-    Private Sub txtRefundAmount_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtRefundAmount_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtRefundAmount.Enter
         On Error Resume Next
         DateFormatDll.Module1.TextSelect(txtRefundAmount)
         txtRefundAmount.BackColor = Color.Lime
     End Sub
 
-    Private Sub txtRefundAmount_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtRefundAmount_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtRefundAmount.Leave
         On Error Resume Next
         txtRefundAmount.BackColor = System.Drawing.Color.White
     End Sub
 	
-	Private Sub txtRsQty_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub txtRsQty_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtRsQty.Enter
 		On Error Resume Next
         DateFormatDll.Module1.TextSelect(txtRsQty)
         ' This call is paired with the one in txtRsQty_Leave. When that call returns True, the
@@ -446,7 +446,7 @@ Partial Friend Class Form1101
         txtRsQty.BackColor = System.Drawing.Color.Lime
     End Sub
 	
-	Private Sub txtRsQty_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub txtRsQty_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtRsQty.KeyDown
 		On Error Resume Next
         If eventArgs.KeyCode = 33 Then TextPrd.Focus()
         If eventArgs.KeyCode = 34 Then Command1_Click(Command1, New System.EventArgs())
@@ -470,27 +470,27 @@ Partial Friend Class Form1101
     End Sub
 	
 	
-    Private Sub txtRsQty_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtRsQty_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtRsQty.KeyPress
 		On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(eventArgs)
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 	
-	Private Sub txtRsQty_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub txtRsQty_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles txtRsQty.Leave
 		On Error Resume Next
 		txtRsQty.BackColor = System.Drawing.Color.White
         If pmsStopRepeatedExecutionDoubleType(txtRsQty, False, True) = True Then Exit Sub
         Call TransferOutCalTotal(Me)
     End Sub
 	
-	Private Sub Text222_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text222_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text222.Enter
 		On Error Resume Next
         DateFormatDll.Module1.TextSelect(Text222)
         Text222.BackColor = Color.Lime
     End Sub
 	
 	
-	Private Sub Text222_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text222_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text222.KeyDown
 		On Error Resume Next
         Dim Cutvariable, ch_Cutvariable As String
         Cutvariable = String.Empty
@@ -551,7 +551,7 @@ Partial Friend Class Form1101
 		ch_Cutvariable = vbNullString
 	End Sub
 	
-	Private Sub Text222_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text222_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text222.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) = 13 Then
             DateFormatDll.Module1.KeyF(eventArgs)
@@ -566,7 +566,7 @@ Partial Friend Class Form1101
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
 	End Sub
 	
-	Private Sub Text222_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text222_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text222.Leave
 		On Error Resume Next
         ' A non-numeric or out-of-range entry returns focus and exits before the totals are
         ' recalculated.

@@ -9,7 +9,7 @@ Partial Friend Class Form1101
 	Public WithEvents txtSalesReturnSalesMan As System.Windows.Forms.TextBox
 
 	'Sales Form
-	Sub Text222_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+	Sub Text222_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text222.Validating
 		On Error Resume Next
 
 		' Blank text is accepted. Otherwise the value must be a number from -100 to 100 inclusive
@@ -30,13 +30,13 @@ Partial Friend Class Form1101
 		Text222.Text = Val(Text222.Text)
 	End Sub
 
-	Private Sub Text223_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text223_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text223.Enter
 		On Error Resume Next
 		call TextSelect(Text223)
 		Text223.BackColor = System.Drawing.Color.Lime
 	End Sub
 
-	Private Sub Text223_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text223_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text223.KeyDown
 		On Error Resume Next
 		Dim p_sOriginalStr As String = String.Empty
 		Dim p_sReturnDiscString As String = String.Empty
@@ -115,7 +115,7 @@ Partial Friend Class Form1101
         End If : p_sOriginalStr = Nothing : p_sReturnDiscString = Nothing : iTOutDisc = 0 : dRate = 0 : dDisc = 0 : iQty = 0 : iPack = 0 : dTotRate = 0 : T_Out_Dis = 0
 	End Sub
 
-	Private Sub Text223_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text223_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text223.KeyPress
 		On Error Resume Next
 
 		If Asc(eventArgs.KeyChar) = 13 Then
@@ -125,7 +125,7 @@ Partial Friend Class Form1101
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
 	End Sub
 
-	Private Sub Text223_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text223_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text223.Leave
 		On Error Resume Next
 
         If Not IsNumeric(Text223.Text) Then
@@ -150,7 +150,7 @@ Partial Friend Class Form1101
         Text223.BackColor = System.Drawing.Color.White
     End Sub
 
-    Sub Text223_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Sub Text223_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text223.Validating
         On Error Resume Next
 
         ' The same range rule as Text222 applies: blank is allowed, and numbers must fall from
@@ -269,13 +269,13 @@ Partial Friend Class Form1101
         T_Out_Dis = 0 : T_Out_Amt = 0 : TOutd_Qty = 0 : iPack = 0 : dRateWithoutTax = 0
     End Sub
 
-	Private Sub Text225_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text225_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text225.Enter
 		On Error Resume Next
 		call TextSelect(Text225)
 		Text225.BackColor = System.Drawing.Color.Lime
 	End Sub
 
-	Private Sub Text225_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text225_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text225.KeyDown
 		On Error Resume Next
 
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then
@@ -286,7 +286,7 @@ Partial Friend Class Form1101
 		End If
 	End Sub
 
-	Private Sub Text225_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text225_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text225.KeyPress
 		On Error Resume Next
 
 		eventArgs.KeyChar = ChrW(KeyValidate(Asc(eventArgs.KeyChar)))
@@ -308,7 +308,7 @@ Partial Friend Class Form1101
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
 	End Sub
 
-	Private Sub Text225_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text225_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text225.Leave
 		On Error Resume Next
 
         Dim T_Out_Dis As Double
@@ -340,7 +340,7 @@ Partial Friend Class Form1101
         T_Out_Dis = 0 : TOutd_Qty = 0 : T_Out_Amt = 0 : iPack = 0 : dRateWithoutTax = 0
     End Sub
 
-    Sub Text225_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Sub Text225_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text225.Validating
         On Error Resume Next
         Dim T_Out_Dis As Double
         Dim T_Out_Amt As Double
@@ -442,7 +442,7 @@ Partial Friend Class Form1101
 		txtSalePlan.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
 	End Sub
 
-	Private Sub txtSalesReturnSalesMan_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub txtSalesReturnSalesMan_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtSalesReturnSalesMan.TextChanged
 		On Error Resume Next
 
         ' Clearing the name resets the code to "0", so no stale salesman code is kept.
@@ -451,7 +451,7 @@ Partial Friend Class Form1101
         End If
 	End Sub
 
-	Private Sub txtSalesReturnSalesMan_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub txtSalesReturnSalesMan_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtSalesReturnSalesMan.DoubleClick
         On Error Resume Next
 
         Dim ColName As String
@@ -470,7 +470,7 @@ Partial Friend Class Form1101
         ColName = Nothing : ColWidth = Nothing : TblFormat = Nothing : sSql = Nothing
 	End Sub
 
-	Private Sub txtSalesReturnSalesMan_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub txtSalesReturnSalesMan_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtSalesReturnSalesMan.KeyPress
 		On Error Resume Next
 
 		If (Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122) Then eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
@@ -502,7 +502,7 @@ Partial Friend Class Form1101
 
     End Sub
 
-    Private Sub txtSalesReturnSalesMan_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub txtSalesReturnSalesMan_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtSalesReturnSalesMan.Validating
         On Error Resume Next
 
         Dim Result As Boolean

@@ -7,7 +7,7 @@ Partial Friend Class Form1101
 
     Public WithEvents Combo16 As System.Windows.Forms.ComboBox
 
-    Private Sub Combo16_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Combo16_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Combo16.Validating
         On Error Resume Next
 
         ' A True result means the godown name was not found.

@@ -388,13 +388,13 @@ Partial Friend Class Form1101
 
     End Function
 
-    Private Sub txtBatchToPrint2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtBatchToPrint2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtBatchToPrint2.Enter
         On Error Resume Next
         TextSelect(txtBatchToPrint2)
         txtBatchToPrint2.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtBatchToPrint2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtBatchToPrint2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtBatchToPrint2.KeyDown
         On Error Resume Next
         ' PageDown fires Command1 before the key goes on to Keyb.
         If eventArgs.KeyCode = System.Windows.Forms.Keys.PageDown Then
@@ -403,7 +403,7 @@ Partial Friend Class Form1101
         Keyb(eventArgs)
     End Sub
 
-    Private Sub txtBatchToPrint2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtBatchToPrint2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtBatchToPrint2.KeyPress
         On Error Resume Next
         ' Enter is handed to KeyF before the case conversion.
         If Asc(eventArgs.KeyChar) = 13 Then
@@ -415,7 +415,7 @@ Partial Friend Class Form1101
         If Asc(eventArgs.KeyChar) = 39 Then eventArgs.KeyChar = Chr(0)
     End Sub
 
-    Private Sub txtBatchToPrint2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtBatchToPrint2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtBatchToPrint2.Leave
         On Error Resume Next
         txtBatchToPrint2.BackColor = System.Drawing.Color.White
     End Sub

@@ -194,7 +194,7 @@ Partial Friend Class Form1101
         UnRegBillLimit = 0.0
     End Sub
 
-    Private Sub txtTime_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtTime_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTime.Leave
         On Error Resume Next
 
         txtTime.BackColor = System.Drawing.Color.White
@@ -205,7 +205,7 @@ Partial Friend Class Form1101
     ''' Only the "admin" group or the "programmer" login, compared trimmed and case-insensitive, can
     ''' unlock the rate. The current value is kept in Tag so Escape or No can restore it.
     ''' </summary>
-    Private Sub txttoutrate1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txttoutrate1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txttoutrate1.DoubleClick
 
         On Error Resume Next
         Dim group As String = String.Empty
@@ -220,7 +220,7 @@ Partial Friend Class Form1101
         End If
         group = Nothing
     End Sub
-    Private Sub txttoutrate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txttoutrate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txttoutrate1.KeyPress
         On Error Resume Next
         Dim TOUTRate As Integer
         Dim Str_1 As String = String.Empty
@@ -299,7 +299,7 @@ Partial Friend Class Form1101
         PostSTR = Nothing
         ChkRec = Nothing
     End Sub
-    Private Sub txttoutrate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txttoutrate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txttoutrate1.Leave
         On Error Resume Next
         ' Leaving always relocks the box, whether or not the rate was saved.
         txttoutrate1.ReadOnly = True
@@ -313,7 +313,7 @@ Partial Friend Class Form1101
     ''' the close entirely. The series name is passed only when the series combo is visible,
     ''' otherwise "".
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim STR2 As MsgBoxResult
         Dim jh, STR1 As String
@@ -407,7 +407,7 @@ Partial Friend Class Form1101
     ''' Numbering needs a chosen series. A hidden combo or an empty list skips everything, and a
     ''' blank name forces the user back to the list.
     ''' </summary>
-    Private Sub cmbSeriesName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbSeriesName_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSeriesName.LostFocus
         On Error Resume Next
         Dim Str As String = String.Empty
         Dim pcode1 As String = String.Empty

@@ -44,7 +44,7 @@ Partial Friend Class Form1101
         End If
     End Sub
 
-    Private Sub Text68_TextChanged(sender As Object, e As EventArgs)
+    Private Sub Text68_TextChanged(sender As Object, e As EventArgs) Handles Text68.TextChanged
         On Error Resume Next
         If Text68.Text = "NaN" Then Text68.Text = "0.00"
     End Sub
@@ -54,7 +54,7 @@ Partial Friend Class Form1101
         ' "12.50".
         Text62.Text = Format(Val(Text62.Text), "########0.00")
     End Sub
-    Private Sub Text68_Leave(sender As Object, e As EventArgs)
+    Private Sub Text68_Leave(sender As Object, e As EventArgs) Handles Text68.Leave
         On Error Resume Next
         Text68.Text = Format(Val(Text68.Text), "########0.00")
     End Sub
@@ -150,7 +150,7 @@ Partial Friend Class Form1101
     Private Sub Label94_Click(sender As Object, e As EventArgs) Handles Label94.Click
         MsgBox(Combo15.TabStop)
     End Sub
-    Private Sub Text5_GotFocus(sender As Object, e As EventArgs)
+    Private Sub Text5_GotFocus(sender As Object, e As EventArgs) Handles Text5.GotFocus
         On Error Resume Next
         Dim bb As Integer
         TextSelect(Text5)
@@ -170,7 +170,7 @@ Partial Friend Class Form1101
         End If
         bb = 0
     End Sub
-    Private Sub Text6_GotFocus(sender As Object, e As EventArgs)
+    Private Sub Text6_GotFocus(sender As Object, e As EventArgs) Handles Text6.GotFocus
         On Error Resume Next
         Dim bb As Integer
         TextSelect(Text6)
@@ -182,13 +182,13 @@ Partial Friend Class Form1101
         End If
         bb = 0
     End Sub
-    Private Sub txtTime_GotFocus(sender As Object, e As EventArgs)
+    Private Sub txtTime_GotFocus(sender As Object, e As EventArgs) Handles txtTime.GotFocus
         On Error Resume Next
         TextSelect(txtTime)
         txtTime.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Textprddetail_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Textprddetail_KeyDown(sender As Object, e As KeyEventArgs) Handles Textprddetail.KeyDown
         On Error Resume Next
         If Combo10.Visible = True Then
             ' End moves to Combo10 when it is visible and also hides Frame8 below.
@@ -215,7 +215,7 @@ Partial Friend Class Form1101
             Exit Sub
         End If
     End Sub
-    Private Sub Textprddetail_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub Textprddetail_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Textprddetail.KeyPress
         ' Codes 97 to 122 are the lowercase letters; subtracting 32 uppercases them, so 'a' (97)
         ' becomes 'A' (65).
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
@@ -237,7 +237,7 @@ Partial Friend Class Form1101
         End If
     End Sub
 
-    Private Sub Textprddetail_Leave(sender As Object, e As EventArgs)
+    Private Sub Textprddetail_Leave(sender As Object, e As EventArgs) Handles Textprddetail.Leave
         On Error Resume Next
         Textprddetail.BackColor = System.Drawing.Color.White
     End Sub
@@ -451,7 +451,7 @@ Partial Friend Class Form1101
         NameSearch = Nothing
         strTaxVatState = Nothing
     End Sub
-    Private Sub _txtDiscCommon_4_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub _txtDiscCommon_4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _txtDiscCommon_4.KeyPress
         ' Enter moves through discount boxes 4, 5, 6, 7 and then Text1, skipping hidden boxes.
         ' Boxes 0 to 3 follow the same route, with box 0 jumping to box 5.
         If Asc(e.KeyChar) = 13 Then
@@ -497,7 +497,7 @@ Partial Friend Class Form1101
             End If
         End If
     End Sub
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         pmsFrmTaxDetail_TOUT.ShowDialog(Me)
     End Sub
 End Class

@@ -182,11 +182,11 @@ Partial Class Form1101
         End If
 
     End Function
-    Private Sub txtMobileNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMobileNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMobileNo.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = 13 Then KeyF(e)
     End Sub
-    Private Sub txtMobileNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtMobileNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMobileNo.KeyDown
         On Error Resume Next
         ' Ctrl+E with a non-blank number refills the form from the last transfer. Every other key
         ' goes to the common key handler.
@@ -246,13 +246,13 @@ Partial Class Form1101
             Combo9.Text = "Credit"
         End If
     End Sub
-    Private Sub txtMobileNo_Enter(sender As Object, e As EventArgs)
+    Private Sub txtMobileNo_Enter(sender As Object, e As EventArgs) Handles txtMobileNo.Enter
         On Error Resume Next
         If sectorId = 5 Then
             Dim c As New pmsClsMultiUnit_UC()
         End If
     End Sub
-    Private Sub Label26_Click(sender As Object, e As EventArgs)
+    Private Sub Label26_Click(sender As Object, e As EventArgs) Handles Label26.Click
         Dim c As New pmsClsMultiUnit_UC()
     End Sub
     ''' <summary>
@@ -268,11 +268,11 @@ Partial Class Form1101
             PmsUCPatient1.Height = 66
         End If
     End Sub
-    Private Sub PmsUCMultiUnit1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub PmsUCMultiUnit1_KeyDown(sender As Object, e As KeyEventArgs) Handles PmsUCMultiUnit1.KeyDown
         If e.KeyCode = Keys.Enter Then
         End If
     End Sub
-    Private Sub PmsUCMultiUnit1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub PmsUCMultiUnit1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles PmsUCMultiUnit1.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = 13 Then
             ' Enter moves on only from the last grid column, so the earlier unit columns can still
@@ -367,7 +367,7 @@ Partial Class Form1101
             End If
         End If
     End Sub
-    Private Sub PmsSaleQuantityF2F3_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PmsSaleQuantityF2F3_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles PmsSaleQuantityF2F3.Resize
         If PMSFullScreen Then
             PmsSaleQuantityF2F3.Width = 450
             PmsSaleQuantityF2F3.Height = 124

@@ -425,7 +425,7 @@ Leave_here:
             lNoOfTimesPrintSelected = Nothing
         End If
     End Sub
-    Private Sub Command18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command18.Enter
 
         On Error Resume Next
 
@@ -434,7 +434,7 @@ Leave_here:
 
     End Sub
 
-    Private Sub Command18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command18.Leave
 
         On Error Resume Next
 
@@ -442,7 +442,7 @@ Leave_here:
 
     End Sub
 
-    Private Sub Command19_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command19_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command19.Click
 
         On Error Resume Next
 

@@ -303,7 +303,7 @@ SKIP_EXIT:
 	''' Totals are recalculated when focus reaches the save button, so the confirmation sees current
 	''' figures.
 	''' </summary>
-	Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter
 		On Error Resume Next
 		Call TransferOutCalTotal(Me)
 		Command2.BackColor = System.Drawing.Color.Red
@@ -312,14 +312,14 @@ SKIP_EXIT:
     ''' <summary>
     ''' Shift+PageUp returns focus to the product field.
     ''' </summary>
-    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp And eventArgs.Shift Then
             TextPrd.Focus()
         End If
     End Sub
 	
-	Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command2.KeyPress
 		On Error Resume Next
 		' Esc (27) goes back to the party on Accept and to the invoice number otherwise.
 		If Asc(eventArgs.KeyChar) = 27 Then
@@ -332,12 +332,12 @@ SKIP_EXIT:
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
 	End Sub
 	
-	Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Leave
 		On Error Resume Next
 		Command2.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-    Private Sub Command20_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command20_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command20.Click
         On Error Resume Next
 
         Dim Part_Purchase As New PmsConversionNet4.Main
@@ -348,7 +348,7 @@ SKIP_EXIT:
 
     End Sub
 	
-	Private Sub Command20_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command20_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command20.MouseDown
         On Error Resume Next
         Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
         Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
@@ -408,7 +408,7 @@ SKIP_EXIT:
         Index = Nothing
     End Sub
 	
-	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
 		On Error Resume Next
 		Dim Ans As MsgBoxResult
         Dim ErrString As String = String.Empty
@@ -447,7 +447,7 @@ SKIP_EXIT:
 
     End Sub
 	
-	Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter
 		On Error Resume Next
 		Command3.BackColor = System.Drawing.Color.Red
 	End Sub

@@ -8,7 +8,7 @@ Imports PmsSmEssDAOv2
 Partial Friend Class Form1101
 	Inherits System.Windows.Forms.Form
 
-	Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command3.KeyDown
 		On Error Resume Next
 		Dim KeyCode As Short = eventArgs.KeyCode
 		' Modifier keys sit in the high word of KeyData, so Shift alone (&H10000) gives 1 and
@@ -17,7 +17,7 @@ Partial Friend Class Form1101
 		If KeyCode = System.Windows.Forms.Keys.PageUp And Shift = VB6.ShiftConstants.ShiftMask Then TextPrd.Focus()
 	End Sub
 	
-	Private Sub Command3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Command3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command3.KeyPress
 		On Error Resume Next
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		' Esc returns to the party field for a new invoice, otherwise to the invoice number.
@@ -34,7 +34,7 @@ Partial Friend Class Form1101
 		End If
 	End Sub
 	
-	Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave
 		On Error Resume Next
 		Command3.BackColor = System.Drawing.Color.Lime
 	End Sub
@@ -324,7 +324,7 @@ ShowLastInvoice:
         asLastInvGross.asShowLastFinishedInvoiceAndGross(G_Con.ConnectionString, FLX1.Item(2), "TOUT", LoginOperator, True)
     End Sub
 	
-	Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Enter
 		On Error Resume Next
 		' Totals are recalculated as the save button gets focus, so a keyboard save works on
 		' current figures.
@@ -332,14 +332,14 @@ ShowLastInvoice:
 		Command4.BackColor = System.Drawing.Color.Red
 	End Sub
 	
-	Private Sub Command4_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Command4_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command4.KeyDown
 		On Error Resume Next
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		If KeyCode = System.Windows.Forms.Keys.PageUp And Shift = VB6.ShiftConstants.ShiftMask Then TextPrd.Focus()
 	End Sub
 	
-	Private Sub Command4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Command4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command4.KeyPress
 		On Error Resume Next
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = 27 Then
@@ -355,19 +355,19 @@ ShowLastInvoice:
 		End If
 	End Sub
 	
-	Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Leave
 		On Error Resume Next
 		Command4.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
 		On Error Resume Next
         If UCase(Combo9.Text.Trim) = "CREDIT" Then
             SK_ModAdjustBillDAO.Sk_AdjustBillDAO(Text5.Text, DateFormatDll.Module1.Cutting(TextParty), Text6.Text, Val(Text14.Text), LabelAdj, SK_ModAdjustBill.ADJ_TYPE.ADJ_TOUT, Db, False, 0, 0)
         End If
 	End Sub
 	
-	Private Sub Command5_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command5_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command5.MouseDown
 		On Error Resume Next
 		' Mouse buttons are multiples of &H100000, so Left gives 1 and Right 2; the position goes
 		' to twips and back before reaching the form handler.
@@ -377,7 +377,7 @@ ShowLastInvoice:
         Form1101_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(Button * &H100000, 0, VB6.TwipsToPixelsX(X), VB6.TwipsToPixelsY(Y), 0))
 	End Sub
 	
-	Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
 		On Error Resume Next
 		ProductCre = 1
 		TextPrd.Focus()

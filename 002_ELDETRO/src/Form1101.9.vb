@@ -199,7 +199,7 @@ out:
     ''' The currency box is shown only for a saved Cash invoice in Modify mode that has collection
     ''' rows.
     ''' </summary>
-    Private Sub btnViewCurrencyBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnViewCurrencyBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewCurrencyBox.Click
         Try
             ' The "&" accelerator is stripped from the caption before it is compared.
             If Not String.Equals(Command2.Text.Replace("&", "").Trim(), "Modify", StringComparison.OrdinalIgnoreCase) Then

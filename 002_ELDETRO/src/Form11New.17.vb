@@ -95,7 +95,7 @@ Partial Friend Class Form11New
   ''' <summary>
   ''' Same steps as the bill-wise detail report, using the commission report.
   ''' </summary>
-  Public Sub mnuanalysisprofitcommission_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Public Sub mnuanalysisprofitcommission_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuanalysisprofitcommission.Click
     On Error Resume Next
     Dim dtfrom As Date
     Dim dtto As Date

@@ -83,7 +83,7 @@ Partial Friend Class Form11New
     ''' Same steps as mnupurrptcomp_Click for SK_DailyCompanyReport_Main, but the report gets d1 and
     ''' d2 with zero time instead of cdt1 and cdt2.
     ''' </summary>
-    Public Sub mnurptdailycompanywise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptdailycompanywise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailycompanywise.Click
         On Error Resume Next
         Dim varsplit() As String
 
@@ -143,7 +143,7 @@ Partial Friend Class Form11New
 	''' Same steps as mnupurrptcomp_Click for SK_DailyPartyReport_Main, and it also sets the
 	''' analytics key on the window that shows it.
 	''' </summary>
-	Public Sub mnurptdailyparty_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptdailyparty_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailyparty.Click
 		On Error Resume Next
 		Dim varsplit() As String
 
@@ -202,7 +202,7 @@ Partial Friend Class Form11New
 	''' Same steps as mnupurrptcomp_Click for SK_DayReport_Main, and it also sets the analytics key
 	''' on the window that shows it.
 	''' </summary>
-	Public Sub mnurptdailysalecomp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptdailysalecomp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptdailysalecomp.Click
 		On Error Resume Next
 		Dim varsplit() As String
 

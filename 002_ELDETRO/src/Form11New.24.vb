@@ -108,7 +108,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Sales by bill and district. Same flow as the stock dump, without the fast mode.
     ''' </summary>
-    Sub mnurptheadbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptheadbill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadbill.Click
 
         On Error Resume Next
         Dim j, i As Object
@@ -173,7 +173,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Products by district, using the fast routine from the second report library.
     ''' </summary>
-    Sub mnurptheadproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnurptheadproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptheadproduct.Click
 
         On Error Resume Next
         Dim j, i As Object

@@ -88,7 +88,7 @@ Partial Friend Class Form11New
 		Call JK_SettingDisplayBoard(IIf(NewWinFlag > 0, genform1New, Me), 0)
 	End Sub
 	
-	Public Sub mnurptsaleareabill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsaleareabill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsaleareabill.Click
 		On Error Resume Next
 		
 		Dim cDate1 As Date = pms.cDt1
@@ -148,7 +148,7 @@ Partial Friend Class Form11New
 		Call JK_SettingDisplayBoard(IIf(NewWinFlag > 0, genform1New, Me), 0)
 	End Sub
 	
-	Public Sub mnurptsaleareaprod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsaleareaprod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsaleareaprod.Click
 		On Error Resume Next
 		
 		Dim cDate1 As Date = pms.cDt1
@@ -206,7 +206,7 @@ Partial Friend Class Form11New
 		Call JK_SettingDisplayBoard(IIf(NewWinFlag > 0, genform1New, Me), 0)
 	End Sub
 	
-	Public Sub mnurptsalebill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnurptsalebill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalebill.Click
 		On Error Resume Next
 		
 		Dim cDate1 As Date = pms.cDt1

@@ -11,7 +11,7 @@ Partial Friend Class Form11New
 
 #Region "Special rpt"
 
-    Public Sub mnurptsalepartybill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalepartybill_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartybill.Click
 
         ' Any failing statement is skipped and the next one runs, so the date write-back at the
         ' end still runs after a failed report call.
@@ -86,7 +86,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Builds the sale report by party and group, then stores its date range in cdt1 and cdt2.
     ''' </summary>
-    Public Sub mnurptsalepartygroup_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalepartygroup_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartygroup.Click
 
         On Error Resume Next ' Party wise group wise
 
@@ -149,7 +149,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Builds the sale report by party and product, then stores its date range in cdt1 and cdt2.
     ''' </summary>
-    Public Sub mnurptsalepartyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsalepartyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalepartyproduct.Click
 
         On Error Resume Next
 
@@ -218,7 +218,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Builds the sale report by product, then stores its date range in cdt1 and cdt2.
     ''' </summary>
-    Public Sub mnurptsaleproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnurptsaleproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsaleproduct.Click
 
         On Error Resume Next
 

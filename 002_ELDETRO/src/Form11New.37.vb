@@ -209,26 +209,26 @@ Partial Friend Class Form11New
         Me.MSHFlexGrid1.FixedCols = 0
     End Sub
 
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' cdt1 and cdt2 are shown as dd/MM/yyyy on every tick.
         UseDate1.Text = VB6.Format(pms.cdt1, "dd/MM/yyyy")
         UseDate2.Text = VB6.Format(pms.cdt2, "dd/MM/yyyy")
     End Sub
 
-    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Enter
         On Error Resume Next
         Me.UseDate1.SelectAll()
     End Sub
 
-    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' Enter becomes Tab, so focus leaves the box and UseDate1_Leave validates the date.
         If KeyAscii = 13 Then SendKeys.Send("{Tab}")
     End Sub
 
-    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Leave
         Dim cDate1 As Date
         On Error Resume Next
         ' A blank start date falls back to the first day of the financial year (yearfrom).
@@ -251,12 +251,12 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate2.Enter
         On Error Resume Next
         Me.UseDate2.SelectAll()
     End Sub
 
-    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles UseDate2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
@@ -295,7 +295,7 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then SendKeys.Send("{Tab}")

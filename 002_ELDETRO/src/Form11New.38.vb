@@ -181,7 +181,7 @@ Partial Friend Class Form11New
     ''' Layouts are looked up by Me.Text, so any list loaded under the old caption no longer
     ''' applies.
     ''' </summary>
-    Private Sub Form11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form11_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.TextChanged
         On Error Resume Next
         Me.ColReportSavedBox.Items.Clear()
         Me.SettingMakeDefault.Enabled = False
@@ -293,7 +293,7 @@ Partial Friend Class Form11New
         MSHFlexGrid1.ColPosition(intDragColumn) = MSHFlexGrid1.MouseCol
     End Sub
 
-    Private Sub Form11_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub Form11_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         Dim tmpErr As Boolean = False
         Dim pageclose As Boolean = False

@@ -91,7 +91,7 @@ Partial Friend Class Form11New
 
         Return iconBitmap
     End Function
-    Private Sub PmsMemoryCombo1VisibleChanged(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo1VisibleChanged(sender As Object, e As EventArgs) Handles Combo1.VisibleChanged
         On Error Resume Next
         ' Hiding the combo drops a pending replay only when it belongs to this combo.
         If Combo1.Visible = False Then
@@ -109,7 +109,7 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub PmsMemoryCombo1DropDown(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo1DropDown(sender As Object, e As EventArgs) Handles Combo1.DropDown
         On Error Resume Next
         PmsMemoryCancelReportAutoReplay()
         PmsMemoryRestorePrimarySelection(False)
@@ -147,7 +147,7 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub PmsMemoryCombo1SelectionCommitted(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo1SelectionCommitted(sender As Object, e As EventArgs) Handles Combo1.SelectionChangeCommitted
         On Error Resume Next
         If PmsMemoryApplyingSelection Then Exit Sub
 
@@ -215,7 +215,7 @@ Partial Friend Class Form11New
         PmsMemoryApplyingSelection = False
     End Sub
 
-    Private Sub PmsMemoryCombo2VisibleChanged(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo2VisibleChanged(sender As Object, e As EventArgs) Handles Combo2.VisibleChanged
         On Error Resume Next
         If Combo2.Visible = False Then
             PmsMemoryResetReportAutoReplayIfAction("combo2-enter")
@@ -230,7 +230,7 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub PmsMemoryCombo2DropDown(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo2DropDown(sender As Object, e As EventArgs) Handles Combo2.DropDown
         On Error Resume Next
         PmsMemoryCancelReportAutoReplay()
         PmsMemoryRestoreSecondarySelection(False)
@@ -262,7 +262,7 @@ Partial Friend Class Form11New
         End If
     End Sub
 
-    Private Sub PmsMemoryCombo2SelectionCommitted(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCombo2SelectionCommitted(sender As Object, e As EventArgs) Handles Combo2.SelectionChangeCommitted
         On Error Resume Next
         If PmsMemoryApplyingSelection Then Exit Sub
 
@@ -283,7 +283,7 @@ Partial Friend Class Form11New
         PmsMemoryApplyingSelection = False
     End Sub
 
-    Private Sub PmsMemoryCheckedListVisibleChanged(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryCheckedListVisibleChanged(sender As Object, e As EventArgs) Handles List1.VisibleChanged, List2.VisibleChanged
         On Error Resume Next
         Dim checkedControl As CheckedListBox = TryCast(sender, CheckedListBox)
         If checkedControl Is Nothing OrElse Not checkedControl.Visible OrElse checkedControl.Items.Count = 0 Then Exit Sub
@@ -305,7 +305,7 @@ Partial Friend Class Form11New
         PmsMemoryApplyingSelection = False
     End Sub
 
-    Private Sub PmsMemoryCheckedListItemCheck(sender As Object, e As ItemCheckEventArgs)
+    Private Sub PmsMemoryCheckedListItemCheck(sender As Object, e As ItemCheckEventArgs) Handles List1.ItemCheck, List2.ItemCheck
         On Error Resume Next
         If PmsMemoryApplyingSelection Then Exit Sub
         PmsMemoryCancelReportAutoReplay()
@@ -331,7 +331,7 @@ Partial Friend Class Form11New
     ''' <summary>
     ''' Dates are saved when Date2 loses focus, and also whenever a combo selection is committed.
     ''' </summary>
-    Private Sub PmsMemoryUseDate2Leave(sender As Object, e As EventArgs)
+    Private Sub PmsMemoryUseDate2Leave(sender As Object, e As EventArgs) Handles UseDate2.Leave
         On Error Resume Next
         If PmsMemoryApplyingSelection Then Exit Sub
         PmsMemoryRememberReportDates(PmsMemoryReportOpeningPath())

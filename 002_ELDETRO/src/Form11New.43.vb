@@ -158,7 +158,7 @@ Partial Class Form11New
     ''' Builds the HQR company sale transfer report, either in a new window or on this form
     ''' depending on NewWinFlag.
     ''' </summary>
-    Public Sub mnurptheadproductcompanywise_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub mnurptheadproductcompanywise_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnurptheadproductcompanywise.Click
         On Error Resume Next
 
         Dim amt, amt1 As Object
@@ -287,7 +287,7 @@ Partial Class Form11New
     ''' Builds the district, product, company and area sale report, in a new window or on this form
     ''' as NewWinFlag decides.
     ''' </summary>
-    Public Sub mnurptareaproductcompanywise_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub mnurptareaproductcompanywise_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnurptareaproductcompanywise.Click
         On Error Resume Next
 
         Dim amt, amt1 As Object

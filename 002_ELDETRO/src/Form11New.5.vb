@@ -74,7 +74,7 @@ Partial Friend Class Form11New
         Return "pmsdisplayNew|Menu:" & Convert.ToString(pms.Menu_Renamed) & "|" & reportTitle
     End Function
 
-    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim dorlelioMemoryOpeningPath = String.Empty
         On Error Resume Next
@@ -216,7 +216,7 @@ SkipGridFocus:
         End If
     End Sub
 
-    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim dorlelioMemoryOpeningPath = String.Empty
         On Error Resume Next
@@ -254,7 +254,7 @@ SkipGridFocus:
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub Combo3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo3.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -276,7 +276,7 @@ SkipGridFocus:
     End Sub
 
 
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         ' s only gathers progress text and is never shown. It is cleared before closing.
         Dim s As New Text.StringBuilder
         s.Append("Closing 1" & vbCrLf)
@@ -361,7 +361,7 @@ SkipGridFocus:
         printForm.Show()
     End Sub
 
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
 
         ' The grid shrinks only when the panel is hidden, so repeated clicks do not keep narrowing
@@ -374,7 +374,7 @@ SkipGridFocus:
         End If
     End Sub
 
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         Dim colt As Object, sort As Short
         colt = MSHFlexGrid1.ColAlignment(MSHFlexGrid1.Col)
@@ -403,7 +403,7 @@ SkipGridFocus:
         MSHFlexGrid1.Sort = sort
     End Sub
 
-    Private Sub Form11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
 
         ' This is tested first so Ctrl+Shift+A is not taken by a later branch.

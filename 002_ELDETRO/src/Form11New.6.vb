@@ -7,7 +7,7 @@ Partial Friend Class Form11New
 	
 	
 	
-	Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub List1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List1.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		' Modifier bits shifted down: Shift gives 1, Control 2, Alt 4. F3 alone checks all,
 		' Shift+F3 unchecks all, Ctrl+F3 inverts. A combined modifier such as Ctrl+Shift gives 3
@@ -42,7 +42,7 @@ Partial Friend Class Form11New
 		End If
 	End Sub
 	
-	Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub List1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles List1.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		
@@ -59,7 +59,7 @@ Partial Friend Class Form11New
 		End If
 	End Sub
 	
-	Private Sub Form11_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Form11_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
 		On Error Resume Next
 		LoadMenujk()
 		pms.MDIForm1.Text = My.Application.Info.Title & " ( " + pms.Mytable1000.Fields("companyinfo").Value + " )"
@@ -164,7 +164,7 @@ Partial Friend Class Form11New
         PmsReportEss2.setUseDateInDMY(pms.UseDateInDMY)
     End Sub
 
-    Private Sub Form11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 		Dim Button As Short = eventArgs.Button \ &H100000
 		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = VB6.FromPixelsUserX(eventArgs.X, 0, 291139, 684)
@@ -172,7 +172,7 @@ Partial Friend Class Form11New
 		On Error Resume Next
 	End Sub
 	
-	Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub List2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles List2.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		On Error Resume Next

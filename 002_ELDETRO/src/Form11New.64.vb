@@ -288,7 +288,7 @@ Partial Friend Class Form11New
 
         JK_SettingDisplayBoard(IIf(NewWinFlag > 0, thisform2, Me), 0)
     End Sub
-    Private Sub Form11New_Shown(sender As Object, e As EventArgs)
+    Private Sub Form11New_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         On Error Resume Next
         If AllowDwnPrgImg = True Then ShowPrgCustomImage()
 

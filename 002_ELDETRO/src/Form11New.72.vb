@@ -186,7 +186,7 @@ Partial Friend Class Form11New
                 Call Sk_ShowReplaceWindow(MSHFlexGrid1)
         End Select
     End Sub
-    Private Sub BtnAnalytics_Click(sender As Object, e As EventArgs)
+    Private Sub BtnAnalytics_Click(sender As Object, e As EventArgs) Handles BtnAnalytics.Click
         OpenAnalyticsPreview()
     End Sub
 

@@ -218,7 +218,7 @@ Partial Friend Class Form11New
         End If
 
     End Sub
-    Private Sub Form11New_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Form11New_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         On Error Resume Next
         ' Each repaint keeps the Current Report Period check mark in line with UseReportDateUniv.
         If (UseReportDateUniv) Then

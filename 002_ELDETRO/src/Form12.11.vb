@@ -245,14 +245,14 @@ err1:
 err1:
         eventArgs.Cancel = eventArgs.Cancel
     End Sub
-    Private Sub Text37_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text37_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text37.GotFocus
         On Error Resume Next
         Text37.SelectionStart = 0
         Text37.SelectionLength = Len(Text37.Text)
         Text37.BackColor = System.Drawing.Color.Lime
 err1:
     End Sub
-    Private Sub Text37_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text37_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text37.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
             If ListGrid3.Rows > 1 Then
@@ -263,13 +263,13 @@ err1:
         End If
 err1:
     End Sub
-    Private Sub Text37_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text37_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text37.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(eventArgs)
         eventArgs.KeyChar = ChrW(KeyValidate(Asc(eventArgs.KeyChar)))
 err1:
     End Sub
-    Private Sub Text37_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text37_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text37.LostFocus
         On Error Resume Next
         Text37.BackColor = System.Drawing.Color.White
         ' CreditFinalTotal runs after Validating has normalised the value, because LostFocus fires
@@ -277,7 +277,7 @@ err1:
         CreditFinalTotal(Me)
 err1:
     End Sub
-    Private Sub Text37_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text37_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text37.Validating
         On Error Resume Next
         If Not IsNumeric(Text37.Text) Then
             If Text37.Text.Trim.Length > 0 Then
@@ -293,14 +293,14 @@ err1:
 err1:
         eventArgs.Cancel = eventArgs.Cancel
     End Sub
-    Private Sub text38_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub text38_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles text38.GotFocus
         On Error Resume Next
         Text38.SelectionStart = 0
         Text38.SelectionLength = Len(Text38.Text)
         Text38.BackColor = System.Drawing.Color.Lime
 err1:
     End Sub
-    Private Sub Text38_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text38_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text38.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
             If ListGrid3.Rows > 1 Then
@@ -311,18 +311,18 @@ err1:
         End If
 err1:
     End Sub
-    Private Sub text38_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub text38_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles text38.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
 err1:
     End Sub
-    Private Sub Text38_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text38_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text38.LostFocus
         On Error Resume Next
         CreditFinalTotal(Me)
         Text38.BackColor = System.Drawing.Color.White
 err1:
     End Sub
-    Private Sub Text38_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text38_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text38.Validating
         On Error Resume Next
         If Not IsNumeric(Text38.Text) Then
             If Text38.Text.Trim.Length > 0 Then
@@ -337,14 +337,14 @@ err1:
 err1:
         eventArgs.Cancel = eventArgs.Cancel
     End Sub
-    Private Sub Text39_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text39_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text39.GotFocus
         On Error Resume Next
         Text39.SelectionStart = 0
         Text39.SelectionLength = Len(Text39.Text)
         Text39.BackColor = System.Drawing.Color.Lime
 err1:
     End Sub
-    Private Sub Text39_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text39_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text39.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
         ' KeyCode 34 is Page Down, which runs Command1 directly from this field.
@@ -360,7 +360,7 @@ err1:
         End If
 err1:
     End Sub
-    Private Sub Text39_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text39_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text39.KeyPress
         On Error Resume Next
         ' KeyValidate may replace the typed character, so the Enter test below sees the filtered
         ' key, not the raw one.
@@ -368,7 +368,7 @@ err1:
         If Asc(eventArgs.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(eventArgs)
 err1:
     End Sub
-    Private Sub Text39_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text39_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text39.LostFocus
         On Error Resume Next
         Text39.BackColor = System.Drawing.Color.White
 err1:
@@ -421,13 +421,13 @@ err1:
 err1:
         eventArgs.Cancel = eventArgs.Cancel
     End Sub
-    Private Sub Text40_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text40_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text40.GotFocus
         On Error Resume Next
         ' Unlike the other fields, entering this one highlights it but does not select its text.
         Text40.BackColor = System.Drawing.Color.Lime
 err1:
     End Sub
-    Private Sub Text40_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text40_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text40.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
         If eventArgs.KeyCode = 34 Then
@@ -442,13 +442,13 @@ err1:
         End If
 err1:
     End Sub
-    Private Sub Text40_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text40_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text40.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidate(Asc(eventArgs.KeyChar)))
         If Asc(eventArgs.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(eventArgs)
 err1:
     End Sub
-    Private Sub Text40_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text40_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text40.LostFocus
         On Error Resume Next
         Text40.BackColor = System.Drawing.Color.White
 err1:

@@ -314,7 +314,7 @@ Partial Friend Class Form12
             cm1.Dispose()
         End If
     End Sub
-    Private Sub Text43_TextChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_TextChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text43.TextChanged
         On Error Resume Next
         Command1.Enabled = True
         ' Text9 is enabled only for the exact text Price Diff., as the list writes it. Any other
@@ -327,7 +327,7 @@ Partial Friend Class Form12
 
         End If
     End Sub
-    Private Sub Text43_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text43.DoubleClick
         On Error Resume Next
         Dim varRedim As String = String.Empty
         ' These four reasons must match the names accepted in Text43_Validating and the Price
@@ -336,7 +336,7 @@ Partial Friend Class Form12
         Sk_ModSelection.Sk_SelectionwindowTx(Text43, varRedim, "LIST Of PRODUCT STATUS", Text44)
         varRedim = Nothing
     End Sub
-    Private Sub Text43_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text43.GotFocus
         Dim varRedim As String = String.Empty
         On Error Resume Next
         Text43.SelectAll()
@@ -353,7 +353,7 @@ Partial Friend Class Form12
         End If
         varRedim = Nothing
     End Sub
-    Private Sub Text43_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text43_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text43.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         On Error Resume Next
@@ -381,7 +381,7 @@ Partial Friend Class Form12
             End If
         End If
     End Sub
-    Private Sub Text43_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text43_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text43.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then
             eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar.ToString.ToUpper))
@@ -401,7 +401,7 @@ Partial Friend Class Form12
 
     End Sub
 
-    Private Sub Text43_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text43_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text43.Validating
         On Error Resume Next
         Dim A As String = String.Empty
         ' The comparison ignores case and outer spaces. An empty reason is accepted here.
@@ -417,7 +417,7 @@ Partial Friend Class Form12
         A = Nothing
     End Sub
 
-    Private Sub Text44_TextChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text44_TextChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text44.TextChanged
         On Error Resume Next
         ' An empty Text44 puts Command7 in the tab order and sets Text45 to 0. Any value takes
         ' Command7 out of the tab order.

@@ -15,7 +15,7 @@ Partial Friend Class Form12
     ''' Barcode modes 5, -5, 6, 7 and -7 go to the batch barcode lookup. With no barcode mode, an
     ''' empty box opens the browse list instead.
     ''' </summary>
-    Private Sub text44_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub text44_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles text44.DoubleClick
         'On Error Resume Next
         If GetParameterDataTable("BARCODEACTIVE", False, 0) = 5 Or GetParameterDataTable("BARCODEACTIVE", False, 0) = -5 Or GetParameterDataTable("BARCODEACTIVE", False, 0) = 6 Or GetParameterDataTable("BARCODEACTIVE", False, 0) = 7 Or GetParameterDataTable("BARCODEACTIVE", False, 0) = -7 Then
             asWorkForBarCodeCREDIT_BATCH_PRODUCT_AND_PRODUCT_BATCH()
@@ -30,7 +30,7 @@ Partial Friend Class Form12
     ''' A product just created from the master screen is loaded into the box once. The hand-off
     ''' values are then cleared so the next focus does not load them again.
     ''' </summary>
-    Private Sub Text44_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text44_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text44.GotFocus
         'On Error Resume Next
         Dim MasterNo As Integer
         Dim i As Integer
@@ -75,7 +75,7 @@ Partial Friend Class Form12
         End With
     End Sub
 
-    Private Sub Text44_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text44_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text44.KeyDown
         'On Error Resume Next
         Dim NoOfParty As Integer
         Dim ccode As Integer
@@ -211,7 +211,7 @@ Partial Friend Class Form12
             End If
         End If
     End Sub
-    Private Sub Text44_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text44_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text44.KeyPress
         'On Error Resume Next
         Dim ProdCode As Integer
         Dim Mstr As String = String.Empty
@@ -256,7 +256,7 @@ Partial Friend Class Form12
         NoOfProds = 0
         pcode = 0
     End Sub
-    Private Sub Text44_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text44_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text44.Validating
         'On Error Resume Next
         Dim ptycode As String = String.Empty
         Dim ptycode1 As String = String.Empty
@@ -475,7 +475,7 @@ Partial Friend Class Form12
         End If
         eventArgs.Cancel = cancel
     End Sub
-    Private Sub Text50_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text50_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text50.TextChanged
         'On Error Resume Next
         If Text50.Text.Trim = "" Then
             Command9.TabStop = True

@@ -13,7 +13,7 @@ Partial Friend Class Form12
     Public WithEvents Command10 As System.Windows.Forms.Button
     Public WithEvents Text53 As System.Windows.Forms.TextBox
 
-    Private Sub Text50_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text50_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text50.DoubleClick
         On Error Resume Next
         Dim S As String = String.Empty
         S = "Select distinct taxName As B From taxplan where applicablefor = 1  Order By taxname"
@@ -22,7 +22,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text50_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text50_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text50.GotFocus
         On Error Resume Next
         Text50.SelectAll()
         Dim S As String = String.Empty
@@ -53,7 +53,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text50_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text50_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text50.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         Call Keyb(eventArgs)
@@ -77,7 +77,7 @@ Partial Friend Class Form12
         End If
     End Sub
 
-    Private Sub Text50_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text50_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text50.KeyPress
         On Error Resume Next
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Only a to z are uppercased. KeyAscii holds the code from before the change, so the Enter
@@ -105,7 +105,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text50_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text50_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text50.KeyUp
         'Add or subtract tax at KeyUp
         On Error Resume Next
 
@@ -300,7 +300,7 @@ Partial Friend Class Form12
 
     End Sub
 
-    Private Sub Text50_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text50_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text50.LostFocus
         On Error Resume Next
 
         Dim orgf As Integer
@@ -322,7 +322,7 @@ Partial Friend Class Form12
         ' Resets the idle colour in place of the Lime set in GotFocus.
         Text50.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub
-    Public Sub Text50_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Public Sub Text50_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text50.Validating
         On Error Resume Next
         ' Either check failing cancels the leave. The plan must pass the lookup and also be valid
         ' for sales.
@@ -334,7 +334,7 @@ Partial Friend Class Form12
         eventArgs.Cancel = eventArgs.Cancel
 
     End Sub
-    Private Sub Text52_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text52_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.TextChanged
         On Error Resume Next
 
         ' The Command10 button is in the tab order only while no godown is entered.
@@ -349,7 +349,7 @@ Partial Friend Class Form12
         If Text52.Text.Trim = "" Then Text53.Text = "0"
     End Sub
 
-    Private Sub Text52_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text52_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.DoubleClick
         On Error Resume Next
         Dim S As String = String.Empty
         S = "Select Distinct GodownName As B From [Godown] Order By GodownName"
@@ -359,7 +359,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text52_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text52_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.GotFocus
         On Error Resume Next
         Dim S As String = String.Empty
         Text52.SelectAll()
@@ -386,7 +386,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text52_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text52_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text52.KeyDown
         On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
 
@@ -405,7 +405,7 @@ Partial Friend Class Form12
         End If
     End Sub
 
-    Private Sub Text52_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text52_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text52.KeyPress
         On Error Resume Next
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim S As String = String.Empty
@@ -429,7 +429,7 @@ Partial Friend Class Form12
         S = Nothing
     End Sub
 
-    Private Sub Text52_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text52_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.LostFocus
         On Error Resume Next
 
         ' Resets the idle colour in place of the Lime set in GotFocus.

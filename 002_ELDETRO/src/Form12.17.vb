@@ -116,7 +116,7 @@ Partial Friend Class Form12
 		eventArgs.Cancel = cancel
 	End Sub
 
-	Private Sub Timer1_Tick(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub Timer1_Tick(eventSender As System.Object, eventArgs As System.EventArgs) Handles Timer1.Tick
 		On Error Resume Next
 		Call Randomize()
 
@@ -325,7 +325,7 @@ Partial Friend Class Form12
 		eventArgs.Cancel = cancel
 	End Sub
 
-	Private Sub txtPrdDisc_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtPrdDisc_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtPrdDisc.GotFocus
 		On Error Resume Next
 		txtPrdDisc.SelectionStart = 0
 		txtPrdDisc.SelectionLength = Len(txtPrdDisc.Text)
@@ -334,7 +334,7 @@ Partial Friend Class Form12
 		txtPrdDisc.AccessibleDescription = 0
 	End Sub
 
-	Private Sub txtPrdDisc_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub txtPrdDisc_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPrdDisc.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		On Error Resume Next
 
@@ -362,7 +362,7 @@ Partial Friend Class Form12
 		End If
 	End Sub
 
-	Private Sub txtPrdDisc_KeyPress(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub txtPrdDisc_KeyPress(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtPrdDisc.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		' Lower-case a to z become upper case by subtracting 32. For example, 97 "a" becomes 65
@@ -386,7 +386,7 @@ Partial Friend Class Form12
 
 	End Sub
 
-	Private Sub txtPrdDisc_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtPrdDisc_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtPrdDisc.LostFocus
 		On Error Resume Next
 		txtPrdDisc.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
 	End Sub
@@ -419,14 +419,14 @@ Partial Friend Class Form12
 		txtreasonofreturn.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
 	End Sub
 
-	Private Sub txtRpl_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtRpl_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtRpl.GotFocus
 		On Error Resume Next
 		txtRpl.SelectionStart = 0
 		txtRpl.SelectionLength = Len(txtRpl.Text)
 		txtRpl.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
 	End Sub
 
-	Private Sub txtRpl_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub txtRpl_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtRpl.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		On Error Resume Next
 		If KeyCode = System.Windows.Forms.Keys.PageDown Then
@@ -448,7 +448,7 @@ Partial Friend Class Form12
 		End If
 	End Sub
 
-	Private Sub txtRpl_KeyPress(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub txtRpl_KeyPress(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtRpl.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		' Unlike the other boxes, KeyF is called for every key here, not only for Enter.
@@ -472,7 +472,7 @@ Partial Friend Class Form12
 		End If
 	End Sub
 
-	Private Sub txtRpl_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtRpl_LostFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtRpl.LostFocus
 		On Error Resume Next
 		' Leaving any quantity or rate box reruns CreditCalAdd so the totals reflect the new
 		' value.
@@ -480,7 +480,7 @@ Partial Friend Class Form12
 		txtRpl.BackColor = System.Drawing.ColorTranslator.FromOle(&HFFFFFF)
 	End Sub
 
-	Public Sub txtRpl_Validating(eventSender As System.Object, eventArgs As System.ComponentModel.CancelEventArgs)
+	Public Sub txtRpl_Validating(eventSender As System.Object, eventArgs As System.ComponentModel.CancelEventArgs) Handles txtRpl.Validating
 		Dim cancel As Boolean = eventArgs.Cancel
 		On Error Resume Next
 		' SK_NetQty runs before the numeric checks, so the range tests apply to its result rather
@@ -513,7 +513,7 @@ Partial Friend Class Form12
 		eventArgs.Cancel = cancel
 	End Sub
 
-	Private Sub txtSalesPer_DoubleClick(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtSalesPer_DoubleClick(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtSalesPer.DoubleClick
 		On Error Resume Next
 		Dim S As String = String.Empty
 
@@ -527,7 +527,7 @@ Partial Friend Class Form12
 		S = Nothing
 
 	End Sub
-	Private Sub txtSalesPer_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs)
+	Private Sub txtSalesPer_GotFocus(eventSender As System.Object, eventArgs As System.EventArgs) Handles txtSalesPer.GotFocus
 		On Error Resume Next
 		Dim S As String = String.Empty
 		' A name handed back through NewPartyNameRplInOutFromMasterCalling is copied in and

@@ -12,7 +12,7 @@ Partial Friend Class Form12
 
     Public WithEvents Text58 As System.Windows.Forms.TextBox
 
-    Private Sub txtSalesPer_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtSalesPer_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtSalesPer.KeyPress
         On Error Resume Next
         Dim strsql As String = String.Empty
         Dim keyAscii As Integer = Asc(eventArgs.KeyChar)

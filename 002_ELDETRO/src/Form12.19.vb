@@ -470,7 +470,7 @@ Partial Friend Class Form12
         End If
     End Sub
 
-    Private Sub Text44_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text44_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text44.LostFocus
         On Error Resume Next
         Dim s As Object
         Dim sQry As String
@@ -496,7 +496,7 @@ Partial Friend Class Form12
         s = Nothing
     End Sub
 
-    Private Sub Text43_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text43.LostFocus
         On Error Resume Next
         Text43.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub

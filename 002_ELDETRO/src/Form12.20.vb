@@ -23,7 +23,7 @@ Partial Friend Class Form12
 
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim S As String = String.Empty
         Dim S1 As String = String.Empty
@@ -161,7 +161,7 @@ Partial Friend Class Form12
     End Sub
 
 
-    Private Sub Text45_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text45_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text45.TextChanged
         On Error Resume Next
         Dim Sqlstr As String = String.Empty
         Dim DtProdDetails As New DataTable

@@ -386,25 +386,25 @@ Partial Friend Class Form12
 	End Sub
 	
 	
-	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
         'On Error Resume Next
         Dim obj As New PmsConversionNet4.Main
         obj = New PmsConversionNet4.Main
         obj.pmsShowGodownMaster(pms.G_Con)
 	End Sub
 	
-	Private Sub Command10_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command10_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.GotFocus
         'On Error Resume Next
         Command10.BackColor = System.Drawing.Color.Red
 		
 	End Sub
 	
-	Private Sub Command10_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command10_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.LostFocus
         'On Error Resume Next
         Command10.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Command10_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command10_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command10.MouseDown
         'On Error Resume Next
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
@@ -422,7 +422,7 @@ Partial Friend Class Form12
 	''' <summary>
 	''' Deletes the whole credit note shown, after confirmation, and logs the deletion.
 	''' </summary>
-	Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.Click
         'On Error Resume Next
         Dim ir As MsgBoxResult
         Dim ms, m2 As String
@@ -498,13 +498,13 @@ Partial Friend Class Form12
 
     End Sub
 
-    Private Sub Command11_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command11_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.GotFocus
         'On Error Resume Next
         Command11.BackColor = System.Drawing.Color.Red
 
     End Sub
 
-    Private Sub Command11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command11_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command11.KeyDown
         'On Error Resume Next
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
@@ -516,12 +516,12 @@ Partial Friend Class Form12
 
     End Sub
 	
-	Private Sub Command11_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command11_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.LostFocus
         'On Error Resume Next
         Command11.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Command11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command11_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command11.MouseDown
         'On Error Resume Next
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
@@ -572,7 +572,7 @@ Partial Friend Class Form12
 	''' Opens the party master so the chosen party returns to txtSalesPer. PartyCre and
 	''' globalPartyCtr are set before the menu call, and the group fields are preset after it.
 	''' </summary>
-	Private Sub Command13_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command13_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command13.Click
         'On Error Resume Next
         ToChild(Handle.ToInt32, My.Forms.Form16.Handle.ToInt32)
         PartyCre = 1
@@ -582,7 +582,7 @@ Partial Friend Class Form12
         My.Forms.Form16.Combo2.Text = "Management(Personal)"
         My.Forms.Form16.TxtgroupNo.Text = "30"
     End Sub
-    Private Sub Command13_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Command13_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command13.MouseDown
         'On Error Resume Next
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000

@@ -44,7 +44,7 @@ Partial Friend Class Form12
         End If
 	End Sub
 	
-	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
         On Error Resume Next
         ' The flag must be set before Form19 opens so that the master form edits the sales tax
         ' plan. Combo4 is preset to "SALE".
@@ -55,18 +55,18 @@ Partial Friend Class Form12
         Call SK_MasterForm(Text50, frm, 1)
 	End Sub
 	
-	Private Sub Command9_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command9_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.GotFocus
         On Error Resume Next
         ' Red marks the button while it has focus. Lime is restored when focus leaves.
         Command9.BackColor = System.Drawing.Color.Red
 	End Sub
 	
-	Private Sub Command9_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command9_LostFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.LostFocus
         On Error Resume Next
         Command9.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Command9_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Command9_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command9.MouseDown
         On Error Resume Next
         If eventArgs.Button = System.Windows.Forms.MouseButtons.Right Then
             Call asShowFavouritMenu(Me, "Credit Entry", "mnuacccreent_Click", "MDI")

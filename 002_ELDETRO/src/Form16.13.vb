@@ -316,7 +316,7 @@ Partial Friend Class Form16
     ''' no row for the code in Text1, every PartyBiometricDetail row with that code is deleted. The
     ''' two tables are reached through different connection strings, ADOStrcnn and ADOStrcnn4.
     ''' </summary>
-    Private Sub Form16_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form16_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
 
         Dim ConnectionAdoNet As New OleDbConnection(ADOStrcnn)

@@ -14,13 +14,13 @@ Partial Friend Class Form3
     ''' <summary>
     ''' Totals are recalculated before the save button is highlighted.
     ''' </summary>
-    Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Enter
         On Error Resume Next
         DistributionCalTotal(Me)
         Command4.BackColor = System.Drawing.Color.Red
     End Sub
 
-    Private Sub Command4_KeyDown(ByVal eventSender As System.Object, ByVal Eventargs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command4_KeyDown(ByVal eventSender As System.Object, ByVal Eventargs As System.Windows.Forms.KeyEventArgs) Handles Command4.KeyDown
         On Error Resume Next
         ' PageUp moves back to the product box before the shared key handling runs.
         If Eventargs.KeyCode = System.Windows.Forms.Keys.PageUp Then
@@ -29,7 +29,7 @@ Partial Friend Class Form3
         Keyb(Eventargs)
     End Sub
 
-    Private Sub Command4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Command4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command4.KeyPress
         On Error Resume Next
         ' Esc (27) goes to the party box while Command2 reads "&Accept", otherwise to Text5.
         If Asc(eventArgs.KeyChar) = 27 Then
@@ -42,12 +42,12 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Leave
         On Error Resume Next
         Command4.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Command4_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Command4_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command4.MouseDown
         ' The WinForms button value is scaled to a VB6-style code, so Left (&H100000) becomes 1.
         ' It is scaled back when the form's mouse handler is called.
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -94,7 +94,7 @@ Partial Friend Class Form3
 
     End Sub
 
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         ' Bill adjustment applies only to CREDIT sales.
         If Combo9.Text.Trim.ToUpper = "CREDIT" Then
@@ -104,13 +104,13 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub Command7_KeyDown(ByVal eventSender As System.Object, ByVal Eventargs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command7_KeyDown(ByVal eventSender As System.Object, ByVal Eventargs As System.Windows.Forms.KeyEventArgs) Handles Command7.KeyDown
         On Error Resume Next
 
         Keyb(Eventargs)
     End Sub
 
-    Private Sub Command7_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Command7_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command7.MouseDown
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)

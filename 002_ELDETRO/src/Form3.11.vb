@@ -196,7 +196,7 @@ Partial Friend Class Form3
     ''' Runs on each activation. It resets the key-handling flags unless the floating report or a
     ''' pending new party must keep the current state.
     ''' </summary>
-    Private Sub Form3_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Form3_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         On Error GoTo ErrHandler
 
         UpdateCurrencyBoxButtonVisibility()
@@ -259,7 +259,7 @@ ErrHandler:
     ''' Form-level shortcuts: F1 help, F5/Alt+F5 returns and product tax, Alt+F3 currency box,
     ''' F8/Ctrl+F8 margin, F4 quick info, Ctrl+F9 invoice templates.
     ''' </summary>
-    Private Sub Form3_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form3_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         On Error Resume Next
         Dim varProdDisTaxResult As Object
@@ -440,7 +440,7 @@ ErrHandler:
             Sk_RevalidateProdSelection(Me, TextPrd, Check8)
         End If
     End Sub
-    Private Sub Form3_KeyUp(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form3_KeyUp(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         On Error Resume Next
 
 

@@ -244,13 +244,13 @@ ErrorHand:
 LeavError:
     End Sub
 
-    Private Sub Text3_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text3_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text3.Enter
         On Error Resume Next
         Text3.SelectAll()
         Text3.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Text3_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text3_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text3.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         On Error Resume Next
         If KeyCode = System.Windows.Forms.Keys.Next Then TextPrd.Focus()
@@ -261,7 +261,7 @@ LeavError:
         If KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Shift Then SK_GetNarration_PMS("sale", "address2", Text3, Len(Text3.SelectedText), 0)
     End Sub
 
-    Private Sub Text3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress
         On Error Resume Next
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(KeyAscii))

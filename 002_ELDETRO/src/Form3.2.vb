@@ -73,7 +73,7 @@ Partial Friend Class Form3
         ' ShowDialog(Me) makes this form the owner and blocks until the dialog closes.
         PrintDialog.ShowDialog(Me)
     End Sub
-    Private Sub cbShift_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub cbShift_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbShift.KeyPress
         On Error Resume Next
         KeyF(eventArgs)
     End Sub

@@ -374,7 +374,7 @@ ErrL:
     ''' This has no Handles clause, so it runs only when attached with AddHandler or called
     ''' directly. The same holds for the other Text55 handlers.
     ''' </summary>
-    Private Sub Text55_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text55_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text55.TextChanged
         On Error Resume Next
         ' Val of an empty or non-numeric Text14 is 0, so totals are skipped until it holds a
         ' value.
@@ -384,14 +384,14 @@ ErrL:
         Call DistributionCalTotal(Me)
     End Sub
 
-    Private Sub Text55_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text55_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text55.Enter
         On Error Resume Next
         Text55.SelectAll()
         Text55.BackColor = System.Drawing.Color.Lime
 
     End Sub
 
-    Private Sub Text55_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text55_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text55.KeyDown
         On Error Resume Next
         If e.KeyCode = System.Windows.Forms.Keys.PageUp Then TextPrd.Focus()
         If e.KeyCode = System.Windows.Forms.Keys.PageDown Then Command4.Focus()
@@ -409,7 +409,7 @@ ErrL:
 
     End Sub
 
-    Private Sub Text55_KeyPress(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text55_KeyPress(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Text55.KeyPress
         On Error Resume Next
         e.KeyChar = ChrW(KeyValidateSpecialChar(Asc(e.KeyChar)))
         e.KeyChar = ChrW(KeyValidate(Asc(e.KeyChar)))
@@ -417,13 +417,13 @@ ErrL:
 
     End Sub
 
-    Private Sub Text55_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text55_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text55.Leave
         On Error Resume Next
         Text55.BackColor = System.Drawing.Color.White
 
     End Sub
 
-    Private Sub Text55_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Text55_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Text55.Validating
         On Error Resume Next
         If isFormClosing Then
             e.Cancel = False

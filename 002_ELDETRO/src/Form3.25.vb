@@ -536,7 +536,7 @@ barproc:
         Resume Next
     End Function
 
-    Private Sub TextParty_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TextParty_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextParty.DoubleClick
         On Error Resume Next
         Dim Str As String = String.Empty
         Str = asLoadPartyListForSale()

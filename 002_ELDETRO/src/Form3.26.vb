@@ -12,7 +12,7 @@ Partial Friend Class Form3
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub TextParty_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TextParty_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextParty.Enter
         ' With Resume Next at L0, every failing line is skipped rather than ending the handler, so
         ' later steps still run after an earlier one fails.
         On Error GoTo L0
@@ -96,7 +96,7 @@ L0:
     End Sub
 
 
-    Private Sub TextParty_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextParty_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextParty.KeyDown
         ' Any failing step is skipped and the rest of the handler still runs. For example, a bad
         ' date in Text6 does not stop the later assignments.
         On Error Resume Next
@@ -333,7 +333,7 @@ L0:
     End Sub
 
 
-    Private Sub TextParty_KeyPress(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextParty_KeyPress(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextParty.KeyPress
         On Error Resume Next
         Dim KeyAscii As Short = Asc(e.KeyChar)
         e.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidateSpecialChar(KeyAscii))

@@ -6,7 +6,7 @@ Partial Class Form3
 
     Public WithEvents Text99 As System.Windows.Forms.TextBox
 
-    Private Sub TextParty_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TextParty_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TextParty.Leave
         Dim pDate As Date
         Dim MyStr As String
         Dim pError As Integer
@@ -148,7 +148,7 @@ err_Renamed:
         Resume Next
     End Sub
 
-    Private Sub TextParty_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextParty_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles TextParty.MouseDown
         ' Integer division turns the MouseButtons flags into VB6 codes: Left &H100000 gives 1,
         ' Right &H200000 gives 2. Shift &H10000 gives 1, Control 2, Alt 4.
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -161,7 +161,7 @@ err_Renamed:
         End If
     End Sub
 
-    Private Sub TextParty_Validating(ByVal eventSender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TextParty_Validating(ByVal eventSender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextParty.Validating
         On Error GoTo ErrHandler
 
         ' While the form is closing, validation never cancels, so an unresolved party cannot

@@ -130,20 +130,20 @@ errpath:
         End If
     End Function
 
-    Private Sub Textprddetail_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Textprddetail_Enter(eventSender As Object, eventArgs As EventArgs) Handles Textprddetail.Enter
 
         On Error Resume Next
         Textprddetail.BackColor = Color.Lime
     End Sub
 
-    Private Sub Textprddetail_Leave(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Textprddetail_Leave(eventSender As Object, eventArgs As EventArgs) Handles Textprddetail.Leave
 
         On Error Resume Next
         Textprddetail.BackColor = Color.White
     End Sub
 
 
-    Private Sub Timer1_Tick(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Timer1_Tick(eventSender As Object, eventArgs As EventArgs) Handles Timer1.Tick
 
         On Error Resume Next
         ' The clock only updates while Command2 shows "&Accept".
@@ -426,13 +426,13 @@ errpath:
         End If
     End Sub
 
-    Private Sub txtDiscCode_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub txtDiscCode_Enter(eventSender As Object, eventArgs As EventArgs) Handles txtDiscCode.Enter
         On Error Resume Next
         txtDiscCode.SelectAll()
         txtDiscCode.BackColor = Color.Lime
     End Sub
 
-    Private Sub txtDiscCode_KeyPress(eventSender As Object, e As KeyPressEventArgs)
+    Private Sub txtDiscCode_KeyPress(eventSender As Object, e As KeyPressEventArgs) Handles txtDiscCode.KeyPress
         On Error Resume Next
 
         If Asc(e.KeyChar) = 13 Then
@@ -442,7 +442,7 @@ errpath:
         End If
     End Sub
 
-    Private Sub txtDiscCode_KeyUp(eventSender As Object, e As KeyEventArgs)
+    Private Sub txtDiscCode_KeyUp(eventSender As Object, e As KeyEventArgs) Handles txtDiscCode.KeyUp
         On Error Resume Next
 
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
@@ -451,7 +451,7 @@ errpath:
     End Sub
 
 
-    Private Sub txtDiscCode_Leave(eventSender As Object, eventArgs As EventArgs)
+    Private Sub txtDiscCode_Leave(eventSender As Object, eventArgs As EventArgs) Handles txtDiscCode.Leave
 
         On Error Resume Next
         txtDiscCode.BackColor = Color.White
@@ -469,7 +469,7 @@ errpath:
 
     End Sub
 
-    Private Sub txtDiscCode_Validating(eventSender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtDiscCode_Validating(eventSender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtDiscCode.Validating
 
         On Error Resume Next
         If isFormClosing = True Then

@@ -85,12 +85,12 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub txtEditText_Enter(sender As Object, e As EventArgs)
+    Private Sub txtEditText_Enter(sender As Object, e As EventArgs) Handles txtEditText.Enter
         On Error Resume Next
         txtEditText.SelectAll()
     End Sub
 
-    Private Sub txtEditText_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtEditText_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtEditText.KeyPress
         On Error Resume Next
         Dim LebelBoxVal As String
         Dim LebelBoxValT As String
@@ -136,7 +136,7 @@ Partial Friend Class Form3
 
     End Sub
 
-    Private Sub txtEditText_Leave(sender As Object, e As EventArgs)
+    Private Sub txtEditText_Leave(sender As Object, e As EventArgs) Handles txtEditText.Leave
         On Error Resume Next
         txtEditText.Visible = False
     End Sub
@@ -184,7 +184,7 @@ Partial Friend Class Form3
         eventArgs.Cancel = cancel
     End Sub
 
-    Private Sub txtMobileNo_Enter(sender As Object, e As EventArgs)
+    Private Sub txtMobileNo_Enter(sender As Object, e As EventArgs) Handles txtMobileNo.Enter
 
         On Error Resume Next
         txtMobileNo.SelectAll()
@@ -195,7 +195,7 @@ Partial Friend Class Form3
             PmsUCPatient1.Visible = True
         End If
     End Sub
-    Private Sub txtMobileNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtMobileNo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMobileNo.KeyDown
         On Error Resume Next
 
         ' PageDown jumps straight to the product field.
@@ -377,7 +377,7 @@ Partial Friend Class Form3
             End If
         End If
     End Sub
-    Private Sub txtMobileNo_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMobileNo_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtMobileNo.KeyPress
         On Error Resume Next
 
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
@@ -453,7 +453,7 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub txtRefundAmount_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtRefundAmount_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtRefundAmount.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
         KeyF(eventArgs)

@@ -191,7 +191,7 @@ Partial Friend Class Form3
     On Error Resume Next
   End Sub
 
-  Private Sub Label43_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub Label43_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Label43.TextChanged
     On Error Resume Next
     ' The match is case-sensitive, so only the upper-case text turns the label red.
     If Label43.Text.Contains("LIMIT EXCEED") Then
@@ -201,7 +201,7 @@ Partial Friend Class Form3
     End If
   End Sub
 
-  Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
     On Error Resume Next
     Dim localEssGb As New pmsEssGbNet
     ' The locked invoice number is cleared first, even when the user then answers Cancel.
@@ -237,7 +237,7 @@ Partial Friend Class Form3
       End If
     End If
   End Sub
-  Private Sub Textprddetail_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+  Private Sub Textprddetail_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Textprddetail.KeyDown
     On Error Resume Next
     If e.KeyCode = System.Windows.Forms.Keys.Escape Then
       Frame8.Visible = False
@@ -269,14 +269,14 @@ Partial Friend Class Form3
       GetNMaster(e.KeyCode, e, Me, Textprddetail)
     End If
   End Sub
-  Private Sub Textprddetail_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+  Private Sub Textprddetail_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Textprddetail.KeyPress
     On Error Resume Next
 
     ' Codes 97 to 122 (a to z) are shifted down by 32 to upper case, so 'b' (98) becomes 'B' (66).
     ' All other characters pass through unchanged.
     If Asc(e.KeyChar) >= 97 And 122 >= Asc(e.KeyChar) Then e.KeyChar = Chr(Asc(e.KeyChar) - 32) : Exit Sub
   End Sub
-  Private Sub tsmCustInfoTopInv_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub tsmCustInfoTopInv_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsmCustInfoTopInv.CheckedChanged
     ' There is no error trap in this handler, so unlike the two below, an exception here is not
     ' suppressed.
     Dim isEnableDisableCustInfoSuccess As Boolean
@@ -296,7 +296,7 @@ Partial Friend Class Form3
     asShowCutomerInformationVBNet()
     dmShowHideCustomerInfoGrid(Me)
   End Sub
-  Private Sub tsmCustInfoPrdLifting_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub tsmCustInfoPrdLifting_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsmCustInfoPrdLifting.CheckedChanged
     On Error Resume Next
 
     Dim customerInfoTypes As New Dictionary(Of String, Int32)
@@ -315,7 +315,7 @@ Partial Friend Class Form3
     dmShowHideCustomerInfoGrid(Me)
 
   End Sub
-  Private Sub tsmCustInfoSimilarPrd_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub tsmCustInfoSimilarPrd_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsmCustInfoSimilarPrd.CheckedChanged
     On Error Resume Next
 
     Dim customerInfoTypes As New Dictionary(Of String, Int32)
@@ -333,7 +333,7 @@ Partial Friend Class Form3
     dmShowHideCustomerInfoGrid(Me)
 
   End Sub
-  Private Sub tsmCustInfo_MouseHover(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub tsmCustInfo_MouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles tsmCustInfo.MouseHover
     NotifyIcon1.Visible = True
     NotifyIcon1.BalloonTipTitle = "PMS Says."
     NotifyIcon1.BalloonTipText = "Customer's Info." & vbCr & "-------------------------------------------" & vbCr & _
@@ -345,7 +345,7 @@ Partial Friend Class Form3
 
   End Sub
 
-  Private Sub Form3_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+  Private Sub Form3_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
     On Error Resume Next
     ' This only clears Cancel while the form is closing. Otherwise the value set by other handlers
     ' stays.
@@ -354,7 +354,7 @@ Partial Friend Class Form3
     End If
   End Sub
 
-  Private Sub NotifyIcon1_BalloonTipClosed(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub NotifyIcon1_BalloonTipClosed(ByVal sender As Object, ByVal e As EventArgs) Handles NotifyIcon1.BalloonTipClosed
     NotifyIcon1.Visible = False
   End Sub
 

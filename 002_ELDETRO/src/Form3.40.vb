@@ -376,7 +376,7 @@ L0:
     ''' <summary>
     ''' Cancellation is checked only once, before the query is built.
     ''' </summary>
-    Private Sub bgwParty_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgwParty_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwParty.DoWork
         On Error Resume Next
         If bgwParty.CancellationPending = True Then
             e.Cancel = True
@@ -441,7 +441,7 @@ L0:
         e.Result = rs1
     End Sub
 
-    Private Sub bgwParty_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub bgwParty_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwParty.RunWorkerCompleted
 
         On Error Resume Next
         If e.Cancelled = True Then

@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic.PowerPacks
 Partial Friend Class Form3
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form3_Load_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form3_Load_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' These controls are created here if they do not exist yet, so the later uses of
         ' PmsUCPatient1 do not meet Nothing.
@@ -248,7 +248,7 @@ lload:
         Resume Next
     End Sub
 
-    Private Sub BGPartyChangeWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BGPartyChangeWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGPartyChangeWorker1.DoWork
         On Error Resume Next
         If (BGPartyChangeWorker1.CancellationPending = True) Then
             e.Cancel = True
@@ -257,7 +257,7 @@ lload:
 
     End Sub
 
-    Private Sub bgwParty2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgwParty2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwParty2.DoWork
         ' Any field read that fails, such as a DBNull put into a String, is skipped and its target
         ' keeps its earlier value. That is why the sms fields are blanked first.
         On Error Resume Next
@@ -456,7 +456,7 @@ lload:
         End If
     End Sub
 
-    Private Sub _txtDiscCommon_4_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub _txtDiscCommon_4_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles _txtDiscCommon_4.PreviewKeyDown
         On Error Resume Next
         ' Shift+Tab from discount fields 0 and 4 both go to Text19 and mark field 0. Pending
         ' messages are handled before focus moves.
@@ -467,7 +467,7 @@ lload:
         End If
     End Sub
 
-    Private Sub _txtDiscCommon_0_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub _txtDiscCommon_0_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles _txtDiscCommon_0.PreviewKeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Tab And e.Shift = True Then
             _txtDiscCommon_0.Tag = "Y"
@@ -476,7 +476,7 @@ lload:
         End If
     End Sub
 
-    Private Sub _txtDiscCommon_7_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub _txtDiscCommon_7_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles _txtDiscCommon_7.PreviewKeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Tab And e.Shift = False Then
             _txtDiscCommon_7.Tag = "Y"
@@ -510,7 +510,7 @@ lload:
     ''' While the backward mark is set, focus is sent on to the next visible field and the mark is
     ''' cleared, so the following Enter does not forward again.
     ''' </summary>
-    Private Sub _txtDiscCommon_6_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub _txtDiscCommon_6_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles _txtDiscCommon_6.Enter
         On Error Resume Next
         If Text1.Tag = "Y" Then
             If (_txtDiscCommon_7.Visible = True) Then
@@ -523,7 +523,7 @@ lload:
 
     End Sub
 
-    Private Sub _txtDiscCommon_5_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub _txtDiscCommon_5_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles _txtDiscCommon_5.Enter
         On Error Resume Next
         If Text1.Tag = "Y" Then
             If _txtDiscCommon_6.Visible = True Then
@@ -535,7 +535,7 @@ lload:
 
     End Sub
 
-    Private Sub _txtDiscCommon_4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub _txtDiscCommon_4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles _txtDiscCommon_4.GotFocus
         On Error Resume Next
         If Text1.Tag = "Y" Then
             If (_txtDiscCommon_5.Visible = True) Then
@@ -550,7 +550,7 @@ lload:
     ''' <summary>
     ''' Tab from field 6 when field 7 is hidden skips straight to Text1.
     ''' </summary>
-    Private Sub _txtDiscCommon_6_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub _txtDiscCommon_6_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles _txtDiscCommon_6.PreviewKeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Tab And e.Shift = False Then
             If _txtDiscCommon_7.Visible = False Then
@@ -564,7 +564,7 @@ lload:
     ''' Tab from field 5 when field 6 is hidden skips straight to Text1. It sets the same field-7
     ''' mark.
     ''' </summary>
-    Private Sub _txtDiscCommon_5_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub _txtDiscCommon_5_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles _txtDiscCommon_5.PreviewKeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Tab And e.Shift = False Then
             If _txtDiscCommon_6.Visible = False Then

@@ -365,14 +365,14 @@ Partial Class Form3
         On Error Resume Next
         dmAdjustLiftingGrid(3, 2)
     End Sub
-    Private Sub Label35_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Label35_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label35.Click
         On Error Resume Next
         ' The panel is only hidden. The Aqua colour and enlarged size remain, so showing it again
         ' shows it enlarged.
         pnlTopInv.Visible = False
         pms.ShowCustomerInfo(0) = 0
     End Sub
-    Private Sub Label37_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Label37_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label37.Click
         On Error Resume Next
         pnlMostFreqPrd.Visible = False
         pms.ShowCustomerInfo(1) = 0
@@ -396,15 +396,15 @@ Partial Class Form3
         Label48.BringToFront()
     End Sub
 
-    Private Sub pnlMostFreqPrd_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pnlMostFreqPrd_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlMostFreqPrd.Resize
         asPositionMfpCommunityIcons()
     End Sub
 
-    Private Sub pnlMostFreqPrd_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pnlMostFreqPrd_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlMostFreqPrd.VisibleChanged
         asPositionMfpCommunityIcons()
     End Sub
 
-    Private Sub lblMfpCommunityUpload_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblMfpCommunityUpload_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblMfpCommunityUpload.Click
         If Not asEnsureMfpPartySelected() Then Exit Sub
 
         Dim communityUrl As String = asUploadMfpCommunityRequest()
@@ -412,7 +412,7 @@ Partial Class Form3
         MsgBox("Community upload done", MsgBoxStyle.Information, "PMS Community")
     End Sub
 
-    Private Sub lblMfpWhatsapp_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblMfpWhatsapp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblMfpWhatsapp.Click
         If Not asEnsureMfpPartySelected() Then Exit Sub
 
         Dim mobileNo As String = asCleanMobile(asGetMfpCustomerMobile())

@@ -296,7 +296,7 @@ L1:
         Return match.Groups(1).Value.Replace("\/", "/")
     End Function
 
-    Private Sub Label41_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Label41_Click(sender As System.Object, e As System.EventArgs) Handles Label41.Click
         On Error Resume Next
 
 
@@ -305,7 +305,7 @@ L1:
 
     End Sub
 
-    Private Sub dgTopInv_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub dgTopInv_DoubleClick(sender As Object, e As EventArgs) Handles dgTopInv.DoubleClick
         On Error Resume Next
 
         ' Rows with no invoice number are ignored.
@@ -385,17 +385,17 @@ L1:
     ''' In this file the first argument is 1 for dgTopInv, 2 for dgMFP and 3 for dgSimilarPrd. The
     ''' second argument is 1 on getting focus and 2 on losing it.
     ''' </summary>
-    Private Sub dgTopInv_GotFocus(sender As Object, e As EventArgs)
+    Private Sub dgTopInv_GotFocus(sender As Object, e As EventArgs) Handles dgTopInv.GotFocus
         On Error Resume Next
         dmAdjustLiftingGrid(1, 1)
     End Sub
 
-    Private Sub dgTopInv_Leave(sender As Object, e As EventArgs)
+    Private Sub dgTopInv_Leave(sender As Object, e As EventArgs) Handles dgTopInv.Leave
         On Error Resume Next
         dmAdjustLiftingGrid(1, 2)
     End Sub
 
-    Private Sub dgTopInv_LostFocus(sender As Object, e As EventArgs)
+    Private Sub dgTopInv_LostFocus(sender As Object, e As EventArgs) Handles dgTopInv.LostFocus
         On Error Resume Next
         dmAdjustLiftingGrid(1, 2)
     End Sub
@@ -404,7 +404,7 @@ L1:
     ''' While a product add from dgMFP is pending, the grid keeps its layout and current cell. Leave
     ''' and LostFocus both carry this check because either may fire.
     ''' </summary>
-    Private Sub dgMFP_Leave(sender As Object, e As EventArgs)
+    Private Sub dgMFP_Leave(sender As Object, e As EventArgs) Handles dgMFP.Leave
         On Error Resume Next
         If mfpAddProductPending = True Then Exit Sub
         dmAdjustLiftingGrid(2, 2)
@@ -412,30 +412,30 @@ L1:
         dgMFP.CurrentCell = Nothing
     End Sub
 
-    Private Sub dgMFP_LostFocus(sender As Object, e As EventArgs)
+    Private Sub dgMFP_LostFocus(sender As Object, e As EventArgs) Handles dgMFP.LostFocus
         On Error Resume Next
         If mfpAddProductPending = True Then Exit Sub
         dmAdjustLiftingGrid(2, 2)
         dgMFP.CurrentCell = Nothing
     End Sub
 
-    Private Sub dgMFP_GotFocus(sender As Object, e As EventArgs)
+    Private Sub dgMFP_GotFocus(sender As Object, e As EventArgs) Handles dgMFP.GotFocus
         On Error Resume Next
         dmAdjustLiftingGrid(2, 1)
     End Sub
 
-    Private Sub dgSimilarPrd_GotFocus(sender As Object, e As EventArgs)
+    Private Sub dgSimilarPrd_GotFocus(sender As Object, e As EventArgs) Handles dgSimilarPrd.GotFocus
         On Error Resume Next
         dmAdjustLiftingGrid(3, 1)
     End Sub
 
-    Private Sub dgSimilarPrd_Leave(sender As Object, e As EventArgs)
+    Private Sub dgSimilarPrd_Leave(sender As Object, e As EventArgs) Handles dgSimilarPrd.Leave
         On Error Resume Next
         dmAdjustLiftingGrid(3, 2)
         dgSimilarPrd.CurrentCell = Nothing
     End Sub
 
-    Private Sub dgSimilarPrd_LostFocus(sender As Object, e As EventArgs)
+    Private Sub dgSimilarPrd_LostFocus(sender As Object, e As EventArgs) Handles dgSimilarPrd.LostFocus
         On Error Resume Next
         dmAdjustLiftingGrid(3, 2)
         dgSimilarPrd.CurrentCell = Nothing

@@ -45,7 +45,7 @@ Partial Class Form3
     ''' Enter on column 7, 8 or 9 does the same as Ctrl+D, Ctrl+E or Ctrl+F. The invoice number
     ''' always comes from column 0 of the current row.
     ''' </summary>
-    Private Sub dgTopInv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgTopInv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgTopInv.KeyDown
         On Error Resume Next
 
         ' This is declared as Object so the same late-bound calls work on this form or on a new
@@ -118,7 +118,7 @@ Partial Class Form3
         
     End Sub
 
-    Private Sub dgMFP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgMFP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgMFP.KeyDown
         On Error Resume Next
 
         If e.KeyCode = Keys.Escape Then
@@ -134,7 +134,7 @@ Partial Class Form3
 
     End Sub
 
-    Private Sub dgMFP_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgMFP_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgMFP.CellContentClick
         On Error Resume Next
 
         ' A click on a header cell gives index -1. Only the add button column acts.
@@ -288,7 +288,7 @@ herror:
 
     End Function
 
-    Private Sub dgSimilarPrd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgSimilarPrd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSimilarPrd.KeyDown
         On Error Resume Next
 
         If e.KeyCode = Keys.Escape Then
@@ -301,7 +301,7 @@ herror:
 
     End Sub
 
-    Private Sub tmrLifting_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrLifting_Tick(sender As Object, e As EventArgs) Handles tmrLifting.Tick
         On Error Resume Next
 
         Dim tLifting As Boolean = False
@@ -342,7 +342,7 @@ herror:
 
     End Sub
 
-    Private Sub dgTopInv_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs)
+    Private Sub dgTopInv_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles dgTopInv.DataBindingComplete
         On Error Resume Next
         Dim intCount As Integer
         ' The new-window action is hidden unless multi-window mode is on.
@@ -358,7 +358,7 @@ herror:
 
     End Sub
 
-    Private Sub dgTopInv_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgTopInv_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgTopInv.CellClick
         On Error Resume Next
         ' The busy flag blocks re-entry while an action runs, including while the confirmation box
         ' is open. Every path, including "No", reaches herror and clears it.

@@ -190,7 +190,7 @@ Partial Friend Class Form3
         asFrameF2.Visible = False
         PmsSaleQuantityF2F3.Visible = False
     End Sub
-    Private Sub btn_biometric_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_biometric_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_biometric.Click
         Try
             Dim t As Integer = 0
             Dim ErrorCode As String = ""
@@ -513,16 +513,16 @@ L0:
 
         KeyF(eventArgs)
     End Sub
-    Private Sub _txtCommon_0_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtCommon_0_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtCommon_0.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub _txtCommon_1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtCommon_1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtCommon_1.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub
 
-    Private Sub _txtCommon_3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub _txtCommon_3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles _txtCommon_3.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
     End Sub

@@ -63,7 +63,7 @@ Partial Friend Class Form3
     End Sub
 
 
-    Private Sub DoNotClearSalesmanNameToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DoNotClearSalesmanNameToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DoNotClearSalesmanNameToolStripMenuItem.Click
         On Error Resume Next
         ' The row is always deleted first, so at most one row exists. No row means the option is
         ' off.
@@ -82,7 +82,7 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub FirstFocusOnConv1MultiDiscountToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub FirstFocusOnConv1MultiDiscountToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FirstFocusOnConv1MultiDiscountToolStripMenuItem.Click
         On Error Resume Next
         Dim pp As String
         ' Same pattern: delete, flip, then insert only when the option is on.
@@ -102,7 +102,7 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub DoNotResetInvoiceDateAfterAcceptToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DoNotResetInvoiceDateAfterAcceptToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DoNotResetInvoiceDateAfterAcceptToolStripMenuItem.Click
         On Error Resume Next
         Dim pp As String
         ' Same pattern, keyed by SALE_DONT_RESET_INVNO.
@@ -122,7 +122,7 @@ Partial Friend Class Form3
         End If
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         pmsFrmTaxDetail_SALE.ShowDialog(Me)
     End Sub
 

@@ -113,7 +113,7 @@ Partial Class Form3
     End Sub
 
 
-    Private Sub PmsSaleQuantityF2F3_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PmsSaleQuantityF2F3_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles PmsSaleQuantityF2F3.Resize
         If pms.PMSFullScreen Then
             PmsSaleQuantityF2F3.Width = 488
             PmsSaleQuantityF2F3.Height = 143
@@ -129,7 +129,7 @@ Partial Class Form3
 
     End Sub
 
-    Private Sub PmsUCPatient1_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PmsUCPatient1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles PmsUCPatient1.Resize
         If pms.PMSFullScreen Then
             PmsUCPatient1.Width = 674
             PmsUCPatient1.Height = 77
@@ -548,7 +548,7 @@ Partial Class Form3
 
     End Function
 
-    Private Sub txtExpPrint_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtExpPrint_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtExpPrint.Validating
         On Error Resume Next
         Dim returnValue As Boolean
         Dim tmpStr As String = String.Empty
@@ -572,7 +572,7 @@ Partial Class Form3
         End If
     End Sub
 
-    Private Sub txtExpPrint_Leave(sender As Object, e As System.EventArgs)
+    Private Sub txtExpPrint_Leave(sender As Object, e As System.EventArgs) Handles txtExpPrint.Leave
         On Error Resume Next
         txtExpPrint.BackColor = Color.White
         Dim m As MsgBoxResult, tmpStr As String = String.Empty
@@ -607,19 +607,19 @@ Partial Class Form3
         End If
     End Sub
 
-    Private Sub txtExpPrint_Enter(sender As Object, e As System.EventArgs)
+    Private Sub txtExpPrint_Enter(sender As Object, e As System.EventArgs) Handles txtExpPrint.Enter
         On Error Resume Next
         ' Text is selected only when JK_IsNullDate reports the field as not empty.
         If Not JK_IsNullDate(txtExpPrint, If(pms.UseDateInDMY, 2, 0)) Then txtExpPrint.SelectAll()
         txtExpPrint.BackColor = Color.Lime
     End Sub
 
-    Private Sub txtExpPrint_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExpPrint_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtExpPrint.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(e)
     End Sub
 
-    Private Sub txtExpPrint_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtExpPrint_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtExpPrint.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.PageUp Then
             Me.TextPrd.Focus()
@@ -638,7 +638,7 @@ Partial Class Form3
     End Sub
 
 
-    Private Sub txtExpPrint_GotFocus(sender As Object, e As System.EventArgs)
+    Private Sub txtExpPrint_GotFocus(sender As Object, e As System.EventArgs) Handles txtExpPrint.GotFocus
         If Not JK_IsNullDate(txtExpPrint, If(pms.UseDateInDMY, 2, 0)) Then txtExpPrint.SelectAll()
     End Sub
 

@@ -71,14 +71,14 @@ Inherits System.Windows.Forms.Form
         On Error Resume Next
         Text37.BackColor = Color.White
     End Sub
-    Private Sub Text2_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Text2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text2.Leave
         On Error Resume Next
         Text2.BackColor = Color.White
     End Sub
-    Private Sub txtMobileNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtMobileNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMobileNo.Leave
         txtMobileNo.BackColor = Color.White
     End Sub
-    Private Sub Text3_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Text3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text3.Leave
         Text3.BackColor = Color.White
     End Sub
     Private Sub Text57_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text57.Leave
@@ -117,7 +117,7 @@ Inherits System.Windows.Forms.Form
         Call DistributionCalTotal(Me)
     End Sub
 
-    Private Sub btnViewCurrencyBox_Click(sender As Object, e As EventArgs)
+    Private Sub btnViewCurrencyBox_Click(sender As Object, e As EventArgs) Handles btnViewCurrencyBox.Click
         Try
             ' The accelerator "&" is removed so that "&Modify" matches.
             If Not String.Equals(Command2.Text.Replace("&", "").Trim(), "Modify", StringComparison.OrdinalIgnoreCase) Then
@@ -160,7 +160,7 @@ Inherits System.Windows.Forms.Form
 
 #Region " Sales Party Search Button Feature "
 
-    Private Sub Form3_PartySearchButtonFeature_Load(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Form3_PartySearchButtonFeature_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         AddHandler BtnSearchText2.Click, AddressOf PartySearchButton_Click
         AddHandler Text2.KeyDown, AddressOf PartySearchText2_KeyDown
         If IsSalePartyNameTextSearchEnabled() Then

@@ -331,15 +331,15 @@ Partial Friend Class Form3
         End If
         Call SaleBtnAddHandle()
     End Sub
-    Private Sub Command18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command18.Enter
         On Error Resume Next
         Command18.BackColor = System.Drawing.Color.Red
     End Sub
-	Private Sub Command18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command18.Leave
 		On Error Resume Next
 		Command18.BackColor = System.Drawing.Color.Lime
 	End Sub
-	Private Sub Command18_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command18_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command18.MouseDown
 		' Converts the .NET button value to the VB6 number. For example, Left (&H100000) becomes 1
 		' and Right becomes 2. Shift is derived the same way from &H10000.
 		Dim Button As Short = eventArgs.Button \ &H100000

@@ -39,7 +39,7 @@ Partial Friend Class Form3
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
-	Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter
 		On Error Resume Next
 		' Totals are recalculated when the button gets focus, before it can be pressed.
 		Call DistributionCalTotal(Me)
@@ -48,7 +48,7 @@ Partial Friend Class Form3
 		Command2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
 	End Sub
 		
-	Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown
 		Dim KeyCode As Short = EventArgs.KeyCode
 		' Dividing by &H10000 drops the key-code bits and keeps the modifier flags: Shift+PageUp
 		' (&H10021) gives 1.
@@ -62,7 +62,7 @@ Partial Friend Class Form3
 		Call Keyb(EventArgs)
 	End Sub
 	
-	Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command2.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		' Esc goes back to the party box while the button reads "&Accept", and to the invoice
@@ -80,12 +80,12 @@ Partial Friend Class Form3
 		End If
 	End Sub
 	
-	Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Leave
 		On Error Resume Next
 		Command2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
 	End Sub
 	
-	Private Sub Command2_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command2_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command2.MouseDown
 		On Error Resume Next
 		' MouseButtons values are &H100000 times the VB6 button code: Left &H100000 gives 1, Right
 		' &H200000 gives 2. The coordinates are relative to this button, and converting to twips
@@ -208,7 +208,7 @@ Partial Friend Class Form3
 		End If
 	End Sub
 	
-	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
 		On Error Resume Next
 		Dim dm As New pmsEssGbNet
 		Dim Response As MsgBoxResult
@@ -248,12 +248,12 @@ Partial Friend Class Form3
 		End If
 	End Sub
 		
-	Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter
 		On Error Resume Next
 		Command3.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
 	End Sub
 		
-	Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyEventArgs) Handles Command3.KeyDown
 		Dim KeyCode As Short = EventArgs.KeyCode
 		Dim Shift As Short = EventArgs.KeyData \ &H10000
 		On Error Resume Next
@@ -263,7 +263,7 @@ Partial Friend Class Form3
 		Call Keyb(EventArgs)
 	End Sub
 	
-	Private Sub Command3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Command3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command3.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		If KeyAscii = 27 Then
@@ -279,12 +279,12 @@ Partial Friend Class Form3
 		End If
 	End Sub
 	
-	Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave
 		On Error Resume Next
 		Command3.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
 	End Sub
 	
-	Private Sub Command3_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command3_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command3.MouseDown
 		Dim button As Short = eventArgs.Button \ &H100000
 		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)

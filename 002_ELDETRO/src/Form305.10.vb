@@ -128,7 +128,7 @@ Partial Friend Class Form305
     ''' Each tick steps the button colour: Red to Blue to Magenta to Red. White goes to Lime, and
     ''' any other colour goes to Red.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         Randomize()
         ' Colours are compared by their OLE RGB values because Color equality also compares the
@@ -143,7 +143,7 @@ Partial Friend Class Form305
             Command5.BackColor = System.Drawing.Color.Red
         End If
     End Sub
-    Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer2.Tick
         On Error Resume Next
         Randomize()
         If System.Drawing.ColorTranslator.ToOle(Command7.BackColor) = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red) Then
@@ -207,18 +207,18 @@ Partial Friend Class Form305
         Name = Nothing
         DisC = Nothing
     End Sub
-    Private Sub Command9_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Command9_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command9.Enter
         On Error Resume Next
         Command9.BackColor = System.Drawing.Color.Red
     End Sub
-    Private Sub Command9_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Command9_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command9.Leave
         On Error Resume Next
         Command9.BackColor = System.Drawing.Color.Lime
     End Sub
     Private Sub Text6_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text6.GotFocus
         Text6.SelectAll()
     End Sub
-    Private Sub Text30_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Text30_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text30.GotFocus
         On Error Resume Next
         Text30.SelectAll()
     End Sub

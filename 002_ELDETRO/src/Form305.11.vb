@@ -50,42 +50,42 @@ Partial Friend Class Form305
         Text6.BackColor = Color.White
 
     End Sub
-    Private Sub Text29_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text29_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text29.LostFocus
         On Error Resume Next
         Text29.BackColor = Color.White
     End Sub
-    Private Sub Text44_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text44_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text44.LostFocus
         On Error Resume Next
         Text44.BackColor = Color.White
     End Sub
-    Private Sub Text25_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text25_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text25.LostFocus
         On Error Resume Next
         Text25.BackColor = Color.White
     End Sub
 
-    Private Sub Text26_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text26_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text26.LostFocus
         On Error Resume Next
         Text26.BackColor = Color.White
     End Sub
 
-    Private Sub Text30_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text30_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text30.LostFocus
         On Error Resume Next
         Text30.BackColor = Color.White
     End Sub
-    Private Sub Text54_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text54_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text54.LostFocus
         On Error Resume Next
         Text54.BackColor = Color.White
     End Sub
 
-    Private Sub Text37_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text37_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text37.LostFocus
         On Error Resume Next
         Text37.BackColor = Color.White
     End Sub
-    Private Sub Text52_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text52_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text52.LostFocus
         On Error Resume Next
         Text52.BackColor = Color.White
     End Sub
-    Private Sub Text53_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text53_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text53.LostFocus
         On Error Resume Next
         Text53.BackColor = Color.White
     End Sub

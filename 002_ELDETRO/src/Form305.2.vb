@@ -26,7 +26,7 @@ Partial Friend Class Form305
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub Check1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Check1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Check1.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         ' KeyData carries the modifier flags above the low 16 bits, so after dividing, bit 1 is
         ' Shift.
@@ -44,7 +44,7 @@ Partial Friend Class Form305
         End If
     End Sub
 
-    Private Sub Check2_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Check2_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Check2.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         On Error Resume Next

@@ -225,12 +225,12 @@ l1:     If NewGodownNameFromMasterCalling <> "" Then
         Cancel = False
     End Sub
 
-    Private Sub Combo9_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo9_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo9.Enter
         On Error Resume Next
         Call DropCombo(Combo9, 0)
     End Sub
 
-    Private Sub Combo9_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo9_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo9.KeyPress
         On Error Resume Next
         KeyF(eventArgs)
     End Sub

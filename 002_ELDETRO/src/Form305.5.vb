@@ -471,12 +471,12 @@ Partial Friend Class Form305
 		I = False
 	End Sub
 	
-    Private Sub Text16_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text16_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text16.Enter
         On Error Resume Next
         TextSelect(Text16)
     End Sub
 	
-    Private Sub Text16_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text16_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text16.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
         On Error Resume Next
@@ -486,7 +486,7 @@ Partial Friend Class Form305
         If KeyCode = System.Windows.Forms.Keys.F2 Or (KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Control) Or (KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Shift = 4) Or (KeyCode = System.Windows.Forms.Keys.Insert And eventArgs.Shift = 0) Or (KeyCode = System.Windows.Forms.Keys.D And eventArgs.Control) Then Call GetNMaster(KeyCode, eventArgs, Me, Text16)
     End Sub
 	
-    Private Sub Text16_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text16_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text16.KeyPress
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' This uses the same lowercase-to-uppercase shift as Text13, applied before KeyF.
@@ -497,24 +497,24 @@ Partial Friend Class Form305
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
-    Private Sub Text17_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text17_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text17.Enter
         On Error Resume Next
         TextSelect(Text17)
     End Sub
 	
-    Private Sub Text17_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text17_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text17.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
         On Error Resume Next
         Keyb(eventArgs)
     End Sub
 	
-    Private Sub Text17_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text17_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text17.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
-    Private Sub Text17_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text17_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text17.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim T As Boolean
         Dim TFDate As Integer
@@ -536,24 +536,24 @@ Partial Friend Class Form305
         TFDate = 0 : T = False
     End Sub
 	
-    Private Sub Text18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text18.Enter
         On Error Resume Next
         TextSelect(Text18)
     End Sub
 	
-    Private Sub Text18_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text18_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text18.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
         On Error Resume Next
         Keyb(eventArgs)
     End Sub
 	
-    Private Sub Text18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text18.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
-    Private Sub Text18_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text18_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text18.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim T As Boolean
         Dim TFDate As Integer
@@ -680,24 +680,24 @@ Partial Friend Class Form305
         ISdatetext = String.Empty
 	End Sub
 	
-	Private Sub Text22_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text22_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text22.Enter
 		On Error Resume Next
 		TextSelect(Text22)
 	End Sub
 	
-    Private Sub Text22_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text22_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text22.KeyDown
         Dim KeyCode As Integer = eventArgs.KeyCode
         Dim Shift As Integer = eventArgs.KeyData \ &H10000
         On Error Resume Next
         Keyb(eventArgs)
     End Sub
 	
-    Private Sub Text22_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text22_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text22.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 	
-    Private Sub Text22_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text22_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text22.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
         Dim T As Boolean
         Dim TFDate As Integer

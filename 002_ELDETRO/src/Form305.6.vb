@@ -56,17 +56,17 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text24_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text24_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text24.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text24)
 	End Sub
 	
-	Private Sub Text24_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text24_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text24.KeyDown
 		On Error Resume Next
 		DateFormatDll.Keyb(eventArgs)
 	End Sub
 	
-	Private Sub Text24_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text24_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text24.KeyPress
 		On Error Resume Next
 		' Only ASCII a to z are raised to upper case (a is 97 and A is 65, hence minus 32), and
 		' other letters pass through unchanged. The change comes before KeyF, so KeyF sees the
@@ -77,13 +77,13 @@ Partial Friend Class Form305
 		DateFormatDll.KeyF(eventArgs)
 	End Sub
 	
-	Private Sub Text25_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text25_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text25.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text25)
 		Text25.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Text25_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text25_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text25.KeyDown
 		On Error Resume Next
 		DateFormatDll.Keyb(eventArgs)
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageDown Then
@@ -94,7 +94,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text25_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text25_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text25.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= Asc("a") And Asc(eventArgs.KeyChar) <= Asc("z") Then
 			eventArgs.KeyChar = ChrW(Asc(eventArgs.KeyChar) - 32)
@@ -102,7 +102,7 @@ Partial Friend Class Form305
 		DateFormatDll.KeyF(eventArgs)
 	End Sub
 	
-	Private Sub Text25_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+	Private Sub Text25_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text25.Validating
 		On Error Resume Next
 		' Empty or numeric text passes, and there is no range check here.
 		If Not IsNumeric(Text25.Text) Then
@@ -112,13 +112,13 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text26_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text26_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text26.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text26)
 		Text26.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Text26_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text26_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text26.KeyDown
 		On Error Resume Next
 		DateFormatDll.Keyb(eventArgs)
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageDown Then
@@ -129,7 +129,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text26_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text26_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text26.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= Asc("a") And Asc(eventArgs.KeyChar) <= Asc("z") Then
 			eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
@@ -156,13 +156,13 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text29_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text29_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text29.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text29)
 		Text29.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Text29_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text29_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text29.KeyDown
 		On Error Resume Next
 		DateFormatDll.Keyb(eventArgs)
 		' And binds tighter than Or, so this is five alternatives. The bare F2 test already covers
@@ -187,7 +187,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text29_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text29_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text29.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= Asc("a") And Asc(eventArgs.KeyChar) <= Asc("z") Then
 			eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
@@ -204,13 +204,13 @@ Partial Friend Class Form305
 		DateFormatDll.KeyF(eventArgs)
 	End Sub
 	
-	Private Sub Text30_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text30_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text30.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text30)
 		Text30.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Text30_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text30_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text30.KeyDown
 		On Error Resume Next
 		DateFormatDll.Keyb(eventArgs)
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageDown Then
@@ -221,7 +221,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text30_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text30_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text30.KeyPress
 		On Error Resume Next
 		DateFormatDll.KeyF(eventArgs)
 	End Sub
@@ -230,7 +230,7 @@ Partial Friend Class Form305
 	''' Runs when focus leaves the entry date. It needs the party already chosen in Combo2 and does
 	''' nothing while Combo2 is empty.
 	''' </summary>
-	Private Sub Text30_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text30_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text30.Leave
 		On Error Resume Next
 		Dim pcode As Integer
 		Dim NewP As Integer
@@ -265,7 +265,7 @@ Partial Friend Class Form305
 		s1 = Nothing
 	End Sub
 	
-	Private Sub Text30_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+	Private Sub Text30_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text30.Validating
 		On Error Resume Next
 		Dim test As Integer
 		Dim Chk As Boolean
@@ -483,7 +483,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text37_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text37_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text37.Enter
 		On Error Resume Next
 		DateFormatDll.TextSelect(Text37)
 		Text37.BackColor = System.Drawing.Color.Lime
@@ -505,7 +505,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text37_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text37_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text37.KeyDown
 		On Error Resume Next
 		' In multiline mode none of the shortcuts below apply, including PageUp and PageDown.
 		If Sk_Mod_Req_Globalfunction.RkCheckRemarksMultiline() = 1 Then
@@ -529,7 +529,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text37_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text37_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text37.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= Asc("a") And Asc(eventArgs.KeyChar) <= Asc("z") Then
 			eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
@@ -561,7 +561,7 @@ Partial Friend Class Form305
 		i = 0
 	End Sub
 	
-	Private Sub Text37_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text37_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text37.Leave
 		On Error Resume Next
 		' Multiline remarks are left untrimmed so trailing line breaks stay. The single-line form
 		' is trimmed on leaving.
@@ -573,7 +573,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text37_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text37_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text37.MouseDown
 		On Error Resume Next
 		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
 		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)

@@ -12,7 +12,7 @@ Partial Friend Class Form305
 	Public WithEvents Text25 As System.Windows.Forms.TextBox
 	Public WithEvents Text52 As System.Windows.Forms.RichTextBox
 
-	Private Sub Text52_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text52_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.Enter
 		On Error Resume Next
 		TextSelect(Text52)
 		Text52.BackColor = System.Drawing.Color.Lime
@@ -28,7 +28,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text52_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text52_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text52.KeyDown
 		On Error Resume Next
 		' In multiline mode the lookup keys and PageUp/PageDown navigation are all skipped,
 		' leaving keys to the text box.
@@ -39,7 +39,7 @@ Partial Friend Class Form305
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then Text29.Focus()
 	End Sub
 	
-	Private Sub Text52_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text52_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text52.KeyPress
 		On Error Resume Next
 		' Lowercase letters (codes 97 to 122) are shifted down by 32 to uppercase, so 'b' (98)
 		' becomes 'B' (66).
@@ -69,7 +69,7 @@ Partial Friend Class Form305
 		kr = 0
 	End Sub
 	
-	Private Sub Text52_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text52_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text52.Leave
 		On Error Resume Next
 		If RkCheckRemarksMultiline = 1 Then
 			Text52.SelectionStart = 0
@@ -80,19 +80,19 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text52_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text52_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text52.MouseDown
 		On Error Resume Next
 		Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
 		Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 	End Sub
 	
-	Private Sub Text53_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text53_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text53.Enter
 		On Error Resume Next
 		TextSelect(Text53)
 		Text53.BackColor = System.Drawing.Color.Lime
 	End Sub
 	
-	Private Sub Text53_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text53_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text53.KeyDown
 		On Error Resume Next
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F2 Or eventArgs.KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Control = True Or eventArgs.KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Alt = 4 Or eventArgs.KeyCode = System.Windows.Forms.Keys.Insert Or eventArgs.KeyCode = System.Windows.Forms.Keys.D And eventArgs.Control Then GetNMaster(eventArgs.KeyCode, eventArgs, Me, Text53)
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F2 And eventArgs.Shift = True Then SK_GetNarration_PMS("sample", "promocycle", Text53, Len(Text53.SelectedText), 0)
@@ -100,13 +100,13 @@ Partial Friend Class Form305
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then Text29.Focus()
 	End Sub
 	
-	Private Sub Text53_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text53_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text53.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
 		KeyF(eventArgs)
 	End Sub
 	
-	Private Sub Text54_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text54_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text54.Enter
 		On Error Resume Next
 		TextSelect(Text54)
 		Text54.BackColor = System.Drawing.Color.Lime
@@ -117,7 +117,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 	
-	Private Sub Text54_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text54_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text54.KeyDown
 		On Error Resume Next
 		Keyb(eventArgs)
 		' Ctrl+D or F11 recalculates the private mark whatever the "pvtmarkauto" setting.
@@ -126,7 +126,7 @@ Partial Friend Class Form305
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then Text29.Focus()
 	End Sub
 	
-	Private Sub Text54_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text54_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text54.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
 		KeyF(eventArgs)
@@ -172,17 +172,17 @@ Partial Friend Class Form305
 		IsBlank = False
 	End Sub
 
-	Private Sub Text7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text7.Enter
 		On Error Resume Next
 		TextSelect(Text7)
 	End Sub
 	
-	Private Sub Text7_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text7_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text7.KeyDown
 		On Error Resume Next
 		Keyb(eventArgs)
 	End Sub
 	
-	Private Sub Text7_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text7_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text7.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar) - 32)
 		KeyF(eventArgs)

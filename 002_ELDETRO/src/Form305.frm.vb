@@ -22,7 +22,7 @@ Imports System.Runtime.Caching
 Partial Friend Class Form305
     Inherits System.Windows.Forms.Form
 
-    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         On Error Resume Next
         Dim CheckString As String = String.Empty
         Dim Result As MsgBoxResult
@@ -101,14 +101,14 @@ Partial Friend Class Form305
         checkSampleError = 0
     End Sub
 
-    Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter
         On Error Resume Next
         ' The button turns red while it has focus and goes back to lime on Leave.
         Command2.BackColor = System.Drawing.Color.Red
         Exit Sub
     End Sub
 
-    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown
         On Error Resume Next
 
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
@@ -123,13 +123,13 @@ Partial Friend Class Form305
         Exit Sub
     End Sub
 
-    Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Leave
         On Error Resume Next
         Command2.BackColor = System.Drawing.Color.Lime
         Exit Sub
     End Sub
 
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
 
         Dim Result As MsgBoxResult
@@ -167,12 +167,12 @@ Partial Friend Class Form305
         msgButtonStyle = MsgBoxStyle.OkOnly
     End Sub
 
-    Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter
         On Error Resume Next
         Command3.BackColor = System.Drawing.Color.Red
     End Sub
 
-    Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Command3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command3.KeyDown
         On Error Resume Next
 
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
@@ -182,12 +182,12 @@ Partial Friend Class Form305
         Exit Sub
     End Sub
 
-    Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave
         On Error Resume Next
         Command3.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
         On Error Resume Next
 
         Dim CheckSTR As String = String.Empty
@@ -282,13 +282,13 @@ Partial Friend Class Form305
         IsEntryHavingError = 0
     End Sub
 
-    Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Enter
         On Error Resume Next
         Command4.BackColor = System.Drawing.Color.Red
         Exit Sub
     End Sub
 
-    Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Leave
         On Error Resume Next
         Command4.BackColor = System.Drawing.Color.Lime
         Exit Sub
@@ -416,7 +416,7 @@ Partial Friend Class Form305
         i = 0
         FCNT = 0
     End Sub
-    Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
         On Error Resume Next
         Dim Result As Integer
         Dim displayStr As String = String.Empty

@@ -548,4 +548,12 @@ Partial Friend Class Form3103
         On Error Resume Next
         CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
     End Sub
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
+        On Error Resume Next
+        Dim title As String = Command3.Text.Trim
+        If MsgBox(Space(4) + Mid(title, 2, title.Length) + " !!! " + Chr(13) + "Close This Window.", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Ok Then
+            AutoValidate = Windows.Forms.AutoValidate.Disable
+            Me.Close()
+        End If
+    End Sub
 End Class

@@ -301,7 +301,7 @@ err_handler:
         Text9.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim Msg As MsgBoxResult
         Dim StrMessage As String = String.Empty
@@ -331,7 +331,7 @@ err_handler:
     ''' Asks for confirmation, then logs the entry, saves it, prints the commitment slip and either
     ''' reloads the form or stays on the same bill. Answering No does nothing.
     ''' </summary>
-    Private Sub BtnAcceptPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnAcceptPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAcceptPrint.Click
         On Error GoTo err_handler
         Dim BILLNOW As String = String.Empty
         Dim Msg As Integer

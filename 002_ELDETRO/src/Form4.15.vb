@@ -393,7 +393,7 @@ step1:
 
     End Sub
 
-    Private Sub chkScheduleH_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub chkScheduleH_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles chkScheduleH.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             Check1.Focus()

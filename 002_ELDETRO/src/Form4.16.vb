@@ -168,7 +168,7 @@ Partial Class Form4
         Call JKSearchInDataGrid(DataGridView1, lblgrdSearch, DataGridView1.CurrentCell.ColumnIndex)
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim strmsg As String = String.Empty, Msg As String = String.Empty, intMsg As MsgBoxResult
         Dim def As MsgBoxStyle
@@ -219,7 +219,7 @@ Partial Class Form4
         End Try
     End Sub
 
-    Private Sub pbOpng_Click(sender As Object, e As EventArgs)
+    Private Sub pbOpng_Click(sender As Object, e As EventArgs) Handles pbOpng.Click
         Try
             If IO.File.Exists(Application.StartupPath & "\impImg\prodopng_main.gif") = True Then
                 ' The current image is disposed first because Image.FromFile keeps its file
@@ -305,7 +305,7 @@ Partial Class Form4
         End If
     End Function
 
-    Private Sub dgvProductSearch_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub dgvProductSearch_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvProductSearch.KeyDown
         If e.KeyCode = Keys.Return Then
             ' Column 0 of the current row holds pname.
             Text2.Text = CStr(dgvProductSearch(0, dgvProductSearch.CurrentCell.RowIndex).Value)
@@ -452,7 +452,7 @@ Partial Class Form4
         End If
     End Function
 
-    Private Sub BtnHsnSac_Click(sender As Object, e As EventArgs)
+    Private Sub BtnHsnSac_Click(sender As Object, e As EventArgs) Handles BtnHsnSac.Click
         On Error Resume Next
         Dim frm As Object = New Sk_FrmHsnSac
         Call SK_MasterForm(Text38, frm, 0)

@@ -45,7 +45,7 @@ ERR1:
 #End Region
 
 #Region "BtnEcommerPrd_Click"
-    Private Sub BtnEcommerPrd_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnEcommerPrd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnEcommerPrd.Click
         On Error Resume Next
         ' The connection, connection string and table settings are assigned onto a Main instance
         ' before the product editor is built.

@@ -79,7 +79,7 @@ Partial Friend Class Form4
         Call KeyF(eventArgs)
     End Sub
 
-    Private Sub ChkLoose_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs)
+    Private Sub ChkLoose_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles ChkLoose.KeyPress
 
         On Error Resume Next
         Call KeyF(eventArgs)

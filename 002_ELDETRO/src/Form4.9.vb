@@ -572,13 +572,13 @@ Partial Friend Class Form4
     ''' <summary>
     ''' End moves to txtUnit and Escape moves to Text33. Both also hide Frame10.
     ''' </summary>
-    Private Sub Textprddetail_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Textprddetail_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Textprddetail.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.End Then txtUnit.Focus()
         If eventArgs.KeyCode = System.Windows.Forms.Keys.End Then Frame10.Visible = False
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Text33.Focus() : Frame10.Visible = False
     End Sub
-    Private Sub Textprddetail_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Textprddetail_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Textprddetail.KeyPress
         On Error Resume Next
         ' Subtracting 32 turns a–z (97–122) into A–Z (65–90).
         If (Asc(eventArgs.KeyChar) >= 97) And (Asc(eventArgs.KeyChar) <= 122) Then

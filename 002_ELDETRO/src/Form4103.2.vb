@@ -30,7 +30,7 @@ Partial Class Form4103
         End If
         MyBase.WndProc(m)
     End Sub
-    Private Sub Check1_KeyUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Check1_KeyUp(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Check1.KeyUp
         On Error Resume Next
 
 
@@ -267,7 +267,7 @@ Partial Class Form4103
         eventArgs.Cancel = eventArgs.Cancel
         ppp = Nothing
     End Sub
-	Private Sub Combo11_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo11_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Combo11.SelectedIndexChanged
         On Error Resume Next
 
         ' Picking a value in one of Combo4, Combo11 or Combo12 clears the other two, so at most
@@ -275,7 +275,7 @@ Partial Class Form4103
         Combo4.Text = ""
         Combo12.Text = ""
     End Sub
-	Private Sub Combo11_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo11_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Combo11.Enter
         On Error Resume Next
 
 
@@ -307,7 +307,7 @@ Partial Class Form4103
         DropCombo(Combo11, 0)
         mytable = Nothing : i = 0 : j = 0 : str = Nothing : str1 = Nothing
     End Sub
-	Private Sub Combo11_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Combo11_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo11.KeyPress
         On Error Resume Next
 
         ' Escape hides Frame3 and sends focus back to the product box.
@@ -315,14 +315,14 @@ Partial Class Form4103
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-	Private Sub Combo12_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo12_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Combo12.SelectedIndexChanged
         On Error Resume Next
 
 
         Combo11.Text = ""
         Combo4.Text = ""
     End Sub
-	Private Sub Combo12_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo12_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Combo12.Enter
         On Error Resume Next
 
 
@@ -341,7 +341,7 @@ Partial Class Form4103
         End If
         DropCombo(Combo12, 0)
     End Sub
-	Private Sub Combo12_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Combo12_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo12.KeyPress
         On Error Resume Next
 
 

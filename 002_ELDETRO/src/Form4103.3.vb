@@ -116,7 +116,7 @@ EXITLINE:
     End Sub
 
 
-    Private Sub Combo4_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo4_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo4.SelectedIndexChanged
         On Error Resume Next
         Dim groupname As String = String.Empty
         Combo11.Text = "" : Combo12.Text = ""
@@ -133,7 +133,7 @@ EXITLINE:
         End If
         Exit Sub
     End Sub
-    Private Sub Combo4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo4.Enter
         On Error Resume Next
         ' Groups are reloaded only when the item count differs from Mytable7's record count.
         If Combo4.Items.Count = Mytable7.RecordCount Then
@@ -151,7 +151,7 @@ EXITLINE:
         Exit Sub
     End Sub
 
-    Private Sub Combo4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo4.KeyPress
         On Error Resume Next
         ' Escape closes the group frame and returns focus to the product field.
         If Asc(eventArgs.KeyChar) = 27 Then
@@ -165,13 +165,13 @@ EXITLINE:
         Exit Sub
     End Sub
 
-    Private Sub Combo7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo7.Enter
         On Error Resume Next
         DropCombo(Combo7, 0)
         Exit Sub
     End Sub
 
-    Private Sub Combo7_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo7_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo7.KeyPress
         On Error Resume Next
         Dim mbatch As String = String.Empty
         Dim tmpname As String = String.Empty

@@ -464,12 +464,12 @@ n:
 		On Error Resume Next
 		Text16.BackColor = systemColor.White
 	End Sub
-	Private Sub Text17_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text17_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text17.Enter
 		On Error Resume Next
 		Text17.SelectAll()
 		Text17.BackColor = systemColor.Lime
 	End Sub
-	Private Sub Text17_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text17_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text17.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		KeyF(eventArgs)
@@ -478,11 +478,11 @@ n:
 			eventArgs.Handled = True
 		End If
 	End Sub
-	Private Sub Text17_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text17_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text17.Leave
 		On Error Resume Next
 		Text17.BackColor = systemColor.White
 	End Sub
-	Private Sub Text17_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+	Private Sub Text17_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text17.Validating
 		Dim Cancel As Boolean = eventArgs.Cancel
 		On Error Resume Next
         If isFormClosing = True Then Cancel = False : Exit Sub
@@ -512,12 +512,12 @@ n:
 		DtHolStat = False
 		msgText = Nothing
 	End Sub
-	Private Sub Text18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text18_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text18.Enter
 		On Error Resume Next
 		Text18.SelectAll()
 		Text18.BackColor = systemColor.Lime
 	End Sub
-	Private Sub Text18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text18.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		On Error Resume Next
 		KeyF(eventArgs)
@@ -526,11 +526,11 @@ n:
 			eventArgs.Handled = True
 		End If
 	End Sub
-	Private Sub Text18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text18_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text18.Leave
 		On Error Resume Next
 		Text18.BackColor = systemColor.White
 	End Sub
-	Private Sub Text18_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+	Private Sub Text18_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text18.Validating
 		Dim Cancel As Boolean = eventArgs.Cancel
 		On Error Resume Next
         If isFormClosing = True Then Cancel = False : Exit Sub

@@ -33,13 +33,13 @@ Partial Friend Class Form4103
         End If
         eventArgs.Cancel = eventArgs.Cancel
     End Sub
-    Private Sub Text2_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text2_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text2.Enter
         On Error Resume Next
         Text2.SelectAll()
         Text2.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Text2_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text2_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
         On Error Resume Next
         ' Only ASCII a–z (97–122) are shifted down by 32 to upper case, for example 'a' (97)
         ' becomes 'A' (65). Other characters pass unchanged.
@@ -49,7 +49,7 @@ Partial Friend Class Form4103
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text2_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text2_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text2.Leave
         On Error Resume Next
         Text2.BackColor = System.Drawing.Color.White
     End Sub
@@ -138,23 +138,23 @@ Partial Friend Class Form4103
         Exit Sub
 
     End Sub
-    Private Sub Text22_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text22_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text22.Enter
         On Error Resume Next
 
         Text22.SelectAll()
         Text22.BackColor = Color.Lime
 
     End Sub
-    Private Sub Text22_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text22_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text22.KeyPress
         On Error Resume Next
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text22_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text22_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text22.Leave
         Text22.BackColor = Color.White
 
     End Sub
-    Private Sub Text22_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text22_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text22.Validating
         On Error Resume Next
         If isFormClosing = True Then
             eventArgs.Cancel = False
@@ -383,39 +383,39 @@ Partial Friend Class Form4103
         On Error Resume Next
         Text29.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text3_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text3_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text3.Enter
         On Error Resume Next
         Text3.SelectAll()
         Text3.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text3_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) > 96 And Asc(eventArgs.KeyChar) < 123 Then eventArgs.KeyChar = ChrW(Asc(eventArgs.KeyChar) - 32)
         If Asc(eventArgs.KeyChar) = 39 Then eventArgs.KeyChar = Chr(0)
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text3_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text3_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text3.Leave
         On Error Resume Next
         Text3.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text30_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text30_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text30.Enter
         On Error Resume Next
         Text30.SelectAll()
         Text30.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Text30_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text30_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text30.KeyPress
         On Error Resume Next
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text30_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text30_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text30.Leave
         On Error Resume Next
         Text30.BackColor = System.Drawing.Color.White
 
     End Sub
-    Private Sub Text30_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text30_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text30.Validating
         On Error Resume Next
         If isFormClosing = True Then
             eventArgs.Cancel = False

@@ -87,7 +87,7 @@ Partial Friend Class Form4103
 		End If
 		eventArgs.Cancel = eventArgs.Cancel
 	End Sub
-	Private Sub Text37_Enter(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text37_Enter(eventSender As Object, eventArgs As System.EventArgs) Handles Text37.Enter
 		On Error Resume Next
 		Text37.SelectAll()
 		Text37.BackColor = System.Drawing.Color.Lime
@@ -105,7 +105,7 @@ Partial Friend Class Form4103
 	''' <summary>
 	''' In multiline mode the lookup, Ctrl+D and narration keys are ignored and only Keyb runs.
 	''' </summary>
-	Private Sub Text37_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text37_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text37.KeyDown
 		On Error Resume Next
 		If Sk_Mod_Req_Globalfunction.RkCheckRemarksMultiline() = 1 Then
 		Else
@@ -127,7 +127,7 @@ Partial Friend Class Form4103
 	End Sub
 
 
-	Private Sub Text37_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text37_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text37.KeyPress
 		On Error Resume Next
 		' Letters a-z (97-122) are shifted by 32 to A-Z, and the apostrophe (39) is swallowed.
 		If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then
@@ -164,7 +164,7 @@ Partial Friend Class Form4103
 	End Sub
 
 
-	Private Sub Text37_Leave(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text37_Leave(eventSender As Object, eventArgs As System.EventArgs) Handles Text37.Leave
 		On Error Resume Next
 		Text37.BackColor = System.Drawing.Color.White
 		' Single-line remarks are trimmed on exit; multiline text keeps its whitespace and only
@@ -175,7 +175,7 @@ Partial Friend Class Form4103
 			Text37.Text = Text37.Text.Trim
 		End If
 	End Sub
-	Private Sub Text37_MouseDown(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text37_MouseDown(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text37.MouseDown
 		On Error Resume Next
 		Dim commondlg, CDC As Object
 		If Sk_Mod_Req_Globalfunction.RkCheckRemarksMultiline() = 1 Then
@@ -477,22 +477,22 @@ Partial Friend Class Form4103
 		On Error Resume Next
 		Text52.BackColor = System.Drawing.Color.White
 	End Sub
-	Private Sub Text6_TextChanged(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text6_TextChanged(eventSender As Object, eventArgs As System.EventArgs) Handles Text6.TextChanged
 		On Error Resume Next
 		' The tooltip shows the entered date in long-date form.
 		ToolTip1.SetToolTip(Text6, Format(Text6.Text, "long date"))
 	End Sub
-	Private Sub Text6_Enter(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text6_Enter(eventSender As Object, eventArgs As System.EventArgs) Handles Text6.Enter
 		On Error Resume Next
 		Text6.SelectAll()
 		Text6.BackColor = System.Drawing.Color.Lime
 	End Sub
-	Private Sub Text6_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text6_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text6.KeyPress
 		On Error Resume Next
 		Call KeyF(eventArgs)
 		eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
 	End Sub
-	Private Sub Text6_Leave(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text6_Leave(eventSender As Object, eventArgs As System.EventArgs) Handles Text6.Leave
 		On Error Resume Next
 		Text6.BackColor = System.Drawing.Color.White
 	End Sub

@@ -16,7 +16,7 @@ Partial Friend Class Form4103
     Public WithEvents Command5 As System.Windows.Forms.Button
     Public WithEvents Command7 As System.Windows.Forms.Button
 
-    Private Sub Text6_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text6_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text6.Validating
         On Error Resume Next
 
         Dim Cancel As Boolean = eventArgs.Cancel
@@ -362,7 +362,7 @@ Partial Friend Class Form4103
         End If
         eventArgs.Cancel = Cancel
     End Sub
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
 
         Randomize()
@@ -378,7 +378,7 @@ Partial Friend Class Form4103
             Command5.BackColor = System.Drawing.Color.Red
         End If
     End Sub
-    Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer2.Tick
         On Error Resume Next
 
         Randomize()
@@ -397,7 +397,7 @@ Partial Friend Class Form4103
         Call ReplaceOutCalTotal(Me)
     End Sub
 
-    Private Sub Text5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Text5_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text5.TextChanged
         On Error Resume Next
 
         Dim frmreplaceout_text5cnt As Integer
@@ -465,7 +465,7 @@ Partial Friend Class Form4103
         End If
     End Sub
 
-    Private Sub Text5_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text5_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text5.KeyDown
         On Error Resume Next
         Dim CompName As String = String.Empty
 
@@ -483,14 +483,14 @@ Partial Friend Class Form4103
             Call Sk_Mod_Req_Globalfunction.SK_SavemultiIntSno(Text5, "INVNO", "REPLACEOUT", pms.G_Con, Me.Handle.ToInt32.ToString)
         End If
     End Sub
-    Private Sub Text5_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text5_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text5.Enter
         On Error Resume Next
 
         Text5.SelectionStart = 0
         Text5.SelectionLength = Len(Text5.Text)
         Text5.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text5_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text5_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text5.KeyPress
         On Error Resume Next
 
         ' Enter moves to the next field by sending Tab.
@@ -507,7 +507,7 @@ Partial Friend Class Form4103
         End If
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub Text5_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text5_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text5.Leave
         On Error Resume Next
 
         Text5.BackColor = System.Drawing.Color.White
@@ -522,7 +522,7 @@ Partial Friend Class Form4103
             End If
         End If
     End Sub
-    Private Sub Text5_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text5_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text5.Validating
         On Error Resume Next
 
         ' A blank number skips every check, including the reservation check.
@@ -560,7 +560,7 @@ Partial Friend Class Form4103
         eventArgs.Cancel = Cancel
     End Sub
 
-    Private Sub Text5_LostFocus(sender As Object, e As EventArgs)
+    Private Sub Text5_LostFocus(sender As Object, e As EventArgs) Handles Text5.LostFocus
         Text5.BackColor = Color.White
     End Sub
 End Class

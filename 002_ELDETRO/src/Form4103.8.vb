@@ -9,7 +9,7 @@ Partial Class Form4103
     ''' F2 opens a pick list of existing replace-out vouchers, and Insert starts a new one. The
     ''' parameter recordset is opened on every key release, whichever key it was.
     ''' </summary>
-    Private Sub Text5_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub Text5_KeyUp(sender As Object, e As KeyEventArgs) Handles Text5.KeyUp
         On Error Resume Next
         ' Text6 must hold a valid date before the call below receives it, so a blank or broken
         ' entry becomes today.
@@ -289,19 +289,19 @@ Partial Class Form4103
         Keyb(e)
     End Sub
 
-    Private Sub Text18_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text18_KeyDown(sender As Object, e As KeyEventArgs) Handles Text18.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text17_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text17_KeyDown(sender As Object, e As KeyEventArgs) Handles Text17.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text22_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text22_KeyDown(sender As Object, e As KeyEventArgs) Handles Text22.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text30_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text30_KeyDown(sender As Object, e As KeyEventArgs) Handles Text30.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
@@ -381,12 +381,12 @@ Partial Class Form4103
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Command2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Command2_KeyDown(sender As Object, e As KeyEventArgs) Handles Command2.KeyDown
         On Error Resume Next
         Keyb(e)
         If e.KeyCode = Keys.Escape Then Me.Text5.Focus()
     End Sub
-    Private Sub Command4_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Command4_KeyDown(sender As Object, e As KeyEventArgs) Handles Command4.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
@@ -394,20 +394,20 @@ Partial Class Form4103
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Command3_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Command3_KeyDown(sender As Object, e As KeyEventArgs) Handles Command3.KeyDown
         On Error Resume Next
         Keyb(e)
         If e.KeyCode = Keys.Escape Then Me.Text5.Focus()
     End Sub
-    Private Sub Text3_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text3_KeyDown(sender As Object, e As KeyEventArgs) Handles Text3.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text2_KeyDown(sender As Object, e As KeyEventArgs) Handles Text2.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text6_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Text6_KeyDown(sender As Object, e As KeyEventArgs) Handles Text6.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
@@ -424,7 +424,7 @@ Partial Class Form4103
         On Error Resume Next
         Me.List1.SetSelected(0, False) : Me.List1.BackColor = Color.White
     End Sub
-    Private Sub Form4103_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form4103_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         ' Runs on every close, with the current voucher number and this window's handle.
         pmsessgballReplaceout.JK_RejectAll(Me.Text5.Text, "replaceout", Me.Handle.ToInt32.ToString, 1, Nothing)
@@ -432,21 +432,21 @@ Partial Class Form4103
         GC.Collect()
     End Sub
 
-    Private Sub Text17_GotFocus(sender As Object, e As EventArgs)
+    Private Sub Text17_GotFocus(sender As Object, e As EventArgs) Handles Text17.GotFocus
         On Error Resume Next
         Me.Text17.SelectAll()
         Me.Text17.BackColor = Color.Lime
     End Sub
-	Private Sub Text22_GotFocus(sender As Object, e As EventArgs)
+	Private Sub Text22_GotFocus(sender As Object, e As EventArgs) Handles Text22.GotFocus
 		On Error Resume Next
 		Me.Text22.SelectAll()
 	End Sub
-    Private Sub Text30_GotFocus(sender As Object, e As EventArgs)
+    Private Sub Text30_GotFocus(sender As Object, e As EventArgs) Handles Text30.GotFocus
         On Error Resume Next
         Me.Text30.SelectAll()
         Me.Text30.BackColor = Color.Lime
     End Sub
-	Private Sub Text18_GotFocus(sender As Object, e As EventArgs)
+	Private Sub Text18_GotFocus(sender As Object, e As EventArgs) Handles Text18.GotFocus
 		On Error Resume Next
 		Me.Text18.SelectAll()
 		Me.Text18.BackColor = Color.Lime
@@ -460,7 +460,7 @@ Partial Class Form4103
         On Error Resume Next
         Me.Command11.BackColor = Color.Lime
     End Sub
-    Private Sub Text6_GotFocus(sender As Object, e As EventArgs)
+    Private Sub Text6_GotFocus(sender As Object, e As EventArgs) Handles Text6.GotFocus
         On Error Resume Next
         Me.Text6.SelectAll()
         Me.Text6.BackColor = System.Drawing.Color.Lime

@@ -407,14 +407,14 @@ Partial Friend Class Form7JK
         eventArgs.Cancel = Cancel
 	End Sub
 	
-	Private Sub Text2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Text2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text2.Enter
         On Error Resume Next
         Dim dateX, dateY, dateP As Date
         Text2.SelectAll()
         Text2.BackColor = System.Drawing.Color.Lime
     End Sub
 	
-	Private Sub Text2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text2.KeyDown
         On Error Resume Next
         Dim dateX, dateP As Date
         Dim dateY As Object
@@ -477,7 +477,7 @@ Partial Friend Class Form7JK
 	End If
 	End Sub
 	
-	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
 		On Error Resume Next
 		If Asc(eventArgs.KeyChar) = 13 Then
 			System.Windows.Forms.SendKeys.Send("{tab}")

@@ -11,7 +11,7 @@ Partial Friend Class Form7JK
     Public WithEvents Label23 As System.Windows.Forms.Label
     Public WithEvents Text20 As System.Windows.Forms.MaskedTextBox
 
-    Private Sub Text2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text2.Validating
         On Error Resume Next
         Dim x As Integer
         Dim fur As Object

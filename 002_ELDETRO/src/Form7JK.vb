@@ -298,7 +298,7 @@ Partial Friend Class Form7JK
     ''' There is no Handles clause here. Command1_Click calls this directly before saving an expense
     ''' voucher.
     ''' </summary>
-    Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
         On Error Resume Next
         Command10.Focus()
         rKChkExistingVCHRCM()
@@ -396,12 +396,12 @@ Partial Friend Class Form7JK
 
     End Sub
 
-    Private Sub Command10_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command10_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Enter
         On Error Resume Next
         Command10.BackColor = System.Drawing.Color.Red
     End Sub
 
-    Private Sub Command10_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command10_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Leave
         On Error Resume Next
         Command10.BackColor = System.Drawing.Color.Lime
     End Sub

@@ -195,7 +195,7 @@ Partial Friend Class Form8
         Command9.BackColor = Color.Lime
     End Sub
 
-    Private Sub Form8_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Form8_KeyDown(eventSender As System.Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
         ' F1 without Ctrl opens help.
         If Not eventArgs.Control And eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
@@ -276,7 +276,7 @@ Partial Friend Class Form8
         Exit Sub
     End Sub
 
-    Private Sub Form8_Load(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Form8_Load(eventSender As System.Object, eventArgs As System.EventArgs) Handles Me.Load
         On Error Resume Next
         ' The TextChanged handler is attached here rather than through Handles.
         AddHandler lblMoneySno.TextChanged, AddressOf lblMoneySno_TextChanged
@@ -289,7 +289,7 @@ Partial Friend Class Form8
         Exit Sub
     End Sub
 
-    Private Sub Form8_MouseDown(eventSender As System.Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Form8_MouseDown(eventSender As System.Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         On Error Resume Next
         Dim K As Integer
         K = CheckAccount(MSHFlexGrid1, 1, 2)
@@ -308,7 +308,7 @@ Partial Friend Class Form8
         Exit Sub
     End Sub
 
-    Private Sub Form8_FormClosed(eventSender As System.Object, eventArgs As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Form8_FormClosed(eventSender As System.Object, eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         On Error Resume Next
         ' Takes the same Text1, Text78, "mno", "[money]" and window handle as the
         ' SK_PrevMultiStrSnoDAOAll call in the delete handler.

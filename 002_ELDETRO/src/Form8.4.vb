@@ -307,16 +307,16 @@ EventExitSub:
         Cancel = False
         P_Cl = Nothing
     End Sub
-    Private Sub Text10_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text10_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text10.Enter
         On Error Resume Next
         Call DateFormatDll.Module1.TextSelect(Text10)
         Text10.SelectAll()
     End Sub
-    Private Sub Text10_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text10_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text10.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
-    Private Sub Text10_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text10_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text10.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
         Call DateFormatDll.Module1.KeyF(eventArgs)

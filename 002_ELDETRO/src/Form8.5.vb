@@ -12,7 +12,7 @@ Partial Friend Class Form8
     Public WithEvents Text11 As System.Windows.Forms.TextBox
     Public WithEvents Text20 As System.Windows.Forms.MaskedTextBox
 
-    Private Sub Text10_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text10_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text10.Validating
         On Error Resume Next
         ' The result is collected in a local and written back to eventArgs.Cancel at EventExitSub,
         ' so every exit path must go through that label.
@@ -283,7 +283,7 @@ EventExitSub:
         Text14.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Text15_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text15_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text15.Enter
         On Error Resume Next
         Text15.SelectAll()
         If Text15.Text.Trim.Length = 0 Then
@@ -299,7 +299,7 @@ EventExitSub:
         Text15.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Text15_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text15_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text15.KeyDown
         On Error Resume Next
         Dim KeyCode As Integer = eventArgs.KeyCode
 
@@ -314,7 +314,7 @@ EventExitSub:
         KeyCode = 0
     End Sub
 
-    Private Sub Text15_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text15_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text15.KeyPress
         On Error Resume Next
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         ' Enter moves to the next field by sending Tab. The Enter character itself is still passed
@@ -333,25 +333,25 @@ EventExitSub:
         End If
     End Sub
 
-    Private Sub Text15_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text15_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text15.Leave
         On Error Resume Next
         Text15.BackColor = System.Drawing.Color.White
 
     End Sub
 
-    Private Sub Text2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text2.Enter
         On Error Resume Next
         DateFormatDll.Module1.TextSelect(Text2)
         Text2.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub Text2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text2.Leave
         On Error Resume Next
         Text2.BackColor = System.Drawing.Color.White
 
     End Sub
 
-    Private Sub Text2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text2.KeyDown
         On Error Resume Next
         Dim Adodc As Microsoft.Office.Interop.Access.Dao.Recordset
         Dim Adodc1 As Microsoft.Office.Interop.Access.Dao.Recordset
@@ -425,7 +425,7 @@ EventExitSub:
         date1 = Nothing
     End Sub
 
-    Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text2.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidateSpecialChar(Asc(eventArgs.KeyChar)))
 
@@ -436,7 +436,7 @@ EventExitSub:
         End If
     End Sub
 
-    Private Sub Text2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text2.Validating
         On Error Resume Next
         Dim Cancel As Boolean = eventArgs.Cancel
 

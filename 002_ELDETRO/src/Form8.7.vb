@@ -422,7 +422,7 @@ Partial Class Form8
         End If
     End Sub
 
-    Private Sub Form8_Shown(sender As Object, e As EventArgs)
+    Private Sub Form8_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         On Error Resume Next
         ' Opens the payment-mode list at once when Combo1 has the first focus.
         If Me.ActiveControl.Name.ToUpper = "Combo1".ToUpper Then
@@ -435,7 +435,7 @@ Partial Class Form8
         End If
     End Sub
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
     End Sub
 

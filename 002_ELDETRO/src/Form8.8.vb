@@ -50,7 +50,7 @@ Partial Friend Class Form8
         Command2.PerformClick()
     End Sub
 
-    Private Sub Form8_FormClosing(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form8_FormClosing(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         'On Error Resume Next
         pmsessgball.JK_RejectAll(Text1.Text, "money", CStr(Me.Handle.ToInt32), Me.Handle.ToInt32, Nothing)
@@ -80,7 +80,7 @@ Partial Friend Class Form8
         lblMoneySno = Nothing
         GC.Collect()
     End Sub
-    Private Sub Form8_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Form8_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Nothing sets the numeric fields to 0, the Boolean fields to False and the strings and
         ' objects to null.
         drvalue = Nothing
@@ -151,7 +151,7 @@ Partial Friend Class Form8
         Me.Text12.SelectAll()
         Me.Text12.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text2_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text2_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Text2.GotFocus
         'On Error Resume Next
         Me.Text2.SelectAll()
         Me.Text2.BackColor = System.Drawing.Color.Lime
@@ -160,7 +160,7 @@ Partial Friend Class Form8
         'On Error Resume Next
         Me.Text20.SelectAll()
     End Sub
-    Private Sub Text15_Validating(sender As Object, e As CancelEventArgs)
+    Private Sub Text15_Validating(sender As Object, e As CancelEventArgs) Handles Text15.Validating
         ' With empty text, focus follows the normal tab order.
         If Text15.Text <> "" Then
             Command1.Focus()

@@ -1445,7 +1445,7 @@ err_11_change:
         End If
     End Sub
 
-    Private Sub Text3_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Text3.Validating, Text3.Validating
+    Private Sub Text3_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Text3.Validating
         On Error Resume Next
         Dim adate As String = String.Empty
         ' The mask holds MM/YYYY only, so a day is prefixed to test it as a date, e.g. "03/2024"

@@ -127,7 +127,7 @@ Public Class FrmAutoBackupServiceNet4
 
     End Sub
 
-    Private Sub BtnShow_Click(sender As Object, e As EventArgs)
+    Private Sub BtnShow_Click(sender As Object, e As EventArgs) Handles BtnShow.Click
 
     End Sub
 

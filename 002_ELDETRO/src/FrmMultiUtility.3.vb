@@ -83,7 +83,7 @@ Partial Public Class FrmMultiUtility
         pnlWait.BringToFront()
         pnlWait.Visible = True
     End Sub
-    Private Sub PmsMultiUtility_Load(sender As Object, e As System.EventArgs)
+    Private Sub PmsMultiUtility_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         On Error Resume Next
         Dim blnMultiAutoBackup As Boolean
         ' The resize is applied only once. Clearing the flag stops a later Load from resizing the
@@ -121,7 +121,7 @@ Partial Public Class FrmMultiUtility
     Private Sub btnclose_Click_1(sender As System.Object, e As System.EventArgs) Handles btnclose.Click
         Me.Close()
     End Sub
-    Private Sub Lblrepairdb_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Lblrepairdb_Click(sender As System.Object, e As System.EventArgs) Handles Lblrepairdb.Click
         On Error Resume Next
         Dim blnIsFailed As Integer
         Dim FrmProgress As Object
@@ -240,7 +240,7 @@ Partial Public Class FrmMultiUtility
     Private Sub lblClose_Click(sender As Object, e As System.EventArgs) Handles lblClose.Click
         Me.Close()
     End Sub
-    Private Sub lblinvNo_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub lblinvNo_Click(sender As System.Object, e As System.EventArgs) Handles lblinvNo.Click
         On Error Resume Next
         CleanandResetInvoiceNumbers_MultiUtility()
 

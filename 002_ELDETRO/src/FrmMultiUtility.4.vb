@@ -211,7 +211,7 @@ Partial Public Class FrmMultiUtility
 
 #Region "Closing Menu"
     'Description: Shows the closing menu at the clicked point of the year image.
-    Private Sub imgCFYear_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub imgCFYear_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles imgCFYear.MouseClick
         On Error Resume Next
         ' Only a left click opens the menu here, at the click point relative to the image.
         If e.Button = MouseButtons.Left Then

@@ -9,7 +9,7 @@ Partial Public Class JK_FormEmailSetting
     Public WithEvents lblPDFFileName As System.Windows.Forms.LinkLabel
     Private WithEvents txtMover As System.Windows.Forms.TextBox
 
-    Private Sub JK_FormEmailSetting_Load(sender As Object, e As EventArgs)
+    Private Sub JK_FormEmailSetting_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' With On Error Resume Next, a failure in any step, including one raised inside the called
         ' JK_ routines, skips only that statement and loading continues.
         On Error Resume Next
@@ -54,7 +54,7 @@ Partial Public Class JK_FormEmailSetting
         Text6.Focus()
 
     End Sub
-    Private Sub mbtnCompose_Click(sender As Object, e As EventArgs)
+    Private Sub mbtnCompose_Click(sender As Object, e As EventArgs) Handles mbtnCompose.Click
         On Error Resume Next
         LabMenuTxt.Text = "Compose"
 
@@ -76,7 +76,7 @@ Partial Public Class JK_FormEmailSetting
         mbtnSettings.BackColor = Color.FromArgb(242, 242, 242)
         Text6.Focus()
     End Sub
-    Private Sub mbtnContainer_Click(sender As Object, e As EventArgs)
+    Private Sub mbtnContainer_Click(sender As Object, e As EventArgs) Handles mbtnContainer.Click
         On Error Resume Next
 
         LabMenuTxt.Text = "Container"
@@ -199,7 +199,7 @@ Partial Public Class JK_FormEmailSetting
             MsgBox("Internet Not available", MsgBoxStyle.SystemModal, "PMS")
         End If
     End Sub
-    Private Sub btnSetSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSetSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetSave.Click
         On Error Resume Next
         ' The tab index selects what is saved: 0 is the no-reply acceptance, 1 is settings per
         ' invoice type, and 2 is settings per report type. Any other index saves nothing.
@@ -236,7 +236,7 @@ Partial Public Class JK_FormEmailSetting
             Return cp
         End Get
     End Property
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         On Error Resume Next
         ' The image shows plus while the tag list is hidden and minus while it is shown.
         ' BringToFront keeps the list above the panel it overlaps.
@@ -269,7 +269,7 @@ Partial Public Class JK_FormEmailSetting
         On Error Resume Next
         eventArgs.Cancel = Cancel
     End Sub
-    Private Sub txtMover_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragDrop
         On Error Resume Next
 
         ' Only lists that DragEnter hid, marked by Tag "1", are shown again. The mark is cleared
@@ -289,7 +289,7 @@ Partial Public Class JK_FormEmailSetting
             sender.Focus()
         End If
     End Sub
-    Private Sub dgSMSTag_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub dgSMSTag_MouseDown(sender As Object, e As MouseEventArgs) Handles dgSMSTag.MouseDown
         On Error Resume Next
 
         ' The column test reads the current cell as it stood before this click. The hit test below
@@ -342,7 +342,7 @@ Partial Public Class JK_FormEmailSetting
     ''' Records the target box in txtMover and hides the floating tag lists so they do not cover the
     ''' field. Tag "1" marks a list that was visible, so DragDrop can show it again.
     ''' </summary>
-    Private Sub txtMover_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             txtMover = CType(sender, TextBox)
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
@@ -362,7 +362,7 @@ Partial Public Class JK_FormEmailSetting
     ''' character. For example, a pointer over index 4 puts the caret at 5. sender is late-bound, so
     ''' this works for any of the three target boxes.
     ''' </summary>
-    Private Sub txtMover_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragOver
         Dim pt As Point = sender.PointToClient(Cursor.Position)
         Dim cursorloc As Integer = sender.GetCharIndexFromPosition(pt)
         e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
@@ -375,18 +375,18 @@ Partial Public Class JK_FormEmailSetting
         sender.Refresh()
         sender.Focus()
     End Sub
-    Private Sub dgSMSTag_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub dgSMSTag_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles dgSMSTag.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
         End If
     End Sub
-    Private Sub dgSMSTag_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub dgSMSTag_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles dgSMSTag.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
 
         End If
     End Sub
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         On Error Resume Next
         Me.Close()
     End Sub
@@ -405,12 +405,12 @@ Partial Public Class JK_FormEmailSetting
             flp1.BringToFront()
         End If
     End Sub
-    Private Sub DataGridView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub DataGridView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
         End If
     End Sub
-    Private Sub DataGridView1_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub DataGridView1_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
         End If
@@ -419,7 +419,7 @@ Partial Public Class JK_FormEmailSetting
     ''' Same drag start as dgSMSTag_MouseDown, taking the tag from column 0 of this grid. The
     ''' targets are the same three compose fields.
     ''' </summary>
-    Private Sub DataGridView1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DataGridView1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
         On Error Resume Next
 
         If e.Button = MouseButtons.Left And DataGridView1.CurrentCell.ColumnIndex = 0 Then
@@ -464,15 +464,15 @@ Partial Public Class JK_FormEmailSetting
     ''' The selection is highlighted only while the grid has focus. On leaving, it turns white and
     ''' is hidden against the rows.
     ''' </summary>
-    Private Sub DataGridView1_GotFocus(sender As Object, e As EventArgs)
+    Private Sub DataGridView1_GotFocus(sender As Object, e As EventArgs) Handles DataGridView1.GotFocus
         On Error Resume Next
         DataGridView1.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(194, 224, 255)
     End Sub
-    Private Sub DataGridView1_LostFocus(sender As Object, e As EventArgs)
+    Private Sub DataGridView1_LostFocus(sender As Object, e As EventArgs) Handles DataGridView1.LostFocus
         On Error Resume Next
         DataGridView1.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
-    Private Sub TxtContent_TextChanged(eventSender As Object, eventArgs As EventArgs)
+    Private Sub TxtContent_TextChanged(eventSender As Object, eventArgs As EventArgs) Handles TxtContent.TextChanged
         On Error Resume Next
         ' Shows the length against MaxLength. For example, 12 characters with a MaxLength of 160
         ' gives "Char: 12/160".
@@ -482,7 +482,7 @@ Partial Public Class JK_FormEmailSetting
     ''' Replaces any selection with the dropped tag at the caret. It then shows flp1, which
     ''' DragEnter hid, whatever its state before the drag.
     ''' </summary>
-    Private Sub TxtContent_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragDrop
         On Error Resume Next
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             Dim st As String
@@ -495,7 +495,7 @@ Partial Public Class JK_FormEmailSetting
     ''' <summary>
     ''' Hides flp1 while dragging over the content box. The drop shows it again.
     ''' </summary>
-    Private Sub TxtContent_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Move Or DragDropEffects.Copy
             flp1.Visible = False
@@ -504,7 +504,7 @@ Partial Public Class JK_FormEmailSetting
     ''' <summary>
     ''' Same caret rule as txtMover_DragOver: one past the character under the pointer.
     ''' </summary>
-    Private Sub TxtContent_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragOver
         Dim pt As Point = TxtContent.PointToClient(Cursor.Position)
         Dim cursorloc As Integer = TxtContent.GetCharIndexFromPosition(pt)
         cursorloc = cursorloc + 1
@@ -514,10 +514,10 @@ Partial Public Class JK_FormEmailSetting
         TxtContent.Refresh()
         TxtContent.Focus()
     End Sub
-    Private Sub TxtContent_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub TxtContent_Enter(eventSender As Object, eventArgs As EventArgs) Handles TxtContent.Enter
         Label8.Text = "Char: " & Len(TxtContent.Text) & "/" & TxtContent.MaxLength
     End Sub
-    Private Sub NewTemplateToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NewTemplateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NewTemplateToolStripMenuItem.Click
         On Error Resume Next
         ' Hiding the add panel re-enables PnlTemplate. Showing it does not disable PnlTemplate
         ' here.
@@ -542,7 +542,7 @@ Partial Public Class JK_FormEmailSetting
         TxtContent.Text = ""
         DataGridView3.Focus()
     End Sub
-    Private Sub txtname_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtname_KeyDown(sender As Object, e As KeyEventArgs) Handles txtname.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             ' Escape goes to Button2 when the content is empty once line breaks and spaces are
@@ -554,11 +554,11 @@ Partial Public Class JK_FormEmailSetting
             End If
         End If
     End Sub
-    Private Sub txtname_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtname_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtname.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(e)
     End Sub
-    Private Sub TxtContent_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtContent_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtContent.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             If TxtContent.Text.Replace(vbCrLf, "").Trim = "" Then

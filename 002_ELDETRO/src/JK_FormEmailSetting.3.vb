@@ -103,7 +103,7 @@ Partial Public Class JK_FormEmailSetting
     ''' This deletes every checked template by its Sno, then reloads the grid and reports whether
     ''' anything was checked.
     ''' </summary>
-    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
         On Error Resume Next
         If DataGridView3.RowCount > 0 Then
             Dim iSdeleted As Boolean = False
@@ -138,7 +138,7 @@ Partial Public Class JK_FormEmailSetting
         End If
     End Sub
 
-    Private Sub DataGridView3_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellContentClick
         If e.ColumnIndex = 0 Then
             ' The checkbox is flipped here by hand, and the delete loop reads the value this
             ' leaves behind.
@@ -150,7 +150,7 @@ Partial Public Class JK_FormEmailSetting
         End If
     End Sub
 
-    Private Sub DataGridView3_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellEndEdit
         On Error Resume Next
         If DataGridView3.RowCount > 0 Then
 
@@ -176,7 +176,7 @@ Partial Public Class JK_FormEmailSetting
 
     End Sub
 
-    Private Sub DataGridView3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataGridView3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView3.KeyDown
         On Error Resume Next
         ' Enter opens the Name or Content cell for editing instead of moving to the next row.
         If e.KeyCode = Keys.Enter And DataGridView3.CurrentCell.ColumnIndex = 2 Then
@@ -188,18 +188,18 @@ Partial Public Class JK_FormEmailSetting
         End If
     End Sub
 
-    Private Sub DataGridView3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.GotFocus
         On Error Resume Next
         DataGridView3.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(194, 224, 255)
     End Sub
 
-    Private Sub DataGridView3_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView3_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.LostFocus
         On Error Resume Next
         Label8.Text = ""
         DataGridView3.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub DataGridView3_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellEnter
         On Error Resume Next
         If e.ColumnIndex = 5 Then
             ' The length of the Content in column 3 is shown against a limit of 140 characters.
@@ -210,14 +210,14 @@ Partial Public Class JK_FormEmailSetting
 
     End Sub
 
-    Private Sub DataGridView3_Click(sender As Object, e As EventArgs)
+    Private Sub DataGridView3_Click(sender As Object, e As EventArgs) Handles DataGridView3.Click
         On Error Resume Next
         If DataGridView3.ColumnCount > 3 And DataGridView3.ColumnCount > 0 Then
             Label11.Text = "Char: " & Len(DataGridView3(3, DataGridView3.CurrentRow.Index).Value.ToString) & "/140"
         End If
     End Sub
 
-    Private Sub DataGridView3_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
+    Private Sub DataGridView3_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles DataGridView3.EditingControlShowing
         On Error Resume Next
         If TypeOf e.Control Is TextBox Then
             Dim dataGridViewTextBox = DirectCast(e.Control, Windows.Forms.TextBox)
@@ -516,7 +516,7 @@ err1:
         DataGridView2.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         On Error Resume Next
         If flp2.Visible = True Then
             LinkLabel2.Image = My.Resources.sms_plus

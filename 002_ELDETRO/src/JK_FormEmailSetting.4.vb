@@ -30,7 +30,7 @@ Partial Public Class JK_FormEmailSetting
         End If
     End Sub
 
-    Private Sub DownloadToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DownloadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DownloadToolStripMenuItem.Click
         Dim THCONNECTION As OleDbConnection
         Try
 

@@ -182,7 +182,7 @@ Err:
         Call KeyF(eventArgs)
     End Sub
 
-    Private Sub JK_FormEmailSetting_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub JK_FormEmailSetting_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
         On Error Resume Next
         curRow = 1
         curCol = 2
@@ -361,7 +361,7 @@ Err:
         Return dt
     End Function
 
-    Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
         On Error Resume Next
         If flp3.Visible = True Then
             LinkLabel4.Image = My.Resources.sms_plus
@@ -374,7 +374,7 @@ Err:
         End If
     End Sub
 
-    Private Sub LinkLabel5_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel5_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
         On Error Resume Next
         If flp4.Visible = True Then
             LinkLabel5.Image = My.Resources.sms_plus
@@ -386,32 +386,32 @@ Err:
         End If
     End Sub
 
-    Private Sub DgSelTemplate3_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub DgSelTemplate3_DragEnter(sender As Object, e As DragEventArgs) Handles DgSelTemplate3.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             ' Copy and Move are both allowed, to match the effects offered by DoDragDrop.
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
         End If
     End Sub
 
-    Private Sub DgSelTemplate3_DragOver(sender As Object, e As DragEventArgs)
+    Private Sub DgSelTemplate3_DragOver(sender As Object, e As DragEventArgs) Handles DgSelTemplate3.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
         End If
     End Sub
 
-    Private Sub DgSelTemplate3_GotFocus(sender As Object, e As EventArgs)
+    Private Sub DgSelTemplate3_GotFocus(sender As Object, e As EventArgs) Handles DgSelTemplate3.GotFocus
         On Error Resume Next
         ' The selection colour is shown only while the grid has focus, and goes white when focus
         ' leaves.
         DgSelTemplate3.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(194, 224, 255)
     End Sub
 
-    Private Sub DgSelTemplate3_LostFocus(sender As Object, e As EventArgs)
+    Private Sub DgSelTemplate3_LostFocus(sender As Object, e As EventArgs) Handles DgSelTemplate3.LostFocus
         On Error Resume Next
         DgSelTemplate3.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub DgSelTemplate3_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub DgSelTemplate3_MouseDown(sender As Object, e As MouseEventArgs) Handles DgSelTemplate3.MouseDown
         On Error Resume Next
         Dim hti As DataGridView.HitTestInfo
         ' The drag starts only if the current cell was already in column 0 before this click. The
@@ -462,19 +462,19 @@ Err:
         End If
     End Sub
 
-    Private Sub dgSMSTag3_DragEnter(sender As Object, e As DragEventArgs)
+    Private Sub dgSMSTag3_DragEnter(sender As Object, e As DragEventArgs) Handles dgSMSTag3.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
         End If
     End Sub
 
-    Private Sub dgSMSTag3_DragOver(sender As Object, e As DragEventArgs)
+    Private Sub dgSMSTag3_DragOver(sender As Object, e As DragEventArgs) Handles dgSMSTag3.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
         End If
     End Sub
 
-    Private Sub dgSMSTag3_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub dgSMSTag3_MouseDown(sender As Object, e As MouseEventArgs) Handles dgSMSTag3.MouseDown
         On Error Resume Next
         Dim hti As DataGridView.HitTestInfo
         If e.Button = Windows.Forms.MouseButtons.Left And dgSMSTag3.CurrentCell.ColumnIndex = 0 Then
@@ -521,21 +521,21 @@ Err:
     End Sub
 
 
-    Private Sub invoicetypeComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub invoicetypeComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles invoicetypeComboBox3.SelectedIndexChanged
         On Error Resume Next
 
         JK_getmailsettingForReport()
     End Sub
 
 
-    Private Sub invoicetypeComboBox3_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub invoicetypeComboBox3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles invoicetypeComboBox3.KeyPress
         On Error Resume Next
         ' The Enter key (character 13) moves focus to the subject box.
         If Asc(e.KeyChar) = 13 Then subjectRichTextBox3.Focus()
     End Sub
 
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         On Error Resume Next
         JK_DeleteSelectedmailsettingForReport()
         JK_mailsettingForReport()
@@ -543,12 +543,12 @@ Err:
     End Sub
 
 
-    Private Sub cbNoReply_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cbNoReply_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cbNoReply.CheckedChanged
 
     End Sub
 
 
-    Private Sub lblPDFFileName_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lblPDFFileName_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblPDFFileName.LinkClicked
         Dim vPDFName As String = "MailAuthorisation.pdf"
         Dim vPath As String = WArea & "\" & vPDFName
         ' The PDF is opened with its default viewer only if it exists in WArea. Otherwise nothing
@@ -557,7 +557,7 @@ Err:
             Process.Start(vPath)
         End If
     End Sub
-    Private Sub lnkCreateDefaultInvoiceType_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkCreateDefaultInvoiceType_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkCreateDefaultInvoiceType.LinkClicked
         CreateDefaultInvoiceType()
     End Sub
     Sub CreateDefaultInvoiceType()

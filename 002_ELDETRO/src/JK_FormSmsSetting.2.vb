@@ -11,7 +11,7 @@ Imports System.Security.Cryptography
 Partial Public Class JK_FormSmsSetting
     Inherits System.Windows.Forms.Form
 
-    Private Sub JK_FormSmsSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub JK_FormSmsSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Under On Error Resume Next, a loader below that fails is skipped and the rest still run,
         ' so the form opens even when one setting or grid does not load.
         On Error Resume Next
@@ -49,7 +49,7 @@ Partial Public Class JK_FormSmsSetting
         DeleteToolStripMenuItem.Visible = False
         ViewToolStripMenuItem.Visible = False
     End Sub
-    Private Sub mbtnCompose_Click(sender As Object, e As EventArgs)
+    Private Sub mbtnCompose_Click(sender As Object, e As EventArgs) Handles mbtnCompose.Click
         On Error Resume Next
         LabMenuTxt.Text = "Compose"
         pnlCompose.Location = New Point(41, 44)
@@ -72,7 +72,7 @@ Partial Public Class JK_FormSmsSetting
         txtPMobileNos.Focus()
     End Sub
 
-    Private Sub mbtnContainer_Click(sender As Object, e As EventArgs)
+    Private Sub mbtnContainer_Click(sender As Object, e As EventArgs) Handles mbtnContainer.Click
         On Error Resume Next
         LabMenuTxt.Text = "Container"
         PnlTemplate.Visible = False
@@ -187,7 +187,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub Txtmgtperson_TextChanged(sender As Object, e As EventArgs)
+    Private Sub Txtmgtperson_TextChanged(sender As Object, e As EventArgs) Handles Txtmgtperson.TextChanged
         On Error Resume Next
         If Txtmgtperson.Text = "" Then
             ' Clearing the name resets the stored person code to 0, so a stale code is not kept.
@@ -195,12 +195,12 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub Txtmgtperson_Enter(ByVal eventSender As Object, ByVal e As System.EventArgs)
+    Private Sub Txtmgtperson_Enter(ByVal eventSender As Object, ByVal e As System.EventArgs) Handles Txtmgtperson.Enter
         On Error Resume Next
         Txtmgtperson.SelectAll()
     End Sub
 
-    Private Sub Txtmgtperson_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Txtmgtperson_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Txtmgtperson.KeyPress
         On Error Resume Next
         Dim sSQL As String
         ' ASCII 97-122 are lowercase a-z. They are uppercased as typed, so lookups and the PHONE
@@ -224,7 +224,7 @@ Partial Public Class JK_FormSmsSetting
         sSQL = vbNullString
     End Sub
 
-    Private Sub Txtmgtperson_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Txtmgtperson_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Txtmgtperson.Validating
         On Error Resume Next
         ' A False result cancels validation, so focus cannot leave the box until the name passes.
         If SK_Strvalidate(Txtmgtperson, txtmgtPersonNo, "Pcode", "Pname", "Party", G_Con, "") = False Then
@@ -232,7 +232,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub dgSMSMsgSetting_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+    Private Sub dgSMSMsgSetting_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgSMSMsgSetting.EditingControlShowing
         On Error GoTo ErrorHandler
         Exit Sub
 ErrorHandler:
@@ -245,7 +245,7 @@ ErrorHandler:
         Resume Next
     End Sub
 
-    Private Sub btnOptional_Click(sender As Object, e As EventArgs)
+    Private Sub btnOptional_Click(sender As Object, e As EventArgs) Handles btnOptional.Click
         On Error Resume Next
         If PnlOptionalSetting.Visible = True Then
             PnlOptionalSetting.Visible = False
@@ -261,13 +261,13 @@ ErrorHandler:
         End If
     End Sub
 
-    Private Sub btnOptSetClose_Click(sender As Object, e As EventArgs)
+    Private Sub btnOptSetClose_Click(sender As Object, e As EventArgs) Handles btnOptSetClose.Click
         On Error Resume Next
         PnlOptionalSetting.Visible = False
         btnOptional.Focus()
     End Sub
 
-    Private Sub btnSetSave_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetSave_Click(sender As Object, e As EventArgs) Handles btnSetSave.Click
         On Error Resume Next
         Call JK_SaveSMSSetting261113()
     End Sub
@@ -301,7 +301,7 @@ ErrorHandler:
         MsgBox(Err.Description, MsgBoxStyle.Information)
         Resume Next
     End Sub
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         On Error Resume Next
         If flp.Visible = True Then
             LinkLabel1.Image = My.Resources.sms_plus
@@ -313,7 +313,7 @@ ErrorHandler:
             flp.BringToFront()
         End If
     End Sub
-    Private Sub Check6_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub Check6_CheckStateChanged(sender As Object, e As EventArgs) Handles Check6.CheckStateChanged
         On Error Resume Next
         Dim sngColNo As Short
         Dim sngCheck As Short
@@ -323,7 +323,7 @@ ErrorHandler:
         Call JK_SetMGT(sngColNo, sngCheck)
     End Sub
 
-    Private Sub Check5_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub Check5_CheckStateChanged(sender As Object, e As EventArgs) Handles Check5.CheckStateChanged
         On Error Resume Next
         Dim sngColNo As Short
         Dim sngCheck As Short
@@ -332,7 +332,7 @@ ErrorHandler:
         Call JK_SetMGT(sngColNo, sngCheck)
     End Sub
 
-    Private Sub Check7_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub Check7_CheckStateChanged(sender As Object, e As EventArgs) Handles Check7.CheckStateChanged
         On Error Resume Next
         Dim sngColNo As Short
         Dim sngCheck As Short
@@ -341,7 +341,7 @@ ErrorHandler:
         Call JK_SetMGT(sngColNo, sngCheck)
     End Sub
 
-    Private Sub Check8_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub Check8_CheckStateChanged(sender As Object, e As EventArgs) Handles Check8.CheckStateChanged
         On Error Resume Next
         Dim sngColNo As Short
         Dim sngCheck As Short
@@ -350,7 +350,7 @@ ErrorHandler:
         Call JK_SetMGT(sngColNo, sngCheck)
     End Sub
 
-    Private Sub dgSMSMsgSetting_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgSMSMsgSetting_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgSMSMsgSetting.CellContentClick
         If e.ColumnIndex = 0 Then
             ' Column 0 toggles on each content click. Any value other than True becomes True.
             If dgSMSMsgSetting.Item(0, e.RowIndex).Value = True Then
@@ -362,42 +362,42 @@ ErrorHandler:
             End If
         End If
     End Sub
-    Private Sub dgSMSMsgSetting_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSMSMsgSetting_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSMSMsgSetting.GotFocus
         On Error Resume Next
         dgSMSMsgSetting.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(Byte.Parse(194), Byte.Parse(224), Byte.Parse(255))
         ' Message text in column 5 wraps while the grid has focus so the whole text is visible.
         dgSMSMsgSetting.Columns(5).DefaultCellStyle.WrapMode = DataGridViewTriState.True
     End Sub
-    Private Sub dgSMSMsgSetting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSMSMsgSetting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSMSMsgSetting.LostFocus
         On Error Resume Next
         ' The character count is cleared when the grid loses focus and refilled by the next click.
         lblSMSSettingCharCount.Text = ""
         dgSMSMsgSetting.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
-    Private Sub dgSmsMgtPhNoSetting_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSmsMgtPhNoSetting_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSmsMgtPhNoSetting.GotFocus
         On Error Resume Next
         dgSmsMgtPhNoSetting.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(Byte.Parse(194), Byte.Parse(224), Byte.Parse(255))
     End Sub
-    Private Sub dgSmsMgtPhNoSetting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSmsMgtPhNoSetting_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSmsMgtPhNoSetting.LostFocus
         On Error Resume Next
         dgSmsMgtPhNoSetting.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
-    Private Sub dgSMSTag_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgSMSTag_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgSMSTag.CellContentClick
     End Sub
-    Private Sub dgSMSTag_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSMSTag_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSMSTag.GotFocus
         On Error Resume Next
         dgSMSTag.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(Byte.Parse(194), Byte.Parse(224), Byte.Parse(255))
     End Sub
-    Private Sub dgSMSTag_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSMSTag_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSMSTag.LostFocus
         On Error Resume Next
         dgSMSTag.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub TxtMgt_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TxtMgt_TextChanged(sender As Object, e As EventArgs) Handles TxtMgt.TextChanged
 
     End Sub
 
-    Private Sub TxtMgt_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtMgt_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TxtMgt.DoubleClick
         On Error Resume Next
         Dim sSQL As String
         sSQL = "PHONE1,PHONE2,PHONE3"
@@ -405,12 +405,12 @@ ErrorHandler:
         sSQL = vbNullString
     End Sub
 
-    Private Sub TxtMgt_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtMgt_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TxtMgt.Enter
         On Error Resume Next
         TxtMgt.SelectAll()
     End Sub
 
-    Private Sub TxtMgt_KeyDown(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtMgt_KeyDown(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMgt.KeyDown
         On Error Resume Next
         If (e.KeyCode = System.Windows.Forms.Keys.Escape) Then
             PnlOptionalSetting.Visible = False
@@ -418,7 +418,7 @@ ErrorHandler:
         End If
     End Sub
 
-    Private Sub TxtMgt_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtMgt_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMgt.KeyPress
         On Error Resume Next
         Dim sSQL As String
         sSQL = String.Empty
@@ -438,7 +438,7 @@ ErrorHandler:
         sSQL = Nothing
     End Sub
 
-    Private Sub TxtMgt_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TxtMgt_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TxtMgt.Validating
         On Error Resume Next
         Dim sSQL As String = String.Empty
         sSQL = TxtMgt.Text.Trim().ToUpper()
@@ -460,7 +460,7 @@ ErrorHandler:
         sSQL = Nothing
     End Sub
 
-    Private Sub Txtmgtperson_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Txtmgtperson_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Txtmgtperson.KeyDown
         On Error Resume Next
         If (e.KeyCode = System.Windows.Forms.Keys.Escape) Then
             PnlOptionalSetting.Visible = False
@@ -470,7 +470,7 @@ ErrorHandler:
         Keyb(e)
     End Sub
 
-    Private Sub CmdOk_Click(sender As Object, e As EventArgs)
+    Private Sub CmdOk_Click(sender As Object, e As EventArgs) Handles CmdOk.Click
         On Error Resume Next
         If Txtmgtperson.Text = "" Then
             MsgBox("Please Select The Mgt Phone To Send Sms.")
@@ -487,7 +487,7 @@ ErrorHandler:
             End If
         End If
     End Sub
-    Private Sub CmdOk_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmdOk_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmdOk.KeyDown
         On Error Resume Next
         If (e.KeyCode = System.Windows.Forms.Keys.Escape) Then
             PnlOptionalSetting.Visible = False
@@ -495,7 +495,7 @@ ErrorHandler:
         End If
         Keyb(e)
     End Sub
-    Private Sub dgSmsMgtPhNoSetting_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgSmsMgtPhNoSetting_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSmsMgtPhNoSetting.KeyDown
         On Error Resume Next
         If (e.KeyCode = System.Windows.Forms.Keys.Escape) Then
             PnlOptionalSetting.Visible = False
@@ -503,7 +503,7 @@ ErrorHandler:
         End If
         Keyb(e)
     End Sub
-    Private Sub Txtmgtperson_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Txtmgtperson_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Txtmgtperson.DoubleClick
         On Error Resume Next
         Dim sSQL As String
         sSQL = ""
@@ -513,7 +513,7 @@ ErrorHandler:
         SK_Strvalidate(Txtmgtperson, txtmgtPersonNo, "Pcode", "Pname", "Party", G_Con, "")
         sSQL = vbNullString
     End Sub
-    Private Sub dgSmsMgtPhNoSetting_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub dgSmsMgtPhNoSetting_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgSmsMgtPhNoSetting.KeyPress
         On Error Resume Next
         ' Enter and double-click both push the current grid row back through
         ' JK_UpdateRecordFromGrid.
@@ -521,27 +521,27 @@ ErrorHandler:
             JK_UpdateRecordFromGrid()
         End If
     End Sub
-    Private Sub dgSmsMgtPhNoSetting_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub dgSmsMgtPhNoSetting_DoubleClick(sender As Object, e As EventArgs) Handles dgSmsMgtPhNoSetting.DoubleClick
         On Error Resume Next
         JK_UpdateRecordFromGrid()
     End Sub
 
-    Private Sub Text18_DoubleClick(ByVal eventSender As Object, ByVal e As System.EventArgs)
+    Private Sub Text18_DoubleClick(ByVal eventSender As Object, ByVal e As System.EventArgs) Handles Text18.DoubleClick
         On Error Resume Next
         Dim sSQL As String
         sSQL = "PHONE1,PHONE2,PHONE3"
         Sk_SelectionwindowTx(Text18, sSQL, "PARTY'S PHONE FIELDS ", dgSMSMsgSetting)
         sSQL = vbNullString
     End Sub
-    Private Sub Text18_Enter(ByVal eventSender As Object, ByVal e As System.EventArgs)
+    Private Sub Text18_Enter(ByVal eventSender As Object, ByVal e As System.EventArgs) Handles Text18.Enter
         On Error Resume Next
         Text18.SelectAll()
     End Sub
-    Private Sub Text18_KeyDown(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text18_KeyDown(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text18.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
-    Private Sub Text18_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text18_KeyPress(ByVal eventSender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Text18.KeyPress
         On Error Resume Next
         Dim sSQL As String
         sSQL = String.Empty
@@ -558,7 +558,7 @@ ErrorHandler:
         End If
 
     End Sub
-    Private Sub Text18_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Text18_Validating(ByVal eventSender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Text18.Validating
         ' Text18 is not checked here. e.Cancel is written back unchanged, so any value may leave
         ' the box.
         Dim Cancel As Boolean = e.Cancel
@@ -566,7 +566,7 @@ ErrorHandler:
         e.Cancel = Cancel
     End Sub
 
-    Private Sub dgSMSMsgSetting_Click(sender As Object, e As EventArgs)
+    Private Sub dgSMSMsgSetting_Click(sender As Object, e As EventArgs) Handles dgSMSMsgSetting.Click
         If dgSMSMsgSetting.ColumnCount > 4 Then
             ' The label shows the length of the column 5 text against 140, e.g. a 96-character
             ' message shows "Char: 96/140".

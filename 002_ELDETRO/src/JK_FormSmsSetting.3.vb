@@ -7,7 +7,7 @@ Partial Public Class JK_FormSmsSetting
     Public WithEvents lblSMSSettingCharCount As System.Windows.Forms.Label
     Public WithEvents dg As AxMSHierarchicalFlexGridLib.AxMSHFlexGrid
 
-    Private Sub txtMover_TextChanged(ByVal eventSender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMover_TextChanged(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles txtMover.TextChanged
         On Error Resume Next
         ' The counter appears only for column 5, the message text. With 42 characters and a
         ' MaxLength of 160 it reads "Char: 42/160".
@@ -19,7 +19,7 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub txtMover_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragDrop
         On Error Resume Next
         ' A Tag of "1" marks a panel that DragEnter hid. Only those panels are shown again, and
         ' panels hidden for any other reason stay hidden.
@@ -42,7 +42,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub txtMover_Enter(ByVal eventSender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMover_Enter(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles txtMover.Enter
         If dgSMSMsgSetting.CurrentCell.ColumnIndex = 5 Then
             lblSMSSettingCharCount.Text = "Char: " & Len(txtMover.Text) & "/" & txtMover.MaxLength
 
@@ -51,7 +51,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub txtMover_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtMover_KeyDown(ByVal eventSender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMover.KeyDown
         Dim i As Integer
         Dim exp As String = String.Empty
         Dim fld As String = String.Empty
@@ -128,13 +128,13 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub dgSMSMsgSetting_Leave(sender As Object, e As EventArgs)
+    Private Sub dgSMSMsgSetting_Leave(sender As Object, e As EventArgs) Handles dgSMSMsgSetting.Leave
         On Error Resume Next
         lblSMSSettingCharCount.Text = ""
 
     End Sub
 
-    Private Sub dgSMSMsgSetting_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgSMSMsgSetting_CellEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgSMSMsgSetting.CellEnter
         On Error Resume Next
         If e.ColumnIndex = 5 Then
             ' The stored cell text is measured against txtMover.MaxLength, so the grid and the
@@ -147,7 +147,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub dgSMSMsgSetting_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgSMSMsgSetting_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSMSMsgSetting.KeyDown
         On Error Resume Next
         ' Any key pressed in the grid hides the floating editor.
         txtMover.Visible = False
@@ -447,7 +447,7 @@ Partial Public Class JK_FormSmsSetting
     End Function
 
 
-    Private Sub Command9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Command9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command9.Click
         '^^Promotional, For SMS Chage
         Dim tmpRecd As Integer = JK_PrepairPromotionalSMS_101115()
         ' The inputs are cleared only when at least one message was queued, so a rejected list can
@@ -459,7 +459,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub dgSMSTag_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dgSMSTag_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgSMSTag.MouseDown
         On Error Resume Next
         If e.Button = Windows.Forms.MouseButtons.Left And dgSMSTag.CurrentCell.ColumnIndex = 0 Then
             ' The hit test makes the clicked cell current before its value is read, so the drag
@@ -480,7 +480,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub txtMover_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
             ' The tag panels are hidden during the drag, and Tag "1" records this so DragDrop can
@@ -496,7 +496,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub txtMover_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtMover_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles txtMover.DragOver
         ' The caret follows the pointer and sits one place after the character nearest to it. Over
         ' index 4 the drop inserts at 5. Past the end, the nearest character is the last one, so
         ' the caret lands at the end.
@@ -510,13 +510,13 @@ Partial Public Class JK_FormSmsSetting
         txtMover.Focus()
 
     End Sub
-    Private Sub dgSMSTag_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub dgSMSTag_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles dgSMSTag.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
-    Private Sub dgSMSTag_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub dgSMSTag_DragOver(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles dgSMSTag.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
         End If
@@ -526,19 +526,19 @@ Partial Public Class JK_FormSmsSetting
     ''' The editor was placed from the cell's screen rectangle, which no longer matches after a
     ''' scroll. It is hidden, and its unsaved text is discarded.
     ''' </summary>
-    Private Sub dgSMSMsgSetting_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub dgSMSMsgSetting_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles dgSMSMsgSetting.Scroll
         On Error Resume Next
         txtMover.Text = ""
         txtMover.Visible = False
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Me.Close()
     End Sub
 
-    Private Sub dgSMSTag_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub dgSMSTag_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgSMSTag.CellDoubleClick
         On Error Resume Next
         If dgSMSTag.CurrentCell.ColumnIndex = 0 Then
 
@@ -554,7 +554,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub LinkLabel3_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel3_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         On Error Resume Next
         If flp1.Visible = True Then
             flp1.Visible = False
@@ -571,19 +571,19 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub DataGridView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub DataGridView1_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
-    Private Sub DataGridView1_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub DataGridView1_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragOver
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
-    Private Sub DataGridView1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DataGridView1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDown
         On Error Resume Next
         If e.Button = Windows.Forms.MouseButtons.Left And DataGridView1.CurrentCell.ColumnIndex = 0 Then
             Dim hti As DataGridView.HitTestInfo = DataGridView1.HitTest(e.X, e.Y)
@@ -602,22 +602,22 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub DataGridView1_GotFocus(sender As Object, e As System.EventArgs)
+    Private Sub DataGridView1_GotFocus(sender As Object, e As System.EventArgs) Handles DataGridView1.GotFocus
         On Error Resume Next
         DataGridView1.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(194, 224, 255)
     End Sub
 
-    Private Sub DataGridView1_LostFocus(sender As Object, e As System.EventArgs)
+    Private Sub DataGridView1_LostFocus(sender As Object, e As System.EventArgs) Handles DataGridView1.LostFocus
         On Error Resume Next
         DataGridView1.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub TxtContent_TextChanged(ByVal eventSender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtContent_TextChanged(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles TxtContent.TextChanged
         On Error Resume Next
         Label8.Text = "Char: " & Len(TxtContent.Text) & "/" & TxtContent.MaxLength
     End Sub
 
-    Private Sub TxtContent_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragDrop
         On Error Resume Next
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             ' INSERT SELECTED TEXT AT INSERTION POINT
@@ -630,7 +630,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub TxtContent_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) = True Then
             e.Effect = DragDropEffects.Copy
             ' flp1 is hidden while a tag is dragged over the template text and shown again after
@@ -641,7 +641,7 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub TxtContent_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub TxtContent_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TxtContent.DragOver
         Dim pt As Point = TxtContent.PointToClient(Cursor.Position)
         Dim i As Integer = TxtContent.GetCharIndexFromPosition(pt)
         i = i + 1
@@ -653,12 +653,12 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub TxtContent_Enter(ByVal eventSender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtContent_Enter(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles TxtContent.Enter
         Label8.Text = "Char: " & Len(TxtContent.Text) & "/" & TxtContent.MaxLength
 
     End Sub
 
-    Private Sub NewTemplateToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub NewTemplateToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NewTemplateToolStripMenuItem.Click
         On Error Resume Next
         ' This toggles the add-template panel. Hiding it re-enables the template group.
         If pnlAddTemplate.Visible = True Then
@@ -677,7 +677,7 @@ Partial Public Class JK_FormSmsSetting
     ''' <summary>
     ''' Cancelling discards the typed name and content.
     ''' </summary>
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         pnlAddTemplate.Visible = False
         txtname.Text = ""
@@ -685,7 +685,7 @@ Partial Public Class JK_FormSmsSetting
         DataGridView3.Focus()
     End Sub
 
-    Private Sub txtname_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtname_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtname.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             ' Escape sends focus to cancel when the content is empty and to save otherwise. Line
@@ -698,12 +698,12 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub txtname_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtname_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtname.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub TxtContent_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtContent_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtContent.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
 
@@ -716,7 +716,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Button2.KeyDown
         On Error Resume Next
         ' Key code 27 is Escape, which returns focus to the name box.
         If e.KeyCode = 27 Then

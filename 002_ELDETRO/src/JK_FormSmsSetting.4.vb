@@ -44,7 +44,7 @@ Partial Public Class JK_FormSmsSetting
         j = 0
         rsMsgTemp = Nothing
     End Sub
-    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         On Error Resume Next
 
         Dim r, lastRow As Integer
@@ -84,7 +84,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub DataGridView3_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellContentClick
         ' The check box value is flipped by hand on each content click in column 0.
         If e.ColumnIndex = 0 Then
             If DataGridView3.Item(0, e.RowIndex).Value = True Then
@@ -94,7 +94,7 @@ Partial Public Class JK_FormSmsSetting
             End If
         End If
     End Sub
-    Private Sub DataGridView3_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellEndEdit
         On Error Resume Next
         If DataGridView3.RowCount > 0 Then
             Dim someConnection As New ADODB.Connection()
@@ -106,7 +106,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub DataGridView3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataGridView3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView3.KeyDown
         On Error Resume Next
         ' Enter on Name or Content starts editing instead of moving to the next row.
         If e.KeyCode = Keys.Enter And DataGridView3.CurrentCell.ColumnIndex = 2 Then
@@ -117,24 +117,24 @@ Partial Public Class JK_FormSmsSetting
             DataGridView3.BeginEdit(False)
         End If
     End Sub
-    Private Sub DataGridView3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.GotFocus
         On Error Resume Next
         DataGridView3.RowsDefaultCellStyle.SelectionBackColor = Color.FromArgb(194, 224, 255)
     End Sub
-    Private Sub DataGridView3_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView3_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.LostFocus
         On Error Resume Next
         Label8.Text = ""
         DataGridView3.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
 
-    Private Sub DataGridView3_CellEnter(ByVal sender As Object, ByVal e As Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView3_CellEnter(ByVal sender As Object, ByVal e As Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellEnter
         On Error Resume Next
         ' The count always measures Content (column 3) against 140 characters, but it is shown
         ' only when column 5 is entered.
         If e.ColumnIndex = 5 Then Label11.Text = "Char: " & Len(DataGridView3.Item(3, e.RowIndex).Value.ToString()) & "/" & 140 Else Label11.Text = ""
     End Sub
-    Private Sub DataGridView3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.Click
         On Error Resume Next
         ' ColumnCount > 3 ensures the Content column at index 3 exists.
         If DataGridView3.ColumnCount > 3 And DataGridView3.ColumnCount > 0 Then
@@ -142,7 +142,7 @@ Partial Public Class JK_FormSmsSetting
         End If
 
     End Sub
-    Private Sub DataGridView3_EditingControlShowing(ByVal sender As System.Object, ByVal e As Windows.Forms.DataGridViewEditingControlShowingEventArgs)
+    Private Sub DataGridView3_EditingControlShowing(ByVal sender As System.Object, ByVal e As Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles DataGridView3.EditingControlShowing
 
         On Error Resume Next
         ' With Multiline and AcceptsReturn, Enter inserts a line break in the cell instead of
@@ -480,7 +480,7 @@ L0:
         DataGridView2.RowsDefaultCellStyle.SelectionBackColor = Color.White
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         On Error Resume Next
 
         If flp2.Visible Then
@@ -575,7 +575,7 @@ L0:
         End If
     End Sub
 
-    Private Sub LLabInsertParty_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LLabInsertParty_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LLabInsertParty.LinkClicked
         On Error Resume Next
         If fl3.Visible Then
             LLabInsertParty.Image = My.Resources.sms_plus

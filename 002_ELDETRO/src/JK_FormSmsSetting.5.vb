@@ -128,12 +128,12 @@ Partial Public Class JK_FormSmsSetting
             End If
         End If
     End Sub
-    Private Sub txtPMessage_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtPMessage_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtPMessage.TextChanged
         On Error Resume Next
         LabCharacters.Text = "Characters:  " & Len(txtPMessage.Text) & "/" & txtPMessage.MaxLength
 
     End Sub
-    Private Sub txtPMobileNos_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtPMobileNos_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtPMobileNos.DragDrop
         On Error Resume Next
         If fl3.Tag = "1" Then
             fl3.Tag = ""
@@ -158,12 +158,12 @@ Partial Public Class JK_FormSmsSetting
         End If
 
     End Sub
-    Private Sub txtPMessage_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtPMessage_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtPMessage.Enter
         On Error Resume Next
         LabCharacters.Text = "Characters:  " & Len(txtPMessage.Text) & "/" & txtPMessage.MaxLength
 
     End Sub
-    Private Sub txtPMobileNos_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtPMobileNos_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtPMobileNos.DragEnter
         If e.Data.GetDataPresent(DataFormats.StringFormat) Then
             e.Effect = DragDropEffects.Copy
             If fl3.Visible = True Then
@@ -173,7 +173,7 @@ Partial Public Class JK_FormSmsSetting
         End If
 
     End Sub
-    Private Sub txtPMobileNos_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub txtPMobileNos_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtPMobileNos.DragOver
         On Error Resume Next
 
         Dim l As Integer = txtPMobileNos.Text.Length
@@ -183,7 +183,7 @@ Partial Public Class JK_FormSmsSetting
         txtPMobileNos.Refresh()
         txtPMobileNos.Focus()
     End Sub
-    Private Sub DownloadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DownloadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownloadToolStripMenuItem.Click
         Dim gconSms As OleDbConnection
         Dim strSql As String
 
@@ -354,7 +354,7 @@ Partial Public Class JK_FormSmsSetting
 
         End Try
     End Sub
-    Private Sub TxtFromDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TxtFromDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TxtFromDate.Validating
         If TxtFromDate.Text <> "  /  /    " Then
             If IsDate(TxtFromDate.Text) = False Then
                 MsgBox("Not A Valid Date ???", MsgBoxStyle.Information)
@@ -364,7 +364,7 @@ Partial Public Class JK_FormSmsSetting
             End If
         End If
     End Sub
-    Private Sub TxtToDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TxtToDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TxtToDate.Validating
         If TxtToDate.Text <> "  /  /    " Then
             If IsDate(TxtToDate.Text) = False Then
                 MsgBox("Not A Valid Date ???", MsgBoxStyle.Information)
@@ -374,14 +374,14 @@ Partial Public Class JK_FormSmsSetting
             End If
         End If
     End Sub
-    Private Sub TxtFromDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtFromDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFromDate.KeyDown
         On Error Resume Next
         Keyb(e)
         If e.KeyCode = Keys.Escape Then
             DataGridView6.Focus()
         End If
     End Sub
-    Private Sub TxtFromDate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtFromDate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtFromDate.KeyPress
         On Error Resume Next
         Dim strMsg As String = String.Empty
         If Asc(e.KeyChar) = 13 Then

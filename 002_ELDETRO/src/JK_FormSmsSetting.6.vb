@@ -75,7 +75,7 @@ Partial Public Class JK_FormSmsSetting
         End If
         asCheckProperDate = True
     End Function
-    Private Sub TxtFromDate_Leave(sender As Object, e As EventArgs)
+    Private Sub TxtFromDate_Leave(sender As Object, e As EventArgs) Handles TxtFromDate.Leave
         On Error Resume Next
         Dim errMsg As String = String.Empty : Dim ch As Boolean
         ' Text shorter than the 10 characters of dd/MM/yyyy was only partly typed, so it goes
@@ -99,7 +99,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub RadCheck2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadCheck2_CheckedChanged(sender As Object, e As EventArgs) Handles RadCheck2.CheckedChanged
         On Error Resume Next
         If RadCheck2.Checked = True Then
             ' Compares the grid's current Tag with this option's Tag ("S" is set when the invoice
@@ -118,7 +118,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub RadCheck1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadCheck1_CheckedChanged(sender As Object, e As EventArgs) Handles RadCheck1.CheckedChanged
         On Error Resume Next
         If RadCheck1.Checked = True Then
             If RadCheck1.Tag.ToString.ToUpper <> DataGridView6.Tag.ToString.ToUpper Then
@@ -135,31 +135,31 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub RadCheck1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub RadCheck1_KeyDown(sender As Object, e As KeyEventArgs) Handles RadCheck1.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             DataGridView6.Focus()
         End If
     End Sub
 
-    Private Sub RadCheck1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub RadCheck1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles RadCheck1.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub RadCheck2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub RadCheck2_KeyDown(sender As Object, e As KeyEventArgs) Handles RadCheck2.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             DataGridView6.Focus()
         End If
     End Sub
 
-    Private Sub RadCheck2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub RadCheck2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles RadCheck2.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub TxtToDate_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtToDate_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtToDate.KeyDown
         On Error Resume Next
         Call Keyb(e)
         If e.KeyCode = Keys.Escape Then
@@ -168,7 +168,7 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub TxtToDate_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtToDate_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtToDate.KeyPress
         On Error Resume Next
         Dim ch As Boolean : Dim errMsg As String : Dim bdt As Date, edt As Date
         Call KeyF(e)
@@ -236,7 +236,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub TxtToDate_Leave(sender As Object, e As EventArgs)
+    Private Sub TxtToDate_Leave(sender As Object, e As EventArgs) Handles TxtToDate.Leave
         On Error Resume Next
         ' cdt is built from the From box, so this handler checks the From date against the year
         ' bounds even though it runs when the To box loses focus.
@@ -290,24 +290,24 @@ Partial Public Class JK_FormSmsSetting
     End Sub
 
 
-    Private Sub TxtFromDate_Enter(sender As Object, e As EventArgs)
+    Private Sub TxtFromDate_Enter(sender As Object, e As EventArgs) Handles TxtFromDate.Enter
         On Error Resume Next
         sender.SelectAll()
     End Sub
-    Private Sub TxtFromDate_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TxtFromDate_GotFocus(sender As Object, e As EventArgs) Handles TxtFromDate.GotFocus
         On Error Resume Next
         sender.SelectAll()
     End Sub
-    Private Sub TxtToDate_Enter(sender As Object, e As EventArgs)
+    Private Sub TxtToDate_Enter(sender As Object, e As EventArgs) Handles TxtToDate.Enter
         On Error Resume Next
         sender.SelectAll()
     End Sub
-    Private Sub TxtToDate_GotFocus(sender As Object, e As EventArgs)
+    Private Sub TxtToDate_GotFocus(sender As Object, e As EventArgs) Handles TxtToDate.GotFocus
         On Error Resume Next
         sender.SelectAll()
     End Sub
 
-    Private Sub TxtAcGroup_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtAcGroup_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtAcGroup.KeyPress
         On Error Resume Next
         Dim str4 As String = String.Empty
         If Asc(e.KeyChar) = 13 Then
@@ -323,7 +323,7 @@ Partial Public Class JK_FormSmsSetting
     End Sub
 
 
-    Private Sub TxtAcGroup_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtAcGroup_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtAcGroup.KeyDown
         On Error Resume Next
         Keyb(e)
         If e.KeyCode = Keys.Escape Then
@@ -331,7 +331,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub TxtAcGroup_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub TxtAcGroup_DoubleClick(sender As Object, e As EventArgs) Handles TxtAcGroup.DoubleClick
         On Error Resume Next
         Dim str4 As String = String.Empty
         str4 = "Select groupname As B From [groupaccount] where groupaccno=1 or groupaccno=2 or groupaccno=30 or groupaccno=31 Order By groupname"
@@ -341,7 +341,7 @@ Partial Public Class JK_FormSmsSetting
         str4 = Nothing
     End Sub
 
-    Private Sub btnok_Click(sender As Object, e As EventArgs)
+    Private Sub btnok_Click(sender As Object, e As EventArgs) Handles btnok.Click
         On Error Resume Next
         Call JK_ShowCounterSaleListForSMS(TxtFromDate, TxtToDate)
     End Sub

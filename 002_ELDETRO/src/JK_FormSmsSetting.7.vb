@@ -218,7 +218,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
         On Error Resume Next
         txtPMobileNos.Text = Replace(txtPMobileNos.Text, ControlChars.CrLf, ",")
@@ -239,7 +239,7 @@ Partial Public Class JK_FormSmsSetting
     End Sub
 
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
         On Error Resume Next
         ' Closes the picker in the same way as Escape in the grid.
@@ -254,7 +254,7 @@ Partial Public Class JK_FormSmsSetting
     End Sub
 
 
-    Private Sub RadMSG_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadMSG_CheckedChanged(sender As Object, e As EventArgs) Handles RadMSG.CheckedChanged
         ' Message mode hides the special SMS panel. Leaving message mode only hides the compose
         ' panel and does not show the special panel again.
         If RadMSG.Checked = True Then
@@ -266,7 +266,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub Text23_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Text23_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Text23.Validating
         On Error Resume Next
 
         Dim str As String = String.Empty
@@ -289,7 +289,7 @@ Partial Public Class JK_FormSmsSetting
 
     End Sub
 
-    Private Sub Text23_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text23_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Text23.KeyPress
         On Error Resume Next
 
         Dim str As String = String.Empty
@@ -350,19 +350,19 @@ Partial Public Class JK_FormSmsSetting
         str = Nothing
     End Sub
 
-    Private Sub Text23_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text23_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text23.KeyDown
         On Error Resume Next
 
         Keyb(e)
     End Sub
 
-    Private Sub Text23_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Text23_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text23.Enter
         On Error Resume Next
 
         Text23.SelectAll()
     End Sub
 
-    Private Sub Text23_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Text23_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text23.DoubleClick
         On Error Resume Next
 
         Dim str As String = String.Empty
@@ -402,19 +402,19 @@ Partial Public Class JK_FormSmsSetting
         str = Nothing
     End Sub
 
-    Private Sub Check3_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Check3_KeyDown(sender As Object, e As KeyEventArgs) Handles Check3.KeyDown
         On Error Resume Next
 
         Keyb(e)
     End Sub
 
-    Private Sub Check3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Check3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Check3.KeyPress
         On Error Resume Next
 
         KeyF(e)
     End Sub
 
-    Private Sub TxtInvoiceType_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub TxtInvoiceType_DoubleClick(sender As Object, e As EventArgs) Handles TxtInvoiceType.DoubleClick
         On Error Resume Next
 
         Dim str As String = String.Empty
@@ -427,13 +427,13 @@ Partial Public Class JK_FormSmsSetting
         str = Nothing
     End Sub
 
-    Private Sub TxtInvoiceType_Enter(sender As Object, e As EventArgs)
+    Private Sub TxtInvoiceType_Enter(sender As Object, e As EventArgs) Handles TxtInvoiceType.Enter
         On Error Resume Next
 
         TxtInvoiceType.SelectAll()
     End Sub
 
-    Private Sub TxtInvoiceType_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtInvoiceType_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtInvoiceType.KeyPress
         On Error Resume Next
 
         Dim str As String = String.Empty

@@ -14,7 +14,7 @@ Partial Public Class JK_FormSmsSetting
     ''' Fills dg with the listing named in Text23, or for DWM STATUS builds an 11-line sales and
     ''' cash summary from a comma-separated string. Check3 is passed on to every loader.
     ''' </summary>
-    Private Sub Command10_Click(sender As Object, e As EventArgs)
+    Private Sub Command10_Click(sender As Object, e As EventArgs) Handles Command10.Click
         On Error Resume Next
         Dim aSMSSTR As String = String.Empty
         Dim aIsChecked As Boolean
@@ -171,7 +171,7 @@ Partial Public Class JK_FormSmsSetting
     ''' While RadSO is checked, shows PanelSmsType and PanSpecialsms with dg inside and hides the
     ''' other panels. Unchecking hides only PanSpecialsms.
     ''' </summary>
-    Private Sub RadSO_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadSO_CheckedChanged(sender As Object, e As EventArgs) Handles RadSO.CheckedChanged
         On Error Resume Next
         If RadSO.Checked = True Then
             pnlCompose.Visible = False
@@ -205,7 +205,7 @@ Partial Public Class JK_FormSmsSetting
     ''' Toggles the tick of the clicked data row in the listing that matches Text23 or
     ''' TxtInvoiceType.
     ''' </summary>
-    Private Sub dg_ClickEvent(eventSender As Object, eventArgs As EventArgs)
+    Private Sub dg_ClickEvent(eventSender As Object, eventArgs As EventArgs) Handles dg.ClickEvent
         On Error Resume Next
         If Text23.Text.ToUpper = "SALES OUTSTANDING" Then
             ' Only a click in column 0 of a data row toggles. MouseCol is the column under the
@@ -278,7 +278,7 @@ Partial Public Class JK_FormSmsSetting
     ''' <summary>
     ''' Space toggles the tick of the current row, but only while the current cell is in column 0.
     ''' </summary>
-    Private Sub dg_KeyPressEvent(eventSender As Object, eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent)
+    Private Sub dg_KeyPressEvent(eventSender As Object, eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles dg.KeyPressEvent
         On Error Resume Next
         If Text23.Text.ToUpper = "SALES OUTSTANDING" Then
             If eventArgs.keyAscii = Asc(" ") Then
@@ -351,7 +351,7 @@ Partial Public Class JK_FormSmsSetting
         End If
     End Sub
 
-    Private Sub dg_LeaveCell(eventSender As Object, eventArgs As EventArgs)
+    Private Sub dg_LeaveCell(eventSender As Object, eventArgs As EventArgs) Handles dg.LeaveCell
         On Error Resume Next
         ' &H80000005 is the OLE system colour for window background, which undoes the highlight
         ' set in dg_SelChange.
@@ -361,7 +361,7 @@ Partial Public Class JK_FormSmsSetting
     ''' <summary>
     ''' Highlights the newly selected cell in light blue.
     ''' </summary>
-    Private Sub dg_SelChange(eventSender As Object, eventArgs As EventArgs)
+    Private Sub dg_SelChange(eventSender As Object, eventArgs As EventArgs) Handles dg.SelChange
         On Error Resume Next
         dg.CellBackColor = Color.FromArgb(194, 224, 255)
     End Sub
@@ -369,7 +369,7 @@ Partial Public Class JK_FormSmsSetting
     ''' Shows the fields of the double-clicked invoice or receipt row in a message box. Errors here
     ''' are not suppressed as they are in the other grid handlers.
     ''' </summary>
-    Private Sub dg_DblClick(eventSender As Object, eventArgs As EventArgs)
+    Private Sub dg_DblClick(eventSender As Object, eventArgs As EventArgs) Handles dg.DblClick
         Dim aStr1 As String = String.Empty
         Dim aStr2 As String = String.Empty
         Dim aStr3 As String = String.Empty
@@ -428,7 +428,7 @@ Partial Public Class JK_FormSmsSetting
     ''' <summary>
     ''' Ticks or unticks every row of the current listing at once.
     ''' </summary>
-    Private Sub dg_KeyDownEvent(eventSender As Object, eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub dg_KeyDownEvent(eventSender As Object, eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles dg.KeyDownEvent
         On Error Resume Next
         Dim aLoop As Integer
         ' Key code 114 is F3. F3 ticks every data row. With any modifier held it unticks every

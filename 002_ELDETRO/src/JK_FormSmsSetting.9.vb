@@ -3,7 +3,7 @@ Imports AxMSHierarchicalFlexGridLib
 Partial Public Class JK_FormSmsSetting
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button7.Click
         ' Any failing statement is skipped and execution carries on with the next one, so one bad
         ' row or account does not stop the others.
         On Error Resume Next
@@ -307,12 +307,12 @@ Partial Public Class JK_FormSmsSetting
         INREALITYCNT = Nothing
     End Function
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         On Error Resume Next
         Close()
     End Sub
 
-    Private Sub dg_EnterCell(sender As Object, e As EventArgs)
+    Private Sub dg_EnterCell(sender As Object, e As EventArgs) Handles dg.EnterCell
         On Error Resume Next
         dg.CellBackColor = Color.FromArgb(194, 224, 255)
     End Sub

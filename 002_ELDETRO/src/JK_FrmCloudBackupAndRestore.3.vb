@@ -312,7 +312,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
             End If
         End Try
     End Function
-    Private Sub dg_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dg_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dg.CellClick
         If e.ColumnIndex = 0 Then
             If dg.CurrentRow.Cells(0).Value = True Then
                 dg.CurrentRow.Cells(0).Value = False
@@ -325,15 +325,15 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         End If
     End Sub
 
-    Private Sub dg_DataError(sender As Object, e As DataGridViewDataErrorEventArgs)
+    Private Sub dg_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dg.DataError
         ' Cancelling suppresses the grid's default error dialog for bad cell values.
         e.Cancel = True
     End Sub
-    Private Sub PictureBox1_Click(sender As Object, e As EventArgs)
+    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         dg.Enabled = True
         pnlAlert.Visible = False
     End Sub
-    Private Sub btnAccept_Click(sender As Object, e As EventArgs)
+    Private Sub btnAccept_Click(sender As Object, e As EventArgs) Handles btnAccept.Click
         ' With no allotted space, shown as 0 or as text that is not a number, the free-space check
         ' is skipped entirely.
         If (Val(lblSpaceAlloted.Text) > 0) Then
@@ -572,7 +572,7 @@ NextChunk:
         End Try
         Return asFlag1
     End Function
-    Private Sub cbSelect_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub cbSelect_CheckedChanged(sender As Object, e As EventArgs) Handles cbSelect.CheckedChanged
         Dim asFlag As Boolean = False
         asFlag = cbSelect.Checked
         For a = 0 To dg.Rows.Count - 1

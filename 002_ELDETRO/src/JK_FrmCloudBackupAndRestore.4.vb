@@ -9,14 +9,14 @@ Partial Public Class JK_FrmCloudBackupAndRestore
     Public WithEvents Label44 As System.Windows.Forms.Label
     Public WithEvents lbltotalr As System.Windows.Forms.Label
 
-    Private Sub JK_FrmCloudBackupAndRestore_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub JK_FrmCloudBackupAndRestore_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
         ' Alt+C closes the form.
         If e.KeyCode = Keys.C And e.Alt = True Then
             Me.Close()
         End If
     End Sub
-    Private Sub TabControl1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabControl1_Click(sender As System.Object, e As System.EventArgs) Handles TabControl1.Click
         On Error Resume Next
 
         lblRegNo.Text = TxtLicenseNo.Text
@@ -543,7 +543,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         End Try
     End Function
 
-    Private Sub btnSearch_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnSearch_Click(sender As System.Object, e As System.EventArgs) Handles btnSearch.Click
         On Error Resume Next
 
         lblRegNo.Text = TxtLicenseNo.Text
@@ -587,7 +587,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
 
     End Sub
 
-    Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
         On Error Resume Next
         ' Combo2 follows Combo1 by index, so both lists must hold matching items in the same
         ' order.
@@ -601,15 +601,15 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         End If
 
     End Sub
-    Private Sub Combo1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.Enter
         On Error Resume Next
 
     End Sub
-    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Combo1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo1.KeyPress
         On Error Resume Next
         KeyF(eventArgs)
     End Sub
-    Private Sub Combo1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Combo1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Combo1.Validating
         On Error Resume Next
         Combo2.SelectedIndex = Combo1.SelectedIndex
         Label44.Text = Combo2.Text
@@ -619,7 +619,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
             fileCS = ""
         End If
     End Sub
-    Private Sub Combo2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Combo2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo2.SelectedIndexChanged
         On Error Resume Next
         Label44.Text = Combo2.Text
     End Sub

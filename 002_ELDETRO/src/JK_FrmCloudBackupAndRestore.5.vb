@@ -15,7 +15,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
     ''' Any failing statement below falls through to the next one because of On Error Resume Next.
     ''' The error is only reported at JK, and only the last one raised survives there.
     ''' </summary>
-    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         Dim lngFallBack As MsgBoxResult   'Button Click Value 
         Dim pmsCloudPath As String = String.Empty
         Dim myStr As String = String.Empty 'Get Lic No
@@ -171,7 +171,7 @@ JK:
         btnSearch.Enabled = True
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
-    Private Sub dg1_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub dg1_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dg1.DataError
         On Error Resume Next
         e.Cancel = False
     End Sub
@@ -181,7 +181,7 @@ JK:
     ''' Only one backup can be ticked for restore: every box is cleared before the clicked row is
     ''' marked.
     ''' </summary>
-    Private Sub dg1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dg1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg1.CellClick
         'Clicked to check the column
         If e.ColumnIndex = 0 Then   'Checkbox index = 0
             If dg1.Rows.Count > 0 Then
@@ -204,7 +204,7 @@ JK:
             End If
         End If
     End Sub
-    Private Sub btnClean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClean.Click
         Dim RowsToDelete As Boolean = False
         On Error Resume Next
         Dim FileID As Integer = -1
@@ -348,7 +348,7 @@ TheEnd:
     End Sub
 
 
-    Private Sub dg2_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dg2_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg2.CellClick
         'Clicked to check the column
         If e.ColumnIndex = 0 Then   'Checkbox index = 0
             'Checkbox Mark when clicked
@@ -361,15 +361,15 @@ TheEnd:
         End If
     End Sub
 
-    Private Sub dg2_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub dg2_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dg2.DataError
         On Error Resume Next
         e.Cancel = True
     End Sub
-    Private Sub PictureBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         dg2.Enabled = True
         pnlAlertC.Visible = False
     End Sub
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         'Mark All Rows on clicked to select all checkbox
         Dim ChkStatus As Boolean = False
         ChkStatus = CheckBox1.Checked
@@ -381,7 +381,7 @@ TheEnd:
         jkCleaningSize()
         ChkStatus = False
     End Sub
-    Private Sub Combo1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Combo1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Combo1.TextChanged
         On Error Resume Next
         ' Clearing the restore choice also clears Label44, which supplies the target database name
         ' for a restore.

@@ -241,7 +241,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         btnRequestOTP_apwdp.Focus()
 
     End Sub
-    Private Sub lbmore_Click(sender As Object, e As EventArgs)
+    Private Sub lbmore_Click(sender As Object, e As EventArgs) Handles lbmore.Click
         On Error Resume Next
         If pnlmore.Visible = False Then
             If LbexoiredStatus.Visible = True Then
@@ -342,7 +342,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         LbStatus_cpwd.Visible = False
     End Sub
 
-    Private Sub btnRequestOTP_apwdp_Click(sender As Object, e As EventArgs)
+    Private Sub btnRequestOTP_apwdp_Click(sender As Object, e As EventArgs) Handles btnRequestOTP_apwdp.Click
         Try
             lbstatus_apwdp.Visible = False
             If tspInterNet.Text = "Internet Connected" Then

@@ -3,7 +3,7 @@ Imports System.Text
 Partial Public Class JK_FrmCloudBackupAndRestore
     Inherits Form
 
-    Private Sub btnaccept_apwdp_Click(sender As Object, e As EventArgs)
+    Private Sub btnaccept_apwdp_Click(sender As Object, e As EventArgs) Handles btnaccept_apwdp.Click
         Try
             lbstatus_apwdp.Visible = False
             If txtotp_apwdp.Text.Length < 4 Then
@@ -452,12 +452,12 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         ShowRenewalCloudDrivePresentation()
     End Sub
 
-    Private Sub txtlicno_apwdp_Enter(sender As Object, e As EventArgs)
+    Private Sub txtlicno_apwdp_Enter(sender As Object, e As EventArgs) Handles txtlicno_apwdp.Enter
         On Error Resume Next
         lbstatus_apwdp.Visible = False
     End Sub
 
-    Private Sub txtotp_apwdp_Enter(sender As Object, e As EventArgs)
+    Private Sub txtotp_apwdp_Enter(sender As Object, e As EventArgs) Handles txtotp_apwdp.Enter
         On Error Resume Next
         lbstatus_apwdp.Visible = False
     End Sub
@@ -478,7 +478,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         GbActivateCdrive.Visible = True
     End Sub
 
-    Private Sub btnTrial_Click(sender As Object, e As EventArgs)
+    Private Sub btnTrial_Click(sender As Object, e As EventArgs) Handles btnTrial.Click
         On Error Resume Next
 
         Dim lstrListFr1000 As New List(Of String)

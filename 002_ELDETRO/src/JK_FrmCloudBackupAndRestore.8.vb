@@ -226,7 +226,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         lbstatus_ft.Visible = False
     End Sub
 
-    Private Sub btnPayNow_Click(sender As Object, e As EventArgs)
+    Private Sub btnPayNow_Click(sender As Object, e As EventArgs) Handles btnPayNow.Click
         If tspInterNet.Text = "Internet Connected" Then
 
         Else
@@ -311,7 +311,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub Panel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
         On Error Resume Next
         Panel1.Cursor = Cursors.Hand
         bit = 1
@@ -319,14 +319,14 @@ Partial Public Class JK_FrmCloudBackupAndRestore
         p2 = e.Location
     End Sub
 
-    Private Sub Panel1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseMove
         On Error Resume Next
         If bit = 1 Then
             Me.Location += CType(e.Location - CType(p2, Size), Size)
         End If
     End Sub
 
-    Private Sub Panel1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseUp
         On Error Resume Next
         bit = 0
         Panel1.Cursor = Cursors.Default

@@ -68,7 +68,7 @@ Partial Public Class JK_ToolBarMailBox
     ''' <summary>
     ''' Sets the window title, puts the cursor in the To box, then starts LateCalling.
     ''' </summary>
-    Private Sub JK_ToolBarMailBox_Load(sender As Object, e As EventArgs)
+    Private Sub JK_ToolBarMailBox_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' With On Error Resume Next, a failing step is skipped and the next one still runs, so a
         ' title error never stops the focus or the LateCalling.Start call.
         On Error Resume Next

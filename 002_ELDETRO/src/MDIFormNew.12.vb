@@ -177,7 +177,7 @@ Label2:
         CheckIdleStop()
     End Sub
 
-    Private Sub Txtppt_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Txtppt_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txtppt.TextChanged
 Labell:
         Dim ppath
         ppath = WArea + "\WPMSHELP.pps"

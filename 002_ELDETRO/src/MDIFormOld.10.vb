@@ -497,28 +497,28 @@ Partial Friend Class MDIFormOld
         DataBackup()
     End Sub
 
-    Sub mnuutlBankChequeReceive_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuutlBankChequeReceive_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlBankChequeReceive.Click
         On Error Resume Next
         Dim [AS] As New PmsConversionNet4.Main
         [AS] = New PmsConversionNet4.Main
         [AS].pmsShowFrmChequeRevieveFromBank(G_Con, Me)
     End Sub
 
-    Sub mnuutlBankcopy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuutlBankcopy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlBankcopy.Click
         On Error Resume Next
         Dim [AS] As New PmsConversionNet4.Main
         [AS] = New PmsConversionNet4.Main
         [AS].pmsShowpmsFrmBankcopyMaster(G_Con, Me)
     End Sub
 
-    Sub mnuutlbankint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuutlbankint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlbankint.Click
         On Error Resume Next
         Dim [AS] As New PmsConversionNet4.Main
         [AS] = New PmsConversionNet4.Main
         [AS].pmsShowpmsFrmBankInterestrateMaster(G_Con, Me)
     End Sub
 
-    Sub mnuutlbankrecon_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuutlbankrecon_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlbankrecon.Click
         On Error Resume Next
         Dim [AS] As New PmsConversionNet4.Main
         [AS] = New PmsConversionNet4.Main

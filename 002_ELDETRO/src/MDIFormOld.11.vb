@@ -92,7 +92,7 @@ ERR1:
         MsgBox(Err.Description, MsgBoxStyle.Information)
         Resume Next
     End Sub
-    Public Sub mnuutlChequeIssue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlChequeIssue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlChequeIssue.Click
         On Error Resume Next
         Dim AsgstLedger As New PmsConversionNet4.Main
         AsgstLedger = New PmsConversionNet4.Main
@@ -136,7 +136,7 @@ ERR1:
         SK_FrmPrdComission.BringToFront()
         SK_FrmPrdComission.Show()
     End Sub
-    Public Sub mnuutlcustomformentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlcustomformentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlcustomformentry.Click
         On Error Resume Next
         With Sk_FrmPartyQCEntry
             .Top = 0
@@ -146,7 +146,7 @@ ERR1:
         End With
     End Sub
 
-    Public Sub mnuutlcustomformmaster_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlcustomformmaster_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlcustomformmaster.Click
         On Error Resume Next
         With Sk_FrmPartyQCmaster
             .MdiParent = Me
@@ -156,7 +156,7 @@ ERR1:
             .Show()
         End With
     End Sub
-    Public Sub mnuutlcustomreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutlcustomreport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutlcustomreport.Click
         KfrmCustomReport.MdiParent = Me
         On Error Resume Next
         With KfrmCustomReport

@@ -17,7 +17,7 @@ Partial Class MDIFormOld
 
         Menu7 = 8013
     End Sub
-    Public Sub mnuutmultiprint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuutmultiprint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuutmultiprint.Click
         On Error Resume Next
 
 
@@ -87,7 +87,7 @@ Partial Class MDIFormOld
 
     End Sub
 
-    Public Sub pmslrentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub pmslrentry_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pmslrentry.Click
         On Error Resume Next
         SK_frmSInvLrNo.MdiParent = Me
         Dim lrNoForm As SK_frmSInvLrNo
@@ -148,7 +148,7 @@ Partial Class MDIFormOld
         CheckIdleStop()
     End Sub
 
-    Private Sub Txtppt_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Txtppt_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txtppt.TextChanged
         Dim originalHelpFile As Object
         originalHelpFile = WArea & "\WPMSHELP.pps"
     End Sub

@@ -340,7 +340,7 @@ ErrPart:
         Resume Next
     End Sub
 
-    Private Sub mnuQuickSale_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub mnuQuickSale_Click(sender As System.Object, e As System.EventArgs) Handles mnuQuickSale.Click
         On Error Resume Next
         Dim p As New pmsFrmSale
         p.Owner = Me

@@ -110,7 +110,7 @@ Partial Class MDIFormOld
 
 #Region "Menu-Account"
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         On Error Resume Next
         Dim Answer As Integer
         ' Answer 1 prints with the old label routine and answer 2 with PmsBarcode. Any other
@@ -345,7 +345,7 @@ Partial Class MDIFormOld
         Call JournalLoad(0, Nothing, "", Nothing)
     End Sub
 
-    Private Sub mnuutlrptanamanagement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuutlrptanamanagement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuutlrptanamanagement.Click
         Dim frm As New Form111
 
         Dim blnFlg As Boolean
@@ -372,7 +372,7 @@ Partial Class MDIFormOld
         Call AutoExport.dmOpenIMSPATCH_EXE()
     End Sub
 
-    Private Sub mnuutlrptanalrdispatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuutlrptanalrdispatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuutlrptanalrdispatch.Click
         On Error Resume Next
         ' Menu33111 is set before LrDispatchLoad runs.
         Menu33111 = 101

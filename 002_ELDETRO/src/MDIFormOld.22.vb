@@ -350,14 +350,14 @@ Partial Class MDIFormOld
 
         WriteLogjk("2. MDIForm1_Shown COMPLETE.", , "MDIFORM_LOAD")
     End Sub
-    Private Sub mnuPrivilageSettings_Click(sender As Object, e As EventArgs)
+    Private Sub mnuPrivilageSettings_Click(sender As Object, e As EventArgs) Handles mnuPrivilageSettings.Click
         On Error Resume Next
         ' A fresh loyalty Main is made on every click and replaces the previous one in pmslol.
         pmslol = New PmsLoyaltyProNet4.Main
         pmslol.ShowLoyaltySettingEntry(G_Con, LoginOperator, Me)
 
     End Sub
-    Private Sub mnuPrivilageSummery_Click(sender As Object, e As EventArgs)
+    Private Sub mnuPrivilageSummery_Click(sender As Object, e As EventArgs) Handles mnuPrivilageSummery.Click
         '*************************************************************
         On Error Resume Next
         pmslol = New PmsLoyaltyProNet4.Main
@@ -412,7 +412,7 @@ Partial Class MDIFormOld
     ''' <summary>
     ''' The tick only switches the timer off, so each enable gives at most one tick.
     ''' </summary>
-    Private Sub Timer8_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer8_Tick(sender As Object, e As EventArgs) Handles Timer8.Tick
         '//16dec2015.--------------------------For Checking On Error------------code.
         On Error Resume Next '------------------------------------------------------
         '//16dec2015.----------------------------------Code Closed Here.
@@ -423,7 +423,7 @@ Partial Class MDIFormOld
     ''' This runs on a worker thread, so Dbopen here must not touch form controls. A pending
     ''' cancellation sets e.Cancel, which the completed handler reads as e.Cancelled.
     ''' </summary>
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         '//16dec2015.--------------------------For Checking On Error------------code.
         On Error Resume Next '------------------------------------------------------
         '//16dec2015.----------------------------------Code Closed Here.
@@ -440,7 +440,7 @@ Partial Class MDIFormOld
     ''' A cancelled run does nothing further. Otherwise, a named Db starts BackgroundWorker2, and no
     ''' name turns on the one-shot Timer8.
     ''' </summary>
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         '//16dec2015.--------------------------For Checking On Error------------code.
         On Error Resume Next '------------------------------------------------------
         '//16dec2015.----------------------------------Code Closed Here.

@@ -174,7 +174,7 @@ Partial Friend Class MDIFormOld
         End With
     End Sub
 
-    Public Sub mnuprdprintlabel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Public Sub mnuprdprintlabel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles mnuprdprintlabel.Click
         On Error Resume Next
         Dim intSel As Integer
         ' A return of 1 is the Old style and 2 is the New style; any other value opens nothing.

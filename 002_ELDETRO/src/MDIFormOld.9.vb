@@ -295,7 +295,7 @@ Cont:
         Menu6007 = 202
     End Sub
 #End Region
-    Public Sub mnusetquotation_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnusetquotation_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnusetquotation.Click
         On Error Resume Next
         Call pmsRmapp.jkWriteRmwFiles(" ", "mnusetquotation_Click", My.Application.Info.DirectoryPath, "MDI", 1)
 

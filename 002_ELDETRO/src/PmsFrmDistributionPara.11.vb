@@ -377,7 +377,7 @@ L0:
         TextReCordName.Focus()
 
     End Sub
-    Private Sub PmsFrmDistributionPara_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PmsFrmDistributionPara_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error Resume Next
 
         TextInvoiceType.Focus()

@@ -223,7 +223,7 @@ ERROR_PRO:
         TextReCordName.SelectAll()
     End Sub
 
-    Private Sub PmsFrmDistributionPara_Activated(sender As Object, e As EventArgs)
+    Private Sub PmsFrmDistributionPara_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         On Error Resume Next
         TextInvoiceType.Focus()
     End Sub

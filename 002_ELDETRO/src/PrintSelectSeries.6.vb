@@ -14,11 +14,11 @@ Partial Friend Class PrintSelectSeries
         frmMain_Renamed = ""
         grid = 0
     End Sub
-    Private Sub Text3_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text3_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text3.TextChanged
         On Error Resume Next
         ToolTip1.SetToolTip(Text3, Format(Text3.Text, "long date"))
     End Sub
-    Private Sub Text4_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text4_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text4.TextChanged
         On Error Resume Next
         ToolTip1.SetToolTip(Text4, Format(Text4.Text, "long date"))
     End Sub

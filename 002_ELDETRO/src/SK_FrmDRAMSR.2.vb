@@ -331,86 +331,86 @@ Partial Friend Class SK_FrmDRAMSR
         x = 0 : y = 0
     End Sub
 
-    Private Sub ChkpartydsmAc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ChkpartydsmAc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ChkpartydsmAc.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub ChkpartydsmAc_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ChkpartydsmAc_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkpartydsmAc.Enter
         On Error Resume Next
         Call TextSelect(ChkpartydsmAc)
         txtpcodepartydsmno.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub ChkpartydsmAc_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ChkpartydsmAc_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkpartydsmAc.Leave
         On Error Resume Next
         txtpcodepartydsmno.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub txtpcodepartydsmno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtpcodepartydsmno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtpcodepartydsmno.KeyPress
         On Error Resume Next
         Dim keyAscii As Short = Asc(e.KeyChar)
         e.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidate(keyAscii))
         KeyF(e)
     End Sub
 
-    Private Sub Chkrsmparty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Chkrsmparty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Chkrsmparty.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub txtpcodersmpartyno_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodersmpartyno_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodersmpartyno.Enter
         On Error Resume Next
         Call TextSelect(txtpcodersmpartyno)
         txtpcodersmpartyno.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtpcodersmpartyno_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodersmpartyno_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodersmpartyno.Leave
         On Error Resume Next
         txtpcodersmpartyno.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub txtpcodersmpartyno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtpcodersmpartyno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtpcodersmpartyno.KeyPress
         On Error Resume Next
         Dim keyAscii As Short = Asc(e.KeyChar)
         e.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidate(keyAscii))
         KeyF(e)
     End Sub
 
-    Private Sub Chkasmparty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Chkasmparty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Chkasmparty.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub txtpcodeasmpartyno_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodeasmpartyno_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodeasmpartyno.Enter
         On Error Resume Next
         Call TextSelect(txtpcodeasmpartyno)
         txtpcodeasmpartyno.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtpcodeasmpartyno_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodeasmpartyno_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodeasmpartyno.Leave
         On Error Resume Next
         txtpcodeasmpartyno.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub txtpcodeasmpartyno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtpcodeasmpartyno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtpcodeasmpartyno.KeyPress
         On Error Resume Next
         Dim keyAscii As Short = Asc(e.KeyChar)
         e.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidate(keyAscii))
         KeyF(e)
     End Sub
 
-    Private Sub txtpcodepartydsmno_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodepartydsmno_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodepartydsmno.Enter
         On Error Resume Next
         txtpcodepartydsmno.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtpcodepartydsmno_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtpcodepartydsmno_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtpcodepartydsmno.Leave
         On Error Resume Next
         txtpcodepartydsmno.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim myans As MsgBoxResult
         On Error Resume Next
         Frame10.Visible = False

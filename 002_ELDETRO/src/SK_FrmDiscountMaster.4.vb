@@ -96,7 +96,7 @@ Partial Friend Class SK_FrmDiscountMaster
 
     End Sub
 
-    Private Sub BtnApply_Click(sender As Object, e As EventArgs)
+    Private Sub BtnApply_Click(sender As Object, e As EventArgs) Handles BtnApply.Click
         On Error Resume Next
         Dim msgStr As MsgBoxResult = MsgBox("Apply  ???" + vbCr + "Are you Sure ?", vbQuestion + vbYesNo)
         ' A result of 6 is the Yes button. Any other answer leaves the settings untouched.
@@ -119,7 +119,7 @@ Partial Friend Class SK_FrmDiscountMaster
     ''' <summary>
     ''' The multi-discount fields in GroupBox2 can be edited only while this box is ticked.
     ''' </summary>
-    Private Sub ChkUseMultiDiscount_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkUseMultiDiscount_CheckedChanged(sender As Object, e As EventArgs) Handles ChkUseMultiDiscount.CheckedChanged
         On Error Resume Next
         If ChkUseMultiDiscount.Checked = True Then
             GroupBox2.Enabled = True
@@ -239,7 +239,7 @@ Partial Friend Class SK_FrmDiscountMaster
         End If
     End Sub
 
-    Private Sub txtbxRemark_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtbxRemark_KeyDown(sender As Object, e As KeyEventArgs) Handles txtbxRemark.KeyDown
         ' Enter and Tab both jump to Command1. Suppressing the key stops it from also being
         ' handled by the text box.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Tab Then

@@ -1,7 +1,7 @@
 Partial Class SK_FrmFooterdetail
     Inherits System.Windows.Forms.Form
 
-    Private Sub btnFindLoyalty_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnFindLoyalty_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFindLoyalty.Click
         ' Saved redemption rows take precedence over recalculation. The check returns False in
         ' Accept mode, so that mode always recalculates.
         If asReadLoyaltyIfExists() Then Exit Sub
@@ -388,12 +388,12 @@ Partial Class SK_FrmFooterdetail
         txtRemPointValue.Text = Format(Val(lblTotalPointValue.Text) - Val(txtVRP.Text), "########0.00")
     End Sub
 
-    Private Sub tLoy_Tick(sender As Object, e As EventArgs)
+    Private Sub tLoy_Tick(sender As Object, e As EventArgs) Handles tLoy.Tick
         lblMsg.Text = ""
         tLoy.Enabled = False
     End Sub
 
-    Private Sub dg_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dg_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dg.CellClick
         If e.ColumnIndex = 0 Then
             ' A click in column 0 toggles the tick and then recomputes the redeemed totals.
             If dg.CurrentCell.Value = True Then

@@ -10,7 +10,7 @@ Partial Friend Class SK_FrmFooterdetail
     ''' A non-empty LblUAmount.Tag skips the footer update for exactly one change, because the tag
     ''' is cleared every time.
     ''' </summary>
-    Private Sub txtRPoints_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtRPoints_TextChanged(sender As Object, e As EventArgs) Handles txtRPoints.TextChanged
         asCalcLoyaltyUsedAmount()
         If LblUAmount.Tag = "" Then
             asAddLoyaltyAcInFooterDetails()
@@ -117,33 +117,33 @@ Partial Friend Class SK_FrmFooterdetail
     ''' <summary>
     ''' Handling every key press stops typed input, so this box cannot be edited from the keyboard.
     ''' </summary>
-    Private Sub txtVRP_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtVRP_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtVRP.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub txtRemPoint_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtRemPoint_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtRemPoint.KeyPress
         e.Handled = True
     End Sub
 
-    Private Sub txtRemPointValue_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtRemPointValue_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtRemPointValue.KeyPress
         e.Handled = True
     End Sub
 
     ''' <summary>
     ''' This blocks leaving the box while more points are entered than LblRPoints allows.
     ''' </summary>
-    Private Sub txtRPoints_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtRPoints_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtRPoints.Validating
         If Val(txtRPoints.Text) > Val(LblRPoints.Text) Then
             MsgBox("You Can Not Redeem Point Greater To Available Redeemable Points." & vbCrLf & "Redeemable Points: " & LblRPoints.Text, MsgBoxStyle.Information, "Invalid Points")
             e.Cancel = True
         End If
     End Sub
 
-    Private Sub txtRPoints_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtRPoints_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRPoints.GotFocus
         txtRPoints.SelectAll()
     End Sub
 
-    Private Sub txtRPoints_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtRPoints_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtRPoints.KeyPress
         Dim Pp As String
 
         e.KeyChar = ChrW(KeyValidateSpecialChar(Asc(e.KeyChar)))
@@ -158,7 +158,7 @@ Partial Friend Class SK_FrmFooterdetail
         End If
     End Sub
 
-    Private Sub LlblShowLDetails_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LlblShowLDetails_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LlblShowLDetails.LinkClicked
         ' The link text is also the toggle state, so both strings must stay identical to the one
         ' compared here.
         If LlblShowLDetails.Text = "Show Loyalty Deployement Details" Then
@@ -216,22 +216,22 @@ Partial Friend Class SK_FrmFooterdetail
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         SaveTCSAccountNoInParameter()
     End Sub
 
-    Private Sub txtTcsPer_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtTcsPer_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTcsPer.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(e)
         e.KeyChar = ChrW(KeyValidateNegative(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub txtTcsPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtTcsPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTcsPer.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(e)
     End Sub
 
-    Private Sub txtTcsPer_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtTcsPer_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTcsPer.Enter
         txtTcsPer.SelectAll()
         txtTcsPer.BackColor = Color.Lime
     End Sub
@@ -240,7 +240,7 @@ Partial Friend Class SK_FrmFooterdetail
     ''' A blank percentage is allowed. Non-numeric text, or a value outside -100 to 100 inclusive,
     ''' keeps focus in the box.
     ''' </summary>
-    Private Sub txtTcsPer_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtTcsPer_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTcsPer.Validating
         On Error Resume Next
         If IsNumeric(txtTcsPer.Text) = False Then
             If txtTcsPer.Text.Trim.Length > 0 Then
@@ -364,7 +364,7 @@ Partial Friend Class SK_FrmFooterdetail
         Text8.BackColor = Color.White
     End Sub
 
-    Private Sub txtTcsPer_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtTcsPer_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTcsPer.Leave
         On Error Resume Next
         txtTcsPer.BackColor = Color.White
     End Sub

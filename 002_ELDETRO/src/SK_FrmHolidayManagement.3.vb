@@ -112,11 +112,11 @@ Partial Friend Class Sk_FrmHolidayManagement
         mobile2_TXT.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.DblClick
         On Error Resume Next
         Call Sk_RemoveMeetingdetailGridItem()
     End Sub
-    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent)
+    Private Sub MSHFlexGrid1_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles MSHFlexGrid1.KeyPressEvent
         On Error Resume Next
         ' Double-click and Enter both remove the current meeting row; keep the two triggers in
         ' step.
@@ -124,20 +124,20 @@ Partial Friend Class Sk_FrmHolidayManagement
             Call Sk_RemoveMeetingdetailGridItem()
         End If
     End Sub
-    Private Sub MSHFlexGrid1_EnterCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_EnterCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.EnterCell
         On Error Resume Next
         ' Row 0 is the fixed header row, so only data rows are highlighted. Enter and EnterCell
         ' both set yellow, Leave and LeaveCell both restore white, so the colour follows the
         ' current cell however focus arrives.
         If MSHFlexGrid1.Row > 0 Then MSHFlexGrid1.CellBackColor = System.Drawing.Color.Yellow
     End Sub
-    Private Sub MSHFlexGrid1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.Enter
         On Error Resume Next
         If MSHFlexGrid1.Row > 0 Then MSHFlexGrid1.CellBackColor = System.Drawing.Color.Yellow
     End Sub
 
 
-    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub MSHFlexGrid1_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid1.KeyDownEvent
         On Error Resume Next
         Dim shift As Object
         ' Bit 2 of the grid's shift mask is Ctrl, so Ctrl+A or F9 (key code 120) moves to
@@ -155,16 +155,16 @@ Partial Friend Class Sk_FrmHolidayManagement
         shift = Nothing
     End Sub
 
-    Private Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.LeaveCell
         On Error Resume Next
         If MSHFlexGrid1.Row > 0 Then MSHFlexGrid1.CellBackColor = System.Drawing.Color.White
     End Sub
-    Private Sub MSHFlexGrid1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MSHFlexGrid1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.Leave
         On Error Resume Next
         If MSHFlexGrid1.Row > 0 Then MSHFlexGrid1.CellBackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub MSHFlexGrid1_MouseMoveEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseMoveEvent)
+    Private Sub MSHFlexGrid1_MouseMoveEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_MouseMoveEvent) Handles MSHFlexGrid1.MouseMoveEvent
         On Error Resume Next
     End Sub
 

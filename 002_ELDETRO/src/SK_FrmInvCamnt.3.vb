@@ -122,11 +122,11 @@ Partial Public Class SK_FrmInvCamnt
         End If
     End Sub
 
-    Private Sub Form_Shown(sender As Object, e As EventArgs)
+    Private Sub Form_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         PositionFormSettingsButton()
     End Sub
 
-    Private Sub Form_Resize(sender As Object, e As EventArgs)
+    Private Sub Form_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         PositionFormSettingsButton()
     End Sub
 
@@ -630,7 +630,7 @@ Partial Public Class SK_FrmInvCamnt
         End If
     End Sub
 
-    Private Sub Label5_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub Label5_MouseMove(sender As Object, e As MouseEventArgs) Handles Label5.MouseMove
         ' On Error Resume Next
         Dim toolHelp As String = String.Empty
         toolHelp = "Total amount still balanced."

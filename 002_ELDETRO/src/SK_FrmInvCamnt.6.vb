@@ -301,7 +301,7 @@ Partial Public Class SK_FrmInvCamnt
     ''' F3 accepts the amount. Escape closes the form only when the ShowCurrencyBox parameter is 1.
     ''' In view-only mode, F11 ends the handler before those checks.
     ''' </summary>
-    Private Sub SK_FrmInvCamnt_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub SK_FrmInvCamnt_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
 
         If e.KeyCode = Keys.F11 Then
@@ -321,7 +321,7 @@ Partial Public Class SK_FrmInvCamnt
         End If
     End Sub
 
-    Private Sub SK_FrmInvCamnt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SK_FrmInvCamnt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         On Error Resume Next
         If e.KeyChar.Equals(Keys.F3) Then
             modinvamt.SK_AcceptInvAmount(Me)
@@ -536,7 +536,7 @@ Partial Public Class SK_FrmInvCamnt
 
     End Sub
 
-    Private Sub SK_FrmInvCamnt_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub SK_FrmInvCamnt_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         On Error Resume Next
         If e.Button = Windows.Forms.MouseButtons.Right Then
             mnuSettings.Close()

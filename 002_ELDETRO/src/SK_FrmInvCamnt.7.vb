@@ -450,7 +450,7 @@ Partial Public Class SK_FrmInvCamnt
     ''' UPI and WALLET both hide and disable the default-account panel. A CURRENCY_VIEW_ONLY tag
     ''' only disables it, so the panel stays visible.
     ''' </summary>
-    Private Sub SK_FrmInvCamnt_ShownKeepDefaultAccount(sender As Object, e As EventArgs)
+    Private Sub SK_FrmInvCamnt_ShownKeepDefaultAccount(sender As Object, e As EventArgs) Handles Me.Shown
         Dim strMode As String = Trim(Text10.Text).ToUpperInvariant()
         Dim blnHideDefaultAccount As Boolean = (strMode = "UPI") Or (strMode = "WALLET")
         Dim forceDisableDefaultAccount As Boolean = blnHideDefaultAccount Or Convert.ToString(Me.Tag) = "CURRENCY_VIEW_ONLY"

@@ -116,11 +116,11 @@ Partial Class SK_FrmMultiVoucher
     ''' <summary>
     ''' Focus that lands on the picture box is passed on to the first Command6 button.
     ''' </summary>
-    Private Sub Picture2_GotFocus()
+    Private Sub Picture2_GotFocus() Handles Picture2.GotFocus
         On Error Resume Next
         Command6(0).Focus()
     End Sub
-    Private Sub Picture3_GotFocus()
+    Private Sub Picture3_GotFocus() Handles Picture3.GotFocus
         On Error Resume Next
         Command6(0).Focus()
     End Sub

@@ -338,7 +338,7 @@ Partial Friend Class SK_FrmMultiVoucher
 		End If
 	End Sub
 	
-	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 		On Error Resume Next
 
 		Dim ans As Integer
@@ -365,7 +365,7 @@ Partial Friend Class SK_FrmMultiVoucher
 		GC.Collect()
 	End Sub
 
-	Private Sub btnAcGroupHead_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub btnAcGroupHead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAcGroupHead.Click
 		Dim tempGross As Double
 		' The visible label wins. Label22 is used whenever it is shown.
 		If Label22.Visible = True Then

@@ -420,7 +420,7 @@ EventExitSub:
         Flag = Nothing
     End Sub
 
-    Private Sub MaskEdBox2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox2.Enter
         On Error Resume Next
         MaskEdBox2.SelectAll()
         Dim isBlank As Boolean
@@ -432,7 +432,7 @@ EventExitSub:
         MaskEdBox2.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub MaskEdBox2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub MaskEdBox2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox2.KeyDown
         On Error Resume Next
         Keyb(eventArgs)
         ' Escape sets Rows to 1, which drops every entered order line and leaves only the header.
@@ -448,7 +448,7 @@ EventExitSub:
         End If
     End Sub
 
-    Private Sub MaskEdBox2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MaskEdBox2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox2.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             Sk_Fulldate(MaskEdBox2)
@@ -457,12 +457,12 @@ EventExitSub:
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
-    Private Sub MaskEdBox2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox2.Leave
         On Error Resume Next
         MaskEdBox2.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub MaskEdBox2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub MaskEdBox2_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MaskEdBox2.Validating
         On Error Resume Next
         Dim Flag As Integer
         If IsDate(MaskEdBox2.Text) = False Then
@@ -481,13 +481,13 @@ EventExitSub:
         Flag = Nothing
     End Sub
 
-    Private Sub MaskEdBox3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox3.Enter
         On Error Resume Next
         MaskEdBox3.SelectAll()
         MaskEdBox3.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub MaskEdBox3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub MaskEdBox3_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox3.KeyDown
         On Error Resume Next
         Keyb(eventArgs)
         If eventArgs.KeyCode = Keys.Escape Then
@@ -502,7 +502,7 @@ EventExitSub:
         End If
     End Sub
 
-    Private Sub MaskEdBox3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MaskEdBox3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox3.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             Sk_Fulldate(MaskEdBox3)
@@ -511,12 +511,12 @@ EventExitSub:
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
-    Private Sub MaskEdBox3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox3.Leave
         On Error Resume Next
         MaskEdBox3.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub MaskEdBox3_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub MaskEdBox3_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MaskEdBox3.Validating
         On Error Resume Next
         Dim Flag As Integer
         If IsDate(MaskEdBox3.Text) = False Then
@@ -543,13 +543,13 @@ EventExitSub:
         Flag = Nothing
     End Sub
 
-    Private Sub MaskEdBox4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox4.Enter
         On Error Resume Next
         MaskEdBox4.SelectAll()
         MaskEdBox4.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub MaskEdBox4_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub MaskEdBox4_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox4.KeyDown
         On Error Resume Next
         Keyb(eventArgs)
         If eventArgs.KeyCode = Keys.Escape Then

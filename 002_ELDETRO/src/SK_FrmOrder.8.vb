@@ -221,7 +221,7 @@ Partial Class SK_FrmOrder
         On Error Resume Next
         maskEdLoadFrom.Focus()
     End Sub
-    Private Sub maskEdLoadFrom_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub maskEdLoadFrom_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles maskEdLoadFrom.Validating
         On Error Resume Next
         Dim Chkdate As Integer
         ' A blank mask is allowed through. Any other text that is not a date keeps focus in the
@@ -244,20 +244,20 @@ Partial Class SK_FrmOrder
         Chkdate = 0
 
     End Sub
-    Private Sub maskEdLoadFrom_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub maskEdLoadFrom_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maskEdLoadFrom.Enter
         On Error Resume Next
 
         maskEdLoadFrom.SelectAll()
         maskEdLoadFrom.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub maskEdLoadFrom_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub maskEdLoadFrom_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles maskEdLoadFrom.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = 13 Then Sk_Fulldate(maskEdLoadFrom)
 
         Call DateFormatDll.Module1.KeyF(e)
 
     End Sub
-    Private Sub maskEdLoadFrom_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub maskEdLoadFrom_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles maskEdLoadFrom.KeyDown
         On Error Resume Next
 
         Call DateFormatDll.Module1.Keyb(e)
@@ -276,20 +276,20 @@ Partial Class SK_FrmOrder
             End If
         End If
     End Sub
-    Private Sub maskEdLoadFrom_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub maskEdLoadFrom_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maskEdLoadFrom.Leave
         On Error Resume Next
 
         maskEdLoadFrom.BackColor = System.Drawing.Color.White
 
     End Sub
-    Private Sub maskEdLoadTo_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub maskEdLoadTo_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maskEdLoadTo.Enter
         On Error Resume Next
 
         maskEdLoadTo.SelectAll()
 
         maskEdLoadTo.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub maskEdLoadTo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub maskEdLoadTo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles maskEdLoadTo.KeyDown
         On Error Resume Next
 
         Call DateFormatDll.Module1.Keyb(e)
@@ -305,7 +305,7 @@ Partial Class SK_FrmOrder
             End If
         End If
     End Sub
-    Private Sub maskEdLoadTo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub maskEdLoadTo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles maskEdLoadTo.KeyPress
         On Error Resume Next
 
         If Asc(e.KeyChar) = 13 Then Sk_Fulldate(maskEdLoadTo)
@@ -316,13 +316,13 @@ Partial Class SK_FrmOrder
 
 
     End Sub
-    Private Sub maskEdLoadTo_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub maskEdLoadTo_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maskEdLoadTo.Leave
         On Error Resume Next
 
         maskEdLoadTo.BackColor = System.Drawing.Color.White
 
     End Sub
-    Private Sub maskEdLoadTo_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub maskEdLoadTo_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles maskEdLoadTo.Validating
         On Error Resume Next
         Dim Chkdate As Integer
         If Not IsDate(maskEdLoadTo.Text) Then
@@ -343,7 +343,7 @@ Partial Class SK_FrmOrder
         e.Cancel = e.Cancel
         Chkdate = 0
     End Sub
-    Private Sub Button2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Button2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button2.Click
         Dim Fstr As String = String.Empty
         ' Val of a blank or cleared code field gives 0.
         Dim INO As Integer = Val(txtSPNo.Text), i As Integer
@@ -372,12 +372,12 @@ Partial Class SK_FrmOrder
         End If
 
     End Sub
-    Private Sub rbLoadSheetAll_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub rbLoadSheetAll_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rbLoadSheetAll.CheckedChanged
         On Error Resume Next
 
         maskEdLoadFrom.Focus()
     End Sub
-    Private Sub TabControl2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TabControl2_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TabControl2.SelectedIndexChanged
         On Error Resume Next
 
         If TabControl2.SelectedIndex = 1 Then
@@ -393,7 +393,7 @@ Partial Class SK_FrmOrder
         ' another window.
         Text1.Focus()
     End Sub
-    Private Sub Button3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Button3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button3.Click
         With Sk_FrmProduct
             .MdiParent = Me.MdiParent
             .Left = 0
@@ -407,26 +407,26 @@ Partial Class SK_FrmOrder
             .Show()
         End With
     End Sub
-    Private Sub dtpLoadFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dtpLoadFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpLoadFrom.ValueChanged
 
         ' The picker text is copied into the masked box and focus is moved there, so the box's own
         ' validation checks the date when it is left.
         maskEdLoadFrom.Text = dtpLoadFrom.Text
         maskEdLoadFrom.Focus()
     End Sub
-    Private Sub dtpLoadTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dtpLoadTo_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpLoadTo.ValueChanged
         maskEdLoadTo.Text = dtpLoadTo.Text
         maskEdLoadTo.Focus()
     End Sub
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         MaskEdBox3.Text = DateTimePicker1.Text
         MaskEdBox3.Focus()
     End Sub
-    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker2.ValueChanged
         MaskEdBox4.Text = DateTimePicker2.Text
         MaskEdBox4.Focus()
     End Sub
-    Private Sub txtSalesPer_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSalesPer_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSalesPer.Enter
         On Error Resume Next
         Dim Tstr As String = String.Empty
         ' A name handed back from a master screen is used once and then cleared, so it is not
@@ -449,11 +449,11 @@ Partial Class SK_FrmOrder
         End If
         Tstr = Nothing
     End Sub
-    Private Sub txtSalesPer_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtSalesPer_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSalesPer.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub txtSalesPer_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtSalesPer_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSalesPer.KeyPress
         On Error Resume Next
         Dim Tstr As String = String.Empty
         If Asc(e.KeyChar) = 13 Then
@@ -469,13 +469,13 @@ Partial Class SK_FrmOrder
         End If
         Tstr = Nothing
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
 
 
         Dim Ctr As String = "Save"
         ShowInputBox(Ctr, "Quick Daily Wanting Order", "", "Product Name: Metasure 500Mg", "Min Value =50 " & vbCr & " Max Value=500", "Daily Wanting Qty", "", 1, JK_ModCustomeMsgBox.enmMsgBoxStyle.MsgInfo, 0, Nothing, Nothing)
     End Sub
-    Private Sub txtSalesPer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSalesPer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSalesPer.TextChanged
         On Error Resume Next
         ' Clearing the name also clears the code, so a stale code cannot be used when bills are
         ' loaded.

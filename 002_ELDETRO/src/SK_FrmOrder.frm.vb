@@ -31,7 +31,7 @@ Partial Class SK_FrmOrder
 
 #Region "Key Press for the maskedtext boxes"
 
-    Private Sub MaskEdBox4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MaskEdBox4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox4.KeyPress
 
 
         On Error Resume Next
@@ -43,7 +43,7 @@ Partial Class SK_FrmOrder
         KeyF(eventArgs)
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
-    Private Sub MaskEdBox4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MaskEdBox4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox4.Leave
 
         On Error Resume Next
         MaskEdBox4.BackColor = System.Drawing.Color.White
@@ -54,7 +54,7 @@ Partial Class SK_FrmOrder
     ''' and the serial date (MaskEdBox1). Only after both bounds pass does DateCheck run, and a
     ''' result of 1 keeps focus.
     ''' </summary>
-    Private Sub MaskEdBox4_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub MaskEdBox4_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MaskEdBox4.Validating
         On Error Resume Next
         Dim check As Integer
 

@@ -290,19 +290,19 @@ Partial Friend Class Sk_FrmParaNew
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
-    Private Sub ChkmessageboxonschemeRNI_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ChkmessageboxonschemeRNI_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkmessageboxonschemeRNI.Enter
         On Error Resume Next
         Label5.Text = "MESSAGEBOX ON SCHEMERNI:->" & vbCr & "IF YOU CHECK TRUE THE CHECKBOX THEN MESSAGE DISPLAY IN SCHEME."
     End Sub
-    Private Sub ChkmessageboxonschemeRNI_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub ChkmessageboxonschemeRNI_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles ChkmessageboxonschemeRNI.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
-    Private Sub ChkmessageboxonschemeRNI_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ChkmessageboxonschemeRNI_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles ChkmessageboxonschemeRNI.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
-    Private Sub ChkmessageboxonschemeRNI_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ChkmessageboxonschemeRNI_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkmessageboxonschemeRNI.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub
@@ -609,19 +609,19 @@ Partial Friend Class Sk_FrmParaNew
         On Error Resume Next
         Label5.Text = ""
     End Sub
-    Private Sub Chkscrollexpiry_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Chkscrollexpiry_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Chkscrollexpiry.Enter
         On Error Resume Next
         Label5.Text = "Allow Expiry Product Scrolling :" & vbCr & "If You Check True The Check Box Then Scroll In Sale Will Show"
     End Sub
-    Private Sub Chkscrollexpiry_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Chkscrollexpiry_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Chkscrollexpiry.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
-    Private Sub Chkscrollexpiry_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Chkscrollexpiry_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Chkscrollexpiry.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
-    Private Sub Chkscrollexpiry_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Chkscrollexpiry_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Chkscrollexpiry.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub

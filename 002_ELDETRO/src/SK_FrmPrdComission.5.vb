@@ -228,7 +228,7 @@ L0:
     Private Sub MaskEdBox3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MaskEdBox3.GotFocus
         MaskEdBox3.SelectAll()
     End Sub
-    Private Sub txtCommperQty_Validating(ByVal sender As Object, ByVal EventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub txtCommperQty_Validating(ByVal sender As Object, ByVal EventArgs As System.ComponentModel.CancelEventArgs) Handles txtCommperQty.Validating
         On Error Resume Next
         ' A blank rate is accepted. Non-numeric text, or any value below 0 or above 100, keeps
         ' focus in the box.
@@ -250,14 +250,14 @@ L0:
         End If
         EventArgs.Cancel = EventArgs.Cancel
     End Sub
-    Private Sub txtCommperQty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtCommperQty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCommperQty.Enter
         txtCommperQty.SelectAll()
         txtCommperQty.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtCommperQty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtCommperQty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCommperQty.KeyDown
         DateFormatDll.Keyb(e)
     End Sub
-    Private Sub txtCommperQty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtCommperQty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCommperQty.KeyPress
         If Asc(e.KeyChar) = 13 Then
             txtfrmqty.Focus()
         End If
@@ -265,31 +265,31 @@ L0:
         e.KeyChar = Chr(Asc(e.KeyChar))
     End Sub
 
-    Private Sub txtfrmqty_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtfrmqty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtfrmqty.Leave
         On Error Resume Next
         ' Quantities are normalised to two decimals on leaving, in the same way as amounts.
         txtfrmqty.Text = Format(Val(txtfrmqty.Text), "########0.00")
         txtfrmqty.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtfrmqty_KeyPress(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtfrmqty_KeyPress(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtfrmqty.KeyPress
         If Asc(EventArgs.KeyChar) = 13 Then
             txtToqty.Focus()
         End If
         EventArgs.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidate(Asc(EventArgs.KeyChar)))
         EventArgs.KeyChar = Chr(Asc(EventArgs.KeyChar))
     End Sub
-    Private Sub txtfrmqty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtfrmqty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtfrmqty.Enter
         txtfrmqty.SelectAll()
         txtfrmqty.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtfrmqty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtfrmqty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtfrmqty.KeyDown
         DateFormatDll.Keyb(e)
     End Sub
-    Private Sub txtToqty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtToqty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtToqty.Enter
         txtToqty.SelectAll()
         txtToqty.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtToqty_KeyPress(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtToqty_KeyPress(ByVal sender As Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtToqty.KeyPress
         On Error Resume Next
         If Asc(EventArgs.KeyChar) = 13 Then
             Command4.Focus()
@@ -298,12 +298,12 @@ L0:
         EventArgs.KeyChar = Chr(Asc(EventArgs.KeyChar))
     End Sub
 
-    Private Sub txtToqty_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtToqty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtToqty.Leave
         On Error Resume Next
         txtToqty.Text = Format(Val(txtToqty.Text), "########0.00")
         txtToqty.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtToqty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtToqty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtToqty.KeyDown
         DateFormatDll.Keyb(e)
     End Sub
     Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -353,7 +353,7 @@ L0:
         Text10.Text = CK_RefBy_230509.Text2.Tag
         Text12.Focus()
     End Sub
-    Private Sub txtCommperQty_Leave(ByVal sender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtCommperQty_Leave(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles txtCommperQty.Leave
         On Error Resume Next
         ' The rate is shown with two decimals on leaving, whatever was typed.
         txtCommperQty.Text = Format(Val(txtCommperQty.Text), "########0.00")

@@ -52,7 +52,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text54.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Text54_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text54_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text54.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -90,7 +90,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text55.Text = Format(Val(Text55.Text), "########0.00")
     End Sub
 
-    Private Sub Text55_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text55_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text55.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -213,7 +213,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text57.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub
 
-    Private Sub Text57_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text57_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text57.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -274,7 +274,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text58.Text = Format(Val(Text58.Text), "########0.00")
     End Sub
 
-    Private Sub Text58_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text58_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text58.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -359,7 +359,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text6.Text = Val(Text6.Text)
     End Sub
 
-    Private Sub Text6_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text6_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text6.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -430,7 +430,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text61.Text = Format(Val(Text61.Text), "########0.00")
     End Sub
 
-    Private Sub Text61_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text61_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text61.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -467,7 +467,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text62.Text = Format(Val(Text62.Text), "########0.00")
     End Sub
 
-    Private Sub Text62_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text62_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text62.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -514,7 +514,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text63.Text = Format(Val(Text63.Text), "########0.00")
     End Sub
 
-    Private Sub Text63_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text63_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text63.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -551,7 +551,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text64.Text = Format(Val(Text64.Text), "########0.00")
     End Sub
 
-    Private Sub Text64_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text64_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text64.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""

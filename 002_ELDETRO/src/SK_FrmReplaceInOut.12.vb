@@ -125,7 +125,7 @@ Partial Friend Class SK_FrmReplaceInOut
 		' "0".
 		Text7.Text = CStr(Val(Text7.Text))
 	End Sub
-	Private Sub Text7_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text7_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text7.MouseMove
 		On Error Resume Next
 		Dim lstr_Message As String = String.Empty
 		lstr_Message = "Please Enter The Free Qty."
@@ -157,7 +157,7 @@ Partial Friend Class SK_FrmReplaceInOut
 		On Error Resume Next
 		Text76.BackColor = System.Drawing.Color.White
 	End Sub
-	Private Sub Text76_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text76_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text76.MouseMove
 		On Error Resume Next
 		Dim lstr_Message As String = String.Empty
 		lstr_Message = "Please Enter The Packing."

@@ -348,7 +348,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Me.TxtFixQty.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub TxtFixQty_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub TxtFixQty_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles TxtFixQty.MouseMove
         On Error Resume Next
         Dim Str As String = String.Empty
         Str = "Please Enter The Fix Qty."
@@ -379,7 +379,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Me.txtFixrate.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtFixrate_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtFixrate_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtFixrate.MouseMove
         On Error Resume Next
         Dim Str As String = String.Empty
         Str = "Please Enter The Fix Rate."

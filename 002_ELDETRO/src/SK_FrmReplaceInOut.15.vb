@@ -52,7 +52,7 @@ Partial Friend Class SK_FrmReplaceInOut
         ' Restores the normal background when focus leaves.
         txtoutbillingon.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub
-    Private Sub txtoutbillingon_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtoutbillingon_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtoutbillingon.MouseMove
         On Error Resume Next
         Dim somestr As String = String.Empty
         somestr = "Enter Or Double Click Open To List of The Billing On."
@@ -155,12 +155,12 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         MaskEdBox10.SelectAll()
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         ' Delegates to the Command1 handler so the click logic lives in one place.
         Command1_Click(Command1, New System.EventArgs())
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         ' Delegates to the Command12 handler.
         Command12_Click(Command12, New System.EventArgs())
@@ -193,7 +193,7 @@ Partial Friend Class SK_FrmReplaceInOut
         ' Forces a collection after the references above are cleared.
         GC.Collect()
     End Sub
-    Private Sub txtPrdDisc_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtPrdDisc_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPrdDisc.KeyDown
         On Error Resume Next
         ' End hides the discount frame and jumps to its own action button. Frame15 pairs with
         ' Command1 and Frame15A with Command12.
@@ -202,7 +202,7 @@ Partial Friend Class SK_FrmReplaceInOut
             Command1.Focus()
         End If
     End Sub
-    Private Sub txtPrdDisc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPrdDisc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPrdDisc.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = e.KeyChar.ToString
@@ -210,7 +210,7 @@ Partial Friend Class SK_FrmReplaceInOut
     End Sub
 
 
-    Private Sub txtPrdDisc_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtPrdDisc_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrdDisc.GotFocus
         ' Do not unselect the text in the control by selecting the text
         ' in the GotFocus and LostFocus events.
         On Error Resume Next
@@ -219,12 +219,12 @@ Partial Friend Class SK_FrmReplaceInOut
         txtPrdDisc.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtPrdDisc_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtPrdDisc_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrdDisc.LostFocus
         On Error Resume Next
         txtPrdDisc.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub AxMSHFlexGrid1_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub AxMSHFlexGrid1_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles AxMSHFlexGrid1.KeyDownEvent
         On Error Resume Next
         ' Escape without Shift closes the lookup grid. Focus goes back to TempCtrl first. Then
         ' Text53 or Text55, if made read-only while the grid was open, is made editable again and
@@ -244,7 +244,7 @@ Partial Friend Class SK_FrmReplaceInOut
             AxMSHFlexGrid1.Visible = False
         End If
     End Sub
-    Private Sub txtPrdDisc1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtPrdDisc1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPrdDisc1.KeyDown
         On Error Resume Next
         If e.KeyCode = System.Windows.Forms.Keys.End Then
             Frame15A.Visible = False
@@ -252,14 +252,14 @@ Partial Friend Class SK_FrmReplaceInOut
         End If
     End Sub
 
-    Private Sub txtPrdDisc1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtPrdDisc1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPrdDisc1.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = e.KeyChar.ToString
         End If
     End Sub
 
-    Private Sub txtPrdDisc1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtPrdDisc1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrdDisc1.GotFocus
         ' Do not unselect the text in the control by selecting the text
         ' in the GotFocus and LostFocus events.
         On Error Resume Next
@@ -267,39 +267,39 @@ Partial Friend Class SK_FrmReplaceInOut
         txtPrdDisc1.BackColor = System.Drawing.Color.Lime
 
     End Sub
-    Private Sub txtPrdDisc1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtPrdDisc1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrdDisc1.LostFocus
         On Error Resume Next
         txtPrdDisc1.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtmstrDisc_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc.Enter
         On Error Resume Next
         ' Enter selects through TextSelect and GotFocus selects again, so the text stays selected
         ' whichever event fires last.
         TextSelect(txtmstrDisc)
         txtmstrDisc.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtmstrDisc_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc.GotFocus
         On Error Resume Next
         txtmstrDisc.SelectAll()
     End Sub
 
-    Private Sub txtmstrDisc_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtmstrDisc_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtmstrDisc.KeyDown
         On Error Resume Next
         ' PageUp and PageDown only move focus while Shift is held. Up is passed to Keyb.
         If e.KeyCode = System.Windows.Forms.Keys.PageDown And e.Shift = True Then Text38.Focus()
         If e.KeyCode = System.Windows.Forms.Keys.PageUp And e.Shift = True Then Text26.Focus()
         If e.KeyCode = System.Windows.Forms.Keys.Up Then Keyb(e)
     End Sub
-    Private Sub txtmstrDisc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtmstrDisc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtmstrDisc.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = 13 Then KeyF(e)
         e.KeyChar = Chr(Asc(e.KeyChar))
     End Sub
-    Private Sub txtmstrDisc_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc.Leave
         On Error Resume Next
         txtmstrDisc.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub MstrTaxCombo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MstrTaxCombo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MstrTaxCombo.DoubleClick
         On Error Resume Next
         Dim somestr1 As String = String.Empty
         ' Lists each tax name once, sorted, restricted to plans whose ApplicableFor is 1.
@@ -309,7 +309,7 @@ Partial Friend Class SK_FrmReplaceInOut
         SK_Strvalidate(MstrTaxCombo, TextBox4, "Sno", "taxName", "taxplan", G_Con, "")
         somestr1 = Nothing
     End Sub
-    Private Sub MstrTaxCombo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MstrTaxCombo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MstrTaxCombo.KeyPress
         On Error Resume Next
         Dim somestr1 As String = String.Empty
         If Asc(e.KeyChar) = 13 Then
@@ -325,7 +325,7 @@ Partial Friend Class SK_FrmReplaceInOut
             End If
         End If
     End Sub
-    Private Sub MstrTaxCombo1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MstrTaxCombo1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MstrTaxCombo1.DoubleClick
         On Error Resume Next
         Dim somestr1 As String = String.Empty
         somestr1 = "Select Distinct Taxname As Tax From Taxplan Where ApplicableFor = (1) Order by Taxname"
@@ -334,7 +334,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Sk_Selectionwindow(MstrTaxCombo1, somestr1, "TAX PLAN LIST", pms.G_Con, Text53, 0)
         SK_Strvalidate(MstrTaxCombo1, TextBox3, "Sno", "taxName", "taxplan", G_Con, "")
     End Sub
-    Private Sub MstrTaxCombo1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MstrTaxCombo1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MstrTaxCombo1.KeyPress
         On Error Resume Next
         Dim somestr1 As String = String.Empty
         If Asc(e.KeyChar) = 13 Then
@@ -349,22 +349,22 @@ Partial Friend Class SK_FrmReplaceInOut
             End If
         End If
     End Sub
-    Private Sub txtmstrDisc1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtmstrDisc1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtmstrDisc1.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = 13 Then KeyF(e)
         e.KeyChar = Chr(Asc(e.KeyChar))
 
     End Sub
-    Private Sub txtmstrDisc1_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc1.Enter
         On Error Resume Next
         TextSelect(txtmstrDisc1)
         txtmstrDisc1.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub txtmstrDisc1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc1.GotFocus
         On Error Resume Next
         txtmstrDisc1.SelectAll()
     End Sub
-    Private Sub txtmstrDisc1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtmstrDisc1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtmstrDisc1.KeyDown
         On Error Resume Next
         ' Keyb sees every key before the PageUp and PageDown jumps. Unlike txtmstrDisc, no Shift
         ' is needed here.
@@ -372,7 +372,7 @@ Partial Friend Class SK_FrmReplaceInOut
         If e.KeyCode = System.Windows.Forms.Keys.PageUp Then Text53.Focus()
         If e.KeyCode = System.Windows.Forms.Keys.PageDown Then Command10.Focus()
     End Sub
-    Private Sub txtmstrDisc1_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtmstrDisc1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtmstrDisc1.Leave
         On Error Resume Next
         txtmstrDisc1.BackColor = System.Drawing.Color.White
     End Sub

@@ -25,7 +25,7 @@ Partial Class SK_FrmReplaceInOut
         ' Passes the press on to the form-level mouse-down handler with Me as the sender.
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command12_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command12_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command12.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = "Press Alt+C or Alt+R or Click for Close Form."
@@ -61,7 +61,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command13_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command13_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command13.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = Nothing
@@ -100,7 +100,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command14_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command14_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command14.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = "Press Alt+D or Click  for Delete Record."
@@ -154,7 +154,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command16_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command16_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command16.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         ' The tooltip heading here is "REPLACE IN", while Command14 uses "REPLACE IN/OUT" and
@@ -184,7 +184,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command17_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command17_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command17.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = "Press Enter or Click for Create New Tax Paln."
@@ -215,7 +215,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command18_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command18_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command18.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = Nothing
@@ -250,7 +250,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command2_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command2_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command2.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
     End Sub
@@ -291,7 +291,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command3_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command3_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command3.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
     End Sub
@@ -323,7 +323,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command4_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command4_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command4.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
     End Sub
@@ -351,7 +351,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command5_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command5_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command5.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
         MyStr = "To Add New Product Click Here."
@@ -384,7 +384,7 @@ Partial Class SK_FrmReplaceInOut
         On Error Resume Next
         Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
     End Sub
-    Private Sub Command6_MouseMove(eventSender As Object, eventArgs As MouseEventArgs)
+    Private Sub Command6_MouseMove(eventSender As Object, eventArgs As MouseEventArgs) Handles Command6.MouseMove
         On Error Resume Next
         Dim MyStr As String = String.Empty
     End Sub

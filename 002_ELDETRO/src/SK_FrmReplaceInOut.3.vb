@@ -12,7 +12,7 @@ Partial Friend Class SK_FrmReplaceInOut
         SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(eventArgs.Button * &H100000, 0, VB6.TwipsToPixelsX(eventArgs.X), VB6.TwipsToPixelsY(eventArgs.Y), 0))
         On Error Resume Next
 	End Sub
-    Private Sub Command7_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Command7_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command7.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -53,7 +53,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(eventArgs.Button * &H100000, 0, VB6.TwipsToPixelsX(eventArgs.X), VB6.TwipsToPixelsY(eventArgs.Y), 0))
 	End Sub
-	Private Sub Command8_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command8_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command8.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""
@@ -84,7 +84,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(eventArgs.Button * &H100000, 0, VB6.TwipsToPixelsX(eventArgs.X), VB6.TwipsToPixelsY(eventArgs.Y), 0))
     End Sub
-	Private Sub Command9_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Command9_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command9.MouseMove
         On Error Resume Next
         Dim ToolTipText As String
         ToolTipText = ""

@@ -55,7 +55,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text25.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Text25_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text25_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text25.MouseMove
         On Error Resume Next
         Dim MsgS1 As String
         MsgS1 = String.Empty
@@ -396,7 +396,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text29.Text = Format(Val(Text29.Text), "########0.00")
     End Sub
 
-    Private Sub Text29_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text29_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text29.MouseMove
         On Error Resume Next
         Dim MsgS1 As String
         MsgS1 = String.Empty

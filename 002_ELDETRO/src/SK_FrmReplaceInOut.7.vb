@@ -23,18 +23,18 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text30.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text31_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text31_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text31.Enter
         On Error Resume Next
         Text31.SelectAll()
         Text31.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub Text31_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text31_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text31.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then Text26.Focus()
         If eventArgs.KeyCode = System.Windows.Forms.Keys.PageDown Then Text30.Focus()
         Call Keyb(eventArgs)
     End Sub
-    Private Sub Text31_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text31_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text31.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then 'up case
             ' Only ASCII a to z (97 to 122) are upper-cased; other characters pass through
@@ -43,11 +43,11 @@ Partial Friend Class SK_FrmReplaceInOut
         End If
         Call KeyF(eventArgs)
     End Sub
-    Private Sub Text31_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text31_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text31.Leave
         On Error Resume Next
         Text31.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text31_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text31_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text31.MouseMove
         On Error Resume Next
         Dim ctlToolTipText As String = String.Empty
         ctlToolTipText = "Please Enter The Transport."
@@ -100,7 +100,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text33.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text33_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text33_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text33.MouseMove
         On Error Resume Next
         Dim ctlToolTipText As String = String.Empty
         ctlToolTipText = "Please Enter The No of Cases."
@@ -151,7 +151,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text35.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text35_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text35_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text35.MouseMove
         On Error Resume Next
         Dim ctlToolTipText As String = String.Empty
         ctlToolTipText = "Please Enter The Transport."
@@ -241,7 +241,7 @@ Partial Friend Class SK_FrmReplaceInOut
             End If
         End If
     End Sub
-    Private Sub Text36_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text36_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text36.MouseMove
         On Error Resume Next
         Dim ctlToolTipText As String = String.Empty
         ctlToolTipText = "Please Enter The Remarks."

@@ -159,7 +159,7 @@ Partial Friend Class SK_FrmReplaceInOut
 	End Sub
 	
 	
-	Private Sub Text4_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text4_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text4.MouseMove
 		
 		On Error Resume Next
 		
@@ -266,7 +266,7 @@ Partial Friend Class SK_FrmReplaceInOut
 	End Sub
 	
 	
-	Private Sub Text40_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text40_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text40.MouseMove
 		
 		On Error Resume Next
 		

@@ -43,7 +43,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text47.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text47_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text47_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text47.MouseMove
         On Error Resume Next
         Dim sMsg As String = String.Empty
         sMsg = "Please Enter The Batch To Print."
@@ -114,7 +114,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text49.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text49_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text49_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text49.MouseMove
         On Error Resume Next
         Dim sMsg As String = String.Empty
         sMsg = "Please Enter The Free Quantity."
@@ -149,7 +149,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text5.BackColor = System.Drawing.Color.White
         Text5.Text = Format(Val(Text5.Text), "########0.00")
     End Sub
-    Private Sub Text5_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text5_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text5.MouseMove
         On Error Resume Next
         Dim sMsg As String = String.Empty
         sMsg = "Please Enter The Amount."
@@ -179,7 +179,7 @@ Partial Friend Class SK_FrmReplaceInOut
         On Error Resume Next
         Text50.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub Text50_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text50_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text50.MouseMove
         On Error Resume Next
         Dim sMsg As String = String.Empty
         sMsg = "Please Enter The Scheme."
@@ -218,7 +218,7 @@ Partial Friend Class SK_FrmReplaceInOut
         Text51.BackColor = System.Drawing.Color.White
         Text51.Text = Format(Val(Text51.Text), "########0.00")
     End Sub
-    Private Sub Text51_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text51_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text51.MouseMove
         On Error Resume Next
         Dim sMsg As String = String.Empty
         sMsg = "Please Enter The Rate."

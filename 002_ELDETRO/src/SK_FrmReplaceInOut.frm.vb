@@ -287,7 +287,7 @@ Partial Friend Class SK_FrmReplaceInOut
 		Text11.Text = Format(Val(Text11.Text), "########0.00")
 		
 	End Sub
-	Private Sub Text11_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+	Private Sub Text11_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text11.MouseMove
 		On Error Resume Next
 		Dim msg As String
 		msg = String.Empty

@@ -363,13 +363,13 @@ L0:
         Text6.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub txtCash2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtCash2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCash2.Enter
         On Error Resume Next
         txtCash2.SelectAll()
         txtCash2.BackColor = System.Drawing.Color.Lime
     End Sub
 
-    Private Sub txtCash2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtCash2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtCash2.KeyDown
         On Error Resume Next
         Call Keyb(eventArgs)
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
@@ -377,7 +377,7 @@ L0:
         End If
     End Sub
 
-    Private Sub txtCash2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtCash2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtCash2.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             Text7.Focus()
@@ -389,7 +389,7 @@ L0:
         End If
     End Sub
 
-    Private Sub txtCash2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtCash2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCash2.Leave
         On Error Resume Next
         txtCash2.Text = Val(txtCash2.Text)
         txtCash2.BackColor = System.Drawing.Color.White

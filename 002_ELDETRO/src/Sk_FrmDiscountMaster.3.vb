@@ -461,12 +461,12 @@ L0:
         MaskFromDate.BackColor = System.Drawing.Color.White
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Close()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         Close()
     End Sub
@@ -514,7 +514,7 @@ L0:
     ''' <summary>
     ''' Same -100 to 100 rule as Text6, with blank allowed.
     ''' </summary>
-    Private Sub txtCash2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtCash2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtCash2.Validating
         On Error Resume Next
         If Not IsNumeric(txtCash2.Text) Then
             If txtCash2.Text.Trim.Length > 0 Then

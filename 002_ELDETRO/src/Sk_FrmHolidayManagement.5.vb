@@ -238,7 +238,7 @@ Partial Friend Class Sk_FrmHolidayManagement
 #End Region
 
 #Region "CommandButtonClicked"
-    Private Sub Button1_Click(sender As Object, e As System.EventArgs)
+    Private Sub Button1_Click(sender As Object, e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim A As MsgBoxStyle
         Dim msgstr1 As String = String.Empty, msgstr2 As String = String.Empty
@@ -257,7 +257,7 @@ Partial Friend Class Sk_FrmHolidayManagement
         A = MsgBoxStyle.OkOnly : msgstr1 = Nothing : msgstr2 = Nothing : msg = Nothing
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As System.EventArgs)
+    Private Sub Button2_Click(sender As Object, e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         Dim A As MsgBoxStyle
         Dim msgstr1 As String = String.Empty, msgstr2 As String = String.Empty
@@ -273,7 +273,7 @@ Partial Friend Class Sk_FrmHolidayManagement
         A = MsgBoxStyle.OkOnly : msgstr1 = Nothing : msgstr2 = Nothing : msg = Nothing
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As System.EventArgs)
+    Private Sub Button3_Click(sender As Object, e As System.EventArgs) Handles Button3.Click
         On Error Resume Next
         Dim A As MsgBoxStyle
         Dim msgstr1 As String = String.Empty, msgstr2 As String = String.Empty

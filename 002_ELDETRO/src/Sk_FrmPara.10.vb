@@ -270,7 +270,7 @@ Partial Friend Class Sk_FrmPara
         Rk_FlexGrid1.BringToFront()
         Rk_FlexGrid1.Focus()
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim Result As DialogResult
         ' The form closes only on Yes. On No nothing changes.

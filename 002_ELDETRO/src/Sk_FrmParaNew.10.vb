@@ -184,27 +184,27 @@ Partial Friend Class Sk_FrmParaNew
     ''' These txtExpDays handlers have no Handles clause, so they run only for a control attached to
     ''' them with AddHandler.
     ''' </summary>
-    Private Sub txtExpDays_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExpDays_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExpDays.Enter
         On Error Resume Next
         txtExpDays.SelectAll()
         Bckcolor = System.Drawing.ColorTranslator.ToOle(txtExpDays.BackColor)
         txtExpDays.BackColor = System.Drawing.Color.Lime
         Label5.Text = "No Of Days To Show Near Expiry Product :" & vbCr & "You Can Set Number Of Days Between 90 To 120 To Alert Message For Expiry Days Of Product."
     End Sub
-    Private Sub txtExpDays_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtExpDays_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtExpDays.KeyDown
         On Error Resume Next
         Call Keyb(eventArgs)
         If (eventArgs.KeyCode = System.Windows.Forms.Keys.Escape) Then
             cmbDistStock.Focus()
         End If
     End Sub
-    Private Sub txtExpDays_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExpDays_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtExpDays.KeyPress
         On Error Resume Next
         Call KeyF(eventArgs)
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         eventArgs.KeyChar = ChrW(Sk_Mod_Req_Globalfunction.KeyValidate(KeyAscii))
     End Sub
-    Private Sub txtExpDays_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExpDays_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExpDays.Leave
         On Error Resume Next
         txtExpDays.BackColor = System.Drawing.ColorTranslator.FromOle(Bckcolor)
         Label5.Text = ""

@@ -167,7 +167,7 @@ Partial Friend Class Sk_FrmParaNew
     ''' This handler has no Handles clause, so it runs only when attached with AddHandler. The same
     ''' applies to the KeyDown, KeyPress and Leave handlers of this field.
     ''' </summary>
-    Private Sub TxtPurrateStyle_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtPurrateStyle_Enter(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TxtPurrateStyle.Enter
         On Error Resume Next
         Call TxtPurrateStyle.SelectAll()
         ' The tab is switched before the highlight, so the page holding this field is the visible
@@ -176,18 +176,18 @@ Partial Friend Class Sk_FrmParaNew
         Bckcolor = System.Drawing.ColorTranslator.ToOle(TxtPurrateStyle.BackColor)
         TxtPurrateStyle.BackColor = System.Drawing.Color.Lime
     End Sub
-    Private Sub TxtPurrateStyle_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtPurrateStyle_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtPurrateStyle.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(eventArgs)
         ' After Keyb has handled the key, Escape moves focus back to chkStopOnCompanyTin.
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then chkStopOnCompanyTin.Focus()
     End Sub
-    Private Sub TxtPurrateStyle_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtPurrateStyle_KeyPress(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles TxtPurrateStyle.KeyPress
         On Error Resume Next
         Call DateFormatDll.Module1.KeyF(eventArgs)
         eventArgs.KeyChar = ChrW(KeyValidate(Asc(eventArgs.KeyChar)))
     End Sub
-    Private Sub TxtPurrateStyle_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TxtPurrateStyle_Leave(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TxtPurrateStyle.Leave
         On Error Resume Next
         TxtPurrateStyle.BackColor = System.Drawing.ColorTranslator.FromOle(Bckcolor)
     End Sub

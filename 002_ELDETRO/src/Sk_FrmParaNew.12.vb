@@ -78,7 +78,7 @@ Partial Friend Class Sk_FrmParaNew
         Rk_FlexGrid1.Focus()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         On Error Resume Next
         Dim MSG As System.Windows.Forms.DialogResult
         ' The form closes only on Yes; No leaves it open and unchanged.
@@ -99,7 +99,7 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub _ChkPartyPrintName_2_Enter(sender As Object, e As EventArgs)
+    Private Sub _ChkPartyPrintName_2_Enter(sender As Object, e As EventArgs) Handles _ChkPartyPrintName_2.Enter
         On Error Resume Next
         Label5.Text = "Show Kot :" & vbCr & "If ShowKot=False The CheckBox Then Kot Column Not Show." & vbCr & "If ShowKot= True The CheckBox Then Kot Column Show."
 
@@ -178,19 +178,19 @@ Partial Friend Class Sk_FrmParaNew
 
     End Sub
 
-    Private Sub ChkSaleFromShop_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkSaleFromShop_Enter(sender As Object, e As EventArgs) Handles ChkSaleFromShop.Enter
         On Error Resume Next
         Label5.Text = "Sale From Shop :" & vbCr & "If SaleFromShop=0 Then It Will Not Show Sale Only From Shop Godown." & vbCr & "If Value Of SaleFromShop=1 Then It Will Show Sale Only From Shop Godown."
 
     End Sub
 
-    Private Sub ChkShowSaleOtherInfo_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkShowSaleOtherInfo_Enter(sender As Object, e As EventArgs) Handles ChkShowSaleOtherInfo.Enter
         On Error Resume Next
         Label5.Text = "Show Sale Other Info :" & vbCr & "If ShowSaleOtherInfo=0 Then Other Info Button Will Not Show In Sale Entry." & vbCr & "If Value Of ShowSaleOtherInfo=1 Then Other Info Button Will Show In Sale Entry."
 
     End Sub
 
-    Private Sub ChkFrequentMenuMax_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkFrequentMenuMax_Enter(sender As Object, e As EventArgs) Handles ChkFrequentMenuMax.Enter
         On Error Resume Next
         Label5.Text = "Frequent Menu Max :" & vbCr & "If FrequentMenuMax=0 Then It Will Not Work." & vbCr & "If Value Of FrequentMenuMax=1 Then It Will Show Frequent Menu On Mdi Form And Value Of  Fieldvalue2 Uses For Maximum Limitation Of Frequent Menu To Show. By Default  10 Frequent Menu Will Show If Fieldvalue2 Is 0(Zero)."
 
@@ -226,88 +226,88 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub ChkPartyNameLength_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkPartyNameLength_Enter(sender As Object, e As EventArgs) Handles ChkPartyNameLength.Enter
         On Error Resume Next
         Label5.Text = "Party Name Length :" & vbCr & "If PartyNameLength=0 Then It Will Not Work." & vbCr & "If Value Of PartyNameLength = 1 And Fieldvalue2 =[Numeric Value] Then Party/Company Name Will Show Upto Maxlength." & vbCr & "E.g. If Company Name = Alkem And Filedvalue2=3 Then Company Name Will Show Alk..."
 
     End Sub
 
-    Private Sub ChkPartyNameLength_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkPartyNameLength_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkPartyNameLength.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub TxtPartyNameLength_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtPartyNameLength_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtPartyNameLength.KeyPress
         On Error Resume Next
         KeyF(e)
         e.KeyChar = ChrW(KeyValidate(Asc(e.KeyChar)))
 
     End Sub
 
-    Private Sub CmbCheckMaxInvOfParty_Enter(sender As Object, e As EventArgs)
+    Private Sub CmbCheckMaxInvOfParty_Enter(sender As Object, e As EventArgs) Handles CmbCheckMaxInvOfParty.Enter
         On Error Resume Next
         Label5.Text = "Check Maximum Invoice Of Party :" & vbCr & "If CheckMaxInvOfParty =0 Then It Will Not Work." & vbCr & "If Value Of CheckMaxInvOfParty =1 Then It Will Only Alert Only That Total No Of Invoice Exceeded In A Day Of Current Party." & vbCr & "If Value Of CheckMaxInvOfParty =2 Then  It Will Alert As Well As Will Stop The Work (Inovice Will Not Be Made)." & vbCr & "Note: To Alert/Stop After Checking Maximum Invoice To Be Sold In A Day For Any Party. Fieldname1=CheckMaxInvOfParty  And Fieldvalue1=0/1/2 And Fiedvalue2=1 Or 2 Or 3 �.. (Upto Any Number). To Set Maximum No Of Invoice To Be Cheched Of A Party, Set No In Fieldvalue2. Suppose, Want To Allow Only 5 Inovice In Day For Party. Set Fieldvalue2=5."
 
     End Sub
 
-    Private Sub CmbCheckMaxInvOfParty_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub CmbCheckMaxInvOfParty_KeyPress(sender As Object, e As KeyPressEventArgs) Handles CmbCheckMaxInvOfParty.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub TxtCheckMaxInvOfParty_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtCheckMaxInvOfParty_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCheckMaxInvOfParty.KeyPress
         On Error Resume Next
         KeyF(e)
         e.KeyChar = ChrW(KeyValidate(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub ChkScheme_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkScheme_Enter(sender As Object, e As EventArgs) Handles ChkScheme.Enter
         On Error Resume Next
         Label5.Text = "Batch Browser With Scheme :" & vbCr & "If Scheme=0 Then The Scheme Will Not Show (If User Is Administrator Or Programmer The This Condition Will Be Avoided)." & vbCr & "If Value Of Scheme=-1 Then Scheme Will Be Displayed In Batch Browser For Administrator/Operator And Programmer Also."
     End Sub
 
-    Private Sub ChkScheme_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkScheme_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkScheme.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub TxtProductColumnSize_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtProductColumnSize_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtProductColumnSize.KeyPress
         On Error Resume Next
         KeyF(e)
         e.KeyChar = ChrW(KeyValidate(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtProductColumnSize_Enter(sender As Object, e As EventArgs)
+    Private Sub TxtProductColumnSize_Enter(sender As Object, e As EventArgs) Handles TxtProductColumnSize.Enter
         On Error Resume Next
         Label5.Text = "Product Column Size For Product Selection Window :" & vbCr & "It Is Used To Set The Column Width For Product Name In Product Selection Window. If No Value Seted (E.G. <1 Then Default Value Treated As 10)."
     End Sub
 
-    Private Sub ChkShowCompanyWiseProduct_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkShowCompanyWiseProduct_Enter(sender As Object, e As EventArgs) Handles ChkShowCompanyWiseProduct.Enter
         On Error Resume Next
         Label5.Text = "Show Company Wise Product :" & vbCr & "If ShowCompanyWiseProduct=0 Then Product List Will Be Shown As Usual/All Product." & vbCr & "If Value Of ShowCompanyWiseProduct=1 Then  Programme Will Check If There Are Company Seted For Selected Invoice Party For Which Product Will Be Displayed. If Found Then Only Selected Companies Product Will Be Displayed." & vbCr & "Note: It May Take Time To Show Product List If Heavy Products Or On Server/Client Computer Work."
     End Sub
 
-    Private Sub ChkShowCompanyWiseProduct_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkShowCompanyWiseProduct_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkShowCompanyWiseProduct.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub ChkShowProdSearchOpt_Enter(sender As Object, e As EventArgs)
+    Private Sub ChkShowProdSearchOpt_Enter(sender As Object, e As EventArgs) Handles ChkShowProdSearchOpt.Enter
         On Error Resume Next
         Label5.Text = "Advance Product Search Option With Product Selection Dailog :" & vbCr & "If ShowProdSearchOpt=0 Then Advance Search Option Will Not Show In Product Selection Dialog." & vbCr & "If Value Of ShowProdSearchOpt=1 Then Advance Search Option Will Show In Product Selection Dialog."
     End Sub
 
-    Private Sub ChkShowProdSearchOpt_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkShowProdSearchOpt_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkShowProdSearchOpt.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub CmbCheckBatchPurDate_Enter(sender As Object, e As EventArgs)
+    Private Sub CmbCheckBatchPurDate_Enter(sender As Object, e As EventArgs) Handles CmbCheckBatchPurDate.Enter
         On Error Resume Next
         Label5.Text = "Check Batch Purchase Date :" & vbCr & "If CheckBatchPurDate=0 Then  It Will Work As Usual." & vbCr & "If Value Of CheckBatchPurDate=1 Then It Will Only Alert And Will Allow To Sale." & vbCr & "If Value Of CheckBatchPurDate=2 Then It Will Alert And Will Not Allow To Sale The Batches." & vbCr & "Note : To Allow/Not Allow Those Batches Which Purchase Date Is Newer/Greater Than The Sale Date. "
     End Sub
 
-    Private Sub CmbCheckBatchPurDate_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub CmbCheckBatchPurDate_KeyPress(sender As Object, e As KeyPressEventArgs) Handles CmbCheckBatchPurDate.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
@@ -411,17 +411,17 @@ Partial Friend Class Sk_FrmParaNew
         KeyF(e)
     End Sub
 
-    Private Sub ChkSaleFromShop_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkSaleFromShop_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkSaleFromShop.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub ChkShowSaleOtherInfo_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkShowSaleOtherInfo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkShowSaleOtherInfo.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub ChkFrequentMenuMax_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ChkFrequentMenuMax_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ChkFrequentMenuMax.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub

@@ -343,17 +343,17 @@ Partial Class Sk_FrmParaNew
         KeyF(e)
     End Sub
 
-    Private Sub _ChkPartyPrintName_2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub _ChkPartyPrintName_2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _ChkPartyPrintName_2.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub
 
-    Private Sub _ChkPartyPrintName_2_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub _ChkPartyPrintName_2_KeyDown(sender As Object, e As KeyEventArgs) Handles _ChkPartyPrintName_2.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
 
-    Private Sub _cmbDistLock_3_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub _cmbDistLock_3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _cmbDistLock_3.KeyPress
         On Error Resume Next
         KeyF(e)
     End Sub

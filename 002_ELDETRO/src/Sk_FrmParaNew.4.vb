@@ -106,7 +106,7 @@ Partial Friend Class Sk_FrmParaNew
     ''' This group has no Handles clause, so these handlers run only when attached with
     ''' AddHandler.
     ''' </summary>
-    Private Sub chkShSPurDetail_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub chkShSPurDetail_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkShSPurDetail.Enter
         On Error Resume Next
         ' This text is written in sentence case with "Check The Checkbox True", unlike the
         ' "(-1) DURING SALE ENTRY" wording above. Either way, the checked state turns on the
@@ -114,12 +114,12 @@ Partial Friend Class Sk_FrmParaNew
         Label5.Text = "SHOW SALE PURCHASE DETAIL:->" & vbCr & "Check The Checkbox True To Display Purchase Detail in Batch Table in Sale Entry"
     End Sub
 
-    Private Sub chkShSPurDetail_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs)
+    Private Sub chkShSPurDetail_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles chkShSPurDetail.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
 
-    Private Sub chkShSPurDetail_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs)
+    Private Sub chkShSPurDetail_KeyPress(ByVal eventSender As Object, ByVal eventArgs As KeyPressEventArgs) Handles chkShSPurDetail.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
@@ -134,7 +134,7 @@ Partial Friend Class Sk_FrmParaNew
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 
-    Private Sub chkShSPurDetail_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub chkShSPurDetail_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkShSPurDetail.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub

@@ -89,11 +89,11 @@ Partial Friend Class Sk_FrmParaNew
     ''' The help text shows only while this option has focus, and Leave clears it. All four scroll
     ''' options show the same text.
     ''' </summary>
-    Private Sub optScrlData1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData1.Enter
         On Error Resume Next
         Label5.Text = "SCROLL DATA:->" & vbCr & "1,2,3 IN CUSTOMER ACCORDING FOR DEFAULT SCORLL (P.OUT,S.OUT,EXPIRY)."
     End Sub
-    Private Sub optScrlData1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub optScrlData1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles optScrlData1.KeyPress
         On Error Resume Next
 
         ' Enter (character 13) moves focus to the accept button so the settings can be confirmed
@@ -104,16 +104,16 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub optScrlData1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData1.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub
 
-    Private Sub optScrlData2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData2.Enter
         On Error Resume Next
         Label5.Text = "SCROLL DATA:->" & vbCr & "1,2,3 IN CUSTOMER ACCORDING FOR DEFAULT SCORLL (P.OUT,S.OUT,EXPIRY)."
     End Sub
-    Private Sub optScrlData2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub optScrlData2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles optScrlData2.KeyPress
         On Error Resume Next
 
         If (Asc(eventArgs.KeyChar) = 13) Then
@@ -122,16 +122,16 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub optScrlData2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData2.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub
 
-    Private Sub optScrlData3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData3.Enter
         On Error Resume Next
         Label5.Text = "SCROLL DATA:->" & vbCr & "1,2,3 IN CUSTOMER ACCORDING FOR DEFAULT SCORLL (P.OUT,S.OUT,EXPIRY)."
     End Sub
-    Private Sub optScrlData3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub optScrlData3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles optScrlData3.KeyPress
         On Error Resume Next
 
         If (Asc(eventArgs.KeyChar) = 13) Then
@@ -140,16 +140,16 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub optScrlData3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData3.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub
 
-    Private Sub optScrlData4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData4.Enter
         On Error Resume Next
         Label5.Text = "SCROLL DATA:->" & vbCr & "1,2,3 IN CUSTOMER ACCORDING FOR DEFAULT SCORLL (P.OUT,S.OUT,EXPIRY)."
     End Sub
-    Private Sub optScrlData4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub optScrlData4_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles optScrlData4.KeyPress
         On Error Resume Next
 
         If (Asc(eventArgs.KeyChar) = 13) Then
@@ -158,7 +158,7 @@ Partial Friend Class Sk_FrmParaNew
     End Sub
 
 
-    Private Sub optScrlData4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optScrlData4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optScrlData4.Leave
         On Error Resume Next
         Label5.Text = ""
     End Sub

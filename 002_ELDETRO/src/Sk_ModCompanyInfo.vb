@@ -121,7 +121,7 @@ Module Sk_ModCompanyInfo
                 For Each header As GridHeader In headers
                     Dim column As New DataGridViewTextBoxColumn With {
                         .HeaderText = header.Name,
-                        .Width = header.Width,
+                        .Width = Math.Max(header.Width, 5),
                         .SortMode = DataGridViewColumnSortMode.NotSortable
                     }
                     column.DefaultCellStyle = New DataGridViewCellStyle With {

@@ -330,7 +330,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
             lblMessage.Text = Label1.Text & " > " & lblCrit.Text & " [" & Format(dtp1.Value.Date, "dd/MM/yy") & " To " & Format(dtp2.Value.Date, "dd/MM/yy") & "]"
         End If
     End Sub
-    Private Sub PictureBox3_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub PictureBox3_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox3.MouseClick
         On Error Resume Next
         If e.Button = Windows.Forms.MouseButtons.Left Then
             lblCrit.ContextMenuStrip = Nothing
@@ -442,7 +442,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
     ''' The chart method also saves the current style, so every search updates the stored dashboard
     ''' style.
     ''' </summary>
-    Private Sub btnSearch_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnSearch_Click(sender As System.Object, e As System.EventArgs) Handles btnSearch.Click
         On Error Resume Next
         lblGross.Text = "Wait..."
         lblTotalBills.Text = "Wait..."
@@ -464,7 +464,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         If lblCredit.Text = "Wait..." Then lblCredit.Text = "0.00"
         Application.DoEvents()
     End Sub
-    Private Sub Panel2_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub Panel2_MouseDown(sender As Object, e As MouseEventArgs) Handles Panel2.MouseDown
         On Error Resume Next
         ' bit = 1 marks a drag in progress until MouseUp. p2 is the grab point within Panel2.
         bit = 1
@@ -472,7 +472,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         p2 = e.Location
     End Sub
 
-    Private Sub Panel2_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub Panel2_MouseMove(sender As Object, e As MouseEventArgs) Handles Panel2.MouseMove
         On Error Resume Next
         If bit = 1 Then
             ' e.Location is relative to Panel2, which moves with the form, so only the difference
@@ -481,12 +481,12 @@ Partial Public Class pmsFrmServiceAndSupportMain
             Me.Location = Me.Location + (e.Location - p2)
         End If
     End Sub
-    Private Sub Panel2_MouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub Panel2_MouseUp(sender As Object, e As MouseEventArgs) Handles Panel2.MouseUp
         On Error Resume Next
         bit = 0
     End Sub
 
-    Private Sub Panel2_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub Panel2_MouseEnter(sender As Object, e As EventArgs) Handles Panel2.MouseEnter
         On Error Resume Next
         Panel2.BackColor = Color.FromArgb(255, 128, 0)
     End Sub
@@ -495,7 +495,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         On Error Resume Next
         Me.Close()
     End Sub
-    Private Sub PictureBox2_Click(sender As Object, e As EventArgs)
+    Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
         On Error Resume Next
         If flp.Visible Then
             flp.Visible = False
@@ -504,7 +504,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         End If
     End Sub
 
-    Private Sub Panel2_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub Panel2_MouseLeave(sender As Object, e As EventArgs) Handles Panel2.MouseLeave
         On Error Resume Next
         Panel2.BackColor = Color.FromArgb(241, 97, 83)
     End Sub
@@ -531,7 +531,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         CType(sender, Object).BackColor = Color.White
     End Sub
 
-    Private Sub cmsItems_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub cmsItems_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles cmsItems.ItemClicked
         On Error Resume Next
         ' Choosing a source only clears the totals and relabels the captions. The chart is redrawn
         ' and the choice saved on the next search.
@@ -554,7 +554,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
 
     End Sub
 
-    Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs)
+    Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         On Error Resume Next
 
         Dim Pan As New Panel

@@ -195,7 +195,7 @@ Partial Friend Class Form305
 		End If
 	End Sub
 
-	Private Sub Text44_Enter(eventSender As Object, eventArgs As System.EventArgs)
+	Private Sub Text44_Enter(eventSender As Object, eventArgs As System.EventArgs) Handles Text44.Enter
 		On Error Resume Next
 		Call TextSelect(Text44)
 
@@ -203,7 +203,7 @@ Partial Friend Class Form305
 
 	End Sub
 
-	Private Sub Text44_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub Text44_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text44.KeyDown
 		On Error Resume Next
 		Call Keyb(eventArgs)
 
@@ -219,7 +219,7 @@ Partial Friend Class Form305
 
 	End Sub
 
-	Private Sub Text44_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub Text44_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text44.KeyPress
 		On Error Resume Next
 		' Codes 97–122 are a–z. Subtracting 32 upper-cases them before KeyF sees the key.
 		If Asc(eventArgs.KeyChar) >= 97 And Asc(eventArgs.KeyChar) <= 122 Then

@@ -122,7 +122,7 @@ Partial Public Class frmPropertyBillGeneration
 
     End Sub
 
-    Private Sub frmPropertyBillGeneration_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub frmPropertyBillGeneration_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         On Error Resume Next
 
         ' Same dd/MM/yyyy layout that txtInvdate uses.
@@ -452,7 +452,7 @@ DoFind:
         txtflattype.SelectAll()
         txtflattype.BackColor = Color.Lime
     End Sub
-    Private Sub frmPropertyBillGeneration_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub frmPropertyBillGeneration_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
         On Error Resume Next
         SK_CheckMultiStrSno_Sql(txtSno, txtSno1, "sno", "", "PropertyBill")
 

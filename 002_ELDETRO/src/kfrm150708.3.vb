@@ -230,7 +230,7 @@ out:
             System.Windows.Forms.SendKeys.Send("{tab}")
         End If
     End Sub
-    Private Sub Text1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text1_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text1.Validating
         Dim Cancel As Boolean
         Dim ff As String
         Dim tmpstr As String
@@ -349,7 +349,7 @@ out:
         K_New_Old_Operation()
         Text1.Focus()
     End Sub
-    Private Sub Text12_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text12_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text12.MouseMove
     End Sub
     Private Sub Text12_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text12.Leave
         On Error Resume Next

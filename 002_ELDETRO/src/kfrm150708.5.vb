@@ -469,7 +469,7 @@ Partial Friend Class kfrm150708
         MaskEdBox1.Text = VB.Format(DTPicker1.Value, "dd/MM/yyyy")
     End Sub
 
-    Private Sub DTPicker1_MouseMoveEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSComCtl2.DDTPickerEvents_MouseMoveEvent)
+    Private Sub DTPicker1_MouseMoveEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSComCtl2.DDTPickerEvents_MouseMoveEvent) Handles DTPicker1.MouseMoveEvent
 
     End Sub
     Private Sub kfrm150708_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

@@ -176,7 +176,7 @@ Friend Class kfrmToolBar
         InsertRowK(KGrid, KGrid.Row, True, False, Nothing, 1)
     End Sub
 
-    Private Sub K_Box_GotFocus()
+    Private Sub K_Box_GotFocus() Handles K_Box.GotFocus
         On Error Resume Next
 
         TextSelect(K_Box)
@@ -198,7 +198,7 @@ Friend Class kfrmToolBar
         K_Edit_Hide(KeyAscii, KGrid, K_Box)
     End Sub
 
-    Private Sub K_Box_LostFocus()
+    Private Sub K_Box_LostFocus() Handles K_Box.LostFocus
         On Error Resume Next
         K_Box.Visible = False
     End Sub
@@ -515,4 +515,15 @@ Friend Class kfrmToolBar
         Sk_FrmSplitgrid1.Close()
     End Sub
 
+    Private Sub K_Box_KeyDownEvent(ByVal sender As Object, ByVal e As KeyEventArgs) Handles K_Box.KeyDown
+        K_Box_KeyDown(e.KeyCode, e.KeyData \ &H10000)
+    End Sub
+    Private Sub K_Box_KeyPressEvent(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles K_Box.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        K_Box_KeyPress(KeyAscii)
+        e.KeyChar = Chr(KeyAscii) : e.Handled = (KeyAscii = 0)
+    End Sub
+    Private Sub KGrid_KeyDownEvent(ByVal sender As Object, ByVal e As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles KGrid.KeyDownEvent
+        KGrid_KeyDown(e.keyCode, e.shift)
+    End Sub
 End Class

@@ -148,7 +148,7 @@ Partial Friend Class kfrmnewbackup
         Return File.Exists(filePath) AndAlso New FileInfo(filePath).Length > 0
     End Function
 
-    Private Sub Check5_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Check5_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles Check5.CheckStateChanged
         On Error Resume Next
 
         ' Turning auto backup on fills an empty time mask ("  :  ") with 01:00 and also switches
@@ -175,7 +175,7 @@ Partial Friend Class kfrmnewbackup
     ''' Turning real-time backup on fills an empty time with 00:30 and a blank or non-numeric file
     ''' count with 2.
     ''' </summary>
-    Private Sub cheRealTime_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub cheRealTime_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles cheRealTime.CheckStateChanged
         On Error Resume Next
 
         If cheRealTime.CheckState = 1 Then
@@ -189,7 +189,7 @@ Partial Friend Class kfrmnewbackup
     End Sub
 
 
-    Private Sub ChkDontShow_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub ChkDontShow_CheckStateChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles ChkDontShow.CheckStateChanged
 
         On Error Resume Next
 
@@ -251,12 +251,12 @@ Partial Friend Class kfrmnewbackup
         Label2.Text = Combo2.Text
     End Sub
 
-    Private Sub Combo3_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Combo3_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles Combo3.SelectedIndexChanged
         txtmatch.Text = Combo3.Items(Combo3.SelectedIndex).ToString
     End Sub
 
 
-    Private Sub Combo8_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Combo8_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles Combo8.SelectedIndexChanged
         On Error Resume Next
         ' Combo5 must stay index-aligned with Combo8; Label23 keeps the full path that Adv Repair
         ' passes on.
@@ -270,11 +270,11 @@ Partial Friend Class kfrmnewbackup
         End If
 
     End Sub
-    Private Sub Combo8_Enter(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Combo8_Enter(eventSender As System.Object, eventArgs As System.EventArgs) Handles Combo8.Enter
         On Error Resume Next
         Label23.Text = ""
     End Sub
-    Private Sub Combo8_Validating(eventSender As System.Object, eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Combo8_Validating(eventSender As System.Object, eventArgs As System.ComponentModel.CancelEventArgs) Handles Combo8.Validating
         On Error Resume Next
         Combo5.SelectedIndex = Combo8.SelectedIndex
         If Combo5.Text.Trim <> "" Then
@@ -425,7 +425,7 @@ Select_Case_Exit:
 
     End Sub
 
-    Private Sub Command11_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Command11_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command11.Click
         On Error Resume Next
 
 
@@ -453,7 +453,7 @@ Select_Case_Exit:
 
         asFrmCompactRepair.Close()
     End Sub
-    Private Sub Command12_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Command12_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command12.Click
         On Error Resume Next
 
 
@@ -480,7 +480,7 @@ Select_Case_Exit:
         fso = Nothing
         clsFolder.Dispose()
     End Sub
-    Private Sub Command2_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Command2_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command2.Click
         On Error Resume Next
         K_DeleteFile(MSHFlexGrid2)
         Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -488,12 +488,12 @@ Select_Case_Exit:
         Command7_Click(Command7, New System.EventArgs())
     End Sub
 
-    Private Sub Command2_Enter(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Command2_Enter(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command2.Enter
         On Error Resume Next
         Command2.BackColor = System.Drawing.Color.Red
     End Sub
 
-    Private Sub Command2_Leave(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub Command2_Leave(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command2.Leave
         On Error Resume Next
         Command2.BackColor = System.Drawing.Color.Lime
     End Sub

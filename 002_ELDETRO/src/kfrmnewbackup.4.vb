@@ -478,7 +478,7 @@ Partial Friend Class kfrmnewbackup
     ''' Same toggle as Command4_Click, but for the clean-up search into MSHFlexGrid2 with the
     ''' txtmatch pattern.
     ''' </summary>
-    Public Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error GoTo errhandle
 
         Dim kpath As String() = Split(My.Application.Info.DirectoryPath, ",")
@@ -589,12 +589,12 @@ errhandle:
         End Try
     End Sub
 
-    Private Sub Command7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Enter
         On Error Resume Next
 
         Command7.BackColor = System.Drawing.Color.Red
     End Sub
-    Private Sub Command7_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Leave
         On Error Resume Next
 
         Command7.BackColor = System.Drawing.Color.Lime

@@ -106,7 +106,7 @@ eee:
         End With
     End Sub
 
-    Private Sub MSHFlexGrid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent)
+    Private Sub MSHFlexGrid2_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyDownEvent) Handles MSHFlexGrid2.KeyDownEvent
         On Error Resume Next
         With eventArgs
             ' F2 alone toggles the current row, and Shift+F2 toggles all rows.
@@ -234,7 +234,7 @@ eee:
         End If
     End Sub
 
-    Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option5.CheckedChanged
         If eventSender.Checked Then
             If Option5.Checked = True Then
                 ComMyClenPath.Visible = True
@@ -248,7 +248,7 @@ eee:
         End If
     End Sub
 
-    Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option6.CheckedChanged
         If eventSender.Checked Then
             If Option6.Checked = True Then
                 drive3.Visible = True
@@ -260,7 +260,7 @@ eee:
         End If
     End Sub
 
-    Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SSTab1.SelectedIndexChanged
         ' A Static local is initialised once, on the first call, and keeps its value between
         ' calls.
         Static gv As Short = SSTab1.SelectedIndex
@@ -314,7 +314,7 @@ eee:
         End If
         gv = SSTab1.SelectedIndex
     End Sub
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         Me.lblremindermsg.Text = "You Have Not Taken Backup From Last " & tdays & " Days. Please Take Backup Immediately."
         ' QBColor accepts 0 to 15, so the background index counts up and the foreground index
@@ -353,34 +353,34 @@ eee:
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 
-    Private Sub txtdays_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtdays_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtdays.Enter
         On Error Resume Next
         txtdays.SelectAll()
     End Sub
 
-    Private Sub txtdays_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtdays_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtdays.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
 
-    Private Sub txtdays_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtdays_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtdays.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
 
-    Private Sub txtmatch_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtmatch_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtmatch.Enter
         On Error Resume Next
         txtmatch.SelectAll()
     End Sub
 
-    Private Sub txtmatch_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtmatch_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtmatch.KeyDown
 
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
 
     End Sub
 
-    Private Sub txtmatch_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtmatch_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtmatch.KeyPress
         On Error Resume Next
         eventArgs.KeyChar = Microsoft.VisualBasic.ChrW(ChangeToUCase(Asc(eventArgs.KeyChar)))
         DateFormatDll.Module1.KeyF(eventArgs)

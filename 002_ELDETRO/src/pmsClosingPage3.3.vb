@@ -10,13 +10,13 @@ Partial Public Class pmsClosingPage3
     ''' Checking either of the two "bwo" boxes unchecks account-wise closing. The two "bwo" boxes
     ''' can both be checked together.
     ''' </summary>
-    Private Sub chkbwoparty_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkbwoparty_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkbwoparty.CheckedChanged
         If chkbwoparty.Checked = True Then
             chkacwiseclosing.Checked = False
         End If
     End Sub
 
-    Private Sub chkbwocompany_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkbwocompany_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkbwocompany.CheckedChanged
         If chkbwocompany.Checked = True Then
             chkacwiseclosing.Checked = False
         End If
@@ -26,7 +26,7 @@ Partial Public Class pmsClosingPage3
     ''' Account-wise closing excludes both "bwo" options. Unchecking them runs their handlers with
     ''' Checked False, so this does not loop.
     ''' </summary>
-    Private Sub chkacwiseclosing_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkacwiseclosing_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkacwiseclosing.CheckedChanged
         If chkacwiseclosing.Checked = True Then
             chkbwoparty.Checked = False
             chkbwocompany.Checked = False

@@ -50,7 +50,7 @@ Partial Friend Class pmsFrmDistributionObj
 
     End Sub
 
-    Private Sub Text25_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text25_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text25.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         ' The tip text comes from the caption of txtLabel(12). The index is fixed per field, so
@@ -59,49 +59,49 @@ Partial Friend Class pmsFrmDistributionObj
         ShowToolTip(Text25.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub Text26_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text26_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text26.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(1).Text & " "
         ShowToolTip(Text26.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub Text29_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Text29_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles Text29.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(11).Text & " "
         ShowToolTip(Text29.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtAddressOfSupply_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtAddressOfSupply_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtAddressOfSupply.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(22).Text & "."
         ShowToolTip(txtAddressOfSupply.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtBank_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtBank_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtBank.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(13).Text & " "
         ShowToolTip(txtBank.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtCaseIntact_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtCaseIntact_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtCaseIntact.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(4).Text & " "
         ShowToolTip(txtCaseIntact.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtChallanNo_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtChallanNo_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtChallanNo.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Enter " & txtLabel(2).Text & " "
         ShowToolTip(txtChallanNo.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtDeliveryAddress_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtDeliveryAddress_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtDeliveryAddress.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         ' The delivery tips use fixed text, not a label caption.
@@ -109,7 +109,7 @@ Partial Friend Class pmsFrmDistributionObj
         ShowToolTip(txtDeliveryAddress.Handle.ToInt32, strData, "Document Information", mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
 
-    Private Sub txtDeliveryState_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtDeliveryState_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtDeliveryState.MouseMove
         On Error Resume Next
         Dim strData As String = String.Empty
         strData = "Delivery State Name (In Case, If Place Of Supply Is Not Delivery Place)"

@@ -48,14 +48,14 @@ Partial Friend Class pmsFrmDistributionObj
         DocumentInfoKeyValidate(eventArgs)
     End Sub
 
-    Private Sub Timer1_Timer()
+    Private Sub Timer1_Timer() Handles Timer1.Tick
         On Error Resume Next
         ' The date is always written day first, for example "05/03/2024", whatever the regional
         ' settings.
         txtRMDate.Text = Format(Today, "dd/MM/yyyy")
     End Sub
 
-    Private Sub Timer2_Timer()
+    Private Sub Timer2_Timer() Handles Timer2.Tick
         On Error Resume Next
         ' Shows the time 10 minutes ahead in 12-hour form. For example, 09:55 in the morning
         ' becomes "10:05 AM".
@@ -403,7 +403,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtLoose.BackColor = Color.White
     End Sub
-    Private Sub txtLoose_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtLoose_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtLoose.MouseMove
         On Error Resume Next
         Dim ToolTipMsg As String = String.Empty
         ' The tooltip text follows the caption of txtLabel(10), so renaming that label changes the
@@ -415,7 +415,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtOrderBy.BackColor = Color.White
     End Sub
-    Private Sub txtOrderBy_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtOrderBy_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtOrderBy.MouseMove
         On Error Resume Next
         ' The prompt reads its caption from txtLabel(14).
         Dim ToolTipMsg As String = "Enter " & txtLabel(14).Text & " "
@@ -429,7 +429,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtOrderNo.BackColor = Color.White
     End Sub
-    Private Sub txtOrderNo_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtOrderNo_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtOrderNo.MouseMove
         On Error Resume Next
         Dim ToolTipMsg As String = String.Empty
         ' The prompt reads its caption from txtLabel(3).
@@ -456,7 +456,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtPlaceOfDeliveryDiff.BackColor = Color.White
     End Sub
-    Private Sub txtPlaceOfDeliveryDiff_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtPlaceOfDeliveryDiff_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtPlaceOfDeliveryDiff.MouseMove
         On Error Resume Next
         Dim ToolTipMsg As String = String.Empty
         ToolTipMsg = "Delivery Place (In Case, If Place Of Supply Is Not Delivery Place)"

@@ -8,7 +8,7 @@ Imports DateFormatDll
 Partial Friend Class pmsFrmDistributionObj
     Inherits System.Windows.Forms.Form
 
-    Private Sub txtPlaceOfSupply_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtPlaceOfSupply_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtPlaceOfSupply.MouseMove
         On Error Resume Next
         Dim Msg As String = String.Empty
         ' The tooltip text is built from the caption of txtLabel(16), so changing that caption
@@ -21,7 +21,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtPrivateMark.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtPrivateMark_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtPrivateMark_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtPrivateMark.MouseMove
         On Error Resume Next
         Dim Msg As String = String.Empty
         ' Prompt text comes from the caption of txtLabel(5).
@@ -32,7 +32,7 @@ Partial Friend Class pmsFrmDistributionObj
         On Error Resume Next
         txtRDPermit.BackColor = System.Drawing.Color.White
     End Sub
-    Private Sub txtRDPermit_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtRDPermit_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtRDPermit.MouseMove
         On Error Resume Next
         Dim Msg As String = String.Empty
         ' Prompt text comes from the caption of txtLabel(15).
@@ -353,7 +353,7 @@ Partial Friend Class pmsFrmDistributionObj
 
     End Sub
 
-    Private Sub txtSupplyState_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtSupplyState_MouseMove(eventSender As Object, eventArgs As System.Windows.Forms.MouseEventArgs) Handles txtSupplyState.MouseMove
         On Error Resume Next
         Dim Msg As String = String.Empty
         ' Prompt text comes from the caption of txtLabel(19).

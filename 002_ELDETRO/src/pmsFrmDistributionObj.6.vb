@@ -444,16 +444,16 @@ ErrPart:
 ErrPart:
     End Sub
 
-    Private Sub txtDstring1_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring1.Enter
         txtDstring1.SelectAll()
         txtDstring1.BackColor = Color.Lime
     End Sub
 
-    Private Sub txtDstring1_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring1.Leave
         txtDstring1.BackColor = Color.White
     End Sub
 
-    Private Sub txtDstring1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring1.MouseHover
         On Error Resume Next
 
         Dim X As String
@@ -462,7 +462,7 @@ ErrPart:
 ErrPart:
     End Sub
 
-    Private Sub txtDstring2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring2.MouseHover
         On Error Resume Next
 
         Dim X As String
@@ -471,16 +471,16 @@ ErrPart:
 ErrPart:
     End Sub
 
-    Private Sub txtDstring2_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring2_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring2.Enter
         txtDstring2.SelectAll()
         txtDstring2.BackColor = Color.Lime
     End Sub
 
-    Private Sub txtDstring2_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDstring2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDstring2.Leave
         txtDstring2.BackColor = Color.White
     End Sub
 
-    Private Sub txtDstring1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDstring1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDstring1.KeyPress
         On Error Resume Next
         ' Enter is passed to DateFormatDll's KeyF handler.
         If Asc(e.KeyChar) = 13 Then DateFormatDll.Module1.KeyF(e)

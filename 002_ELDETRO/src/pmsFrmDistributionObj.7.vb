@@ -9,7 +9,7 @@ Partial Class pmsFrmDistributionObj
     Public WithEvents txtTransMode As System.Windows.Forms.TextBox
     Public WithEvents txtStatePincode As System.Windows.Forms.TextBox
 
-    Private Sub txtDstring2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDstring2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDstring2.KeyPress
         On Error Resume Next
         ' In PURCHALLAN with pmsIxvalinEnt set, Enter jumps to grid row 1, column 6, or to
         ' Accept. The Exit Sub skips both KeyF and the special-character filter.
@@ -43,7 +43,7 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub txtDstring2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtDstring2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDstring2.KeyDown
         If lblCallerForm.Text = "PURCHALLAN" Then
             If pmsIxvalinEnt = True Then
                 If e.KeyCode = Keys.Escape Then
@@ -100,7 +100,7 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub cbHide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbHide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbHide.Click
         On Error Resume Next
         Dim Str2 As String = ""
         Dim mycode2 As New OleDbConnection
@@ -121,12 +121,12 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub txtVehicleNO_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtVehicleNO_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtVehicleNO.Enter
         On Error Resume Next
         txtVehicleNO.SelectAll()
         txtVehicleNO.BackColor = Color.Lime
     End Sub
-    Private Sub txtVehicleNO_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtVehicleNO_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtVehicleNO.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             If Frame3.Visible = True Then
@@ -137,14 +137,14 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub txtVehicleNO_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtVehicleNO_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtVehicleNO.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = Keys.Return Then
             KeyF(e)
         End If
     End Sub
 
-    Private Sub txtVehicleNO_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtVehicleNO_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtVehicleNO.Leave
         On Error Resume Next
         txtVehicleNO.BackColor = Color.White
     End Sub
@@ -163,7 +163,7 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub txtTransMode_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtTransMode_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTransMode.Validating
 
         On Error Resume Next
         ' A blank value is accepted. Otherwise the untrimmed text must match a mode exactly, so a
@@ -177,41 +177,41 @@ Partial Class pmsFrmDistributionObj
 
     End Sub
 
-    Private Sub txtTransMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTransMode_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTransMode.DoubleClick
         On Error Resume Next
         Dim Sk_Selstring As String = ""
         Sk_Selstring = "Road,Rail,Air,Ship"
         Sk_SelectionwindowTx(txtTransMode, Sk_Selstring, "MODE OF TRANSPORT", txtDistance)
     End Sub
 
-    Private Sub txtDistance_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtDistance_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDistance.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) = Keys.Return Then
             KeyF(e)
         End If
     End Sub
 
-    Private Sub txtDistance_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtDistance_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDistance.KeyDown
         On Error Resume Next
         Keyb(e)
 
     End Sub
 
-    Private Sub txtTransMode_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtTransMode_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTransMode.KeyDown
         On Error Resume Next
         Keyb(e)
     End Sub
 
-    Private Sub txtTransMode_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtTransMode_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTransMode.Enter
         On Error Resume Next
         txtTransMode.SelectAll()
     End Sub
-    Private Sub txtDistance_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDistance_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDistance.Enter
         On Error Resume Next
         txtDistance.SelectAll()
         txtDistance.BackColor = Color.Lime
     End Sub
-    Private Sub txtDistance_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDistance_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDistance.Leave
         On Error Resume Next
         txtDistance.BackColor = Color.White
     End Sub
@@ -413,7 +413,7 @@ Partial Class pmsFrmDistributionObj
         End If
     End Sub
 
-    Private Sub txtStatePincode_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtStatePincode_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtStatePincode.KeyPress
         On Error Resume Next
         KeyValidateSK(e)
     End Sub
@@ -426,7 +426,7 @@ Partial Class pmsFrmDistributionObj
         SK_Strvalidate(Text29, TextBox1, "Sno", "TransPortName", "[TransportMaster]", G_Con, "")
     End Sub
 
-    Private Sub btnDocumtTransPort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDocumtTransPort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDocumtTransPort.Click
         On Error Resume Next
         Dim FRMOBJ As Object = New Sk_FrmTransPortMaster
         SK_MasterForm(Text29, FRMOBJ, 0)

@@ -230,7 +230,7 @@ Partial Friend Class pmsFrmRevChargeVhrObjJK
         On Error Resume Next
         rkProductCalculation()
     End Sub
-    Private Sub rcmapplicable_CheckStateChanged(sender As Object, e As System.EventArgs)
+    Private Sub rcmapplicable_CheckStateChanged(sender As Object, e As System.EventArgs) Handles rcmapplicable.CheckStateChanged
         ' On an error, execution resumes at the statement after the failing one.
         On Error GoTo ERR1
         If rcmapplicable.Checked = True Then
@@ -266,17 +266,17 @@ Partial Friend Class pmsFrmRevChargeVhrObjJK
 ERR1:
         Resume Next
     End Sub
-    Private Sub Button2_Click(sender As Object, e As System.EventArgs)
+    Private Sub Button2_Click(sender As Object, e As System.EventArgs) Handles Button2.Click
         On Error Resume Next
         ' The form is hidden, not closed, so grid rows and totals remain for the next showing.
         Lblstatus.Text = 0
         Me.Hide()
     End Sub
-    Private Sub Button2_Enter(sender As Object, e As System.EventArgs)
+    Private Sub Button2_Enter(sender As Object, e As System.EventArgs) Handles Button2.Enter
         On Error Resume Next
         Button2.BackColor = Color.Red
     End Sub
-    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Button2.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             If RkFlexGrid.Rows > 1 Then
@@ -300,7 +300,7 @@ ERR1:
             Exit Sub
         End If
     End Sub
-    Private Sub Button2_Leave(sender As Object, e As System.EventArgs)
+    Private Sub Button2_Leave(sender As Object, e As System.EventArgs) Handles Button2.Leave
         On Error Resume Next
         Button2.BackColor = Color.Lime
     End Sub
@@ -308,7 +308,7 @@ ERR1:
         txtProductName.Focus()
     End Sub
 
-    Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs)
+    Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' Each tick adds 2 points, then drops back to 12 once 16 is reached. This gives a 12, 14,
         ' 16, 12 pulse while the amount is nonzero.
@@ -318,7 +318,7 @@ ERR1:
             Label29.Font = New System.Drawing.Font("Courier New", Label29.Font.Size + 2, FontStyle.Bold)
         End If
     End Sub
-    Private Sub Label28_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub Label28_TextChanged(sender As Object, e As System.EventArgs) Handles Label28.TextChanged
         On Error Resume Next
         ' Positive and negative differences both show and pulse the labels; only zero hides them.
         If Val(Label28.Text) > 0 Then
@@ -337,7 +337,7 @@ ERR1:
         Exit Sub
     End Sub
 
-    Private Sub lbvoucheramt_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub lbvoucheramt_TextChanged(sender As Object, e As System.EventArgs) Handles lbvoucheramt.TextChanged
         On Error Resume Next
         If Val(txtdramt.Text) > 0 Then
             ' Difference of debit amount and voucher amount. For example, 1000 - 950 = 50.00 is

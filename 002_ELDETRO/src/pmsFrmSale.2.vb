@@ -27,7 +27,7 @@ Partial Public Class pmsFrmSale
     ''23/08/08
 
 
-    Private Sub Sk_FrmSale_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Sk_FrmSale_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         ' Closing goes ahead only when the user confirms the reject prompt; the number reservation
         ' is released on that path alone.
@@ -49,12 +49,12 @@ Partial Public Class pmsFrmSale
     End Sub
 
 
-    Private Sub Sk_FrmSale_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Sk_FrmSale_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         On Error Resume Next
         pmsCommon.RejectValidate_Sql(e, Me.CheckBox1)
     End Sub
 
-    Private Sub Sk_FrmSale_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Sk_FrmSale_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error Resume Next
 
         ' The cached tables are loaded before the sale module starts and the form is prepared.
@@ -95,7 +95,7 @@ Partial Public Class pmsFrmSale
         asShowHideObjects()
     End Sub
 
-    Private Sub TxtNo_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNo_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNo.GotFocus
         On Error Resume Next
         Txtno.SelectAll()
 
@@ -105,7 +105,7 @@ Partial Public Class pmsFrmSale
         asSetTooTip(sender)
     End Sub
 
-    Private Sub TxtNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNo.KeyDown
         On Error Resume Next
 
         Dim msg As String = String.Empty
@@ -154,7 +154,7 @@ Partial Public Class pmsFrmSale
         End If
     End Sub
 
-    Private Sub TxtNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtNo.KeyPress
         On Error Resume Next
 
         SK_SerialNoValidate_Sql(e, Me.CheckBox2)

@@ -25,7 +25,7 @@ Imports pmsConversionNet4v2.pmsConversionGbNet
 Partial Public Class pmsFrmSale
     Inherits System.Windows.Forms.Form
 
-    Private Sub TxtNo_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtNo_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNo.KeyUp
         ' Any failing statement below is skipped and execution continues with the next one, so a
         ' failed query leaves the lookup unshown rather than raising.
         On Error Resume Next
@@ -180,7 +180,7 @@ Partial Public Class pmsFrmSale
         End If
 
     End Sub
-    Private Sub TxtNo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNo.TextChanged
         On Error Resume Next
 
         ' The number held in TextBox1 is rejected only when there is one. On a fresh form this
@@ -200,7 +200,7 @@ Partial Public Class pmsFrmSale
         pmsModSale.Sk_GetSaleSnoGrid(Me)
 
     End Sub
-    Private Sub TxtNo_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TxtNo_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TxtNo.Validating
         On Error Resume Next
         Dim sno As String = String.Empty
 
@@ -230,7 +230,7 @@ Partial Public Class pmsFrmSale
         End If
 
     End Sub
-    Private Sub Mskdate_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Mskdate_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Mskdate.GotFocus
         On Error Resume Next
         Mskdate.SelectAll()
         TxtGrid.Visible = False
@@ -238,11 +238,11 @@ Partial Public Class pmsFrmSale
         asSetTooTip(sender)
 
     End Sub
-    Private Sub Mskdate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Mskdate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Mskdate.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub Mskdate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Mskdate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Mskdate.KeyPress
         On Error Resume Next
         DateFormatDll.Module1.KeyF(e)
     End Sub
@@ -307,7 +307,7 @@ Partial Public Class pmsFrmSale
         End If
 
     End Sub
-    Private Sub TxtPname_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPname_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPname.DoubleClick
         On Error Resume Next
         Dim strFields As String = String.Empty
         Dim strWidth As String = String.Empty
@@ -342,7 +342,7 @@ Partial Public Class pmsFrmSale
         SendKeys.Send("{TAB}")
 
     End Sub
-    Private Sub TxtPname_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPname_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPname.GotFocus
         On Error Resume Next
         TxtPname.SelectAll()
         TxtGrid.Visible = False
@@ -357,14 +357,14 @@ Partial Public Class pmsFrmSale
 
         asSetTooTip(sender)
     End Sub
-    Private Sub TxtPname_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtPname_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPname.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
         If e.KeyCode = Keys.Escape Then
             dg.Focus()
         End If
     End Sub
-    Private Sub TxtPname_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtPname_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPname.KeyPress
         ' Only ASCII a–z (codes 97–122) is uppercased. Other characters pass through as typed.
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = UCase(e.KeyChar)
@@ -409,7 +409,7 @@ Partial Public Class pmsFrmSale
             End If
         End If
     End Sub
-    Private Sub TxtPname_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPname_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPname.TextChanged
         On Error Resume Next
         ' A blank name resets the code to "0" so no earlier party code stays attached.
         If LTrim(RTrim(TxtPname.Text)) = "" Then
@@ -432,7 +432,7 @@ Partial Public Class pmsFrmSale
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub TxtThrough_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtThrough_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtThrough.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = UCase(e.KeyChar)
@@ -444,11 +444,11 @@ Partial Public Class pmsFrmSale
         TxtChallanno.SelectAll()
         TxtGrid.Visible = False
     End Sub
-    Private Sub TxtChallanno_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtChallanno_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtChallanno.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub TxtChallanno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtChallanno_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtChallanno.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = UCase(e.KeyChar)
@@ -460,11 +460,11 @@ Partial Public Class pmsFrmSale
         MskChallandate.SelectAll()
         TxtGrid.Visible = False
     End Sub
-    Private Sub MskChallandate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MskChallandate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MskChallandate.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub MskChallandate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MskChallandate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MskChallandate.KeyPress
         On Error Resume Next
         ' KeyF handles the key first. Sk_Fulldate then expands the date only on Enter.
         DateFormatDll.Module1.KeyF(e)
@@ -614,25 +614,25 @@ Partial Public Class pmsFrmSale
         On Error Resume Next
         TxtRoundedoff.Text = Format(Val(TxtRoundedoff.Text), "########0.00")
     End Sub
-    Private Sub TxtGross_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtGross_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtGross.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
     End Sub
-    Private Sub TxtGross_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtGross_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtGross.KeyPress
         On Error Resume Next
         Call DateFormatDll.Module1.KeyF(e)
     End Sub
-    Private Sub TxtGross_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtGross_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtGross.LostFocus
         On Error Resume Next
         TxtGross.Text = Format(Val(TxtGross.Text), "########0.00")
     End Sub
-    Private Sub TxtRemarks_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtRemarks_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRemarks.GotFocus
         On Error Resume Next
         TxtRemarks.SelectAll()
         TxtGrid.Visible = False
         asSetTooTip(sender)
     End Sub
-    Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         On Error Resume Next
         Call DateFormatDll.Module1.Keyb(e)
         ' Escape goes to Accept when a party name is present, and to Reject otherwise.
@@ -644,7 +644,7 @@ Partial Public Class pmsFrmSale
             End If
         End If
     End Sub
-    Private Sub TxtRemarks_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtRemarks_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtRemarks.KeyPress
         On Error Resume Next
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then
             e.KeyChar = UCase(e.KeyChar)

@@ -39,12 +39,12 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "BtnParty"
-    Private Sub BtnParty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnParty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnParty.Click
         On Error Resume Next
 
     End Sub
 
-    Private Sub BtnParty_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnParty_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnParty.GotFocus
         On Error Resume Next
         TxtGrid.Visible = False
 
@@ -52,7 +52,7 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "BtnAccept"
-    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAccept.Click
         On Error Resume Next
         tssStatus.Text = "Wait... Accepting/Modifying Invoice."
         ' DoEvents lets the status label repaint before the accept call blocks the UI thread.
@@ -68,7 +68,7 @@ Partial Public Class pmsFrmSale
         t3 = Nothing
     End Sub
 
-    Private Sub BtnAccept_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnAccept_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnAccept.GotFocus
         On Error Resume Next
         TxtGrid.Visible = False
 
@@ -91,14 +91,14 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "BtnDelete"
-    Private Sub BtnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDelete.Click
         On Error Resume Next
         tssStatus.Text = "Wait... Accepting/Modifying Invoice."
         Application.DoEvents()
         SK_DeleteSaleSnoFromGrid(Me)
         tssStatus.Text = "..."
     End Sub
-    Private Sub BtnDelete_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnDelete_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnDelete.GotFocus
         On Error Resume Next
         TxtGrid.Visible = False
 
@@ -108,7 +108,7 @@ Partial Public Class pmsFrmSale
 
 
 #Region "BtnReject"
-    Private Sub BtnReject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnReject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnReject.Click
         On Error Resume Next
         Dim DltcMsgRH As DialogResult = New System.Windows.Forms.DialogResult
         DltcMsgRH = MessageBox.Show("Are you sure to Close this window?", "Close Window.", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -121,7 +121,7 @@ Partial Public Class pmsFrmSale
         asRejectSaleFormGrid(Me)
         MyBase.Close()
     End Sub
-    Private Sub BtnReject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnReject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnReject.GotFocus
         On Error Resume Next
         TxtGrid.Visible = False
 
@@ -129,7 +129,7 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "Control Keydown"
-    Private Sub BtnAccept_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub BtnAccept_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BtnAccept.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             Txtno.Focus()
@@ -144,14 +144,14 @@ Partial Public Class pmsFrmSale
         End If
 
     End Sub
-    Private Sub BtnDelete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub BtnDelete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BtnDelete.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             Txtno.Focus()
         End If
 
     End Sub
-    Private Sub BtnReject_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub BtnReject_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BtnReject.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             Txtno.Focus()
@@ -161,7 +161,7 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "Timer1"
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' The clock refreshes only while the button caption is "&Accept". With any other caption,
         ' the time already in the box is kept.
@@ -172,18 +172,18 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "cmbInvoiceType"
-    Private Sub cmbInvoiceType_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbInvoiceType_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbInvoiceType.GotFocus
         On Error Resume Next
         cmbInvoiceType.DroppedDown = True
         asSetTooTip(sender)
 
     End Sub
-    Private Sub cmbInvoiceType_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub cmbInvoiceType_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cmbInvoiceType.KeyPress
         On Error Resume Next
         KeyF(e)
 
     End Sub
-    Private Sub cmbInvoiceType_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub cmbInvoiceType_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmbInvoiceType.Validating
         On Error Resume Next
         If cmbInvoiceType.Text = "" Then
             ' An empty invoice type falls back to the first list entry.
@@ -194,19 +194,19 @@ Partial Public Class pmsFrmSale
 #End Region
 
 #Region "pnNewParty"
-    Private Sub pnNewParty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pnNewParty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnNewParty.Click
         On Error Resume Next
     End Sub
 #End Region
 
 #Region "pbNewproduct"
-    Private Sub pbNewProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pbNewProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbNewProduct.Click
         On Error Resume Next
     End Sub
 #End Region
 
 #Region "txtSalesManName"
-    Private Sub txtSalesManName_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSalesManName_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSalesManName.DoubleClick
         On Error Resume Next
         Dim FStr As String = String.Empty
         Dim FFormat As String = String.Empty
@@ -226,16 +226,16 @@ Partial Public Class pmsFrmSale
             SendKeys.Send("{TAB}")
         End If
     End Sub
-    Private Sub txtSalesManName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSalesManName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSalesManName.GotFocus
         On Error Resume Next
         sender.SelectAll()
         asSetTooTip(sender)
     End Sub
-    Private Sub txtSalesManName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtSalesManName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSalesManName.KeyDown
         On Error Resume Next
         KeyB(e)
     End Sub
-    Private Sub txtSalesManName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtSalesManName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSalesManName.KeyPress
         On Error Resume Next
         ' Lowercase a to z (97 to 122) are uppercased as typed. Code 13 is Enter.
         If Asc(e.KeyChar) >= 97 And Asc(e.KeyChar) <= 122 Then e.KeyChar = UCase(e.KeyChar)
@@ -268,7 +268,7 @@ Partial Public Class pmsFrmSale
             End If
         End If
     End Sub
-    Private Sub txtSalesManName_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtSalesManName_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSalesManName.KeyUp
         On Error Resume Next
         If e.KeyCode = Keys.F3 Then
             Dim FStr As String = String.Empty
@@ -289,7 +289,7 @@ Partial Public Class pmsFrmSale
             End If
         End If
     End Sub
-    Private Sub txtSalesManName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtSalesManName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSalesManName.Validating
         On Error Resume Next
 
         ' Cancelling keeps focus in the box until the name resolves to a code.

@@ -511,7 +511,7 @@ Partial Public Class pmsFrmSale
         End If
     End Sub
 
-    Private Sub txtSeriesName_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSeriesName_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSeriesName.DoubleClick
 
         Dim strAr As String = String.Empty
         If txtSeriesName.Text.Trim = "" Then
@@ -580,7 +580,7 @@ Partial Public Class pmsFrmSale
         ' An empty string means no series was picked, and callers treat it as a cancel.
         Return Str
     End Function
-    Private Sub txtSeriesName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtSeriesName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSeriesName.KeyPress
 
         If Asc(e.KeyChar) = Keys.Return Then
 
@@ -649,7 +649,7 @@ Partial Public Class pmsFrmSale
     ''' Validating never sets e.Cancel, so focus always leaves the box, even when no series is
     ''' chosen.
     ''' </summary>
-    Private Sub txtSeriesName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtSeriesName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSeriesName.Validating
 
         Dim strAr As String = String.Empty
         If txtSeriesName.Text.Trim = "" Then

@@ -60,7 +60,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         Me.Close()
     End Sub
 
-    Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseClick
         On Error Resume Next
 
         ' Only a left click opens the menu, at the click point. Assigning the strip also lets a
@@ -72,7 +72,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
         End If
     End Sub
 
-    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs) Handles Panel5.Paint
         On Error Resume Next
 
         MyBase.OnPaint(e)
@@ -95,7 +95,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
 
     End Sub
 
-    Private Sub cmsCrit_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub cmsCrit_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles cmsCrit.ItemClicked
         ' Under On Error Resume Next, a failing statement, such as the connection open or fill, is
         ' skipped and the rest still runs, so the pickers can keep earlier values.
         On Error Resume Next

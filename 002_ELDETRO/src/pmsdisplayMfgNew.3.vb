@@ -51,7 +51,7 @@ Partial Class pmsdisplayMfgNew
         ProductLoad(frmobj4, 0)
         frmobj4.BringToFront()
     End Sub
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         Dim s As New System.Text.StringBuilder
         s.Append("Closing 1" & vbNewLine)
         Dim upstk As Boolean = False
@@ -128,7 +128,7 @@ Partial Class pmsdisplayMfgNew
         frmobj.BringToFront()
         frmobj.Show(Me)
     End Sub
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
 
         ' The grid shrinks only while the right panel is hidden, so repeated clicks do not shrink
@@ -140,7 +140,7 @@ Partial Class pmsdisplayMfgNew
             dg.Focus()
         End If
     End Sub
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         ' With neither option checked, the grid is not sorted.
         If OptionButton1.Checked Then
@@ -149,7 +149,7 @@ Partial Class pmsdisplayMfgNew
             dg.Sort(dg.Columns.Item(dg.CurrentCell.ColumnIndex), ListSortDirection.Descending)
         End If
     End Sub
-    Private Sub FormMfgNew_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub FormMfgNew_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
 
         If eventArgs.KeyCode = System.Windows.Forms.Keys.F12 Then
@@ -217,7 +217,7 @@ Labelerr:
         MakeFavoriteMenujk(Me.mnuFavorite, mnuFav1, Me)
         MakeFrequentMenujk(Me.mnuFrequent, mnuFre1, Me, True, 0)
     End Sub
-    Private Sub FormMfgNew_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FormMfgNew_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         On Error Resume Next
 
         LoadMenujk()

@@ -14,7 +14,7 @@ Partial Friend Class pmsdisplayMfgNew
     Public WithEvents PopupMenuCurrentReportPeriod As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents PopupMenuForm11 As System.Windows.Forms.ContextMenuStrip
 
-    Public Sub PopupMenuChangeDate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub PopupMenuChangeDate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuChangeDate.Click
         Dim myout As String
         On Error Resume Next
         myout = Get_Dialog(0, 0, 0, 0, "report.date-range", "")
@@ -23,7 +23,7 @@ Partial Friend Class pmsdisplayMfgNew
         pms.UseReportDateUniv = True
         PopupMenuCurrentReportPeriod.Checked = True
     End Sub
-    Public Sub PopupMenuCurrentReportPeriod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub PopupMenuCurrentReportPeriod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuCurrentReportPeriod.Click
         On Error Resume Next
         If PopupMenuCurrentReportPeriod.Checked = False Then
             UseReportDateUniv = True
@@ -34,7 +34,7 @@ Partial Friend Class pmsdisplayMfgNew
         End If
     End Sub
 
-    Public Sub PopupMenuOpenNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub PopupMenuOpenNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuOpenNew.Click
         On Error Resume Next
         If PopupMenuOpenNew.Checked = False Then
             ' NewWinFlag goes from 0 up when checked and is reset to 0 when unchecked. Callers
@@ -47,7 +47,7 @@ Partial Friend Class pmsdisplayMfgNew
         End If
     End Sub
 
-    Public Sub PopupMenuUnfreeze_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub PopupMenuUnfreeze_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PopupMenuUnfreeze.Click
         On Error Resume Next
         ' Unfreezing column 0 also unfreezes every column after it in display order. Freezing it
         ' first makes the False assignment a real change, so the whole grid ends up unfrozen.
@@ -55,7 +55,7 @@ Partial Friend Class pmsdisplayMfgNew
         dg.Columns(0).Frozen = False
     End Sub
 
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' Each tick rewrites both boxes from cdt1 and cdt2. Text that was typed but never accepted
         ' is replaced by the stored dates.
@@ -63,11 +63,11 @@ Partial Friend Class pmsdisplayMfgNew
         UseDate2.Text = VB6.Format(cdt2, "dd/MM/yyyy")
     End Sub
 
-    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Enter
         On Error Resume Next
         UseDate1.SelectAll()
     End Sub
-    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' Enter moves focus on by sending Tab, which triggers the Leave validation.
@@ -75,7 +75,7 @@ Partial Friend Class pmsdisplayMfgNew
             System.Windows.Forms.SendKeys.Send("{Tab}")
         End If
     End Sub
-    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate1.Leave
         Dim testd As Date
         Dim i As Short
         On Error Resume Next
@@ -97,11 +97,11 @@ Partial Friend Class pmsdisplayMfgNew
         End If
     End Sub
 
-    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub UseDate2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UseDate2.Enter
         On Error Resume Next
         UseDate2.SelectAll()
     End Sub
-    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub UseDate2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles UseDate2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         ' Modifier keys sit above the low 16 bits of KeyData. For example, Ctrl+Enter is &H2000D,
         ' and &H2000D \ &H10000 = 2.
@@ -135,7 +135,7 @@ Partial Friend Class pmsdisplayMfgNew
             End If
         End If
     End Sub
-    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub UseDate2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles UseDate2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' KeyDown has already validated on Enter before this Tab is sent.
@@ -160,7 +160,7 @@ Partial Friend Class pmsdisplayMfgNew
 
     End Sub
 
-    Private Sub Form11_TextChanged(sender As Object, e As EventArgs)
+    Private Sub Form11_TextChanged(sender As Object, e As EventArgs) Handles Me.TextChanged
         On Error Resume Next
         ' Saved layouts are keyed by the form Text, so a new title empties the list.
         Me.ColReportSavedBox.Items.Clear()
@@ -327,7 +327,7 @@ drogg:
         intDragColumn = -1
     End Sub
 
-    Private Sub Form11_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form11_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         Dim StillDrilldown As Boolean = False
         Dim upstack As Boolean = False
@@ -494,7 +494,7 @@ drogg:
         End If
     End Sub
 
-    Private Sub pmsdisplayRNew_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub pmsdisplayRNew_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         On Error Resume Next
         ' Each paint brings the checkmark in line with the shared flag, which other windows may
         ' change.

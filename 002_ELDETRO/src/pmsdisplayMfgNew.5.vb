@@ -195,7 +195,7 @@ Partial Friend Class pmsdisplayMfgNew
     End Sub
 
 
-    Public Sub ALLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ALLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ALLToolStripMenuItem.Click
         Dim MyDate1, MyDate2 As Object
         Dim i, j As Object
         On Error GoTo ErrHandler

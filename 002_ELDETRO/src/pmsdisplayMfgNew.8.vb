@@ -103,7 +103,7 @@ PeWeLl:
         Resume Next
     End Sub
 
-    Private Sub pmsdisplayMfgNew_Shown(sender As Object, e As EventArgs)
+    Private Sub pmsdisplayMfgNew_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         On Error Resume Next
         MaximizeMdiChildAfterLayout()
     End Sub

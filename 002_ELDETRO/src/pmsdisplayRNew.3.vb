@@ -36,7 +36,7 @@ Partial Class pmsdisplayRNew
     ''' Walks one level back up the drill-down stack, and closes the form only when no drill-down
     ''' level is left.
     ''' </summary>
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         Dim sbCloseLog = New StringBuilder()
         sbCloseLog.Append("Closing 1" & vbCrLf)
         Dim tdelete As Boolean = False
@@ -117,7 +117,7 @@ Partial Class pmsdisplayRNew
         frm.Show(Me)
     End Sub
 
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
         ' The check stops a second click from shrinking the grid again.
         If ToolStripContainer1.RightToolStripPanel.Visible = False Then
@@ -130,7 +130,7 @@ Partial Class pmsdisplayRNew
         End If
     End Sub
 
-    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
         On Error Resume Next
         ' With neither option checked, nothing is sorted. With no current cell, the error is
         ' skipped and nothing is sorted either.

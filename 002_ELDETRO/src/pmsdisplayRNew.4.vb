@@ -9,7 +9,7 @@ Partial Friend Class pmsdisplayRNew
     Public WithEvents PopupMenuOpenNew As ToolStripMenuItem
     Public WithEvents PopupMenuCurrentReportPeriod As ToolStripMenuItem
 
-    Private Sub Form11_KeyDown(eventSender As Object, eventArgs As KeyEventArgs)
+    Private Sub Form11_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles Me.KeyDown
 
         Dim firstrowno As Object, lastrowno As Object, CountRows As Object
         On Error Resume Next
@@ -86,7 +86,7 @@ ERR_Renamed:
         Call MakeFavoriteMenujk(mnuFavorite, mnuFav1, Me)
         Call MakeFrequentMenujk(mnuFrequent, mnuFre1, Me, True, 0)
     End Sub
-    Private Sub Form11_Load(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Form11_Load(eventSender As Object, eventArgs As EventArgs) Handles Me.Load
         Dim FillSectionwise As Integer
         Dim Authentication As Object
         Dim SSWd1 As String
@@ -143,13 +143,13 @@ ERR_Renamed:
 
 Form11_Load_Exit:
     End Sub
-    Public Sub PopupMenuChangeDate_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub PopupMenuChangeDate_Click(eventSender As Object, eventArgs As EventArgs) Handles PopupMenuChangeDate.Click
         On Error Resume Next
         Call Get_Dialog(0, 0, 0, 0, "report.date-range", "")
         UseReportDateUniv = True
         PopupMenuCurrentReportPeriod.Checked = True
     End Sub
-    Public Sub PopupMenuCurrentReportPeriod_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub PopupMenuCurrentReportPeriod_Click(eventSender As Object, eventArgs As EventArgs) Handles PopupMenuCurrentReportPeriod.Click
         On Error Resume Next
         If Not PopupMenuCurrentReportPeriod.Checked Then
             UseReportDateUniv = True
@@ -159,7 +159,7 @@ Form11_Load_Exit:
             PopupMenuCurrentReportPeriod.Checked = False
         End If
     End Sub
-    Public Sub PopupMenuOpenNew_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub PopupMenuOpenNew_Click(eventSender As Object, eventArgs As EventArgs) Handles PopupMenuOpenNew.Click
         On Error Resume Next
         If Not PopupMenuOpenNew.Checked Then
             ' Checking the item increments the counter and unchecking resets it to 0.
@@ -170,25 +170,25 @@ Form11_Load_Exit:
             PopupMenuOpenNew.Checked = False
         End If
     End Sub
-    Public Sub PopupMenuUnfreeze_Click(eventSender As Object, eventArgs As EventArgs)
+    Public Sub PopupMenuUnfreeze_Click(eventSender As Object, eventArgs As EventArgs) Handles PopupMenuUnfreeze.Click
         On Error Resume Next
         ' DataGridView keeps frozen columns as a single run from the left, so ending with Frozen =
         ' False on column 0 clears the run.
         dg.Columns(0).Frozen = True
         dg.Columns(0).Frozen = False
     End Sub
-    Private Sub Timer1_Tick(eventSender As Object, eventArgs As EventArgs)
+    Private Sub Timer1_Tick(eventSender As Object, eventArgs As EventArgs) Handles Timer1.Tick
         On Error Resume Next
         ' Rewrites both boxes from cdt1 and cdt2, so dates changed elsewhere, such as by the
         ' date-range dialog, appear here.
         UseDate1.Text = Format(cdt1, "dd/MM/yyyy")
         UseDate2.Text = Format(cdt2, "dd/MM/yyyy")
     End Sub
-    Private Sub UseDate1_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub UseDate1_Enter(eventSender As Object, eventArgs As EventArgs) Handles UseDate1.Enter
         On Error Resume Next
         UseDate1.SelectAll()
     End Sub
-    Private Sub UseDate1_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs)
+    Private Sub UseDate1_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles UseDate1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         ' Enter moves to the next control, like Tab.
@@ -196,7 +196,7 @@ Form11_Load_Exit:
             SendKeys.Send("{Tab}")
         End If
     End Sub
-    Private Sub UseDate1_Leave(eventSender As Object, eventArgs As EventArgs)
+    Private Sub UseDate1_Leave(eventSender As Object, eventArgs As EventArgs) Handles UseDate1.Leave
         Dim tmpdate As Date
         On Error Resume Next
         Dim cancel1 As Boolean
@@ -218,11 +218,11 @@ Form11_Load_Exit:
             cdt1 = Mytable1000.Fields!yearfrom.Value
         End If
     End Sub
-    Private Sub UseDate2_Enter(eventSender As Object, eventArgs As EventArgs)
+    Private Sub UseDate2_Enter(eventSender As Object, eventArgs As EventArgs) Handles UseDate2.Enter
         On Error Resume Next
         UseDate2.SelectAll()
     End Sub
-    Private Sub UseDate2_KeyDown(eventSender As Object, eventArgs As KeyEventArgs)
+    Private Sub UseDate2_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles UseDate2.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         Dim Cancel As Boolean
@@ -258,7 +258,7 @@ Form11_Load_Exit:
             End If
         End If
     End Sub
-    Private Sub UseDate2_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs)
+    Private Sub UseDate2_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles UseDate2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         On Error Resume Next
         If KeyAscii = 13 Then
@@ -284,7 +284,7 @@ Form11_Load_Exit:
     ''' The form title is the report key for saved layouts, so a title change clears the saved list
     ''' of the previous report.
     ''' </summary>
-    Private Sub Form11_TextChanged(sender As Object, e As EventArgs)
+    Private Sub Form11_TextChanged(sender As Object, e As EventArgs) Handles Me.TextChanged
         On Error Resume Next
         ColReportSavedBox.Items.Clear()
         SettingMakeDefault.Enabled = False
@@ -374,7 +374,7 @@ Form11_Load_Exit:
         If PmsReset > 0 Then rs1.UpdateBatch(ADODB.AffectEnum.adAffectCurrent)
         rs1.Close()
     End Sub
-    Private Sub Form11_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form11_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         Dim A As Object
         Dim IsMailClosed, DontOpen As Boolean

@@ -228,7 +228,7 @@ Partial Friend Class pmsdisplayRNew
     ''' Keeps the check mark on the current-period menu in step with UseReportDateUniv on each
     ''' paint.
     ''' </summary>
-    Private Sub pmsdisplayRNew_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub pmsdisplayRNew_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         On Error Resume Next
         If UseReportDateUniv = True Then
             PopupMenuCurrentReportPeriod.Checked = True

@@ -187,7 +187,7 @@ subError:
     ''' <summary>
     ''' This sub has no Handles clause, so it runs only when it is attached with AddHandler.
     ''' </summary>
-    Private Sub pmsdisplayRNew_Shown(sender As Object, e As EventArgs)
+    Private Sub pmsdisplayRNew_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         On Error Resume Next
         MaximizeMdiChildAfterLayout()
     End Sub

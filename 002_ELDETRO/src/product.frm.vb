@@ -497,16 +497,16 @@ Partial Friend Class Form4
         On Error Resume Next
         Return value.ToString("0.###########") '"11 Digits after Decimal /."
     End Function
-    Private Sub Text41_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text41_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text41.Enter
         On Error Resume Next
         Text41.BackColor = System.Drawing.Color.Lime
         DirectCast(Text41, System.Windows.Forms.TextBoxBase).SelectAll()
     End Sub
-    Private Sub Text41_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text41_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text41.KeyDown
         On Error Resume Next
         DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
-    Private Sub Text41_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text41_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text41.KeyPress
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 13 Then
             ' Enter goes to Check1 while it is unchecked, and to Text12 once it is checked.
@@ -517,12 +517,12 @@ Partial Friend Class Form4
             End If
         End If
     End Sub
-    Private Sub Text41_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text41_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text41.Leave
         Text41.BackColor = System.Drawing.Color.White
 
 
     End Sub
-    Private Sub Text41_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text41_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text41.Validating
         On Error Resume Next
         If Not IsNumeric(Text41.Text) Then
             If Text41.Text.Trim.Length > 0 Then eventArgs.Cancel = True
@@ -559,12 +559,12 @@ Partial Friend Class Form4
             Text42.Text = Format(Val(Text42.Text), "########0.00##")
         End If
     End Sub
-    Private Sub Text43_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text43.Enter
         On Error Resume Next
         Text43.BackColor = System.Drawing.Color.Lime
         DirectCast(Text43, System.Windows.Forms.TextBoxBase).SelectAll()
     End Sub
-    Private Sub Text43_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub Text43_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text43.KeyDown
         On Error Resume Next
         Dim mplus As String = System.String.Empty
         Dim mplus1 As String = System.String.Empty
@@ -586,18 +586,18 @@ Partial Friend Class Form4
 
         mplus = Nothing : mplus1 = Nothing : val_Renamed = 0
     End Sub
-    Private Sub Text43_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Text43_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text43.KeyPress
         On Error Resume Next
 
         DateFormatDll.Module1.KeyF(eventArgs)
     End Sub
-    Private Sub Text43_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Text43_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text43.Leave
         On Error Resume Next
         Text43.BackColor = System.Drawing.Color.White
 
 
     End Sub
-    Private Sub Text43_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+    Private Sub Text43_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Text43.Validating
         On Error Resume Next
         If Not IsNumeric(Text43.Text) Then
             If Text43.Text.Trim.Length > 0 Then eventArgs.Cancel = True

@@ -254,6 +254,10 @@ Namespace Global.Microsoft.Office.Interop.Access.Dao
         End Function
 
         Public Function CreateTableDef(Optional Name As Object = Nothing, Optional Attributes As Object = Nothing, Optional SourceTableName As Object = Nothing, Optional Connect As Object = Nothing) As TableDef
+            ' COM-style callers pass Missing.Value for an argument they leave out.
+            If TypeOf Attributes Is System.Reflection.Missing Then Attributes = Nothing
+            If TypeOf SourceTableName Is System.Reflection.Missing Then SourceTableName = Nothing
+            If TypeOf Connect Is System.Reflection.Missing Then Connect = Nothing
             Return New TableDef(Me, If(Name Is Nothing, "", CStr(Name)), False) With {
                 .Attributes = If(Attributes Is Nothing, 0, CInt(Attributes)),
                 .SourceTableName = If(SourceTableName Is Nothing, "", CStr(SourceTableName)),
