@@ -312,6 +312,7 @@ Label1:
                             common.StartPmsApplicationRestart(False, "--pms-restart=1", False)
                             Exit Function
                         End If
+                        pms.MDIForm1 = K_Frm_Disp
                         K_Frm_Disp.Show()
                         If Val(K_frm_log.Tag) = 1 Then K_frm_log.Tag = 0 'For future use
                         K_Frm_Disp.Focus()

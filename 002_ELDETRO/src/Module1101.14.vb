@@ -362,6 +362,9 @@ err_pos:
     Public Sub asLockTOUT_Reg(ByRef asFrm As Form1101)
         On Error Resume Next
         If pmsLockTOUTEntry_Reg = 1 Then
+            asFrm.Command2.Enabled = False
+            asFrm.Command4.Enabled = False
+            asFrm.Command18.Enabled = False
         End If
 
     End Sub

@@ -198,6 +198,9 @@ Partial Module Module7
     Public Sub asLockSale_Reg(ByRef asFrm As Object)
         On Error Resume Next
         If pmsLockSALEEntry_Reg = 1 Then
+            asFrm.Command2.Enabled = False
+            asFrm.Command4.Enabled = False
+            asFrm.Command18.Enabled = False
         End If
     End Sub
     Public Function asCheckCashCollectionOfParty(ByRef asPartyCode As Integer, ByRef asCurrentInvValue As Double) As Integer

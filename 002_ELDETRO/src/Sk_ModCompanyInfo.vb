@@ -984,7 +984,7 @@ L0:
             ReadSecondBankQrCode(My.Forms.Sk_FrmOrganisationInfo)
             Dim ch As String = ""
             ' The value is encrypted before it is stored in RDLOG.
-            ch = String.Format(Now, "ddMMyyyy hhMMss00")
+            ch = Format(Now, "ddMMyyyy hhMMss00")
             ch = Enc.encryption(ch)
             Rs.Fields!RDLOG.Value = ch
             Rs.Update()

@@ -255,7 +255,7 @@ Partial Module Sk_Mod_Req_Globalfunction
 
 
         ''Check WHether Exists exe in the Current Path ,if Not THEN JUST RETURN WITH 0
-        lObjFso = New Object
+        lObjFso = New IWshRuntimeLibrary.FileSystemObject
         Dim lstrExeName As String = String.Empty
         lstrExeName = My.Application.Info.AssemblyName
         If lObjFso.FileExists(My.Application.Info.DirectoryPath & "\" & lstrExeName & ".exe") = False Then

@@ -1,18 +1,34 @@
 Imports System.Diagnostics
 
-' A data file made the way the build makes a template (st_pmsw.accdb by default): SQLite from 002_ELDETRO/db/<template>.sql.
+' The program keeps its state in module globals (WArea, G_Con, the licence flags): tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' A data file made the way the build makes a template (st_pmsw.accdb by default; pms.accdb is st_pmsw + pms):
+' SQLite from 002_ELDETRO/db/<template>.sql.
 Friend Module CompanyFile
-    Friend Function Create(Optional template As String = "st_pmsw") As String
+    Friend Function Create(ParamArray templates As String()) As String
+        If templates.Length = 0 Then templates = {"st_pmsw"}
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.File.Exists(Path.Combine(dir, "002_ELDETRO", "db", "st_pmsw.sql"))
             dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         Dim target As String = Path.Combine(Path.GetTempPath(), "eldetro-" & Guid.NewGuid().ToString("N") & ".accdb")
         Using p As Process = Process.Start(New ProcessStartInfo("sqlite3", """" & target & """") With {.RedirectStandardInput = True, .UseShellExecute = False})
-            p.StandardInput.Write(IO.File.ReadAllText(Path.Combine(dir, "002_ELDETRO", "db", template & ".sql")))
+            For Each template In templates
+                p.StandardInput.Write(IO.File.ReadAllText(Path.Combine(dir, "002_ELDETRO", "db", template & ".sql")))
+            Next
             p.StandardInput.Close()
             p.WaitForExit()
         End Using
         Return target
     End Function
+
+    ' The globals the program sets when it opens a company (ModBeforeStart.pmsOpenCompany).
+    Friend Sub Open(file As String)
+        ELDETRO.pms.ADOStrcnn = ELDETRO.pms.JK_BuildAccdbConnectionString(file, "", "")
+        ELDETRO.pms.G_Con = New ADODB.Connection
+        ELDETRO.pms.G_Con.Open(ELDETRO.pms.ADOStrcnn)
+        ELDETRO.pms.Db = New Microsoft.Office.Interop.Access.Dao.DBEngine().Workspaces(0).OpenDatabase(file, False, False, "")
+    End Sub
 End Module
+
