@@ -5214,3 +5214,6 @@ CREATE TABLE QCMastergriddata (
 -- Rows the program expects in a fresh company (TryCreateInitialAdministrator refuses to make the
 -- first login without the admin group 1; the rest it makes itself).
 INSERT INTO operatorgroup (sno, groupname) VALUES (1, 'PMS Admin');
+-- The menu rights row (mdi_menu) that the main window reads on every login: every menu on, as for the first
+-- administrator; the rights screens change it.
+INSERT INTO mdi_menu VALUES (-1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1);
