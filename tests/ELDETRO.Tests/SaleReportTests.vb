@@ -1,7 +1,8 @@
 Imports ELDETRO
 
 ' Reports > Sale > Bill Wise All (Form11New → PmsEssReportNet.ReportEssNet): the period's bills in the window's grid
-' with a Total row, and the report's entry pushed onto DispRecord for the stack browser.
+' with a Total row, and the report's entry pushed onto DispRecord for the stack browser; Enter on the grid marks
+' the current column's first row red (MSHFlexGrid1_KeyPressEvent).
 Public Class SaleReportTests
     <Fact>
     Public Sub BillWiseSaleReportShowsThePeriodsBillsWithTheirBalance()
@@ -24,5 +25,10 @@ Public Class SaleReportTests
             shown.Add(grid.get_TextMatrix(r, 0) & "|" & grid.get_TextMatrix(r, 1) & "|" & grid.get_TextMatrix(r, 2) & "|" & grid.get_TextMatrix(r, 6))
         Next
         Assert.Equal({"1|02/04/2026|Ram Medicals|60.00", "2|09/04/2026|Ram Medicals|50.00", "Total|||110.00"}, shown)
+
+        grid.Row = 2
+        grid.Col = 2
+        grid.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New Windows.Forms.KeyPressEventArgs(ChrW(13))})
+        Assert.Equal("1|2|" & Drawing.Color.Red.ToArgb(), grid.Row & "|" & grid.Col & "|" & grid.CellBackColor.ToArgb())
     End Sub
 End Class
