@@ -1,6 +1,6 @@
 Module SK_ModAdjustBillDAO
 
-    Private Function Sk_ExcludeCancelledSaleBillsFromMoneyReceiptAdjustment(ByVal P_Sql As String) As String
+    Friend Function Sk_ExcludeCancelledSaleBillsFromMoneyReceiptAdjustment(ByVal P_Sql As String) As String
 
         ' Only the first whole-word "where", any case, gets the condition.
         Dim LM_I As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(P_Sql, "(?i)\bwhere\b")

@@ -90,9 +90,7 @@ Partial Module Sk_ModBillCollection
 
     ''' <summary>Sale bills marked cancelled (Cancel = 'Y') are left out of a bill-wise selection.</summary>
     Public Function Sk_ExcludeCancelledSaleBillsFromBillWiseSelection(ByVal P_Sql As String) As String
-        Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(P_Sql, "(?i)\bwhere\b")
-        If Not M.Success Then Return P_Sql
-        Return P_Sql.Insert(M.Index + M.Length, " (Sale.Cancel Is Null Or Sale.Cancel <> 'Y') And")
+        Return Sk_ExcludeCancelledSaleBillsFromMoneyReceiptAdjustment(P_Sql)
     End Function
 
     ''' <summary>
