@@ -1,5 +1,8 @@
 using Brilelio.Browser.Core.Extraction;
 
+// Mono 6.8's JIT can crash when test classes load in parallel: one test at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace BrilelioBrowser.Tests;
 
 internal static class TestPages
