@@ -242,6 +242,8 @@ Partial Class Form111New
         Me.ToolStripSeparator51 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripBtnExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripContainer1 = New System.Windows.Forms.ToolStripContainer()
+        Me.SettingBox = New System.Windows.Forms.ToolStrip()
+        Me.ColReportSavedBox = New System.Windows.Forms.ToolStripComboBox()
         Me.ToolStripSeparator47 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripLabel1 = New System.Windows.Forms.ToolStripLabel()
         Me.ToolStripSeparator41 = New System.Windows.Forms.ToolStripSeparator()
@@ -441,6 +443,12 @@ Partial Class Form111New
         Me.ToolStripContainer1.Location = New System.Drawing.Point(12, 142)
         Me.ToolStripContainer1.Size = New System.Drawing.Size(110, 60)
         Me.ToolStripContainer1.Name = "ToolStripContainer1"
+        Me.ToolStripContainer1.BottomToolStripPanel.Controls.Add(Me.SettingBox)
+        Me.SettingBox.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.SettingBox.Items.Add(Me.ColReportSavedBox)
+        Me.SettingBox.Name = "SettingBox"
+        Me.ColReportSavedBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ColReportSavedBox.Name = "ColReportSavedBox"
         '
         'MSHFlexGrid1
         '

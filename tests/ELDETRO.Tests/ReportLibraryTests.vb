@@ -1,0 +1,133 @@
+Imports ELDETRO
+
+' The maker's report libraries (issue 7), one report each, run by the report window's own menu handler:
+'   Reports > Salesman … (Extra1New) > All Sales Man By Sales Man → PmsSmEssNet.SaleReportBillAllBillBySalesMan_Main
+'   Reports > Territory / Management (Form111New) > Critical Bill MSR → PmsMGTReportNet4.MsrReport_Main
+'   Reports > Inventory / Stock & Account (Form11New) > Breakage/Expiry Product Company → PmsEssReport2Net.AS_PartyWiseCompanyWiseCreditNoteRegister_090411_main
+'   same > Account Books > Sales Date Wise → PmsEssacNet.PmsEssac4.SalesRegisterDateWise_Main
+'   Reports > Production Section (pmsdisplayMfgNew) > Daily Mfg Register → PmsEssReportMNet4v2.ReportEssMfg.K_Report_DailyMFGRegister
+' Each report is computed from rows put into a fresh company file, for the period in cdt1/cdt2 (universal report
+' date on, so no period dialog), and shown in the window's grid with a closing Total row.
+Public Class ReportLibraryTests
+
+    Private Shared Sub OpenCompanyForPeriod(ParamArray templates As String())
+        CompanyFile.Open(CompanyFile.Create(templates))
+        pms.UseReportDateUniv = True
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #4/30/2026#
+        pms.DispStack = -1
+        pms.DispRecord = New Object(100, 40) {}
+        pms.LoginOperator = "Owner"
+    End Sub
+
+    Private Shared Function FlexRows(grid As Object) As String()
+        Dim shown As New List(Of String)
+        For r = 0 To grid.Rows - 1
+            Dim cells As New List(Of String)
+            For c = 0 To grid.Cols - 1
+                cells.Add(grid.get_TextMatrix(r, c))
+            Next
+            shown.Add(String.Join("|", cells))
+        Next
+        Return shown.ToArray()
+    End Function
+
+    Private Shared Sub AddSaleBills()
+        pms.Db.Execute("Insert Into party (pcode, pname, city, msrno) Values (5, 'Ram Medicals', 'Agra', 1)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype) Values (30, 'Mohan', 'Agra', 30)")
+        pms.Db.Execute("Insert Into msr (msrno, msrname) Values (1, 'Sohan')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('2', #04/09/2026#, 5, 50, 0, 5, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('1', #04/02/2026#, 5, 100, 40, 10, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('4', #04/09/2026#, 5, 20, 0, 2, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('3', #05/01/2026#, 5, 70, 0, 7, 30)")
+    End Sub
+
+    <Fact>
+    Public Sub SalesManBillReportListsThePeriodsBillsUnderTheirSalesMan()
+        OpenCompanyForPeriod()
+        AddSaleBills()
+        Dim window As New Extra1New
+
+        window.mnurptallsalesmanbysalesman_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"Sales Man|Inv No|Date|Party|Amount|Paid|Balance",
+                      "Mohan|1|02/04/2026|Ram Medicals|100.00|40.00|60.00",
+                      "Mohan|2|09/04/2026|Ram Medicals|50.00|0.00|50.00",
+                      "Mohan|4|09/04/2026|Ram Medicals|20.00|0.00|20.00",
+                      "Total||||170.00|40.00|130.00"}, FlexRows(window.MSHFlexGrid1))
+        Assert.Equal(#4/30/2026#, pms.cdt2)
+    End Sub
+
+    <Fact>
+    Public Sub MsrBillReportListsThePeriodsBillsOfTheMsrsParties()
+        OpenCompanyForPeriod()
+        AddSaleBills()
+        Dim window As New Form111New
+
+        window.mnumgtcriticalbillmsr_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"MSR|Inv No|Date|Party|Amount",
+                      "Sohan|1|02/04/2026|Ram Medicals|100.00",
+                      "Sohan|2|09/04/2026|Ram Medicals|50.00",
+                      "Sohan|4|09/04/2026|Ram Medicals|20.00",
+                      "Total||||170.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub SaleRegisterDateWiseSumsTheBillsOfEachDay()
+        OpenCompanyForPeriod()
+        AddSaleBills()
+        Dim window As New Form11New
+
+        window.mnuaccountbookssalesdatewise_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"Date|Bills|Tax|Amount",
+                      "02/04/2026|1|10.00|100.00",
+                      "09/04/2026|2|7.00|70.00",
+                      "Total|3.00|17.00|170.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub BreakageExpiryReportSumsTheCreditNotesByPartyCompanyAndProduct()
+        OpenCompanyForPeriod()
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (5, 'Ram Medicals')")
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (9, 'Cipla')")
+        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (11, 'Crocin', 9)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('1', #04/05/2026#, 5, 30)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('2', #04/20/2026#, 5, 12)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('3', #05/02/2026#, 5, 99)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (1, 11, 3, 1, 30)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (2, 11, 1, 0, 12)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (3, 11, 9, 0, 99)")
+        Dim window As New Form11New
+
+        window.mnurptsalebreakexpiryprodcomp_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"Party|Company|Product|Qty|Free|Amount",
+                      "Ram Medicals|Cipla|Crocin|4.00|1.00|42.00",
+                      "Total|||4.00|1.00|42.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub DailyManufacturingRegisterListsTheBatchesStartedInThePeriod()
+        OpenCompanyForPeriod()
+        Dim mfg = CompanyFile.Create("st_pmsM")
+        Module10.PmsConMfg = pms.JK_BuildAccdbConnectionString(mfg, "", "")
+        Dim cn As New ADODB.Connection
+        cn.Open(Module10.PmsConMfg)
+        cn.Execute("Insert Into prodstart (Sno, Sdate, ProtocolName, Batchno, BatchSize) Values ('2', #04/10/2026#, 'Syrup', 'B2', '50')")
+        cn.Execute("Insert Into prodstart (Sno, Sdate, ProtocolName, Batchno, BatchSize) Values ('1', #04/03/2026#, 'Tablet', 'B1', '100')")
+        cn.Execute("Insert Into prodstart (Sno, Sdate, ProtocolName, Batchno, BatchSize) Values ('3', #05/03/2026#, 'Tablet', 'B3', '70')")
+        cn.Close()
+        Dim window As New pmsdisplayMfgNew
+
+        window.DailyMfgRegisterToolStripMenuItem_Click(Nothing, EventArgs.Empty)
+
+        Dim shown As New List(Of String)
+        For Each row As Windows.Forms.DataGridViewRow In window.dg.Rows
+            If row.IsNewRow Then Continue For
+            shown.Add(String.Join("|", Enumerable.Range(0, 5).Select(Function(c) CStr(row.Cells(c).Value))))
+        Next
+        Assert.Equal({"03/04/2026|1|Tablet|B1|100", "10/04/2026|2|Syrup|B2|50", "Total||||150.00"}, shown)
+    End Sub
+End Class
