@@ -261,6 +261,9 @@ Partial Class Form111New
         Me.RSMToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.DSMToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuFav1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFavorite = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFrequent = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFre1 = New System.Windows.Forms.ToolStripMenuItem()
         CType(Me.MSHFlexGrid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -396,7 +399,7 @@ Partial Class Form111New
         '
         'MainMenu1
         '
-        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuterritorycriticalprofitanalysis, Me.mnuinventoryhqtrstockhold, Me.mnuinventoryareastockhold, Me.mnuinventorySecondarySaleReportCompanyWise, Me.mnuinventoryDetail, Me.mnumonthly, Me.mnuproductledbyinv, Me.mnuterrtarget, Me.mnuterrstate, Me.mnumgtlist, Me.mnuanalyticalmsr, Me.mnuanalyticaloverallasm, Me.mnuanalyticalrsm, Me.mnuanalyticaloverallall, Me.mnuanalyticoverall, Me.mnuterranalysis, Me.mnuterritorycriticalanalysis, Me.RSMToolStripMenuItem, Me.ASMToolStripMenuItem, Me.MSRToolStripMenuItem, Me.HeirarchyToolStripMenuItem, Me.PopupMenuOpenNew, Me.PopupMenuUnfreeze, Me.PopupMenuChangeDate, Me.PopupMenuCurrentReportPeriod, Me.mnumgtcritical, Me.mnuterrhqtrbudget, Me.OutletTargetVsAchievementToolStripMenuItem, Me.SharingReportToolStripMenuItem1, Me.TargetReportToolStripMenuItem1, Me.MSRAnalysisToolStripMenuItem1, Me.ALLToolStripMenuItem1, Me.mnucriticaltargetmsr, Me.mnucriticaltargetasm, Me.mnuasmrsmdsmwise, Me.MasterReportToolStripMenuItem, Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem, Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem, Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem, Me.TargetListingToolStripMenuItem, Me.MSRASMWISEToolStripMenuItem, Me.ToolStripBtnClose, Me.SplitBtnSort, Me.AscendingToolStripMenuItem, Me.DescendingToolStripMenuItem, Me.ToolStripSplitBtnExport, Me.ToExcelToolStripMenuItem, Me.ToWordToolStripMenuItem, Me.ToHTMLToolStripMenuItem, Me.ToPDFToolStripMenuItem, Me.ToolStripSplitBtnSearch, Me.FindToolStripMenuItem, Me.ReplaceToolStripMenuItem, Me.ToolStripSplitBtnSetting, Me.SaveDefaultColPosToolStripMenuItem, Me.GetDefaultColPosToolStripMenuItem, Me.ToolStripSplitBtnGrid, Me.EditableToolStripMenuItem, Me.SplitToolStripMenuItem, Me.FreezeToolStripMenuItem, Me.InsertRowToolStripMenuItem, Me.InsertColToolStripMenuItem, Me.RemoveRowToolStripMenuItem, Me.RemoveColToolStripMenuItem, Me.ToolStripSplitBtnSTotal, Me.SubTotalToolStripMenuItem, Me.ClearSubTotalToolStripMenuItem, Me.ToolStripSplitBtnFunction, Me.SUMRowToolStripMenuItem, Me.SUMColumnToolStripMenuItem, Me.MaxRowToolStripMenuItem, Me.MaxColumnToolStripMenuItem, Me.MinRowToolStripMenuItem, Me.MinColumnToolStripMenuItem, Me.ToolStripBtnPrint, Me.ToolStripBtnMail, Me.ToolStripBtnExit, Me.btnOption, Me.ToolStripDDButton, Me.ProductWiseToolStripMenuItem, Me.DSMToolStripMenuItem, Me.mnuFav1})
+        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuterritorycriticalprofitanalysis, Me.mnuinventoryhqtrstockhold, Me.mnuinventoryareastockhold, Me.mnuinventorySecondarySaleReportCompanyWise, Me.mnuinventoryDetail, Me.mnumonthly, Me.mnuproductledbyinv, Me.mnuterrtarget, Me.mnuterrstate, Me.mnumgtlist, Me.mnuanalyticalmsr, Me.mnuanalyticaloverallasm, Me.mnuanalyticalrsm, Me.mnuanalyticaloverallall, Me.mnuanalyticoverall, Me.mnuterranalysis, Me.mnuterritorycriticalanalysis, Me.RSMToolStripMenuItem, Me.ASMToolStripMenuItem, Me.MSRToolStripMenuItem, Me.HeirarchyToolStripMenuItem, Me.PopupMenuOpenNew, Me.PopupMenuUnfreeze, Me.PopupMenuChangeDate, Me.PopupMenuCurrentReportPeriod, Me.mnumgtcritical, Me.mnuterrhqtrbudget, Me.OutletTargetVsAchievementToolStripMenuItem, Me.SharingReportToolStripMenuItem1, Me.TargetReportToolStripMenuItem1, Me.MSRAnalysisToolStripMenuItem1, Me.ALLToolStripMenuItem1, Me.mnucriticaltargetmsr, Me.mnucriticaltargetasm, Me.mnuasmrsmdsmwise, Me.MasterReportToolStripMenuItem, Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem, Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem, Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem, Me.TargetListingToolStripMenuItem, Me.MSRASMWISEToolStripMenuItem, Me.ToolStripBtnClose, Me.SplitBtnSort, Me.AscendingToolStripMenuItem, Me.DescendingToolStripMenuItem, Me.ToolStripSplitBtnExport, Me.ToExcelToolStripMenuItem, Me.ToWordToolStripMenuItem, Me.ToHTMLToolStripMenuItem, Me.ToPDFToolStripMenuItem, Me.ToolStripSplitBtnSearch, Me.FindToolStripMenuItem, Me.ReplaceToolStripMenuItem, Me.ToolStripSplitBtnSetting, Me.SaveDefaultColPosToolStripMenuItem, Me.GetDefaultColPosToolStripMenuItem, Me.ToolStripSplitBtnGrid, Me.EditableToolStripMenuItem, Me.SplitToolStripMenuItem, Me.FreezeToolStripMenuItem, Me.InsertRowToolStripMenuItem, Me.InsertColToolStripMenuItem, Me.RemoveRowToolStripMenuItem, Me.RemoveColToolStripMenuItem, Me.ToolStripSplitBtnSTotal, Me.SubTotalToolStripMenuItem, Me.ClearSubTotalToolStripMenuItem, Me.ToolStripSplitBtnFunction, Me.SUMRowToolStripMenuItem, Me.SUMColumnToolStripMenuItem, Me.MaxRowToolStripMenuItem, Me.MaxColumnToolStripMenuItem, Me.MinRowToolStripMenuItem, Me.MinColumnToolStripMenuItem, Me.ToolStripBtnPrint, Me.ToolStripBtnMail, Me.ToolStripBtnExit, Me.btnOption, Me.ToolStripDDButton, Me.ProductWiseToolStripMenuItem, Me.DSMToolStripMenuItem, Me.mnuFavorite, Me.mnuFrequent})
         Me.MainMenu1.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu1.Name = "MainMenu1"
         '
@@ -1006,6 +1009,14 @@ Partial Class Form111New
         Me.DSMToolStripMenuItem.Text = "DSMTool Strip Menu Item"
         Me.mnuFav1.Name = "mnuFav1"
         Me.mnuFav1.Text = "Fav1"
+        Me.mnuFavorite.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFav1})
+        Me.mnuFavorite.Name = "mnuFavorite"
+        Me.mnuFavorite.Text = "Favorite"
+        Me.mnuFrequent.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFre1})
+        Me.mnuFrequent.Name = "mnuFrequent"
+        Me.mnuFrequent.Text = "Frequent"
+        Me.mnuFre1.Name = "mnuFre1"
+        Me.mnuFre1.Text = "Fre1"
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
         Me.ToolStripSeparator5.Name = "ToolStripSeparator5"
