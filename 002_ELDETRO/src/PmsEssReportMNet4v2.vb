@@ -5,8 +5,8 @@
 ' to, DispStack, DispRecord, operator, options…) returning "1" = the new DispStack and "2" = DispRecord.
 ' Production, protocol and charge reports read the manufacturing file; stock, bill and QC reports read the
 ' company file (the program's ADOStrcnn), which holds product, stock, sale, purchase and QC entries.
-' Reports whose tables neither file holds (test frequency, equipment, washing, intimation slip and
-' requisition types, rejection prices, untested materials) raise NotSupportedException.
+' Reports whose tables neither file holds (washing master, dated intimation slips, protocol equipment and
+' procedure detail, rejection prices, untested materials) raise NotSupportedException.
 Imports ELDETRO.ReportLibraryBuilders
 Imports ELDETRO.ReportLibraryCore
 
@@ -42,6 +42,11 @@ Namespace Global.PmsEssReportMNet4v2
             Add("SK_ProtocolList", DefineReport("Protocol List", "SELECT batchtable.sno, batchtable.batchtablename, batchtable.productno, batchtable.batchsizelt, batchtable.batchsizeunit FROM batchtable ORDER BY batchtable.batchtablename", "", "No|Protocol|Product No|Batch Size|Unit", "900|3000|1200|1200|900"))
             Add("SK_ProtocolDetailGroupWise", DefineReport("Protocol Detail (Inputs)", "SELECT batchtable.batchtablename, batchtabledetail1.pno, batchtabledetail1.quantity FROM batchtable INNER JOIN batchtabledetail1 ON batchtable.sno = batchtabledetail1.sno ORDER BY batchtable.batchtablename, batchtabledetail1.pno", "", "Protocol|Input Product No|Quantity", "3000|1500|1200"))
             Add("SK_ProductProcessDetailProdWise", DefineReport("Product Process Detail", "SELECT processingsdetail.processingname, prodsection.prodsname, processingsdetail.quantity FROM processingsdetail LEFT JOIN prodsection ON processingsdetail.prodsno = prodsection.prodsno ORDER BY processingsdetail.processingname, prodsection.prodsname", "", "Process|Department|Quantity", "3000|3000|1200", "2"))
+            Add("K_ReportFreqMaster_List", DefineReport("Test Frequency List", "SELECT freqmaster.Sno, freqmaster.Sname FROM freqmaster ORDER BY freqmaster.Sname", "", "No|Frequency", "1000|4000"))
+            Add("SK_BMREquipmentsList", DefineReport("Equipment List", "SELECT eqmaster.Sno, eqmaster.Sname FROM eqmaster ORDER BY eqmaster.Sname", "", "No|Equipment", "1000|4000"))
+            Add("SK_ISliptypeList", DefineReport("Intimation Slip Type List", "SELECT isliptype.Sno, isliptype.Sname FROM isliptype ORDER BY isliptype.Sname", "", "No|Slip Type", "1000|4000"))
+            Add("SK_ROrdertypeList", DefineReport("Release Order Type List", "SELECT rordertype.Sno, rordertype.Sname FROM rordertype ORDER BY rordertype.Sname", "", "No|Order Type", "1000|4000"))
+            Add("SK_RqtabletypeList", DefineReport("Requisition Slip Type List", "SELECT rqtabletype.Sno, rqtabletype.Sname FROM rqtabletype ORDER BY rqtabletype.Sname", "", "No|Slip Type", "1000|4000"))
 
             ' Production started (prodstart) and stock movements of the manufacturing file
             Add("K_Report_DailyMFGRegister|ProcessingReportDateWise", LinesReport("Daily Manufacturing Register", "prodstart.sdate|prodstart.sno|prodstart.protocolname|prodstart.batchno|prodstart.batchsize|prodstart.mfgdate|prodstart.expdate|prodstart.completedate", "Date|No|Protocol|Batch|Batch Size|Mfg Date|Exp Date|Completed", "prodstart", "prodstart.sdate", "", "prodstart.sdate, prodstart.sno", "", "4"))
@@ -256,14 +261,14 @@ Namespace Global.PmsEssReportMNet4v2
             Return Run("StockStatusEvaluationWithOutBatch_Mfg", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
-        ' Reports whose tables are in neither file.
+        ' Master lists, and reports whose tables are in neither file (NotHeld).
 
         Public Function functionMising(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
             Throw NotHeld("functionMising", "washing master")
         End Function
 
         Public Function K_ReportFreqMaster_List(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("K_ReportFreqMaster_List", "test frequency master")
+            Return Run("K_ReportFreqMaster_List", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function RejectionPriceList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
@@ -271,7 +276,7 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function SK_BMREquipmentsList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_BMREquipmentsList", "BMR equipment master")
+            Return Run("SK_BMREquipmentsList", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_ISlipRegisterSeriesWise(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
@@ -279,7 +284,7 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function SK_ISliptypeList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_ISliptypeList", "intimation slip type master")
+            Return Run("SK_ISliptypeList", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_PendingISlipRegisterSeriesWise(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
@@ -295,11 +300,11 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function SK_ROrdertypeList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_ROrdertypeList", "release order type master")
+            Return Run("SK_ROrdertypeList", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_RqtabletypeList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_RqtabletypeList", "requisition slip type master")
+            Return Run("SK_RqtabletypeList", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function Sk_UntestedFinishedMaterials(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
