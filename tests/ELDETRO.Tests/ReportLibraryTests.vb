@@ -6,6 +6,7 @@ Imports ELDETRO
 '   Reports > Inventory / Stock & Account (Form11New) > Breakage/Expiry Product Company → PmsEssReport2Net.AS_PartyWiseCompanyWiseCreditNoteRegister_090411_main
 '   same > Account Books > Sales Date Wise → PmsEssacNet.PmsEssac4.SalesRegisterDateWise_Main
 '   Reports > Production Section (pmsdisplayMfgNew) > Daily Mfg Register → PmsEssReportMNet4v2.ReportEssMfg.K_Report_DailyMFGRegister
+'   same > Test Frequency List → ReportEssMfg.K_ReportFreqMaster_List
 ' Each report is computed from rows put into a fresh company file, for the period in cdt1/cdt2 (universal report
 ' date on, so no period dialog), and shown in the window's grid with a closing Total row.
 Public Class ReportLibraryTests
@@ -73,6 +74,20 @@ Public Class ReportLibraryTests
                       "Total||||170.00"}, FlexRows(window.MSHFlexGrid1))
     End Sub
 
+    ' The Territory / Management window (Form111New) opens without error boxes: its constructor styles the
+    ' SettingBox and its Load fills the Favorite / Frequent menus, which its layout once lacked.
+    <Fact>
+    Public Sub TerritoryWindowOpensWithoutErrorBoxes()
+        OpenCompanyForPeriod()
+        Using answers As New ModalAnswers(Windows.Forms.DialogResult.OK)
+            Dim window As New Form111New
+            window.Show()
+            Windows.Forms.Application.DoEvents()
+            window.Close()
+            Assert.Empty(answers.Seen)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SaleRegisterDateWiseSumsTheBillsOfEachDay()
         OpenCompanyForPeriod()
@@ -123,11 +138,33 @@ Public Class ReportLibraryTests
 
         window.DailyMfgRegisterToolStripMenuItem_Click(Nothing, EventArgs.Empty)
 
-        Dim shown As New List(Of String)
-        For Each row As Windows.Forms.DataGridViewRow In window.dg.Rows
-            If row.IsNewRow Then Continue For
-            shown.Add(String.Join("|", Enumerable.Range(0, 5).Select(Function(c) CStr(row.Cells(c).Value))))
-        Next
-        Assert.Equal({"03/04/2026|1|Tablet|B1|100", "10/04/2026|2|Syrup|B2|50", "Total||||150.00"}, shown)
+        Assert.Equal({"03/04/2026|1|Tablet|B1|100", "10/04/2026|2|Syrup|B2|50", "Total||||150.00"}, DataGridRows(window.dg, 5))
     End Sub
+
+    ' Production Section > Test Frequency List: the rows of the frequency master that its list screen writes
+    ' (the report once threw NotSupportedException, which the handler's On Error Resume Next hid: an empty window).
+    <Fact>
+    Public Sub TestFrequencyListShowsTheFrequencyMaster()
+        OpenCompanyForPeriod()
+        Module10.PmsConMfg = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmsM"), "", "")
+        Dim cn As New ADODB.Connection
+        cn.Open(Module10.PmsConMfg)
+        cn.Execute("Insert Into freqmaster (Sno, Sname) Values ('2', 'Weekly')")
+        cn.Execute("Insert Into freqmaster (Sno, Sname) Values ('1', 'Daily')")
+        cn.Close()
+        Dim window As New pmsdisplayMfgNew
+
+        window.TestFrequencyListToolStripMenuItem_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"1|Daily", "2|Weekly"}, DataGridRows(window.dg, 2))
+    End Sub
+
+    Private Shared Function DataGridRows(dg As Windows.Forms.DataGridView, cols As Integer) As String()
+        Dim shown As New List(Of String)
+        For Each row As Windows.Forms.DataGridViewRow In dg.Rows
+            If row.IsNewRow Then Continue For
+            shown.Add(String.Join("|", Enumerable.Range(0, cols).Select(Function(c) CStr(row.Cells(c).Value))))
+        Next
+        Return shown.ToArray()
+    End Function
 End Class
