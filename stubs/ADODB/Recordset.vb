@@ -77,6 +77,8 @@ Namespace ADODB
                 Dim cmd = DirectCast(Me.Source, Command)
                 Dim r = cmd.Execute()
                 RS = r.RS : _con = CType(cmd.ActiveConnection, Connection) : _open = r._open
+                ' The recordset's own lock decides, as in ADO: a Command's rows opened with a write lock take AddNew/Update.
+                If RS IsNot Nothing Then RS.IsReadOnly = (Me.LockType = LockTypeEnum.adLockReadOnly)
                 Return
             End If
             If Not IsGiven(Me.Source) OrElse CStr(Me.Source) = "" Then

@@ -255,6 +255,11 @@ Namespace AccessEngine
             If f0.IsWord("CREATE", "ALTER") Then Return TranslateDdl(t, first, dao, isText, attach)
 
             RewriteTokens(t, dao, isText, attach)
+            ' Jet compares text without case also where a function wraps the column (Trim(name) = 'abc'),
+            ' which keeps no column collation in SQLite: the literal carries it.
+            For i = 0 To t.Count - 1
+                If t(i).Kind = TK.Str AndAlso Regex.IsMatch(t(i).Text, "[A-Za-z]") AndAlso Not At(t, PrevI(t, i)).IsWord("as") Then t(i).Text &= " COLLATE NOCASE"
+            Next
 
             If f0.IsWord("SELECT") Then SelectInto(t, first)
             If f0.IsWord("UPDATE") Then UpdateJoin(t, first)
