@@ -348,8 +348,8 @@ Partial Friend Class Form3
     Dim biometricClass As JK_BiometricClass
 
     Dim JK_ProdForm As KbFrmCommonDataGrid
-    Dim JK_PartyForm As KbFrmCommonDataGrid
-    Dim JK_FrmSelectionF2 As KbFrmCommonDataGrid
+    Dim JK_PartyForm As New KbFrmCommonDataGrid
+    Dim JK_FrmSelectionF2 As New KbFrmCommonDataGrid
     Dim prdLostFocus As Boolean
     Public pmsFrmTaxDetail_SALE As pmsFrmTaxDetails
 

@@ -120,7 +120,7 @@ Partial Friend Class Form4103
     ''' ShowProd and ShowPPcode_1 start as False.
     ''' </summary>
     Dim ShowProd As Boolean
-    Dim JK_PartyForm As KbFrmCommonDataGrid
+    Dim JK_PartyForm As New KbFrmCommonDataGrid
     Dim ShowPPcode_1 As Boolean
     Dim objBarcode As clsPmsFormInformations
     Dim frmBatch As asFrmBatchList_net
