@@ -10,8 +10,10 @@ Module KbModCommonDataGrid
     ''' Shows DT (filled from Query when it is Nothing or empty) below TxtBox with the widths,
     ''' alignments (DataGridViewContentAlignment codes, as KbSetColWidthAndColAlign gives them) and
     ''' headings of KbModCommonForAll, the font "name;size;bold;..." and the Caption. On a choice
-    ''' TxtBox gets the ReturnCol cell and focus moves to FocusControl; the result is that cell, or
-    ''' the ReturnCols cells ("0,1") joined by "|PMS|". Escape returns "" and leaves focus on TxtBox.
+    ''' TxtBox gets the cell of column ReturnCol, counted from 1 (0 is the first column too: the party
+    ''' lists pass 1 for the code, the F2 list 0 for the invoice number), and focus moves to
+    ''' FocusControl; the result is that cell, or the ReturnCols cells (counted from 0, "0,1") joined
+    ''' by "|PMS|". Escape returns "" and leaves focus on TxtBox.
     ''' </summary>
     Public Function KbBindDataGrid(ByVal TxtBox As Control, ByVal Frm As KbFrmCommonDataGrid, ByVal DT As DataTable, ByVal ReturnCol As Integer, ByVal FocusCol As Integer, ByVal Caption As String, ByVal Con As Object, ByVal FocusControl As Control,
                                    Optional ByVal ColWidth As String = "", Optional ByVal ColAlign As String = "", Optional ByVal ColFormat As String = "", Optional ByVal FontSpec As String = "",
@@ -42,7 +44,7 @@ Module KbModCommonDataGrid
             Return ""
         End If
         Dim row As DataGridViewRow = dg.CurrentRow
-        Dim ret As String = Convert.ToString(row.Cells(ReturnCol).Value).Trim
+        Dim ret As String = Convert.ToString(row.Cells(Math.Max(ReturnCol - 1, 0)).Value).Trim
         TxtBox.Text = ret
         If Trim(ReturnCols) <> "" Then
             Dim parts As New List(Of String)
