@@ -1,0 +1,109 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' The shared pick-lists, driven by keys through their own handlers while the caller waits on them:
+' - Reports > Account > Ledger > Group Ledger Detail (Form11New.mnuaccountaccountledgerdetatil_Click →
+'   Module2.GroupLedger_main): two SK_FrmCusparty dialogs (Sk_LoadCusparty), groups then parties; the ticked
+'   rows decide what the report window shows.
+' - Sale > Invoice > New / Edit (Form3): a double click on the party box opens the party list
+'   (asLoadPartyListForSale → KbBindDataGrid on KbFrmCommonDataGrid); Enter on a row puts that party into the
+'   sale screen's party fields (aschngparty).
+Public Class DialogTests
+    <Fact>
+    Public Sub GroupLedgerShowsOnlyTheGroupAndPartyTickedInItsOptionDialogs()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname) Values (1, 'Sundry Debtors')")
+        pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname) Values (2, 'Sundry Creditors')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 1, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (13, 'Mohan Traders', 'Delhi', 2, 'Continue')")
+        pms.UseReportDateUniv = True
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #3/31/2027#
+        Dim window As New Form11New
+        Dim seen As New List(Of String)
+        ' Each showing: the rows offered, then Down + Space ticks the second row and Enter accepts.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim grid = CType(shown, SK_FrmCusparty).MSHFlexGrid1
+                                          seen.Add(grid.get_TextMatrix(1, 2) & "," & grid.get_TextMatrix(2, 2))
+                                          grid.Row = 1
+                                          Press(grid, Keys.Down)
+                                          Type(grid, " "c)
+                                          Press(grid, Keys.Return)
+                                      End Sub
+
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmCusparty, pick)
+            window.mnuaccountaccountledgerdetatil.PerformClick()
+        End Using
+
+        Assert.Equal({"Sundry Creditors,Sundry Debtors", "Ram Medicals,Shyam Pharma"}, seen)
+        Dim shownRows As New List(Of String)
+        For r = 2 To window.MSHFlexGrid1.Rows - 1
+            If window.MSHFlexGrid1.get_TextMatrix(r, 1) <> "" Then shownRows.Add(window.MSHFlexGrid1.get_TextMatrix(r, 1))
+        Next
+        Assert.Equal({"Sundry Debtors", "Shyam Pharma", "Op. Bal. "}, shownRows)
+        window.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PartyListOfTheSaleScreenPutsTheChosenPartyIntoItsPartyFields()
+        ' A company file holds StateMaster (made by the company form; the list joins it).
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 1, 'Continue')")
+        KbModCommonForAll.PartyTableAll.Clear()
+        Dim sale As New Form3
+        Dim offered As New List(Of String)
+        ' Down moves to the second party, Enter keeps it.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim list = CType(shown, KbFrmCommonDataGrid)
+                                          For Each row As DataGridViewRow In list.dg.Rows
+                                              offered.Add(CStr(row.Cells(1).Value))
+                                          Next
+                                          list.dg.CurrentCell = list.dg.Rows(1).Cells(0)
+                                          Dim key As New Message
+                                          list.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {key, Keys.Return})
+                                      End Sub
+
+        Using New WhenShown(Function(f) TypeOf f Is KbFrmCommonDataGrid AndAlso f.Text = "PARTY SELECTION WINDOW", pick)
+            sale.TextParty.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sale.TextParty, {EventArgs.Empty})
+        End Using
+
+        Assert.Equal({"Ram Medicals", "Shyam Pharma"}, offered)
+        Assert.Equal("12", sale.txtPcode.Text)
+        Assert.Equal("Shyam Pharma    Mathura    12", sale.TextParty.Text)
+        sale.Dispose()
+    End Sub
+
+    Private Shared Sub Press(grid As Control, key As Keys)
+        grid.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New KeyEventArgs(key)})
+    End Sub
+
+    Private Shared Sub Type(grid As Control, ch As Char)
+        grid.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New KeyPressEventArgs(ch)})
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+End Class
