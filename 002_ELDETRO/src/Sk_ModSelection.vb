@@ -359,8 +359,9 @@ Module Sk_ModSelection
     ''' product-list settings (pms.objSaleRsd.asBrowsProduct: columns, order, company, series
     ''' and party filters); without such settings all products are listed. The name goes into
     ''' P_Nbox, the product number into P_Nbox.AccessibleDescription and P_Cbox, and the batch
-    ''' box P_Bbox is cleared. P_PrdCount gets the number of products listed. Returns 1 when a
-    ''' product was picked and -1 when the list was closed without one.
+    ''' box P_Bbox is cleared. P_PrdCount gets the number of products listed. Returns 0 when a
+    ''' product was picked (the callers then open the batch list) and -1 when the list was closed
+    ''' without one.
     ''' </summary>
     Public Function asBrowsProduct(ByVal P_InvType As Object, ByVal P_Form As Object, ByVal P_Nbox As Object, ByVal P_Cbox As Object, Optional ByVal P_Bbox1 As Object = Nothing, Optional ByVal P_Bbox As Object = Nothing, Optional ByRef P_PrdCount As Object = 0, Optional ByVal P_Mode As Object = 1, Optional ByVal P_ShowForm As Object = True, Optional ByVal P_BillSeries As Object = "", Optional ByVal P_CallFrom As Object = "", Optional ByVal P_Composition As Object = "", Optional ByVal P_PartyCode As Object = 0, Optional ByVal P_GridForm As Object = Nothing, Optional ByVal P_Filter As Object = "") As Integer
         Dim rows As List(Of String()) = Nothing
@@ -397,6 +398,6 @@ Module Sk_ModSelection
                 If P_Cbox IsNot Nothing Then P_Cbox.Text = f.MSHFlexGrid1.TextMatrix(r, codeCol)
                 If P_Bbox IsNot Nothing Then P_Bbox.Text = ""
             End Sub)
-        Return If(SelText(picked) = "", -1, 1)
+        Return If(SelText(picked) = "", -1, 0)
     End Function
 End Module
