@@ -18,33 +18,33 @@ Partial Class asFrmBatchList_net
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 	Public ToolTip1 As System.Windows.Forms.ToolTip
-	Friend WithEvents DG As System.Windows.Forms.DataGridView
-	Friend WithEvents cbEscaped As System.Windows.Forms.CheckBox
+	Public WithEvents DG As System.Windows.Forms.DataGridView
+	Public WithEvents cbEscaped As System.Windows.Forms.CheckBox
 	Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-	Friend WithEvents VerticalHorizontalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents OnlyVerticalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents OnlyHorizontalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-	Friend WithEvents NoCellBorderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents VerticalHorizontalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents OnlyVerticalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents OnlyHorizontalBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents NoCellBorderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents Panel4 As System.Windows.Forms.Panel
 	Friend WithEvents Label1 As System.Windows.Forms.Label
-	Friend WithEvents lblProductName As System.Windows.Forms.Label
+	Public WithEvents lblProductName As System.Windows.Forms.Label
 	Friend WithEvents Label2 As System.Windows.Forms.Label
-	Friend WithEvents lblProdCompany As System.Windows.Forms.Label
+	Public WithEvents lblProdCompany As System.Windows.Forms.Label
 	Friend WithEvents Label3 As System.Windows.Forms.Label
-	Friend WithEvents lblProdGroup As System.Windows.Forms.Label
+	Public WithEvents lblProdGroup As System.Windows.Forms.Label
 	Friend WithEvents Label4 As System.Windows.Forms.Label
-	Friend WithEvents lblBillingOn As System.Windows.Forms.Label
+	Public WithEvents lblBillingOn As System.Windows.Forms.Label
 	Friend WithEvents Panel8 As System.Windows.Forms.Panel
 	Friend WithEvents Label5 As System.Windows.Forms.Label
-	Friend WithEvents lblBatches As System.Windows.Forms.Label
+	Public WithEvents lblBatches As System.Windows.Forms.Label
 	Friend WithEvents Label6 As System.Windows.Forms.Label
-	Friend WithEvents lblToQty As System.Windows.Forms.Label
+	Public WithEvents lblToQty As System.Windows.Forms.Label
 	Friend WithEvents Label17 As System.Windows.Forms.Label
-	Friend WithEvents lblCases As System.Windows.Forms.Label
+	Public WithEvents lblCases As System.Windows.Forms.Label
 	Friend WithEvents Label19 As System.Windows.Forms.Label
-	Friend WithEvents lblWeight As System.Windows.Forms.Label
-	Friend WithEvents lblSearchedText As System.Windows.Forms.Label
-	Friend WithEvents lblSelectedGodown As System.Windows.Forms.Label
+	Public WithEvents lblWeight As System.Windows.Forms.Label
+	Public WithEvents lblSearchedText As System.Windows.Forms.Label
+	Public WithEvents lblSelectedGodown As System.Windows.Forms.Label
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.

@@ -64,6 +64,27 @@ Partial Class asFrmBatchList_net
         Next
     End Sub
 
+    Private lazyHistoryProduct As Integer
+
+    ''' <summary>
+    ''' Called by asBatchBrowsing_NET with the listed product: a row whose supplier cell (asfld14)
+    ''' still holds "Click or focus to load history" gets its last inward (supplier, invoice, dates)
+    ''' from the linked companies when it becomes the current row (asGetLazyPurchaseHistoryForBatch).
+    ''' </summary>
+    Public Sub ConfigureLazyPurchaseHistory(ByVal productCode As Integer)
+        lazyHistoryProduct = productCode
+    End Sub
+
+    Private Sub DG_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DG.CurrentCellChanged
+        If lazyHistoryProduct = 0 OrElse DG.CurrentRow Is Nothing OrElse Not DG.Columns.Contains("asfld14") OrElse Not DG.Columns.Contains("asfld1") Then Exit Sub
+        Dim row As DataGridViewRow = DG.CurrentRow
+        If Convert.ToString(row.Cells("asfld14").Value) <> "Click or focus to load history" Then Exit Sub
+        Dim parts() As String = Split(asGetLazyPurchaseHistoryForBatch(lazyHistoryProduct, Convert.ToString(row.Cells("asfld1").Value).Trim), "||")
+        For k As Integer = 0 To 2
+            If DG.Columns.Contains("asfld" & (14 + k)) Then row.Cells("asfld" & (14 + k)).Value = If(parts.Length >= 3, parts(k), "")
+        Next
+    End Sub
+
     Private Sub DG_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DG.CellDoubleClick
         If e.RowIndex >= 0 Then PickCurrent()
     End Sub
