@@ -7,7 +7,9 @@ Imports ELDETRO
 '   rows decide what the report window shows.
 ' - Sale > Invoice > New / Edit (Form3): a double click on the party box opens the party list
 '   (asLoadPartyListForSale → KbBindDataGrid on KbFrmCommonDataGrid); Enter on a row puts that party into the
-'   sale screen's party fields (aschngparty).
+'   sale screen's party fields (aschngparty); a double click on the product box opens the product list
+'   (asBrowsProduct) and then the product's batch list (asBatchBrowsing_NET on asFrmBatchList_net), whose
+'   Enter puts the batch into the item line.
 Public Class DialogTests
     <Fact>
     Public Sub GroupLedgerShowsOnlyTheGroupAndPartyTickedInItsOptionDialogs()
@@ -72,6 +74,41 @@ Public Class DialogTests
         Assert.Equal({"Ram Medicals", "Shyam Pharma"}, offered)
         Assert.Equal("12", sale.txtPcode.Text)
         Assert.Equal("Shyam Pharma    Mathura    12", sale.TextParty.Text)
+        sale.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BatchListOfTheSaleScreenPutsTheChosenBatchIntoTheItemLine()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 2, 'Continue')")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, groupname, mrp, salerate, prdblock, status) Values (101, 'Paracetamol 500', 'P1', 10, 10, 12, 'GENERAL', 20, 18, 0, 'Continue')")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, expdate, quantity, fquantity, mrp, salerate, traderate, purchaserate) Values (101, 'B-OLD', #06/30/2027#, 50, 50, 20, 18, 17, 15)")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, expdate, quantity, fquantity, mrp, salerate, traderate, purchaserate) Values (101, 'B-NEW', #01/31/2028#, 30, 30, 22, 19, 18, 16)")
+        KbModCommonForAll.Product = Nothing
+        Dim sale As New Form3
+        Dim batches As New List(Of String)
+        ' The product list: Enter keeps its only row. The batch list: Down to the second batch, Enter keeps it.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          If TypeOf shown Is SK_FrmMulticolSelection Then
+                                              shown.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New KeyEventArgs(Keys.Return)})
+                                              Exit Sub
+                                          End If
+                                          Dim list = CType(shown, asFrmBatchList_net)
+                                          For Each row As DataGridViewRow In list.DG.Rows
+                                              batches.Add(CStr(row.Cells("asfld1").Value))
+                                          Next
+                                          list.DG.CurrentCell = list.DG.Rows(1).Cells("asfld1")
+                                          Dim key As New Message
+                                          list.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {key, Keys.Return})
+                                      End Sub
+
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection OrElse TypeOf f Is asFrmBatchList_net, pick)
+            sale.TextPrd.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sale.TextPrd, {EventArgs.Empty})
+        End Using
+
+        Assert.Equal({"B-NEW", "B-OLD"}, batches)
+        Assert.Equal("Paracetamol 500", sale.TextPrd.Text)
+        Assert.Equal("B-OLD|20.00|18.00", sale.Text13.Text & "|" & sale.Text43.Text & "|" & sale.Text8.Text)
         sale.Dispose()
     End Sub
 
