@@ -222,7 +222,7 @@ Partial Module Sk_Mod_Req_Globalfunction
         Dim bIsRowColoured As String = String.Empty
         If ColsWidth <> "" Then
             Dim strWdth() As String = Split(ColsWidth, "|PMS|")
-            Wd = Split(strWdth(0), ",")
+            Wd = Split(LCase(strWdth(0)), ",")
             STR = Replace(strWdth(0), "asFld", "")
             ValSep = Split(STR, ",")
             _Head = Split(strWdth(1), ",")
@@ -1242,8 +1242,9 @@ Partial Module Sk_Mod_Req_Globalfunction
 
             CType(frm, Object).DG.DataSource = dataTableCopy
 
-            ' The display order follows the layout list. The DataGridView column indexer matches
-            ' names without regard to case, so "asFld3" finds "asfld3".
+            ' The display order follows the layout list. The layout names are lower-cased above, as
+            ' the grid's columns are named ("asFld3" is column "asfld3"; Mono's column indexer
+            ' matches names with regard to case).
             For i1 = 0 To Wd.Length - 1
                 CType(frm, Object).DG.Columns(Wd(i1)).DisplayIndex = i1
             Next

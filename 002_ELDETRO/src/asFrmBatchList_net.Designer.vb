@@ -5,6 +5,9 @@ Partial Class asFrmBatchList_net
 		MyBase.New()
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
+		' Mono makes a bound grid's columns again when the grid's window is first made, dropping the
+		' layout asBatchBrowsing_NET gives them before the list is shown; the window is made here.
+		Dim gridWindow As IntPtr = DG.Handle
 	End Sub
 	'Form overrides dispose to clean up the component list.
 	<System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
