@@ -87,13 +87,15 @@ Public Class DialogTests
         KbModCommonForAll.Product = Nothing
         Dim sale As New Form3
         Dim batches As New List(Of String)
-        ' The product list: Enter keeps its only row. The batch list: Down to the second batch, Enter keeps it.
+        ' The product list: Enter keeps its only row. The batch list, laid out by the default sale layout
+        ' (headings; the purchase rate hidden unless the parameter shows it): Down to the second batch, Enter keeps it.
         Dim pick As Action(Of Form) = Sub(shown)
                                           If TypeOf shown Is SK_FrmMulticolSelection Then
                                               shown.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New KeyEventArgs(Keys.Return)})
                                               Exit Sub
                                           End If
                                           Dim list = CType(shown, asFrmBatchList_net)
+                                          batches.Add(list.DG.Columns("asfld1").HeaderText & "/" & list.DG.Columns("asfld9").Visible)
                                           For Each row As DataGridViewRow In list.DG.Rows
                                               batches.Add(CStr(row.Cells("asfld1").Value))
                                           Next
@@ -106,7 +108,7 @@ Public Class DialogTests
             sale.TextPrd.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sale.TextPrd, {EventArgs.Empty})
         End Using
 
-        Assert.Equal({"B-NEW", "B-OLD"}, batches)
+        Assert.Equal({"BATCH/False", "B-NEW", "B-OLD"}, batches)
         Assert.Equal("Paracetamol 500", sale.TextPrd.Text)
         Assert.Equal("B-OLD|20.00|18.00", sale.Text13.Text & "|" & sale.Text43.Text & "|" & sale.Text8.Text)
         sale.Dispose()
