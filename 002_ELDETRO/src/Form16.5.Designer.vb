@@ -227,6 +227,8 @@ Partial Class Form16
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        ' The form's resources hold no images: four blank placeholders take the keys below.
+        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.Images.AddStrip(New System.Drawing.Bitmap(64, 16))
         Me.ImageList1.Images.SetKeyName(0, "group.png")
         Me.ImageList1.Images.SetKeyName(1, "img2.png")
         Me.ImageList1.Images.SetKeyName(2, "_config.png")
