@@ -1,0 +1,343 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' Master, account and utility screens (shared/JOBS.md §2 E, F, H): each opened as its menu handler opens it, filled,
+' saved with its own button, and the master read back from the company file.
+'   Master > Account > Account Master (mnupartyent_Click → PartyLoad(Form16), Command1 → RK_PartyAdd)
+'   Master > Tax Plan > Tax Plan (mnucretax_Click → Form19, Command2 → TaxPlanListAdd, Command1 → TaxPlanAdd)
+'   Grid masters (pmsModGridMaster, cmdSave): Master > Product > HSN/SAC Entry; Master > Account > TransPortName Entry;
+'     Master > … Scheme; Master > Cursor Movement Plan > Sale (asFrmSalePlan); Master > Monthly Rental > Rental Master
+'   Master > Product > Product Browser Setting (asFrmProductListSetting → parameter2 SALEPRODSETTING, read by the browser)
+'   Master > Multi Voucher Type Master (SK_FrmMultiVchType, Command2 → Sk_savevchtype)
+'   Utility > Other Utility > Management Utilities > Target Entry (SK_FrmTargetEntry)
+'   Master > Bill Series (mnucrebillseries_Click → SK_FrmInvseries, Command2 → AcceptBillSeriesno)
+'   Master > Letter Master > Letter Master Entry (mnuutlletterent_Click → LetterMasterLoad(Form1500), Command2)
+'   Utility > User Account > Change Password (kfrmoperator, Command1 → K_Operator_Change)
+'   Utility > Other Utility > Financial Year (mnuutlfyear_Click → Formyear, Command1 → YearAdd)
+Public Class MasterScreenTests
+    ' The globals the program sets on opening a company: the connections and the table recordsets (Dbopen).
+    Private Shared Sub OpenCompany()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Dbopen(0)
+        pms.LoginOperator = "Administrator"
+    End Sub
+
+    Private Shared Function Row(sql As String) As String
+        Dim rs = pms.Db.OpenRecordset(sql)
+        If rs.EOF Then Return "(none)"
+        Dim values As New List(Of String)
+        For i = 0 To rs.Fields.Count - 1
+            values.Add(If(IsDBNull(rs.Fields(i).Value), "", CStr(rs.Fields(i).Value)))
+        Next
+        Return String.Join("|", values)
+    End Function
+
+    <Fact>
+    Public Sub AccountMasterEntrySavesTheAccountAndReadsItBackForModify()
+        OpenCompany()
+        pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname, grouptype) Values (12, 'CASH-IN-HAND', 'A')")
+        pms.UseMultiWindow = True
+        pms.Menu16 = 701
+        Dim frm As New Form16
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                PartyLoad(frm)
+                Assert.Equal("1", frm.Text1.Text)
+                frm.Text2.Text = "Ram Medicals"
+                frm.Combo2.Text = "CASH-IN-HAND"
+                frm.TxtgroupNo.Text = "12"
+                frm.Text5.Text = "Agra"
+                frm.Text27.Text = "5000"
+                frm.Command1.PerformClick()
+                Assert.Contains(answers.Seen, Function(s) s.Contains("Accept !!!"))
+            End Using
+
+            Assert.Equal("Ram Medicals|12|Agra|5000", Row("Select pname, accounttype, city, creditlimit From party Where pcode = 1"))
+            Assert.Equal("2", frm.Text1.Text)
+
+            pms.Menu16 = 702
+            frm.Text1.Text = "1"
+            RK_PartyRead(frm)
+            Assert.Equal("Ram Medicals|CASH-IN-HAND|Agra|&Modify", frm.Text2.Text & "|" & frm.Combo2.Text & "|" & frm.Text5.Text & "|" & frm.Command1.Text)
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TaxPlanIsSavedLineByLineAndReadBackIntoTheGrid()
+        OpenCompany()
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (21, 'CGST 6%')")
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (22, 'SGST 6%')")
+        Dim frm As New Form19
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                frm.Show()
+                ' The plan name is looked up when the cursor leaves it (Text1_Validated), before the lines are typed.
+                frm.Text1.Focus()
+                frm.Text1.Text = "GST 12%"
+                frm.txtAccount.Focus()
+                frm.combo4.Text = "SALE"
+                For Each line In {"CGST 6%|21", "SGST 6%|22"}
+                    frm.txtAccount.Text = line.Split("|"c)(0)
+                    frm.txtaccode.Text = line.Split("|"c)(1)
+                    frm.Text2.Text = "6"
+                    frm.txtSurcharge.Text = "TAX"
+                    frm.txtTaxOn.Text = "SALE RATE"
+                    frm.txtCalculateOn.Text = "SUB TOTAL"
+                    frm.txtDiscount.Text = "AFTER"
+                    frm.txtReimbursable.Text = "GST"
+                    frm.Command2.PerformClick()
+                Next
+                Assert.Equal(2, frm.DgTaxPlan.Rows.Count)
+                frm.Command1.PerformClick()
+            End Using
+
+            Dim rs = pms.Db.OpenRecordset("Select account, percent, taxsur, REIMBURSABLE, applicablefor, orderby From taxplan Where taxname = 'GST 12%' Order By orderby")
+            Dim saved As New List(Of String)
+            Do Until rs.EOF
+                saved.Add(Val(rs.Fields(0).Value) & "|" & Val(rs.Fields(1).Value) & "|" & rs.Fields(2).Value & "|" & rs.Fields(3).Value & "|" & rs.Fields(4).Value & "|" & rs.Fields(5).Value)
+                rs.MoveNext()
+            Loop
+            Assert.Equal({"21|6|1|3|1|1", "22|6|1|3|1|2"}, saved)
+            Assert.Equal(0, frm.DgTaxPlan.Rows.Count)
+
+            frm.Text1.Text = "GST 12%"
+            P_ModTaxPlan.TaxPlanRead(frm)
+            Assert.Equal("2|CGST 6%|SGST 6%|SALE", frm.DgTaxPlan.Rows.Count & "|" & frm.DgTaxPlan.Item(0, 0).Value & "|" & frm.DgTaxPlan.Item(0, 1).Value & "|" & frm.combo4.Text)
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    ' The grid masters keep the rows typed into their grid (added here to the grid's table) once saved.
+    <Fact>
+    Public Sub GridMastersKeepTheRowsOfTheirGrid()
+        OpenCompany()
+        Using answers As New ModalAnswers()
+            Dim hsn = Global.ELDETRO.My.MyProject.Forms.Sk_FrmHsnSac
+            hsn.Show()
+            CType(hsn.dgMaster.DataSource, DataTable).Rows.Add("30049099")
+            hsn.cmdSave.PerformClick()
+            hsn.Close()
+
+            Dim transport = Global.ELDETRO.My.MyProject.Forms.Sk_FrmTransPortMaster
+            transport.Show()
+            CType(transport.dgMaster.DataSource, DataTable).Rows.Add("Agra Roadways", "T-77", "09ABCDE1234F1Z5")
+            transport.cmdSave.PerformClick()
+            transport.Close()
+
+            Dim scheme As New SK_FrmSchemeMaster
+            scheme.Show()
+            Dim r = CType(scheme.dgMaster.DataSource, DataTable).NewRow()
+            r("pnoon") = 7 : r("Pcode") = 0 : r("Scheme1") = "10" : r("scheme2") = "1"
+            CType(scheme.dgMaster.DataSource, DataTable).Rows.Add(r)
+            scheme.cmdSave.PerformClick()
+            scheme.Close()
+
+            Dim plan = Global.ELDETRO.My.MyProject.Forms.asFrmSalePlan
+            plan.Show()
+            CType(plan.dgMaster.DataSource, DataTable).Rows.Add("MRP LESS 10", 0, 3, 1, 10)
+            plan.cmdSave.PerformClick()
+            plan.Close()
+
+            Dim rental As New frmPropertyMaster
+            rental.Show()
+            CType(rental.dgMaster.DataSource, DataTable).Rows.Add("1", "Shop 4", "200 sq ft", "5", "6", 6)
+            rental.cmdSave.PerformClick()
+            rental.Close()
+            Assert.Equal(5, answers.Seen.Count)
+        End Using
+
+        Assert.Equal("30049099", Row("Select HSNNo From HSNMaster"))
+        Assert.Equal("Agra Roadways|T-77|09ABCDE1234F1Z5", Row("Select TransPortName, transId, TransGstin From TransportMaster"))
+        Assert.Equal("7|0|10|1", Row("Select pnoon, Pcode, Scheme1, scheme2 From scheme"))
+        Assert.Equal("MRP LESS 10|3|1|10", Row("Select [name], Saleratetype, Saleratetypecal, saleratetypeper From saleplan"))
+        Assert.Equal("1|Shop 4|5|6|6", Row("Select sno, propertyname, onwercode, rentercode, BILLTO From PropertyMaster"))
+    End Sub
+
+    <Fact>
+    Public Sub BillSeriesIsSavedWithItsCompaniesAndListed()
+        OpenCompany()
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.SK_FrmInvseries
+        Try
+            Using answers As New ModalAnswers()
+                frm.Show()
+                Assert.Equal("1", frm.Text1.Text)
+                frm.Text2.Text = "A"
+                frm.Text4.Text = "5"
+                frm.Text5.Text = "SALE"
+                frm.Text6.Text = "TAX INVOICE"
+                frm.Text7.Text = "SALEBILL"
+                frm.List1.Items.Add("Ram Medicals    5")
+                frm.Command2.PerformClick()
+                Assert.Empty(answers.Seen)
+            End Using
+
+            Assert.Equal("1|A|SALE|1|SALEBILL", Row("Select Serialno, SeriesName, BillType, invoicetype, PrintRecordName From BillSeries"))
+            Assert.Equal("1|5", Row("Select Serialno, companyno From BillSeriesCOMPdetail"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LetterMasterEntryStoresTheLetterUnderTheNextNumber()
+        OpenCompany()
+        pms.Menu1500 = 1001
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.Form1500
+        Try
+            Using answers As New ModalAnswers()
+                LetterMasterLoad(frm)
+                Assert.Equal("1", frm.Text1.Text)
+                frm.Text2.Text = "Payment Reminder"
+                frm.RichTextBox1.Text = "Outstanding dues"
+                frm.RichTextBox2.Text = "Please clear the bills below."
+                frm.Text4.Text = "2"
+                frm.Command2.PerformClick()
+            End Using
+
+            Assert.Equal("1|Payment Reminder|Outstanding dues|Please clear the bills below.|2", Row("Select letterno, lettername, subject, body1, subjectspace From lettermaster"))
+            Assert.Equal("2", frm.Text1.Text)
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OperatorChangesHisPasswordOnlyWithTheOldOne()
+        OpenCompany()
+        pms.Db.Execute("Insert Into operator (sno, username, password, [group]) Values (1, 'Administrator', 'old7', 0)")
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.kfrmoperator
+        Try
+            Using answers As New ModalAnswers()
+                frm.Show()
+                Assert.Equal("Administrator", frm.Text1.Text)
+                frm.Text2.Text = "wrong"
+                frm.Text3.Text = "new7"
+                frm.Text4.Text = "new7"
+                frm.Command1.PerformClick()
+                Assert.Equal("old7", Row("Select password From operator"))
+
+                frm.Text2.Text = "old7"
+                frm.Command1.PerformClick()
+                Assert.Equal({": Invalid Password", ": Password Change Successfull !!"}, answers.Seen.Select(Function(s) s.Substring(s.IndexOf(":"))))
+            End Using
+            Assert.Equal("new7", Row("Select password From operator"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FinancialYearIsStoredWithItsPeriodsAndShownAgain()
+        OpenCompany()
+        Dim frm As New Formyear
+        Using answers As New ModalAnswers()
+            frm.Show()
+            frm.Text1.Text = "01/04/2026"
+            frm.Text2.Text = "31/03/2027"
+            frm.Text3.Text = "04/2026"
+            frm.Text4.Text = "01/04/2026"
+            frm.Text5.Text = "30/04/2026"
+            FinYear.AddYearList(frm)
+            frm.Command1.PerformClick()
+            frm.Close()
+        End Using
+
+        Assert.Equal("01/04/2026|31/03/2027", Row("Select fdate, todate From fyear"))
+        Assert.Equal("04/2026|01/04/2026|30/04/2026", Row("Select month, fdate, todate From fyeardetail"))
+        Dim again As New Formyear
+        again.Show()
+        Assert.Equal("01/04/2026|31/03/2027|1", again.Text1.Text & "|" & again.Text2.Text & "|" & again.List1.Items.Count)
+        again.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductBrowserSettingIsStoredAndReachesTheBrowsersCache()
+        OpenCompany()
+        pms.Db.Execute("Insert Into parameter2 (FieldName1, fieldvalue3) Values ('SALEPRODSETTING', '')")
+        Assert.Equal("", CStr(GetParameter2DataTable("fieldname1='SALEPRODSETTING'", False, 0, False)(0)("fieldvalue3")))
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.asFrmProductListSetting
+        Using answers As New ModalAnswers()
+            frm.Show()
+            Assert.Equal("SALE", frm.cmbEntry.Text)
+            Dim fields = CType(frm.dgFields.DataSource, DataTable)
+            fields.Select("Field = 'asFld4'")(0)("Show") = False
+            fields.Select("Field = 'asFld15'")(0)("Show") = True
+            frm.cmbSort.Text = "PACKING"
+            frm.cmdSave.PerformClick()
+            frm.Close()
+        End Using
+
+        Dim spec = Split(Row("Select fieldvalue3 From parameter2 Where FieldName1 = 'SALEPRODSETTING'"), asSpecSep)
+        Assert.Equal("asFld0,asFld1,asFld3,asFld15|PACKING", spec(0) & "|" & spec(4))
+        Assert.Equal(String.Join(asSpecSep, spec), CStr(GetParameter2DataTable("fieldname1='SALEPRODSETTING'", False, 0, False)(0)("fieldvalue3")))
+    End Sub
+
+    <Fact>
+    Public Sub MultiVoucherTypeIsSavedWithItsAccountGroups()
+        OpenCompany()
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (6, 'Cash')")
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.SK_FrmMultiVchType
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                frm.Show()
+                Assert.Equal("1", frm.Text1.Text)
+                frm.Text2.Text = "Cash Payment"
+                frm.Text3.Text = "CP"
+                frm.Text4.Text = "1"
+                frm.Combo1.SelectedIndex = frm.Combo1.Items.Count - 1
+                Dim shortcut = frm.Combo1.Text
+                frm.Text10.Text = "Cash"
+                frm.Text5.Text = "6"
+                frm.List1.Items.Add("EXPENSES    7")
+                frm.Command2.PerformClick()
+                Assert.Equal({": " & Space(4) & "Accept !!! " & vbCr & "Are You Sure ?"}, answers.Seen.Select(Function(s) s.Substring(s.IndexOf(":"))))
+                Assert.Equal("1|Cash Payment|CP|1|6|" & shortcut, Row("Select sno, VchName, prefix, Entype, Type, Shortcut From vchtype"))
+            End Using
+            Assert.Equal("1|7", Row("Select Sno, Account From VchCrtypedetail"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TargetIsSavedForTheMsrAndReadBackByItsNumber()
+        OpenCompany()
+        pms.Db.Execute("Insert Into msr (msrno, msrname) Values (3, 'Sunil')")
+        Dim frm As New SK_FrmTargetEntry
+        Try
+            Using answers As New ModalAnswers()
+                frm.Show()
+                Assert.Equal("1", frm.cmbTargetNo.Text)
+                frm.cmbMsr.SelectedValue = 3.0
+                frm.dtpMonth.Value = #5/17/2026#
+                Dim detail = CType(frm.dgMaster.DataSource, DataTable)
+                detail.Rows.Add("TABLETS", "", 50000, DBNull.Value)
+                frm.cmdSave.PerformClick()
+            End Using
+
+            Assert.Equal("1|3|01/05/2026", Row("Select targetno, msrno, targetmonth From target"))
+            Assert.Equal("TABLETS|50000|1", Row("Select groupname, amount, targetno From targetdetail"))
+            frm.cmbTargetNo.SelectedItem = "1"
+            Assert.Equal("1|TABLETS", frm.dgMaster.Rows.Count - If(frm.dgMaster.AllowUserToAddRows, 1, 0) & "|" & CStr(frm.dgMaster.Rows(0).Cells(0).Value))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+End Class
