@@ -4203,7 +4203,7 @@ CREATE TABLE specialreminderdetail (
 CREATE TABLE ssaversetting (
   isActive BOOLEAN,
   StateWise BOOLEAN,
-  DateWise DATETIME,
+  DateWise BOOLEAN,
   ReligionWise BOOLEAN,
   FromDate DATETIME,
   ToDate DATETIME,
@@ -4211,7 +4211,7 @@ CREATE TABLE ssaversetting (
   allPriority DOUBLE,
   Religion TEXT COLLATE NOCASE,
   State TEXT COLLATE NOCASE,
-  WaitTime DATETIME
+  WaitTime DOUBLE
 );
 
 CREATE TABLE state (
