@@ -275,6 +275,18 @@ Namespace AccessEngine
                                 ((w = "group" OrElse w = "order") AndAlso Not nx.IsWord("by"))) Then
                             ' a table or column named with an SQLite keyword ([group], operator.group)
                             x.Kind = TK.Ident : x.Text = "[" & x.Text & "]"
+                        ElseIf w = "order" AndAlso nx.IsWord("by") Then
+                            ' Jet ignores an ORDER BY before UNION; SQLite refuses it (only the last member may sort)
+                            Dim depth = 0
+                            For j = i To t.Count - 1
+                                If t(j).IsOp("(") Then depth += 1
+                                If t(j).IsOp(")") Then depth -= 1
+                                If depth < 0 Then Exit For
+                                If depth = 0 AndAlso t(j).IsWord("union") Then
+                                    For q = i To j - 1 : t(q).Text = If(q = i, " ", "") : Next
+                                    Exit For
+                                End If
+                            Next
                         ElseIf w = "@" AndAlso nx.IsWord("@identity") Then
                             x.Text = "last_insert_rowid()" : nx.Text = ""
                         ElseIf w.StartsWith("@") Then
