@@ -2186,7 +2186,7 @@ CREATE TABLE orderdetail (
 CREATE TABLE ordergentemp (
   Odate DATETIME,
   Pno1 DOUBLE,
-  Ordered BOOLEAN,
+  Ordered BOOLEAN DEFAULT 0,
   Qty DOUBLE,
   Remarks TEXT COLLATE NOCASE,
   Sno TEXT COLLATE NOCASE
