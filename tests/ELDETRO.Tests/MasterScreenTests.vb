@@ -10,6 +10,8 @@ Imports ELDETRO
 '   Master > Product > Product Browser Setting (asFrmProductListSetting → parameter2 SALEPRODSETTING, read by the browser)
 '   Master > Multi Voucher Type Master (SK_FrmMultiVchType, Command2 → Sk_savevchtype)
 '   Utility > Other Utility > Management Utilities > Target Entry (SK_FrmTargetEntry)
+'   Master > Rate & Stock Query (Sk_FrmTempOrder: Enter on the search box picks the product, Command1 → Sk_AcceptTempOrder)
+'   Master > In Sale - Rate Discount Manipulator (discountwiseratechange_Click → pmsdiscountwiseratechange, cmdChange)
 '   Master > Bill Series (mnucrebillseries_Click → SK_FrmInvseries, Command2 → AcceptBillSeriesno)
 '   Master > Letter Master > Letter Master Entry (mnuutlletterent_Click → LetterMasterLoad(Form1500), Command2)
 '   Utility > User Account > Change Password (kfrmoperator, Command1 → K_Operator_Change)
@@ -339,5 +341,54 @@ Public Class MasterScreenTests
                 frm.Close()
             End Using
         End Try
+    End Sub
+
+    ' The day's wanted order keeps one line per product: accepting it again changes its quantity.
+    <Fact>
+    Public Sub RateAndStockQueryKeepsOneOrderLinePerProductAndDay()
+        OpenCompany()
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, '7', 'Paracetamol 500')")
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.Sk_FrmTempOrder
+        Dim pick = Sub()
+                       frm.Text2.Text = "Para"
+                       frm.GetType().GetMethod("Text2_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {frm.Text2, New KeyEventArgs(Keys.Return)})
+                   End Sub
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                frm.Show()
+                pick()
+                Assert.Equal("7|Paracetamol 500", frm.Text1.Text & "|" & frm.Text2.Text)
+                frm.Text3.Text = "20"
+                frm.Command1.PerformClick()
+                pick()
+                frm.Text3.Text = "30"
+                frm.Command1.PerformClick()
+                Assert.Single(answers.Seen, Function(s) s.Contains("Already In Daily Wanting"))
+            End Using
+
+            Dim rs = pms.Db.OpenRecordset("Select Pno1, Qty, Odate From OrderGenTemp")
+            rs.MoveLast()
+            Assert.Equal("1|7|30|" & Format(Today, "dd/MM/yyyy"), rs.RecordCount & "|" & rs.Fields(0).Value & "|" & rs.Fields(1).Value & "|" & Format(CDate(rs.Fields(2).Value), "dd/MM/yyyy"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DiscountRateManipulatorTakesTheDiscountIntoTheSaleRate()
+        OpenCompany()
+        pms.Db.Execute("Insert Into stock (pno1, batchno, salerate, discount) Values (7, 'B1', 100, 10)")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, salerate, discount) Values (7, 'B2', 80, 0)")
+        Dim frm As New pmsdiscountwiseratechange
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Show()
+            frm.cmdChange.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("1 Batch(es) Changed."))
+        End Using
+
+        Assert.Equal("90|0", Row("Select salerate, discount From stock Where batchno = 'B1'"))
+        Assert.Equal("80|0", Row("Select salerate, discount From stock Where batchno = 'B2'"))
     End Sub
 End Class
