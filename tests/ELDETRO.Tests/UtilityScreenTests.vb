@@ -6,6 +6,8 @@ Imports ELDETRO
 '   Utility > Add On Settings > Screen Saver Setting (frmScreenSaverSetting, Command1 → AcceptScreenSaverSetting)
 '   Services > Change Tax Plan (mnuservicechangetaxplan_Click: Menu_Renamed -3333, UtilityComboAddTaxPlan → form Utility,
 '     Button2 → ChangeTaxPlan)
+'   Services > Imports > Import (External Data) > Plan (SK_FrmImportExData, cmdAdd → SK_FillIMPPlandetail,
+'     Command5 → Sk_AcceptIMPPlanno, the number read back by Sk_GetIMPPlanno)
 Public Class UtilityScreenTests
     Private Shared Sub OpenCompany()
         CompanyFile.Open(CompanyFile.Create())
@@ -75,6 +77,48 @@ Public Class UtilityScreenTests
             For Each bak In Directory.GetFiles(Path.GetDirectoryName(pms.Db.Name), Path.GetFileNameWithoutExtension(pms.Db.Name) & "_TaxChange_*.bak")
                 File.Delete(bak)
             Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportPlanIsSavedWithItsColumnsAndOpensAgain()
+        OpenCompany()
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.SK_FrmImportExData
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                frm.Show()
+                frm.Text1.Text = "1"
+                frm.Text11.Text = "Old customers"
+                frm.Text10.Text = "MS-ACCESS"
+                frm.Text2.Text = "/data/old.accdb"
+                frm.Text5.Text = "customer"
+                frm.Text6.Text = "party"
+                For Each line In {"pname|custname", "city|town"}
+                    frm.Text3.Text = line.Split("|"c)(0)
+                    frm.Text4.Text = "DIRECT"
+                    frm.Text7.Text = line.Split("|"c)(1)
+                    frm.cmdAdd.PerformClick()
+                Next
+                frm.Command5.PerformClick()
+            End Using
+
+            Assert.Equal("Old customers|MS-ACCESS|/data/old.accdb|customer|party", Row("Select Sname, ExdataType, ImportFrom, ExtTable, ImportTo From IMPEXDATA Where Sno = 1"))
+            Dim rs = pms.Db.OpenRecordset("Select TargetCol, SourceCol From IMPEXDATADETAIL Where Sno = 1 Order By TargetCol")
+            Dim lines As New List(Of String)
+            Do Until rs.EOF
+                lines.Add(rs.Fields(0).Value & "|" & rs.Fields(1).Value)
+                rs.MoveNext()
+            Loop
+            Assert.Equal({"city|town", "pname|custname"}, lines)
+
+            frm.Text11.Text = ""
+            frm.Text1.Text = "1"
+            Sk_GetIMPPlanno()
+            Assert.Equal("Old customers|party|3", frm.Text11.Text & "|" & frm.Text6.Text & "|" & frm.MSHFlexGrid1.Rows)
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
         End Try
     End Sub
 End Class
