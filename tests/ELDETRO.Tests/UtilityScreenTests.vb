@@ -8,6 +8,7 @@ Imports ELDETRO
 '     Button2 → ChangeTaxPlan)
 '   Services > Imports > Import (External Data) > Plan (SK_FrmImportExData, cmdAdd → SK_FillIMPPlandetail,
 '     Command5 → Sk_AcceptIMPPlanno, the number read back by Sk_GetIMPPlanno)
+'   Utility > Calculator (FrmCalc: its keys)
 Public Class UtilityScreenTests
     Private Shared Sub OpenCompany()
         CompanyFile.Open(CompanyFile.Create())
@@ -119,6 +120,21 @@ Public Class UtilityScreenTests
             Using New ModalAnswers()
                 frm.Close()
             End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CalculatorWorksThroughItsKeys()
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.FrmCalc
+        Try
+            frm.Show()
+            Dim keys = frm.Controls.OfType(Of Button)().ToDictionary(Function(b) CStr(b.Tag))
+            For Each k In {"1", "2", ".", "5", "+", "3", "0", "*", "2", "="}
+                keys(k).PerformClick()
+            Next
+            Assert.Equal("85", frm.txtDisplay.Text)
+        Finally
+            frm.Close()
         End Try
     End Sub
 End Class
