@@ -14,6 +14,7 @@ Imports ELDETRO
 '   Master > In Sale - Rate Discount Manipulator (discountwiseratechange_Click → pmsdiscountwiseratechange, cmdChange)
 '   Master > Bill Series (mnucrebillseries_Click → SK_FrmInvseries, Command2 → AcceptBillSeriesno)
 '   Master > Letter Master > Letter Master Entry (mnuutlletterent_Click → LetterMasterLoad(Form1500), Command2)
+'   Account > Journal / Contra (mnuaccjouent_Click → JournalLoad, Command4 adds a line, Command1 → JournalReceiptAdd)
 '   Utility > User Account > Change Password (kfrmoperator, Command1 → K_Operator_Change)
 '   Utility > Other Utility > Financial Year (mnuutlfyear_Click → Formyear, Command1 → YearAdd)
 Public Class MasterScreenTests
@@ -211,6 +212,61 @@ Public Class MasterScreenTests
             Using New ModalAnswers()
                 frm.Close()
             End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub JournalPostsItsLinesToTheAccounts()
+        OpenCompany()
+        pms.Db.Execute("Insert Into party (pcode, pname, debit, credit) Values (5, 'Ram Medicals', 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, debit, credit) Values (6, 'Cash', 0, 0)")
+        ' The company row of this financial year (as the new-company wizard writes it), which the number pool reads.
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Dbopen(0)
+        ' The journal window places itself in the main window the program keeps in MDIForm1; its number comes from
+        ' the invoice-number file (ADOStrcnn3).
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        Dim frm = Global.ELDETRO.My.MyProject.Forms.Form888
+        Try
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                pms.Menu888 = 8011
+                frm.Text2.Text = Format(Today, "dd/MM/yyyy")
+                JournalLoad(0, Nothing, "", Nothing)
+                ' The number is drawn on a worker thread and handed to Text1.
+                Dim waited = Diagnostics.Stopwatch.StartNew()
+                Do While frm.Text1.Text = "" AndAlso waited.ElapsedMilliseconds < 20000
+                    Application.DoEvents()
+                Loop
+                Assert.Equal("1", frm.Text1.Text)
+                ' The cursor leaves the number (Text1_Validating reserves it) before the lines are typed.
+                frm.Text58.Focus()
+                Application.DoEvents()
+                For Each line In {"Dr|Ram Medicals|250|", "Cr|Cash||250"}
+                    Dim part = line.Split("|"c)
+                    frm.Text58.Text = part(0)
+                    frm.Text3.Text = part(1)
+                    frm.Text4.Text = part(2)
+                    frm.Text5.Text = part(3)
+                    frm.Command4.Enabled = True
+                    frm.Command4.PerformClick()
+                Next
+                Assert.Equal("250.00|250.00|2", frm.Text6.Text & "|" & frm.Text8.Text & "|" & frm.MSHFlexGrid1.Rows)
+                Assert.True(frm.Command1.Enabled)
+                frm.Command1.PerformClick()
+                Assert.Contains(answers.Seen, Function(s) s.Contains("Accept !!!"))
+            End Using
+
+            Assert.Equal("1|2", Row("Select mno, noofitem From journal"))
+            Assert.Equal("250|0", Row("Select debit, credit From party Where pcode = 5"))
+            Assert.Equal("0|250", Row("Select debit, credit From party Where pcode = 6"))
+            Assert.Equal("Dr|250|0", Row("Select acctype, dramount, cramount From journaldetail Where pcode = 5"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+            pms.MDIForm1.Close()
+            pms.MDIForm1 = Nothing
         End Try
     End Sub
 
