@@ -2192,7 +2192,7 @@ CREATE TABLE orderdetail (
 CREATE TABLE ordergentemp (
   Odate DATETIME,
   Pno1 DOUBLE,
-  Ordered BOOLEAN,
+  Ordered BOOLEAN DEFAULT 0,
   Qty DOUBLE,
   Remarks TEXT COLLATE NOCASE,
   Sno TEXT COLLATE NOCASE
@@ -4209,7 +4209,7 @@ CREATE TABLE specialreminderdetail (
 CREATE TABLE ssaversetting (
   isActive BOOLEAN,
   StateWise BOOLEAN,
-  DateWise DATETIME,
+  DateWise BOOLEAN,
   ReligionWise BOOLEAN,
   FromDate DATETIME,
   ToDate DATETIME,
@@ -4217,7 +4217,7 @@ CREATE TABLE ssaversetting (
   allPriority DOUBLE,
   Religion TEXT COLLATE NOCASE,
   State TEXT COLLATE NOCASE,
-  WaitTime DATETIME
+  WaitTime DOUBLE
 );
 
 CREATE TABLE state (
