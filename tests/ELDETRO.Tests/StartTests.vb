@@ -49,6 +49,7 @@ Public Class StartTests
     Public Sub LoginOpensTheMainWindowWithItsMenusAndDashboard()
         Dim dataFile As String = ""
         NewCompany(dataFile)
+        Dim main As MDIFormNew = Nothing
         Try
             Using answers As New ModalAnswers(DialogResult.OK)
                 Dim login = Global.ELDETRO.My.MyProject.Forms.frmLogin
@@ -57,7 +58,7 @@ Public Class StartTests
                 login.PasswordTextBox.Text = "secret7"
                 login.OK.PerformClick()
 
-                Dim main = TryCast(pms.MDIForm1, MDIFormNew)
+                main = TryCast(pms.MDIForm1, MDIFormNew)
                 Assert.NotNull(main)
                 ' The start-up chain runs step by step from the message loop.
                 Dim deferredStep = GetType(MDIFormNew).GetField("startupDeferredStep", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -79,9 +80,17 @@ Public Class StartTests
                 Assert.True(main.mnusale.Enabled And main.mnupur.Enabled)
                 ' The dashboard fills the main window.
                 Assert.NotEmpty(main.MdiChildren)
+
+                ' Utility > User Account > Switch To Other User closes the main window and shows the login again.
+                main.mnuutlchangeuser.PerformClick()
+                Application.DoEvents()
+                Assert.False(main.Visible)
+                Assert.True(Global.ELDETRO.My.MyProject.Forms.frmLogin.Visible)
             End Using
         Finally
-            If pms.MDIForm1 IsNot Nothing Then pms.MDIForm1.Dispose()
+            ' Closed any other way the main window ends the program (its exit routine).
+            If main IsNot Nothing AndAlso main.Visible Then main.mnuutlchangeuser.PerformClick()
+            Global.ELDETRO.My.MyProject.Forms.frmLogin.Dispose()
             pms.G_Con.Close()
             pms.Db.Close()
             RemoveCompany(dataFile)
