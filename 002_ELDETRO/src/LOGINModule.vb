@@ -19,6 +19,8 @@ Module LOGINModule
     Public Function pmsAcceptLogin(ByVal frm As frmLogin, ByVal userName As String, ByVal password As String) As Boolean
         Sk_ModGlobalForDAO.asLoginDate = Today
         Sk_ModGlobalForDAO.asLoginTime = Now
+        ' This instance is known by its process id (appActivities and the locks in xxx: exeprocid).
+        pmsApplicationId = Process.GetCurrentProcess().Id
 
         Dim answer As String = K_Mod_OPT_GROUP_FUNCTION.K_Login_Accept(frm, pms.MDIForm1, Trim(userName), password)
 
@@ -37,6 +39,9 @@ Module LOGINModule
                 End If
                 Return False
             Case Else
+                ' Its row in appActivities: the main window's tmrApplicationControl refreshes it, Exit deletes it.
+                Dim applicationDetails As New clsPmsFormInformations
+                applicationDetails.pmsSetApplicationDetails(pmsApplicationId, pms.LoginOperator, 0)
                 Return True
         End Select
     End Function

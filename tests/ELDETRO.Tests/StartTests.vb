@@ -81,6 +81,18 @@ Public Class StartTests
                 ' The dashboard fills the main window.
                 Assert.NotEmpty(main.MdiChildren)
 
+                ' The login registered this instance (appActivities in the company's VAT file); the main window's
+                ' tmrApplicationControl keeps its row fresh.
+                Dim vat As New ADODB.Connection
+                vat.Open(pms.ADOStrcnn3)
+                Dim pid = Process.GetCurrentProcess().Id
+                Dim row = vat.Execute("Select LoginName From appActivities Where exeprocid = " & pid)
+                Assert.Equal("Administrator", row.Fields(0).Value)
+                vat.Execute("Update appActivities Set RefreshDateTime = #01/01/2020# Where exeprocid = " & pid)
+                GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.tmrApplicationControl, {EventArgs.Empty})
+                Assert.Equal(Today, CDate(vat.Execute("Select RefreshDateTime From appActivities Where exeprocid = " & pid).Fields(0).Value).Date)
+                vat.Close()
+
                 ' Utility > User Account > Switch To Other User closes the main window and shows the login again.
                 main.mnuutlchangeuser.PerformClick()
                 Application.DoEvents()
@@ -94,6 +106,43 @@ Public Class StartTests
             pms.G_Con.Close()
             pms.Db.Close()
             RemoveCompany(dataFile)
+        End Try
+    End Sub
+
+    ' Menu items, hot key and timer of the main window that nothing used to attach (issue 13): each item opens its
+    ' screen inside the main window.
+    <Fact>
+    Public Sub MenuItemsAndTheTerritoryKeyOpenTheirScreensInTheMainWindow()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.G_Con.Execute("Insert Into company (name) Values ('Main Branch')")
+        Dim main As New MDIFormNew With {.Name = "MDIForm1"}
+        pms.MDIForm1 = main
+        Try
+            Using answers As New ModalAnswers(DialogResult.OK)
+                main.mnuutmultiprint.PerformClick()                    ' Utility > Multi Utility Facility (Ctrl+Q)
+                main.RegularCustomerToolStripMenuItem.PerformClick()   ' Master Creation > Account > Regular Customer
+                main.SupplierReportToolStripMenuItem.PerformClick()    ' Reports > Retailer Reports
+                GetType(MDIFormNew).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {New KeyEventArgs(Keys.F7)})
+                Application.DoEvents()
+                Dim opened = main.MdiChildren.Select(Function(f) f.GetType().Name).ToList()
+                Assert.Contains("PrintSelectSeries", opened)
+                Assert.Contains("Sk_FrmRegularCust", opened)
+                Assert.Contains("pmsdisplayRNew", opened)
+                Assert.Contains("Form111New", opened)     ' F7: Reports > Territory / Management Reports
+
+                ' Login enables Timer8; its one tick turns it off again.
+                main.Timer8.Enabled = True
+                Dim until = Now.AddSeconds(10)
+                Do While main.Timer8.Enabled AndAlso Now < until
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+                Assert.False(main.Timer8.Enabled)
+            End Using
+        Finally
+            ' Closed any other way the main window ends the program (its exit routine).
+            main.mnuutlchangeuser.PerformClick()
+            Global.ELDETRO.My.MyProject.Forms.frmLogin.Dispose()
         End Try
     End Sub
 End Class
