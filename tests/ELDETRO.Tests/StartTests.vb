@@ -128,7 +128,8 @@ Public Class StartTests
                 Assert.Contains("PrintSelectSeries", opened)
                 Assert.Contains("Sk_FrmRegularCust", opened)
                 Assert.Contains("pmsdisplayRNew", opened)
-                Assert.Contains("Form111New", opened)     ' F7: Reports > Territory / Management Reports
+                ' F7 reaches Reports > Territory / Management Reports: its handler joins the report form to the main window.
+                Assert.Contains("Form111New", opened)
 
                 ' Login enables Timer8; its one tick turns it off again.
                 main.Timer8.Enabled = True
