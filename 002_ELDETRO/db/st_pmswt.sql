@@ -25,7 +25,7 @@ CREATE TABLE challaninvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -35,7 +35,7 @@ CREATE TABLE creditinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -45,7 +45,7 @@ CREATE TABLE debitinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -55,7 +55,7 @@ CREATE TABLE invnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -65,7 +65,7 @@ CREATE TABLE journalinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -75,7 +75,7 @@ CREATE TABLE moneyinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -85,7 +85,7 @@ CREATE TABLE packinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -95,7 +95,7 @@ CREATE TABLE purchaseinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -105,7 +105,7 @@ CREATE TABLE quotationinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -115,7 +115,7 @@ CREATE TABLE salesinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -125,7 +125,7 @@ CREATE TABLE transferininvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -135,7 +135,7 @@ CREATE TABLE transferoutinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME
@@ -145,7 +145,7 @@ CREATE TABLE voucherinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
   csno TEXT COLLATE NOCASE,
-  usingstatus DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
   invdate DATETIME

@@ -232,7 +232,6 @@ Partial Friend Class Form8
         Me.MSHFlexGrid1.Cols = 9
         Me.MSHFlexGrid1.FixedCols = 0
         Me.MSHFlexGrid1.FixedRows = 0
-        Me.MSHFlexGrid1.Rows = 0
         Me.Sk_AdjustGrid.Location = New System.Drawing.Point(12, 478)
         Me.Sk_AdjustGrid.Name = "Sk_AdjustGrid"
         Me.Sk_AdjustGrid.Size = New System.Drawing.Size(960, 170)
