@@ -827,6 +827,12 @@ Partial Class Form888
         Me.Controls.Add(Me.Text10)
         Me.Controls.Add(Me.Text2)
         Me.Controls.Add(Me.Text78)
+        Me.lblJournalSno.Location = New System.Drawing.Point(732, 12)
+        Me.lblJournalSno.Size = New System.Drawing.Size(110, 20)
+        Me.lblJournalSno.Name = "lblJournalSno"
+        Me.lblJournalSno.ReadOnly = True
+        Me.lblJournalSno.TabStop = False
+        Me.Controls.Add(Me.lblJournalSno)
         Me.Controls.Add(Me.Text15)
         Me.Controls.Add(Me.Text21)
         Me.Controls.Add(Me.Text17)
