@@ -151,3 +151,72 @@ CREATE TABLE voucherinvnolist (
   invdate DATETIME
 );
 
+CREATE TABLE billadjustmentinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE breakageinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE companyorderinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE mjournalinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE productinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE sampleinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE surplusinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno TEXT COLLATE NOCASE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
