@@ -191,7 +191,6 @@ Partial Class Form111New
         Me.PictureBox3 = New System.Windows.Forms.PictureBox()
         Me.lblCallHelp = New System.Windows.Forms.Label()
         Me.ToolBar = New System.Windows.Forms.ToolStrip()
-        Me.SettingBox = New System.Windows.Forms.ToolStrip()
         Me.ToolStripSeparator48 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripBtnClose = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator290 = New System.Windows.Forms.ToolStripSeparator()
