@@ -422,6 +422,34 @@ Partial Friend Class Form3107
         Command1.BackColor = Color.Lime
     End Sub
 
+    ''' <summary>
+    ''' Accept / Modify / Delete (Menu3107 201, 202, 203) after the usual confirmation, as on the
+    ''' release screen: HoldAdd saves the hold (HoldDelete removes it), the action is logged, and a
+    ''' new entry leaves the screen ready for the next one.
+    ''' </summary>
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+        On Error Resume Next
+        Dim lblMsg As String = Command2.Text.Trim
+        If MsgBox(Space(4) & Mid(lblMsg, 2, lblMsg.Length) & " !!! " & vbCr & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, My.Application.Info.Title & "(" & Me.Text & ")") <> MsgBoxResult.Yes Then Exit Sub
+        Dim itemPmsUserLg As New List(Of PmsUtl.UserLogModel)
+        Dim HoldNo As String = Text5.Text
+        If Command2.Text = "&Accept" Then Call pmsessgballHold.JK_AcceptAll(Text5.Text, "hold", Me.Handle.ToInt32)
+        pms.upstackmodify = (Command2.Text = "&Modify")
+        If pms.Menu3107 = 203 Then
+            Call HoldDelete(Me, itemPmsUserLg)
+            Call PmsUtl.WriteUserlog_Thread("Stock Hold Delete", HoldNo, "HOLD", Val(Text14.Text), "", "", "", "", itemPmsUserLg, 3, pmsEssGbTranType.Hold)
+        Else
+            Call HoldAdd(Me, pmsFrmOtherInfohold, itemPmsUserLg)
+            Call PmsUtl.WriteUserlog_Thread(IIf(Command2.Text = "&Accept", "Stock Hold Entry", "Stock Hold Edit"), HoldNo, "HOLD", Val(Text14.Text), "", "", "", "", itemPmsUserLg, IIf(Command2.Text = "&Accept", 1, 2), pmsEssGbTranType.Hold)
+        End If
+        pmsFrmOtherInfohold.Close()
+        pmsFrmOtherInfohold = New JK_FrmSaleOtherInfo
+        If pms.Menu3107 <> 202 Then
+            Call HoldClear(Me)
+            Call HoldLoad(Me)
+        End If
+    End Sub
+
     Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Enter, Command3.Enter, Command4.Enter, Command5.Enter, Command7.Enter
         On Error Resume Next
         ' The focused button turns Red and turns back on Leave, as for Command1.

@@ -160,7 +160,7 @@ Partial Class Form3107
         Me.Label44.Location = New System.Drawing.Point(252, 40)
         Me.Label44.Size = New System.Drawing.Size(110, 20)
         Me.Label44.Name = "Label44"
-        Me.Label44.Text = "Label44"
+        Me.Label44.Text = ""
         '
         'Label53
         '

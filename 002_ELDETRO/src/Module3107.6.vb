@@ -8,6 +8,8 @@ Partial Module Module3107
         On Error Resume Next
         If MyForm Is Nothing Then MyForm = Form3107
         MyForm.Text = "Stock Hold"
+        ' The numbering object gets the current connection and login, as SurplusNo does for surplus.
+        pmsessgballHold.Main(ADOStrcnn, ADOStrcnn3, loginoperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
         MyForm.Command2.Text = IIf(Menu3107 = 202, "&Modify", IIf(Menu3107 = 203, "&Delete", "&Accept"))
         MyForm.Show()
         MyForm.BringToFront()

@@ -106,12 +106,12 @@ Partial Module Module3107
         Else
             rs.Fields("remarks").Value = Form3107.Text37.Text
         End If
-        If CObj(rs).Check1.Checked = True Then
+        If Form3107.Check1.Checked = True Then
             rs.Fields("postinginaccount").Value = 1
         Else
             rs.Fields("postinginaccount").Value = 0
         End If
-        If CObj(rs).Check2.Checked = True Then
+        If Form3107.Check2.Checked = True Then
             rs.Fields("postinginreport").Value = 1
         Else
             rs.Fields("postinginreport").Value = 0
