@@ -3593,6 +3593,7 @@ CREATE TABLE [release] (
   invno DOUBLE,
   invdate DATETIME,
   postinginaccount BOOLEAN,
+  postinginreport BOOLEAN,
   calculationon TEXT COLLATE NOCASE,
   gross DOUBLE,
   noitem DOUBLE,

@@ -26,9 +26,9 @@ Partial Class Form3109
     Public WithEvents Check3 As System.Windows.Forms.CheckBox
     Public WithEvents Check4 As System.Windows.Forms.CheckBox
     Public WithEvents Check10 As System.Windows.Forms.CheckBox
-    Friend WithEvents Check1 As System.Windows.Forms.CheckBox
-    Friend WithEvents Check2 As System.Windows.Forms.CheckBox
+    Public WithEvents Check1 As System.Windows.Forms.CheckBox
+    Public WithEvents Check2 As System.Windows.Forms.CheckBox
     Friend WithEvents Command6 As System.Windows.Forms.Button
     Friend WithEvents Command7 As System.Windows.Forms.Button
-    Friend WithEvents Text20 As System.Windows.Forms.TextBox
+    Public WithEvents Text20 As System.Windows.Forms.TextBox
 End Class

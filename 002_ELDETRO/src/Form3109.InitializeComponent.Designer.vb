@@ -325,6 +325,7 @@ Partial Friend Class Form3109
         Me.ListGrid.Name = "ListGrid"
         Me.ListGrid.Size = New System.Drawing.Size(960, 170)
         Me.ListGrid.TabIndex = 55
+        Me.ListGrid.Cols = 13
         Me.Command1.Location = New System.Drawing.Point(12, 768)
         Me.Command1.Name = "Command1"
         Me.Command1.Size = New System.Drawing.Size(92, 28)

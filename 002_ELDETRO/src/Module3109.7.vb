@@ -8,6 +8,8 @@ Partial Module Module3109
         On Error Resume Next
         If MyForm Is Nothing Then MyForm = Form3109
         MyForm.Text = "Stock Release"
+        ' The numbering object gets the current connection and login, as SurplusNo does for surplus.
+        pmsessgballRelease.Main(ADOStrcnn, ADOStrcnn3, loginoperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
         MyForm.Command2.Text = IIf(Menu3109 = 202, "&Modify", IIf(Menu3109 = 203, "&Delete", "&Accept"))
         MyForm.Show()
         MyForm.BringToFront()
