@@ -1,0 +1,86 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' Settlement entries (issue 10, JOBS.md §2 D): each screen is opened the way its menu handler opens it (the …Load
+' routine after the menu code), two items are added with the screen's own Add button, the screen's Accept button
+' saves, and the header, detail and stock rows are read back from the company file.
+' - Settlement > Stock Hold (mnusethold_Click → Form3107, HoldLoad; Command2 → HoldAdd)
+' - Settlement > Stock Release (mnurptstockrelease_Click → Form3109, ReleaseLoad; Command2 → ReleaseAdd)
+Public Class SettlementEntryTests
+    ' A company as the program opens it (pms.Dbopen), in its financial year, with two products in stock.
+    Private Shared Sub OpenCompanyWithTwoProducts()
+        Dim file = CompanyFile.Create()
+        CompanyFile.Open(file)
+        pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #04/01/" & (Today.Year - 1) & "#, #03/31/" & (Today.Year + 1) & "#, '09')")
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, statecode) Values (5, 'Ram Medicals', 'Agra', '09')")
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (1, 'Alpha Tab', 10, 1, 1)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (2, 'Beta Syrup', 1, 1, 1)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (2, 1, 'B1', 5, 60, 50, 40)")
+        pms.Dbopen()
+    End Sub
+
+    Private Shared Function Rows(sql As String) As List(Of String)
+        Dim found As New List(Of String)
+        Dim rs = pms.Db.OpenRecordset(sql)
+        Do Until rs.EOF
+            Dim cells As New List(Of String)
+            For i = 0 To rs.Fields.Count - 1
+                cells.Add(Convert.ToString(rs.Fields(i).Value))
+            Next
+            found.Add(String.Join("|", cells))
+            rs.MoveNext()
+        Loop
+        Return found
+    End Function
+
+    ' The item boxes as the product and batch pickers leave them, then the screen's Add button.
+    Private Shared Sub AddItems(frm As Object, ParamArray items As String()())
+        For Each item In items
+            frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text70.Text = item(1)
+            frm.Text13.Text = item(2) : frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
+            frm.Command1.PerformClick()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub StockHoldSavesHeaderDetailsAndTakesTheQuantityOutOfStock()
+        OpenCompanyWithTwoProducts()
+        Dim frm As New Form3107
+        frm.Text6.Text = Format(Now, "dd/MM/yyyy")
+        pms.Menu3107 = 201
+        HoldLoad(frm)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Text5.Text = "1"
+            AddItems(frm, {"Alpha Tab", "1", "A1", "3", "8"}, {"Beta Syrup", "2", "B1", "2", "40"})
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+            frm.Close()
+        End Using
+
+        Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From hold"))
+        Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From holddetail Order By pno1"))
+        Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+    End Sub
+
+    <Fact>
+    Public Sub StockReleaseSavesHeaderDetailsAndPutsTheQuantityBackInStock()
+        OpenCompanyWithTwoProducts()
+        pms.Menu3109 = 201
+        Dim frm As New Form3109
+        ReleaseLoad(frm)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Text5.Text = "1"
+            AddItems(frm, {"Alpha Tab", "1", "A1", "3", "8"}, {"Beta Syrup", "2", "B1", "2", "40"})
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+            frm.Close()
+        End Using
+
+        Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From [release]"))
+        Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From releasedetail Order By pno1"))
+        Assert.Equal({"1|A1|13", "2|B1|7"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+    End Sub
+End Class
