@@ -57,6 +57,22 @@ Partial Class Form4103
         End If
         selSchsql = Nothing : selSchCondsql = Nothing : Rsc1 = Nothing : strcols = Nothing : strwidth = Nothing : strAlign = Nothing : CurrCompName = Nothing
     End Sub
+    ''' <summary>
+    ''' Accept / Modify after ReplaceOutCheck and the usual confirmation, as the delete button does it:
+    ''' ReplaceOutAdd saves the replacement out (header, lines, stock, party balance), the action is
+    ''' logged under 3501, and a new entry leaves the screen ready for the next one.
+    ''' </summary>
+    Private Sub Command2_Click(sender As Object, e As EventArgs) Handles Command2.Click
+        On Error Resume Next
+        If ReplaceOutCheck(Me) = 2 Then Exit Sub
+        Dim s As String = Command2.Text.Trim
+        If MsgBox(Space(4) & Mid(s, 2, Len(s)) & " !!! " & Chr(13) & "Are You Sure ?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), My.Application.Info.Title + "(" + Me.Text + ")") <> MsgBoxResult.Yes Then Exit Sub
+        Dim DorlelioUserLogModel As New List(Of PmsUtl.UserLogModel)
+        If Command2.Text = "&Accept" Then pmsessgballReplaceout.JK_AcceptAll(Text5.Text, "REPLACEOUT", Me.Handle.ToInt32)
+        ReplaceOutAdd(Me, DorlelioUserLogModel)
+        WriteUserlog_Thread(IIf(Command2.Text = "&Accept", "Replacement Out Entry", "Replacement Out Edit"), Val(Text5.Text), "REPLACEOUT", Val(Text14.Text), 0, 0, 0, "", DorlelioUserLogModel, IIf(Command2.Text = "&Accept", 1, 2), 3501)
+        If pms.Menu4103 = 201 Then ReplaceOutLoad(Me, 1)
+    End Sub
     Private Sub Command11_Click(sender As Object, e As EventArgs) Handles Command11.Click
         On Error Resume Next
         Dim iExitCode As Integer
