@@ -6,6 +6,7 @@ Imports ELDETRO
 ' saves, and the header, detail and stock rows are read back from the company file.
 ' - Settlement > Stock Hold (mnusethold_Click → Form3107, HoldLoad; Command2 → HoldAdd)
 ' - Settlement > Stock Release (mnurptstockrelease_Click → Form3109, ReleaseLoad; Command2 → ReleaseAdd)
+' - Settlement > Replacement Out (mnusetreplout_Click → Form4103, ReplaceOutLoad; Command2 → ReplaceOutAdd)
 Public Class SettlementEntryTests
     ' A company as the program opens it (pms.Dbopen), in its financial year, with two products in stock.
     Private Shared Sub OpenCompanyWithTwoProducts()
@@ -14,7 +15,8 @@ Public Class SettlementEntryTests
         pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #04/01/" & (Today.Year - 1) & "#, #03/31/" & (Today.Year + 1) & "#, '09')")
         pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
-        pms.Db.Execute("Insert Into party (pcode, pname, city, statecode) Values (5, 'Ram Medicals', 'Agra', '09')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, statecode, debit, credit) Values (5, 'Ram Medicals', 'Agra', '09', 0, 0)")
+        pms.Db.Execute("Insert Into taxplan (taxname, percent) Values ('GST 12', 12)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (1, 'Alpha Tab', 10, 1, 1)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (2, 'Beta Syrup', 1, 1, 1)")
         pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
@@ -82,5 +84,34 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From [release]"))
         Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From releasedetail Order By pno1"))
         Assert.Equal({"1|A1|13", "2|B1|7"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+    End Sub
+
+    <Fact>
+    Public Sub ReplacementOutSavesHeaderDetailsTakesStockAndDebitsTheParty()
+        OpenCompanyWithTwoProducts()
+        Dim frm As New Form4103
+        frm.Text6.Text = Format(Now, "dd/MM/yyyy")
+        pms.Menu4103 = 201
+        ReplaceOutLoad(frm, 0)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Text5.Text = "1"
+            frm.txtParty.Text = "Ram Medicals" : frm.txtPcode.Text = "5"
+            frm.Combo9.Text = "Credit"
+            For Each item In {({"Alpha Tab", "1", "A1", "3", "8"}), ({"Beta Syrup", "2", "B1", "2", "40"})}
+                frm.txtPrd.Text = item(0) : frm.txtPno.Text = item(1) : frm.Text13.Text = item(2)
+                frm.Text23.Text = item(3) : frm.Text8.Text = item(4) : frm.Text9.Text = CStr(Val(item(3)) * Val(item(4)))
+                frm.Combo10.Text = "GST 12"
+                frm.Command1.PerformClick()
+            Next
+            frm.Text14.Text = "104"
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+            frm.Close()
+        End Using
+
+        Assert.Equal({"1|5|2|104"}, Rows("Select invno, pcode, noitem, gross From replaceout"))
+        Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From replaceoutdetail Order By pno1"))
+        Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+        Assert.Equal({"104"}, Rows("Select debit From party Where pcode = 5"))
     End Sub
 End Class
