@@ -53,6 +53,8 @@ Partial Class Form1101
         rfDtParam2 = New DataTable()
         smsSaddress = String.Empty
         InitializeComponent()
+        ' Accept, Accept & Print and Q Print are attached here; the save removes and re-adds them.
+        ToutBtnAddHandle()
         Me.MdiParent = pms.MDIForm1
         pms.MDIForm1.Show()
 
