@@ -7,6 +7,7 @@ Imports ELDETRO
 ' - Settlement > Stock Hold (mnusethold_Click → Form3107, HoldLoad; Command2 → HoldAdd)
 ' - Settlement > Stock Release (mnurptstockrelease_Click → Form3109, ReleaseLoad; Command2 → ReleaseAdd)
 ' - Settlement > Replacement Out (mnusetreplout_Click → Form4103, ReplaceOutLoad; Command2 → ReplaceOutAdd)
+' - Settlement > Transfer Out > New (mnusetttraoutent_Click → Form1101, TransferOutLoad; Command2 → TransferOutAdd)
 Public Class SettlementEntryTests
     ' A company as the program opens it (pms.Dbopen), in its financial year, with two products in stock.
     Private Shared Sub OpenCompanyWithTwoProducts()
@@ -16,7 +17,7 @@ Public Class SettlementEntryTests
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #04/01/" & (Today.Year - 1) & "#, #03/31/" & (Today.Year + 1) & "#, '09')")
         pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
         pms.Db.Execute("Insert Into party (pcode, pname, city, statecode, debit, credit) Values (5, 'Ram Medicals', 'Agra', '09', 0, 0)")
-        pms.Db.Execute("Insert Into taxplan (taxname, percent) Values ('GST 12', 12)")
+        pms.Db.Execute("Insert Into taxplan (taxname, percent, orderby, applicablefor) Values ('GST 12', 12, 1, 1)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (1, 'Alpha Tab', 10, 1, 1)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (2, 'Beta Syrup', 1, 1, 1)")
         pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
@@ -113,5 +114,33 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From replaceoutdetail Order By pno1"))
         Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
         Assert.Equal({"104"}, Rows("Select debit From party Where pcode = 5"))
+    End Sub
+
+    <Fact>
+    Public Sub TransferOutSavesHeaderDetailsAndTakesTheQuantityOutOfStock()
+        OpenCompanyWithTwoProducts()
+        pmsLockTOUTEntry_Reg = 0   ' a fresh company is inside its demo period: transfer out is not locked
+        pms.Menu1101 = 201
+        pms.MDIForm1 = New MDIFormNew   ' the screen makes itself a child of the main window
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form1101
+            TransferOutLoad(frm, 0)
+            frm.Text5.Text = "1"
+            frm.TextParty.Text = "Ram Medicals 5"
+            frm.txtCommon(5).Text = "09"
+            frm.Combo9.Text = "Credit"
+            For Each item In {({"Alpha Tab", "1", "A1", "3", "8"}), ({"Beta Syrup", "2", "B1", "2", "40"})}
+                frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text13.Text = item(2)
+                frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
+                frm.Combo10.Focus() : Application.DoEvents() : frm.Combo10.Text = "GST 12"
+                frm.Command1.PerformClick()
+            Next
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+        End Using
+
+        Assert.Equal({"1|5|104"}, Rows("Select invno, pcode, gross From transferout"))
+        Assert.Equal({"1|1|A1|3", "1|2|B1|2"}, Rows("Select invno, pno1, batchno, quantity From transferoutdetail Order By pno1"))
+        Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
     End Sub
 End Class
