@@ -55,12 +55,17 @@ Namespace AxMSHierarchicalFlexGridLib
             TextArray(index) = value
         End Sub
 
-        Public Shadows Function get_Cols(ByVal BandNumber As Integer) As Integer
+        Public Shadows Function get_Cols(Optional ByVal BandNumber As Integer = 0) As Integer
             Return Cols(BandNumber)
         End Function
 
         Public Shadows Sub set_Cols(ByVal BandNumber As Integer, ByVal value As Integer)
             Cols(BandNumber) = value
+        End Sub
+
+        ' The program's own calls give the column count alone (band 0): set_Cols(38), get_Cols().
+        Public Shadows Sub set_Cols(ByVal value As Integer)
+            Cols(0) = value
         End Sub
 
         Public Shadows Function get_ColWidth(ByVal index As Integer) As Integer
