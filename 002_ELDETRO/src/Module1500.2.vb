@@ -195,6 +195,83 @@ Partial Module Module1500
                 Rs1.Update(1)
         End Select
 
+        ' The challan's lines, in the grid columns PurEditReadCha reads them back into (38 product,
+        ' 1 batch, 4 billed, 5 free, 8 replacement …). The old lines take their quantity back out of
+        ' stock and are removed as in PurchaseChaDelete; each new line adds billed + free + replacement
+        ' to its batch, and a batch the product does not have yet gets its stock row.
+        Dim rsLine As Dao.Recordset = pms.Db.OpenRecordset("select challandetail.* from challandetail where sno ='" & numberdSql & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+        Do While Not rsLine.EOF
+            pms.Db.Execute("update stock set quantity=quantity-" & (Val(rsLine("qtybilled").Value & "") + Val(rsLine("qtyfree").Value & "") + Val(rsLine("qtyrepl").Value & "")) & " where pno1=" & Val(rsLine("pno1").Value & "") & " and batchno='" & Replace(Trim(rsLine("batchno").Value & ""), "'", "''") & "'")
+            rsLine.Delete()
+            rsLine.MoveNext()
+        Loop
+        For ii As Integer = 0 To myform.ListGrid.Rows - 1
+            Dim linePno As Integer = Val(myform.ListGrid.TextMatrix(ii, 38))
+            If linePno = 0 Then Continue For
+            Dim lineBatch As String = Trim(myform.ListGrid.TextMatrix(ii, 1))
+            Dim lineExp As String = Trim(myform.ListGrid.TextMatrix(ii, 10))
+            ' Expiry is shown as MM/yyyy (dd/MM/yyyy when UseDateInDMY): the first of the month.
+            Dim lineExpDate As Object = System.DBNull.Value
+            If IsDate(lineExp) And lineExp.Length > 7 Then
+                lineExpDate = CDate(lineExp)
+            ElseIf IsDate("01/" & lineExp) Then
+                lineExpDate = CDate("01/" & lineExp)
+            End If
+            Dim lineQty As Double = Val(myform.ListGrid.TextMatrix(ii, 4)) + Val(myform.ListGrid.TextMatrix(ii, 5)) + Val(myform.ListGrid.TextMatrix(ii, 8))
+            rsLine.AddNew()
+            rsLine("sno").Value = numberd
+            rsLine("pno1").Value = linePno
+            rsLine("batchno").Value = lineBatch
+            rsLine("mrp").Value = Val(myform.ListGrid.TextMatrix(ii, 2))
+            rsLine("purchaserate").Value = Val(myform.ListGrid.TextMatrix(ii, 3))
+            rsLine("qtybilled").Value = Val(myform.ListGrid.TextMatrix(ii, 4))
+            rsLine("qtyfree").Value = Val(myform.ListGrid.TextMatrix(ii, 5))
+            rsLine("schdis").Value = myform.ListGrid.TextMatrix(ii, 6)
+            rsLine("discountper").Value = Val(myform.ListGrid.TextMatrix(ii, 7))
+            rsLine("qtyrepl").Value = Val(myform.ListGrid.TextMatrix(ii, 8))
+            rsLine("total").Value = Val(myform.ListGrid.TextMatrix(ii, 9))
+            rsLine("expdate").Value = lineExpDate
+            rsLine("taxper").Value = myform.ListGrid.TextMatrix(ii, 11)
+            rsLine("traderate").Value = Val(myform.ListGrid.TextMatrix(ii, 12))
+            rsLine("salerate").Value = Val(myform.ListGrid.TextMatrix(ii, 13))
+            rsLine("instrate").Value = Val(myform.ListGrid.TextMatrix(ii, 14))
+            rsLine("netrate").Value = Val(myform.ListGrid.TextMatrix(ii, 15))
+            rsLine("netamount").Value = Val(myform.ListGrid.TextMatrix(ii, 16))
+            rsLine("godownname").Value = Trim(myform.ListGrid.TextMatrix(ii, 17))
+            rsLine("discountamount").Value = Val(myform.ListGrid.TextMatrix(ii, 18))
+            rsLine("tax").Value = Val(myform.ListGrid.TextMatrix(ii, 19))
+            rsLine("scheme").Value = myform.ListGrid.TextMatrix(ii, 20)
+            rsLine("actualrate").Value = Val(myform.ListGrid.TextMatrix(ii, 21))
+            rsLine("packing").Value = myform.ListGrid.TextMatrix(ii, 22)
+            rsLine("excise").Value = Val(myform.ListGrid.TextMatrix(ii, 23))
+            rsLine("cstsuffered").Value = myform.ListGrid.TextMatrix(ii, 24)
+            rsLine("excisecstamt").Value = Val(myform.ListGrid.TextMatrix(ii, 25))
+            rsLine("falsescheme").Value = myform.ListGrid.TextMatrix(ii, 26)
+            rsLine("productpos").Value = Val(myform.ListGrid.TextMatrix(ii, 28))
+            rsLine("batchtoprint").Value = myform.ListGrid.TextMatrix(ii, 52)
+            rsLine("convqty").Value = 0
+            rsLine.Update()
+            Dim rsBatch As Dao.Recordset = pms.Db.OpenRecordset("select stock.* from stock where pno1=" & linePno & " and batchno='" & Replace(lineBatch, "'", "''") & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+            If rsBatch.RecordCount > 0 Then
+                pms.Db.Execute("update stock set quantity=quantity+" & lineQty & " where pno1=" & linePno & " and batchno='" & Replace(lineBatch, "'", "''") & "'")
+            Else
+                Dim rsPno2 As Dao.Recordset = pms.Db.OpenRecordset("select max(pno2) as m1 from stock where pno1=" & linePno, Dao.RecordsetTypeEnum.dbOpenDynaset)
+                rsBatch.AddNew()
+                rsBatch("pno1").Value = linePno
+                rsBatch("pno2").Value = Val(rsPno2("m1").Value & "") + 1
+                rsBatch("batchno").Value = lineBatch
+                rsBatch("quantity").Value = lineQty
+                rsBatch("mrp").Value = Val(myform.ListGrid.TextMatrix(ii, 2))
+                rsBatch("purchaserate").Value = Val(myform.ListGrid.TextMatrix(ii, 3))
+                rsBatch("salerate").Value = Val(myform.ListGrid.TextMatrix(ii, 13))
+                rsBatch("netrate").Value = Val(myform.ListGrid.TextMatrix(ii, 15))
+                rsBatch("scheme").Value = myform.ListGrid.TextMatrix(ii, 20)
+                rsBatch("expdate").Value = lineExpDate
+                rsBatch("entdate").Value = CDate(myform.Text29.Text)
+                rsBatch.Update()
+            End If
+        Next
+
         '----------User log entry Start---------------'
         userLogProduct = New List(Of PmsUtl.UserLogModel)
         ' The caller gets a fresh list through the ByRef parameter, with one entry per grid row

@@ -6,6 +6,7 @@ Imports ELDETRO
 '  Sale > Sale Order (N.6:190 → Form6001, OrderINLoad; Accept → OrderINAdd)
 '  Sale > Quotation (N.7:329 → Form33, DistributionLoadQ; Accept → DistributionAddQ)
 '  Purchase > Purchase Order, when the order-batch setting picks Form1001 (N.5:522 → CompanyOrderLoad; Accept → CompanyOrderAdd)
+'  Purchase > Purchase Challan (N.5:421 → Form21, PurchaseChaLoad; Accept → PurchaseChaAdd)
 '  Settlement > Debit Note / Return To Supplier (N.15:162 → Form1300, DebitLoad; Accept → DebitAdd)
 Public Class SalePurchaseEntryTests
     ' A fresh company with a party (pcode 5) and two products (pno1 1 and 2), each with one batch in stock.
@@ -164,5 +165,43 @@ Public Class SalePurchaseEntryTests
         Assert.Equal({"1|5|2|180"}, Rows("Select sno, pcode, noofitem, total From companyorder").ToArray())
         Assert.Equal({"1|B1|10|100", "2|B2|4|80"}, Rows("Select pno1, batchno, quantity, amount From companyorderdetail Order By pno1").ToArray())
         frm.Close()
+    End Sub
+    <Fact>
+    Public Sub PurchaseChallanIsSavedWithItsTwoItemsAndAddsThemToStock()
+        OpenCompanyWithPartyAndProducts()
+        Dim frm As New Form21
+        PurchaseChaLoad(frm, "", False)
+        frm.Text26.Text = "C1"
+        frm.Text5.Text = "INV-77"
+        frm.txtPname.Text = "ALPHA TRADERS"
+        frm.txtPcode.Text = "5"
+        frm.Combo9.Text = "Credit"
+        frm.Text20.Text = "2" : frm.Text14.Text = "180" : frm.Text39.Text = "180"
+        ' The item grid as PurchaseChaListAddup fills it (1 batch, 2 mrp, 3 rate, 4 billed, 5 free, 9 total, 10 expiry,
+        ' 38 product): one more of a batch in stock and a new batch.
+        frm.ListGrid.Cols = 55
+        frm.ListGrid.Rows = 2
+        For Each item In {({"0", "PARACETAMOL   1", "B1", "20", "10", "10", "2", "100", "1"}), ({"1", "CETIRIZINE   2", "N9", "40", "20", "4", "0", "80", "2"})}
+            Dim r = CInt(item(0))
+            frm.ListGrid.set_TextMatrix(r, 0, item(1)) : frm.ListGrid.set_TextMatrix(r, 1, item(2))
+            frm.ListGrid.set_TextMatrix(r, 2, item(3)) : frm.ListGrid.set_TextMatrix(r, 3, item(4))
+            frm.ListGrid.set_TextMatrix(r, 4, item(5)) : frm.ListGrid.set_TextMatrix(r, 5, item(6))
+            frm.ListGrid.set_TextMatrix(r, 9, item(7)) : frm.ListGrid.set_TextMatrix(r, 10, "06/2028")
+            frm.ListGrid.set_TextMatrix(r, 38, item(8)) : frm.ListGrid.set_TextMatrix(r, 28, item(0))
+        Next
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+        End Using
+
+        Assert.Equal({"C1|INV-77|5"}, Rows("Select sno, invno, pcode From challan").ToArray())
+        Assert.Equal({"1|B1|10|2|100", "2|N9|4|0|80"}, Rows("Select pno1, batchno, qtybilled, qtyfree, total From challandetail Where sno = 'C1' Order By pno1").ToArray())
+        Assert.Equal({"1|B1|112", "2|B2|50", "2|N9|4"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno").ToArray())
+        ' Purchase > Purchase Challan, edit: the challan number read back fills the grid (PurEditReadCha).
+        Dim edit As New Form21
+        PurchaseChaLoad(edit, "Modify", False)
+        PurEditReadCha(edit, "C1", New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
+        Assert.Equal("B1|N9", edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
+        frm.Close() : edit.Close()
     End Sub
 End Class
