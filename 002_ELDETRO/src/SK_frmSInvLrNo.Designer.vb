@@ -96,8 +96,8 @@ Partial Friend Class SK_frmSInvLrNo
         Me.txtNoofcases.Name = "txtNoofcases"
         Me.txtprmitno.Name = "txtprmitno"
         Me.txtTransport.Name = "txtTransport"
-        Me.BtnAcceptPrint.Text = "BtnAcceptPrint"
-        Me.Command2.Text = "Command2"
+        Me.BtnAcceptPrint.Text = "&Accept Print"
+        Me.Command2.Text = "&Accept"
         ' Plain layout: the entry controls six to a row, the grids full width below them.
         Dim entry() As System.Windows.Forms.Control = {Me.BtnAcceptPrint, Me.Command2, Me.Label12, Me.Label20, Me.Label21, Me.Label22, Me.Label23, Me.Label24, Me.Label25, Me.Label26, Me.MaskEdBox1, Me.MaskEdBox2, Me.MaskEdBox3, Me.MaskEdBox4, Me.Text1, Me.Text2, Me.Text4, Me.Text5, Me.Text6, Me.txtinvno, Me.txtinvtype, Me.txtNoofcases, Me.txtprmitno, Me.txtTransport}
         For i As Integer = 0 To entry.Length - 1

@@ -5,6 +5,7 @@ Imports ELDETRO
 ' routine), a party and two items entered, its own Accept pressed, and the rows read back from the company file.
 '  Sale > Sale Order (N.6:190 → Form6001, OrderINLoad; Accept → OrderINAdd)
 '  Sale > Quotation (N.7:329 → Form33, DistributionLoadQ; Accept → DistributionAddQ)
+'  Sale > Lorry Entry (N.12:73 → SK_frmSInvLrNo; Accept → Sk_AcceptSinvLrSno)
 '  Purchase > Purchase Order, when the order-batch setting picks Form1001 (N.5:522 → CompanyOrderLoad; Accept → CompanyOrderAdd)
 '  Purchase > Purchase Challan (N.5:421 → Form21, PurchaseChaLoad; Accept → PurchaseChaAdd)
 '  Settlement > Debit Note / Return To Supplier (N.15:162 → Form1300, DebitLoad; Accept → DebitAdd)
@@ -203,5 +204,32 @@ Public Class SalePurchaseEntryTests
         PurEditReadCha(edit, "C1", New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
         Assert.Equal("B1|N9", edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
         frm.Close() : edit.Close()
+    End Sub
+    <Fact>
+    Public Sub LorryEntryPutsTheLorryReceiptOnTwoSaleInvoices()
+        OpenCompanyWithPartyAndProducts()
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross, roundedoff, frieght) Values ('S1', #" & Format(Today, "MM/dd/yyyy") & "#, 5, 500, 0, 0)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross, roundedoff, frieght) Values ('S2', #" & Format(Today, "MM/dd/yyyy") & "#, 5, 300, 0, 0)")
+        ' Sale > Lorry Entry shows the default instance (MDIFormNew.pmslrentry_Click); its Load prepares a new serial.
+        Dim frm = ELDETRO.My.MyProject.Forms.SK_frmSInvLrNo
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Show()
+            Application.DoEvents()
+            Dim serial = frm.Text1.Text
+            For Each inv In {({"S1", "LR-1", "20", "3"}), ({"S2", "LR-2", "10", "1"})}
+                frm.txtinvtype.Text = "SALE" : frm.txtinvno.Text = inv(0)
+                frm.MaskEdBox2.Text = Format(Today, "dd/MM/yyyy")
+                frm.txtTransport.Text = "ROADWAYS" : frm.Text2.Text = inv(1) : frm.txtprmitno.Text = "P" & inv(0)
+                frm.MaskEdBox3.Text = Format(Today, "dd/MM/yyyy") : frm.MaskEdBox4.Text = Format(Today.AddDays(7), "dd/MM/yyyy")
+                frm.Text4.Text = inv(2) : frm.txtNoofcases.Text = inv(3)
+                Sk_FillInvLrNoGrid()
+            Next
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+
+            Assert.Equal({serial & "|S1|LR-1|20|SALE", serial & "|S2|LR-2|10|SALE"}, Rows("Select Sno, Invno, LRno, Frieght, Type From lrdetail Order By Invno").ToArray())
+            Assert.Equal({"S1|LR-1|ROADWAYS|20|520", "S2|LR-2|ROADWAYS|10|310"}, Rows("Select invno, lrno, transport, frieght, gross From sale Order By invno").ToArray())
+            frm.Close()
+        End Using
     End Sub
 End Class
