@@ -289,6 +289,8 @@ Partial Friend Class Form1300
         Me.ListGrid3.SetBounds(8, 346, 890, 180)
         Me.ListGrid3.TabIndex = 77
         Me.ListGrid3.ColumnCount = 40
+        ' The code adds the lines itself and fills the last row after each Rows.Add (DebitEditRead).
+        Me.ListGrid3.AllowUserToAddRows = False
         Me.MSHFlexGrid2.SetBounds(8, 532, 890, 180)
         Me.MSHFlexGrid2.TabIndex = 78
         Me.Sk_AdjustGrid.SetBounds(8, 718, 890, 180)

@@ -135,7 +135,13 @@ Public Class SalePurchaseEntryTests
         Assert.Equal({"D1|5|2|190"}, Rows("Select creditno, pcode, noofitem, gross From debit").ToArray())
         Assert.Equal({"1|B1|5|F", "2|B2|7|F"}, Rows("Select pno1, batchno, quantity, status From debitdetail Order By pno1").ToArray())
         Assert.Equal({"1|95", "2|43"}, Rows("Select pno1, quantity From stock Order By pno1").ToArray())
-        frm.Close()
+        ' Opened again for edit, the note number brings back its party and lines (DebitEditRead).
+        Dim edit As New Form1300
+        DebitLoad(edit, "Modify")
+        edit.Text6.Text = "D1"
+        DebitEditRead(edit, New JK_FrmSaleOtherInfo, Nothing)
+        Assert.Equal("5|ALPHA TRADERS|2", edit.Text40.Text & "|" & edit.Text33.Text & "|" & edit.ListGrid3.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Val(r.Cells(18).Value & "") > 0))
+        frm.Close() : edit.Close()
     End Sub
     <Fact>
     Public Sub PurchaseOrderIsSavedWithItsTwoItems()
