@@ -105,7 +105,14 @@ Public Class SalePurchaseEntryTests
 
         Assert.Equal({"Q1|5|2|270"}, Rows("Select invno, pcode, noitem, gross From quotation").ToArray())
         Assert.Equal({"1|B1|10|150", "2|B2|4|120"}, Rows("Select pno1, batchno, quantity, amount From quotationdetail Where invno = 'Q1' Order By pno1").ToArray())
-        frm.Close()
+        ' Opened again, the quotation number brings it back for edit (DistributionEditReadQ).
+        Dim edit As New Form33
+        DistributionLoadQ(edit)
+        edit.Text5.Text = "Q1"
+        Rk_ResizeListGrid3(edit)
+        DistributionEditReadQ(Nothing, Nothing, edit)
+        Assert.Equal("&Modify|B1|B2", edit.Command2.Text & "|" & edit.ListGrid3.get_TextMatrix(1, 1) & "|" & edit.ListGrid3.get_TextMatrix(2, 1))
+        frm.Close() : edit.Close()
     End Sub
 
     <Fact>
