@@ -97,4 +97,22 @@ Partial Friend Class Form3105
         End If
     End Sub
 
+    ''' <summary>
+    ''' Esc on the footer buttons goes back to the voucher number, as on the surplus screen.
+    ''' </summary>
+    Private Sub CommandButton_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command2.KeyPress, Command3.KeyPress, Command4.KeyPress
+        On Error Resume Next
+        If Asc(eventArgs.KeyChar) = System.Windows.Forms.Keys.Escape Then
+            If Combo5.Visible = True Then
+                Combo5.Focus()
+            Else
+                Text5.Focus()
+            End If
+        End If
+    End Sub
+    Private Sub Command4_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command4.MouseDown
+        On Error Resume Next
+        Me.Form3105_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(eventArgs.Button, 0, eventArgs.X, eventArgs.Y, 0))
+    End Sub
+
 End Class

@@ -1,0 +1,61 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+Imports DAO = Microsoft.Office.Interop.Access.Dao
+
+' Control events that nothing handled (shared/EVENTS.md, issue 13), fired through the forms that own them.
+Public Class FormEventTests
+    Private Shared Sub Fire(target As Control, method As String, args As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {args})
+    End Sub
+
+    ' Settlement > Stock Surplus (MDIFormNew.mnusetsur_Click → Form3103, Module3103.SurplusLoad): the form's Load sets
+    ' it up, the line list follows the arrow keys, and Accept & Print (Command4) saves the voucher and its lines.
+    <Fact>
+    Public Sub StockSurplusLoadsMovesThroughItsLinesAndAcceptPrintSavesTheVoucher()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto) Values ('Test', #04/01/2026#, #03/31/2027#)")
+        pms.Db.Execute("Insert Into product (pno1, pname) Values (11, 'Paracetamol')")
+        pms.Mytable1000 = pms.Db.OpenRecordset("company", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.Mytable3103 = pms.Db.OpenRecordset("surplus", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.Mytable3104 = pms.Db.OpenRecordset("surplusdetail", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.Mytable2 = pms.Db.OpenRecordset("stock", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.Mytable3 = pms.Db.OpenRecordset("party", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.Mytable8 = pms.Db.OpenRecordset("product", DAO.RecordsetTypeEnum.dbOpenTable)
+        pms.UseDateInDMY = True
+        pms.Menu3103 = 201
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form As New Form3103
+            form.Show()
+            Assert.Equal("##/##/####", form.Text21.Mask)
+            Assert.False(form.MSHFlexGrid2.Visible)
+
+            form.Text5.Text = "7"
+            form.Text6.Text = "10/05/2026"
+            For Each batch In {"B1", "B2"}
+                form.TextPrd.Text = "Paracetamol"
+                form.TextPrd.AccessibleDescription = "11"
+                form.Text13.Text = batch
+                form.Text23.Text = "5"
+                form.Text8.Text = "2"
+                form.Text21.Text = "01/12/2027"
+                form.Command1.PerformClick()
+            Next
+            Assert.Equal(2, form.List1.Items.Count)
+            form.List1.SelectedIndex = 0
+            Fire(form.List1, "OnKeyDown", New KeyEventArgs(Keys.Down))
+            Assert.Equal(1, form.List3.SelectedIndex)
+
+            form.Command4.PerformClick()
+
+            Dim saved = pms.Db.OpenRecordset("Select noitem, total, INVMODE From surplus Where invno = '7'")
+            Assert.False(saved.EOF)
+            Assert.Equal("2|20|A", saved.Fields("noitem").Value & "|" & saved.Fields("total").Value & "|" & saved.Fields("INVMODE").Value)
+            Dim lines = pms.Db.OpenRecordset("Select batchno From surplusdetail Where invno = '7' Order By batchno")
+            lines.MoveLast()
+            Assert.Equal(2, lines.RecordCount)
+            form.Close()
+            pms.MDIForm1.Close()
+        End Using
+    End Sub
+End Class
