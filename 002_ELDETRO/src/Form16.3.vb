@@ -40,7 +40,7 @@ Partial Friend Class Form16
         MaskEdBox2.BackColor = Color.Lime
     End Sub
 
-    Private Sub MaskEdBox2_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox2.KeyDown
+    Private Sub MaskEdBox2_KeyDown(eventSender As Object, eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox2.KeyDown, MaskEdBox1.KeyDown
         On Error Resume Next
         ' Up arrow sends Shift+Tab to move to the previous control.
         If (eventArgs.KeyCode = Keys.Up) Then
@@ -48,7 +48,7 @@ Partial Friend Class Form16
         End If
     End Sub
 
-    Private Sub MaskEdBox2_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox2.KeyPress
+    Private Sub MaskEdBox2_KeyPress(eventSender As Object, eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox2.KeyPress, MaskEdBox1.KeyPress
         On Error Resume Next
 
         If (Asc(eventArgs.KeyChar) = System.Windows.Forms.Keys.Return) Then
