@@ -200,3 +200,15 @@ CREATE TABLE processingoutdetail (
   GodownName TEXT COLLATE NOCASE,
   sno TEXT COLLATE NOCASE
 );
+CREATE TABLE xxx (
+  Sno TEXT COLLATE NOCASE,
+  [No] TEXT COLLATE NOCASE,
+  Name TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  Date DATETIME,
+  Time DATETIME,
+  loggedinuser TEXT COLLATE NOCASE,
+  loggedindatetime DATETIME,
+  windowid TEXT COLLATE NOCASE,
+  exeprocid DOUBLE
+);

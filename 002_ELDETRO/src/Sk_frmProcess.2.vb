@@ -195,7 +195,7 @@ Partial Friend Class Sk_frmProcess
         Tempcon.Close()
     End Sub
 
-    Private Sub Command1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command1.KeyDown
+    Private Sub Command1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command1.KeyDown, Command2.KeyDown, Command3.KeyDown
         On Error Resume Next
         ' Escape returns to Text41, where a new entry starts.
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Text41.Focus()

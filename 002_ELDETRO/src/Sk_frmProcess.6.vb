@@ -456,6 +456,16 @@ PPP:
 		txtMfgdate.Focus()
 	End Sub
 	
+	' The screen opens as Accept leaves it for the next entry: fields cleared and the next production number.
+	Private Sub Process_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		On Error Resume Next
+		Dim Tempcon As New ADODB.Connection
+		Tempcon.Open(PmsConMfg)
+		ClearProcess(Me)
+		Text1.Text = SK_NewMultiIntSNo("processingname", "processing", Tempcon, Nothing, "")
+		Tempcon.Close()
+	End Sub
+	
 	Private Sub Process_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		System.GC.Collect()
 	End Sub

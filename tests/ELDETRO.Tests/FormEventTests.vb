@@ -58,4 +58,27 @@ Public Class FormEventTests
             pms.MDIForm1.Close()
         End Using
     End Sub
+
+    ' Production > Production Entry (pmsdisplayMfgNew.ProductionToolStripMenuItem2_Click → Sk_frmProcess): the screen
+    ' opens on the next production number of the manufacturing file, and Esc on its Accept & Print / Close buttons
+    ' goes back to the protocol box as on Accept.
+    <Fact>
+    Public Sub ProductionEntryOpensOnTheNextNumberAndEscOnItsButtonsReturnsToTheProtocol()
+        Dim mfg = CompanyFile.Create("st_pmsM")
+        Dim con As New ADODB.Connection
+        con.Open(pms.JK_BuildAccdbConnectionString(mfg, "", ""))
+        con.Execute("Insert Into processing (processingname, sno) Values ('4', '4')")
+        con.Close()
+        Module10.PmsConMfg = pms.JK_BuildAccdbConnectionString(mfg, "", "")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form As New Sk_frmProcess
+            form.Show()
+            Assert.Equal("5", form.Text1.Text)
+
+            form.Command3.Focus()
+            Fire(form.Command3, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.True(form.Text41.Focused)
+            form.Close()
+        End Using
+    End Sub
 End Class
