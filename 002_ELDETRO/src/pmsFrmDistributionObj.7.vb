@@ -76,6 +76,36 @@ Partial Class pmsFrmDistributionObj
         On Error Resume Next
         btnAccept.BackColor = Color.Lime
     End Sub
+    ' Close: the dialog is hidden, keeping what was entered for the caller to read after ShowDialog.
+    Private Sub btnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccept.Click
+        On Error Resume Next
+        Me.Hide()
+    End Sub
+    Private Sub btnAccept_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnAccept.KeyDown
+        On Error Resume Next
+        Keyb(e)
+    End Sub
+
+    ' Ticking "Place of supply and address of delivery is same" copies the supply side to the delivery side,
+    ' which the supply boxes' TextChanged then keep in step while it stays ticked.
+    Private Sub Check1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Check1.CheckStateChanged
+        On Error Resume Next
+        If Check1.Checked = True Then
+            txtPlaceOfDeliveryDiff.Text = txtPlaceOfSupply.Text.Trim
+            txtDeliveryAddress.Text = txtAddressOfSupply.Text.Trim
+            txtDeliveryState.Text = txtSupplyState.Text.Trim
+            txtDeliveryStateCode.Text = txtSupplyStateCode.Text.Trim
+        End If
+    End Sub
+    Private Sub Check1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Check1.KeyDown
+        On Error Resume Next
+        If e.KeyCode = Keys.Escape Then btnAccept.Focus()
+    End Sub
+    Private Sub Check1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Check1.KeyPress
+        On Error Resume Next
+        If Asc(e.KeyChar) = Keys.Return Then KeyF(e)
+    End Sub
+
     Private Sub txtRMTime_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtRMTime.KeyDown
         If e.KeyCode = Keys.Escape Then
             If Frame3.Visible = True Then

@@ -81,4 +81,25 @@ Public Class FormEventTests
             form.Close()
         End Using
     End Sub
+
+    ' Sale > document information (Form3 → pmsFrmDistributionObj, shown with ShowDialog): ticking "Place of supply
+    ' and address of delivery is same" copies the supply side to the delivery side, and Close ends the dialog
+    ' keeping what was entered.
+    <Fact>
+    Public Sub DocumentInformationCopiesSupplyToDeliveryAndCloseEndsTheDialog()
+        CompanyFile.Open(CompanyFile.Create())
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form As New pmsFrmDistributionObj
+            form.Show()
+            form.txtPlaceOfSupply.Text = "AGRA"
+            form.txtAddressOfSupply.Text = "12 MG ROAD"
+            form.Check1.Checked = True
+            Assert.Equal("AGRA|12 MG ROAD", form.txtPlaceOfDeliveryDiff.Text & "|" & form.txtDeliveryAddress.Text)
+
+            form.btnAccept.PerformClick()
+            Assert.False(form.Visible)
+            Assert.Equal("12 MG ROAD", form.txtDeliveryAddress.Text)
+            form.Dispose()
+        End Using
+    End Sub
 End Class
