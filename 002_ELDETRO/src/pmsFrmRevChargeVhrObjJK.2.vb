@@ -276,7 +276,7 @@ ERR1:
         On Error Resume Next
         Button2.BackColor = Color.Red
     End Sub
-    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Button2.KeyDown
+    Private Sub Button2_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Button2.KeyDown, Command1.KeyDown, Command2.KeyDown
         On Error Resume Next
         If e.KeyCode = Keys.Escape Then
             If RkFlexGrid.Rows > 1 Then

@@ -102,4 +102,25 @@ Public Class FormEventTests
             form.Dispose()
         End Using
     End Sub
+
+    ' Account > Voucher with reverse charge (Form7JK → pmsFrmRevChargeVhrObjJK, shown with ShowDialog): a discount
+    ' typed on the line works out its amount as the rate does, and Accept marks the dialog accepted (Lblstatus 1,
+    ' which the voucher reads) and hides it.
+    <Fact>
+    Public Sub ReverseChargeLineDiscountWorksOutAndAcceptMarksTheDialogAccepted()
+        CompanyFile.Open(CompanyFile.Create())
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form As New pmsFrmRevChargeVhrObjJK
+            form.Show()
+            form.txtqty.Text = "2"
+            form.txtRate.Text = "10"
+            form.txtdiscount.Text = "10"
+            Assert.Equal("20.00|2.00", form.txtAmount.Text & "|" & form.txtDiscAmt.Text)
+
+            form.Command1.PerformClick()
+            Assert.Equal("1", form.Lblstatus.Text)
+            Assert.False(form.Visible)
+            form.Dispose()
+        End Using
+    End Sub
 End Class
