@@ -679,4 +679,21 @@ Select_Case_Exit:
         On Error Resume Next
         CType(eventSender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.Lime
     End Sub
+
+    ' The "8" beside the current backup path picks its folder, as Command10 does for the other path.
+    Private Sub Command9_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command9.Click
+        On Error Resume Next
+        Dim clsFolder As New FolderBrowserDialog
+        clsFolder.RootFolder = Environment.SpecialFolder.MyComputer
+        clsFolder.SelectedPath = Environment.CurrentDirectory
+        If txtcurrentpath.Text.Trim <> "" AndAlso Directory.Exists(txtcurrentpath.Text.Trim) Then clsFolder.SelectedPath = txtcurrentpath.Text.Trim
+        clsFolder.Description = "Select a Directory"
+        clsFolder.ShowNewFolderButton = True
+        If clsFolder.ShowDialog() = DialogResult.OK Then txtcurrentpath.Text = clsFolder.SelectedPath
+        clsFolder.Dispose()
+    End Sub
+    Private Sub Commandx_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Commandx.Click
+        On Error Resume Next
+        Me.Close()
+    End Sub
 End Class

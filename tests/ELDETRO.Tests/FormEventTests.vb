@@ -123,4 +123,24 @@ Public Class FormEventTests
             form.Dispose()
         End Using
     End Sub
+
+    ' Utility > Backup (kfrmnewbackup): the "8" beside the current backup path opens the folder picker, and the
+    ' Cancel shown on the restore tab closes the screen.
+    <Fact>
+    Public Sub BackupPathPickerOpensAndCancelClosesTheBackupScreen()
+        CompanyFile.Open(CompanyFile.Create())
+        Using answers As New ModalAnswers(DialogResult.Cancel)
+            Dim form As New kfrmnewbackup
+            form.Show()
+            form.txtcurrentpath.Text = "/tmp"
+            answers.Seen.Clear()
+            form.Command9.PerformClick()
+            Assert.Single(answers.Seen)
+            Assert.Equal("/tmp", form.txtcurrentpath.Text)
+
+            form.SSTab1.SelectedIndex = 1
+            form.Commandx.PerformClick()
+            Assert.True(form.IsDisposed)
+        End Using
+    End Sub
 End Class
