@@ -121,7 +121,7 @@ Partial Friend Class Sk_FrmHolidayManagement
 	Private Sub Command8_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command8.MouseMove
 		On Error Resume Next
 	End Sub
-	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
+	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click, Command10.Click
 		On Error Resume Next
 		Dim MyAns As MsgBoxResult
 		Dim MyMsg As String = String.Empty
@@ -150,7 +150,7 @@ Partial Friend Class Sk_FrmHolidayManagement
 		On Error Resume Next
 		Command9.BackColor = System.Drawing.ColorTranslator.FromOle(&H80FF&)
 	End Sub
-	Private Sub Command9_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command9.KeyDown
+	Private Sub Command9_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command9.KeyDown, Command11.KeyDown
 		On Error Resume Next
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
 			MaskEdBox6.Focus()

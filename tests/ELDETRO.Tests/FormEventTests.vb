@@ -143,4 +143,26 @@ Public Class FormEventTests
             Assert.True(form.IsDisposed)
         End Using
     End Sub
+
+    ' Utility > Message / Reminder (MDIFormNew.mnuutlmessrema_Click → Sk_FrmHolidayManagement): Delete on the
+    ' Special Date Entry tab, answered Yes, removes the operator's special-date reminders and leaves the others'.
+    <Fact>
+    Public Sub SpecialDateDeleteRemovesTheOperatorsRemindersOnly()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.LoginOperator = "Administrator"
+        pms.G_Con.Execute("Insert Into operator (sno, username) Values (1, 'Administrator')")
+        pms.G_Con.Execute("Insert Into specialreminderdetail (OperatorNo, Sno, Name) Values ('1', '1', 'Ram')")
+        pms.G_Con.Execute("Insert Into specialreminderdetail (OperatorNo, Sno, Name) Values ('2', '2', 'Shyam')")
+        pms.G_Con.Execute("Insert Into specialreminder (OperatorNo) Values ('1')")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form = ELDETRO.My.MyProject.Forms.Sk_FrmHolidayManagement
+            form.Show()
+            form.SSTab1.SelectedIndex = 2
+            form.Command11.PerformClick()
+            Dim left = pms.Db.OpenRecordset("Select Name From specialreminderdetail")
+            left.MoveLast()
+            Assert.Equal("1|Shyam", left.RecordCount & "|" & left.Fields("Name").Value)
+            form.Close()
+        End Using
+    End Sub
 End Class
