@@ -272,4 +272,40 @@ Partial Friend Class Form11
 
         JK_SettingDisplayBoard(Me, 0)
     End Sub
+
+    ''' <summary>
+    ''' Purchase bill copy by company (Form11New's twin of this menu), same flow as the by-product copy above.
+    ''' </summary>
+    Public Sub mnurptpurbillcopybycompany_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptpurbillcopybycompany.Click
+        On Error Resume Next
+        Dim docopy As Object
+        Dim r1x, c1x As Object
+        Dim dat1, dat2 As Date
+        dat1 = cdt1 : dat2 = cdt2
+        Dim ObjReportEss As PmsEssReportNet.ReportEssNet = New PmsEssReportNet.ReportEssNet
+        Dim Target As Form11 = Me
+        If NewWinFlag > 0 Then
+            Target = New Form11
+        Else
+            Form11Clear(Nothing)
+            Combo1.Visible = False
+            Combo2.Visible = False
+        End If
+        retval2 = ObjReportEss.PurchaseReportBillCopy_Main(Target, ADOStrcnn, UseReportDateUniv, dat1, dat2, DispStack, DispRecord, LoginOperator, "", "", 0)
+        docopy = retval2.Item("2")
+        For r1x = LBound(docopy, 1) To UBound(docopy, 1)
+            For c1x = LBound(docopy, 2) To UBound(docopy, 2)
+                DispRecord(r1x, c1x) = docopy(r1x, c1x)
+            Next
+        Next
+        Target.MSHFlexGrid1.Focus()
+        DispStack = retval2.Item("1")
+        Dim t As Integer = retval2.Item("1")
+        Dim ParameterString() As String = Split(DispRecord(t, 0), "|PMS|")
+        dat1 = DispRecord(t, ParameterString(1))
+        dat2 = DispRecord(t, ParameterString(1) + 1)
+        cdt1 = dat1
+        cdt2 = dat2
+        JK_SettingDisplayBoard(Me, 0)
+    End Sub
 End Class

@@ -165,4 +165,24 @@ Public Class FormEventTests
             form.Close()
         End Using
     End Sub
+
+    ' Reports (old window, Form11) > Purchase > Bill Copy > By Company: the menu item runs the purchase bill-copy
+    ' report into the window and pushes its entry onto DispRecord, as Form11New's twin does.
+    <Fact>
+    Public Sub OldReportWindowPurchaseBillCopyByCompanyRunsTheReport()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (7, 'Sun Pharma')")
+        pms.Db.Execute("Insert Into purchase (invno, invdate, pcode, gross) Values ('P1', #04/09/2026#, 7, 500)")
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #4/30/2026#
+        pms.DispStack = 0
+        ReDim pms.DispRecord(100, 40)
+        Using answers As New ModalAnswers(DialogResult.OK)
+            Dim window As New Form11
+            window.mnurptpurbillcopybycompany.PerformClick()
+            Assert.Equal(1, CInt(pms.DispStack))
+            Assert.Contains("Purchase", CStr(pms.DispRecord(1, 0)))
+            window.Dispose()
+        End Using
+    End Sub
 End Class
