@@ -381,6 +381,8 @@ Module Sk_ModSelection
         If nameCol < 0 Then nameCol = If(rows(0).Length > 1, 1, 0)
         If codeCol < 0 Then codeCol = 0
         P_PrdCount = Math.Max(0, rows.Count - 1)
+        ' P_ShowForm False (the screens' Load) only counts the products; the list opens on the product box.
+        If Not CBool(P_ShowForm) Then Return 0
 
         Dim frm As SK_FrmMulticolSelection = TryCast(P_Form, SK_FrmProdSelectionUnv)
         If frm Is Nothing OrElse frm.IsDisposed Then frm = New SK_FrmProdSelectionUnv
