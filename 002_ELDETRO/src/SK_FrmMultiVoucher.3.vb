@@ -89,7 +89,19 @@ Partial Class SK_FrmMultiVoucher
         amount = Nothing
     End Sub
 	
-	Private Sub Command7_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command7.MouseDown
+	' CR ADJUST: the credit-side twin of DR ADJUST (Command7), adjusting the first CR party's bills into LBLCRADJ.
+	Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+		Dim amount As Double
+		Dim C As Integer
+		Command5.Focus()
+		amount = Val(Label22.Text)
+		If Val(amount) > 0 Then
+			C = SK_GetAdjPcode(Me, 2)
+			Call Sk_AdjustBill(Val(Text1.Text), Val(C), MaskEdBox1.Text, Val(amount), LBLCRADJ, ADJ_TYPE.ADJ_MJRNCR)
+		End If
+	End Sub
+	
+	Private Sub Command7_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command7.MouseDown, Command5.MouseDown
 		On Error Resume Next
 		' MouseButtons.Left is &H100000 and Right is &H200000, so Button is 1 or 2; the event is
 		' rebuilt and passed to the form handler so a right-click on a button also opens the

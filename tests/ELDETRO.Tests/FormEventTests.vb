@@ -185,4 +185,28 @@ Public Class FormEventTests
             window.Dispose()
         End Using
     End Sub
+
+    ' Account > Multi Journal (SK_FrmMultiVoucher): CR ADJUST opens the bill adjustment of the first CR party for the
+    ' voucher total, as DR ADJUST does for the DR side.
+    <Fact>
+    Public Sub MultiJournalCreditAdjustOpensTheCreditPartysBillAdjustment()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (5, 'Ram Medicals')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('9', #04/05/2026#, 5, 30, 0)")
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        Using answers As New ModalAnswers(DialogResult.Cancel)
+            Dim form As New SK_FrmMultiVoucher
+            form.Show()
+            form.MSHFlexGrid1.Rows = 2
+            If form.MSHFlexGrid1.Cols < 5 Then form.MSHFlexGrid1.Cols = 5
+            form.MSHFlexGrid1.set_TextMatrix(1, 0, "CR")
+            form.MSHFlexGrid1.set_TextMatrix(1, 4, "5")
+            form.Label22.Text = "30.00"
+            answers.Seen.Clear()
+            form.Command5.PerformClick()
+            Assert.NotEmpty(answers.Seen)
+            form.Dispose()
+            pms.MDIForm1.Close()
+        End Using
+    End Sub
 End Class
