@@ -246,6 +246,8 @@ Partial Class AS_frmCustomeMsgBox
 		'
 		Me.imgList.ImageStream = CType(resources.GetObject("imgList.ImageStream"), System.Windows.Forms.ImageListStreamer)
 		Me.imgList.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+		' The form's resources hold no images: four blank placeholders take the keys below.
+		If Me.imgList.Images.Count = 0 Then Me.imgList.Images.AddStrip(New System.Drawing.Bitmap(64, 16))
 		Me.imgList.Images.SetKeyName(0, "")
 		Me.imgList.Images.SetKeyName(1, "")
 		Me.imgList.Images.SetKeyName(2, "")

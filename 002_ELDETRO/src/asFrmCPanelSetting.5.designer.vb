@@ -2774,6 +2774,8 @@ Partial Class asFrmCPanelSetting
         '
         Me.imgList1.ImageStream = CType(resources.GetObject("imgList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.imgList1.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        ' The form's resources hold no images: one blank placeholder takes the key below.
+        If Me.imgList1.Images.Count = 0 Then Me.imgList1.Images.AddStrip(New System.Drawing.Bitmap(16, 16))
         Me.imgList1.Images.SetKeyName(0, "")
         '
         'Frame1

@@ -24,7 +24,12 @@ Friend Module CompanyFile
     End Function
 
     ' The globals the program sets when it opens a company (ModBeforeStart.pmsOpenCompany).
+    ' A company opens in a fresh program: no main window yet, and the parameter tables are read again on first use
+    ' (tests share one process, where an earlier test's window or parameters would otherwise remain).
     Friend Sub Open(file As String)
+        ELDETRO.pms.MDIForm1 = Nothing
+        ELDETRO.KbModCommonForAll.dtParameter = New System.Data.DataTable
+        ELDETRO.KbModCommonForAll.dtParameter2 = New System.Data.DataTable
         ELDETRO.pms.ADOStrcnn = ELDETRO.pms.JK_BuildAccdbConnectionString(file, "", "")
         ELDETRO.pms.G_Con = New ADODB.Connection
         ELDETRO.pms.G_Con.Open(ELDETRO.pms.ADOStrcnn)
