@@ -720,5 +720,7 @@ Partial Friend Class Form11New
         Me.InitializeComponentPart3()
         Me.InitializeComponentPart4()
         Me.InitializeComponentPart5()
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.PerformLayout()
     End Sub
 End Class
