@@ -1488,12 +1488,14 @@ Partial Friend Class Extra1New
         Me.AllToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnurptgodownwisesalesstockstatementdetail, Me.mnurptgodownwisesalesstockstatementgroupsummary, Me.mnurptgodownwisesalesstockstatementsummary})
         Me.BrandToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnurptExtra_3, Me.mnurptlevelBrandMonthly})
         Me.BrandWiseToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnurptlevelBrandwiseSale})
+        Me.InvoiceDetailToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MiscellaneousToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnurptExtra_8, Me.mnurptExtra_9, Me.mnurptExtra_10, Me.mnurptExtra_2907_1, Me.mnurptExtra_2907_2, Me.mnurptLevelcompany, Me.mnurptlevelSaleBillCopyAll, Me.mnuvehiclesummaryreport, Me.InvoiceDetailToolStripMenuItem})
         Me.ProductionConversionToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnurptotherreporConversion_Report_datePlanWise, Me.mnurptotherreporConversion_ReportProduct_Wise})
         Me.EComOrderToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MasterToolStripMenuItem, Me.ImportToolStripMenuItem, Me.ConvertToolStripMenuItem, Me.ReportToolStripMenuItem})
         Me.MasterToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWebVehicleMaster, Me.mnuWebFactoryMaster})
         Me.ImportToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuImportWebOrder})
         Me.ConvertToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOrderToSaleInvoice})
+        Me.InvoiceDetailToolStripMenuItem.Name = "InvoiceDetailToolStripMenuItem"
         Me.InvoiceDetailToolStripMenuItem.Text = "Invoice Detail"
         Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SalesManWiseReportToolStripMenuItem, Me.SchemeLedgerToolStripMenuItem, Me.CollectionToolStripMenuItem, Me.OutstandingToolStripMenuItem, Me.HeadQtrWiseToolStripMenuItem, Me.ContributionToolStripMenuItem, Me.SalesmanMsrAnalaysisReportToolStripMenuItem, Me.CommissionReportToolStripMenuItem, Me.GodownWiseToolStripMenuItem, Me.BrandToolStripMenuItem, Me.BrandWiseToolStripMenuItem, Me.ComparativeAnalysisToolStripMenuItem, Me.MiscellaneousToolStripMenuItem, Me.SchemeCircularToolStripMenuItem2, Me.ProductionConversionToolStripMenuItem, Me.EComOrderToolStripMenuItem, Me.SchemeReportToolStripMenuItem, Me.ManualReceiptReportToolStripMenuItem1, Me.mnurptallsalesman1, Me.NonTransactedPartyToolStripMenuItem, Me.MasterReportToolStripMenuItem, Me.LoanAllotToolStripMenuItem, Me.mnurptMYear, Me.mnumultihead, Me.mnuloyaltiprogram})
         Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Command5)
