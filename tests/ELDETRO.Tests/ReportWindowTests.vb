@@ -15,7 +15,6 @@ Public Class ReportWindowTests
     End Function
 
     Private Shared Function OpenFromMainMenu(Of T As Windows.Forms.Form)(click As Func(Of MDIFormNew, Windows.Forms.ToolStripMenuItem)) As T
-        pms.MDIForm1 = New Windows.Forms.Form With {.IsMdiContainer = True}
         Dim mdi As New MDIFormNew
         Using answers As New ModalAnswers(Windows.Forms.DialogResult.OK)
             click(mdi).PerformClick()
@@ -33,6 +32,8 @@ Public Class ReportWindowTests
         pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('3', #05/01/2026#, 5, 70, 0)")
         pms.cdt1 = #4/1/2026#
         pms.cdt2 = #4/30/2026#
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Windows.Forms.Form With {.IsMdiContainer = True}
         Dim window = OpenFromMainMenu(Of Form11New)(Function(m) m.mnuutlrptana)
         Try
             Dim menuPanel = window.ToolStripContainer1.TopToolStripPanel
@@ -53,12 +54,16 @@ Public Class ReportWindowTests
             Assert.Equal({"Date|Bills|Amount", "02/04/2026|1|100.00", "09/04/2026|1|50.00", "Total|2.00|150.00"}, shown)
         Finally
             window.Dispose()
+            pms.MDIForm1.Dispose()
+            pms.MDIForm1 = mainWindow
         End Try
     End Sub
 
     <Fact>
     Public Sub SalesmanWindowReachesItsReportsFromItsMenus()
         CompanyFile.Open(CompanyFile.Create())
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Windows.Forms.Form With {.IsMdiContainer = True}
         Dim window = OpenFromMainMenu(Of Extra1New)(Function(m) m.mnuutlrptanareportff)
         Try
             Dim menu = window.MainMenu1.Items
@@ -69,6 +74,8 @@ Public Class ReportWindowTests
             Assert.Same(window.mnurptMYearSelection, FindItem(menu, "Multi Year", "Multi Year Selection"))
         Finally
             window.Dispose()
+            pms.MDIForm1.Dispose()
+            pms.MDIForm1 = mainWindow
         End Try
     End Sub
 End Class
