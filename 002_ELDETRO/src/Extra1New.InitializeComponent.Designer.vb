@@ -1533,6 +1533,8 @@ Partial Friend Class Extra1New
         Me.pnlMenuArrangement.PerformLayout()
         Me.ToolBar.ResumeLayout(False)
         Me.ToolBar.PerformLayout()
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.PerformLayout()
         CType(Me.MSHFlexGrid1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.Label8, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
