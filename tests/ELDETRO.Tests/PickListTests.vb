@@ -1,0 +1,61 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' The shared pick-lists and dialogs not covered by DialogTests, driven through their own callers:
+' - Sale > Invoice (Form3): F2 in the invoice number box (Text5_KeyUp) lists the sale invoices on the common
+'   look-up window (JK_FrmSelectionF2 → JK_BindDataGridForF2 → KbBindDataGrid); Enter on a row puts that
+'   invoice number into the sale screen.
+Public Class PickListTests
+    <Fact>
+    Public Sub InvoiceListOfTheSaleScreenPutsTheChosenInvoiceIntoTheNumberBox()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 1, 'Continue')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, noitem, invoicetype) Values ('7', #05/02/2026#, #10:00:00#, 11, 100, 1, 1)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, noitem, invoicetype) Values ('8', #05/03/2026#, #11:00:00#, 12, 250, 2, 2)")
+        Dim sale As New Form3
+        Dim offered As New List(Of String)
+        ' The default list runs oldest first; Down moves to the second invoice, Enter keeps it.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim list = CType(shown, KbFrmCommonDataGrid)
+                                          For Each row As DataGridViewRow In list.dg.Rows
+                                              offered.Add(CStr(row.Cells(0).Value) & "/" & CStr(row.Cells(3).Value))
+                                          Next
+                                          list.dg.CurrentCell = list.dg.Rows(1).Cells(0)
+                                          Dim key As New Message
+                                          list.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {key, Keys.Return})
+                                      End Sub
+
+        Using New WhenShown(Function(f) TypeOf f Is KbFrmCommonDataGrid AndAlso f.Text = "SALE INVOICE SELECTION", pick)
+            sale.Text5_KeyUp(sale.Text5, New KeyEventArgs(Keys.F2))
+        End Using
+
+        Assert.Equal({"7/Ram Medicals", "8/Shyam Pharma"}, offered)
+        Assert.Equal("8", sale.Text5.Text.Trim)
+        sale.Dispose()
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+End Class
