@@ -5,6 +5,9 @@ Imports ELDETRO
 ' - Sale > Invoice (Form3): F2 in the invoice number box (Text5_KeyUp) lists the sale invoices on the common
 '   look-up window (JK_FrmSelectionF2 → JK_BindDataGridForF2 → KbBindDataGrid); Enter on a row puts that
 '   invoice number into the sale screen.
+' - Reports (Form11New) > right-click > Change Date (PopupMenuChangeDate_Click → Module2.Get_Dialog): the period
+'   dialog SK_FrmDateDialog; the dates typed and accepted with Enter become the report period (pms.cdt1/cdt2);
+'   on Escape Get_Dialog answers 5.
 Public Class PickListTests
     <Fact>
     Public Sub InvoiceListOfTheSaleScreenPutsTheChosenInvoiceIntoTheNumberBox()
@@ -33,6 +36,45 @@ Public Class PickListTests
         Assert.Equal({"7/Ram Medicals", "8/Shyam Pharma"}, offered)
         Assert.Equal("8", sale.Text5.Text.Trim)
         sale.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ChangeDateOfTheReportWindowTakesThePeriodTypedInTheDateDialog()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #3/31/2027#
+        pms.UseReportDateUniv = False
+        Dim window As New Form11New
+        Dim offered As New List(Of String)
+        Dim typeDates As Action(Of Form) = Sub(shown)
+                                               Dim dialog = CType(shown, SK_FrmDateDialog)
+                                               offered.Add(dialog.MaskedTextBox1.Text & "-" & dialog.MaskedTextBox2.Text)
+                                               dialog.MaskedTextBox1.Text = "01/05/2026"
+                                               dialog.MaskedTextBox2.Text = "31/05/2026"
+                                               Press(dialog.MaskedTextBox2, Keys.Return)
+                                           End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmDateDialog, typeDates)
+            window.PopupMenuChangeDate.PerformClick()
+        End Using
+
+        Assert.Equal({"01/04/2026-31/03/2027"}, offered)
+        Assert.Equal(#5/1/2026#, pms.cdt1)
+        Assert.Equal(#5/31/2026#, pms.cdt2)
+        Assert.True(pms.UseReportDateUniv)
+
+        ' Escape: Get_Dialog answers 5 (the caller's cancel).
+        Dim answer As Integer
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmDateDialog, Sub(shown)
+                                                                          Press(shown, Keys.Escape)
+                                                                      End Sub)
+            answer = Module2.Get_Dialog(0, 0, 0, 0, "report.date-range", "")
+        End Using
+        Assert.Equal(5, answer)
+        window.Dispose()
+    End Sub
+
+    Private Shared Sub Press(target As Control, key As Keys)
+        target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyEventArgs(key)})
     End Sub
 
     ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
