@@ -8,6 +8,8 @@ Imports ELDETRO
 ' - Reports (Form11New) > right-click > Change Date (PopupMenuChangeDate_Click → Module2.Get_Dialog): the period
 '   dialog SK_FrmDateDialog; the dates typed and accepted with Enter become the report period (pms.cdt1/cdt2);
 '   on Escape Get_Dialog answers 5.
+' - Reports (Form11New) > F12 (Form11_KeyDown): the program's PrintDialog over the report grid; Preview hands the
+'   grid's rows to the grid print (Sk_GridPrintPreview), which writes them as pages into GridData.
 Public Class PickListTests
     <Fact>
     Public Sub InvoiceListOfTheSaleScreenPutsTheChosenInvoiceIntoTheNumberBox()
@@ -70,6 +72,35 @@ Public Class PickListTests
             answer = Module2.Get_Dialog(0, 0, 0, 0, "report.date-range", "")
         End Using
         Assert.Equal(5, answer)
+        window.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrintDialogOfTheReportWindowHandsTheGridToTheGridPrint()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into party (pcode, pname, city) Values (5, 'Ram Medicals', 'Agra')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('1', #04/02/2026#, 5, 100, 40)")
+        pms.Db.Execute("Insert Into griddata (sno, griddata) Values (9, 'an earlier print')")
+        Dim window As New Form11New
+        Dim record(100, 40) As Object
+        Call New PmsEssReportNet.ReportEssNet().SaleReportBillAll_Main_Fast(window, pms.ADOStrcnn, True, #4/1/2026#, #4/30/2026#, -1, record, "Owner", "", "", 0)
+        window.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window, {New KeyEventArgs(Keys.F12)})
+        Dim dialog = Application.OpenForms.OfType(Of ELDETRO.PrintDialog)().Single()
+        Assert.True(dialog.Visible)
+        Assert.True(dialog.Frame1.Visible)
+
+        dialog.Command2.PerformClick()
+
+        Dim rs = pms.Db.OpenRecordset("Select sno, griddata From griddata Order By sno")
+        Dim pages As New List(Of String)
+        Do Until rs.EOF
+            pages.Add(rs.Fields("sno").Value & ":" & rs.Fields("griddata").Value)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Assert.Single(pages)
+        Assert.Contains("Ram Medicals", pages(0))
+        Assert.False(dialog.Visible)
         window.Dispose()
     End Sub
 
