@@ -48,6 +48,7 @@ Public Class DataAccessTests
         Finally
             frm.Close()
             pms.MDIForm1.Dispose()
+            pms.MDIForm1 = Nothing
         End Try
     End Sub
 

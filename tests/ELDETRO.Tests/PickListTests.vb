@@ -17,6 +17,9 @@ Public Class PickListTests
         pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
         pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 1, 'Continue')")
         pms.Db.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, noitem, invoicetype) Values ('7', #05/02/2026#, #10:00:00#, 11, 100, 1, 1)")
+        ' The list is read through G_con1, which the program opens beside G_Con when a company is opened.
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
         pms.Db.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, noitem, invoicetype) Values ('8', #05/03/2026#, #11:00:00#, 12, 250, 2, 2)")
         Dim sale As New Form3
         Dim offered As New List(Of String)
