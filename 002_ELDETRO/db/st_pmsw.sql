@@ -5223,3 +5223,33 @@ INSERT INTO operatorgroup (sno, groupname) VALUES (1, 'PMS Admin');
 -- The menu rights row (mdi_menu) that the main window reads on every login: every menu on, as for the first
 -- administrator; the rights screens change it.
 INSERT INTO mdi_menu VALUES (-1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1);
+-- Account groups the code reads by number (groupaccount.groupaccno = party.accounttype): 1 customers and 2 suppliers
+-- (party lists), 10/13/12 and 11/15 the trading and profit & loss sides (balance sheet passes), 14 closing stock,
+-- 16 CASH and 17 BANKS (the names the cash/bank master falls back to), 20 GST accounts, 30 salesmen.
+-- accountbook 'B' groups carry their balances into the next year; 'P' groups close into profit & loss.
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (1, 'SUNDRY DEBTORS', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (2, 'SUNDRY CREDITORS', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (10, 'DIRECT EXPENSES', 0, 'P');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (11, 'INDIRECT EXPENSES', 0, 'P');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (12, 'PURCHASE ACCOUNTS', 0, 'P');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (13, 'SALES ACCOUNTS', 0, 'P');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (14, 'STOCK-IN-HAND', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (15, 'INDIRECT INCOMES', 0, 'P');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (16, 'CASH', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (17, 'BANKS', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder, accountbook) VALUES (20, 'DUTIES & TAXES', 0, 'B');
+INSERT INTO groupaccount (groupaccno, groupname, groupunder) VALUES (30, 'SALESMAN', 0);
+-- The default accounts, party codes 1 to 10 (the start-up check wants all ten): 1 cash (receipts post to it),
+-- 2 purchase and 6 debit note (type 12 balances purchase and debit notes), 3 sale and 7 credit note (type 13 balances
+-- sale and credit notes), 4 closing stock, 8 round off, 9 discount, 10 freight (the ledger's ReturnRound,
+-- ReturnDiscount, ReturnFreight).
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (1, 'CASH', 16, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (2, 'PURCHASE', 12, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (3, 'SALE', 13, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (4, 'STOCK', 14, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (5, 'GENERAL ACCOUNT', 11, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (6, 'DEBIT NOTE', 12, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (7, 'CREDIT NOTE', 13, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (8, 'ROUND OFF', 11, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (9, 'DISCOUNT', 11, 'Continue', 0, 0, 0, 0);
+INSERT INTO party (pcode, pname, accounttype, status, debit, credit, cropening, dropening) VALUES (10, 'FREIGHT', 10, 'Continue', 0, 0, 0, 0);

@@ -45,7 +45,7 @@ Public Class MasterScreenTests
         Try
             Using answers As New ModalAnswers(DialogResult.Yes)
                 PartyLoad(frm)
-                Assert.Equal("1", frm.Text1.Text)
+                Assert.Equal("11", frm.Text1.Text)
                 frm.Text2.Text = "Ram Medicals"
                 frm.Combo2.Text = "CASH-IN-HAND"
                 frm.TxtgroupNo.Text = "12"
@@ -55,11 +55,11 @@ Public Class MasterScreenTests
                 Assert.Contains(answers.Seen, Function(s) s.Contains("Accept !!!"))
             End Using
 
-            Assert.Equal("Ram Medicals|12|Agra|5000", Row("Select pname, accounttype, city, creditlimit From party Where pcode = 1"))
-            Assert.Equal("2", frm.Text1.Text)
+            Assert.Equal("Ram Medicals|12|Agra|5000", Row("Select pname, accounttype, city, creditlimit From party Where pcode = 11"))
+            Assert.Equal("12", frm.Text1.Text)
 
             pms.Menu16 = 702
-            frm.Text1.Text = "1"
+            frm.Text1.Text = "11"
             RK_PartyRead(frm)
             Assert.Equal("Ram Medicals|CASH-IN-HAND|Agra|&Modify", frm.Text2.Text & "|" & frm.Combo2.Text & "|" & frm.Text5.Text & "|" & frm.Command1.Text)
         Finally
@@ -218,8 +218,8 @@ Public Class MasterScreenTests
     <Fact>
     Public Sub JournalPostsItsLinesToTheAccounts()
         OpenCompany()
-        pms.Db.Execute("Insert Into party (pcode, pname, debit, credit) Values (5, 'Ram Medicals', 0, 0)")
-        pms.Db.Execute("Insert Into party (pcode, pname, debit, credit) Values (6, 'Cash', 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, debit, credit) Values (11, 'Ram Medicals', 0, 0)")
+        ' The Cr side goes to the template's default CASH account (party code 1).
         ' The company row of this financial year (as the new-company wizard writes it), which the number pool reads.
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
         pms.Dbopen(0)
@@ -242,7 +242,7 @@ Public Class MasterScreenTests
                 ' The cursor leaves the number (Text1_Validating reserves it) before the lines are typed.
                 frm.Text58.Focus()
                 Application.DoEvents()
-                For Each line In {"Dr|Ram Medicals|250|", "Cr|Cash||250"}
+                For Each line In {"Dr|Ram Medicals|250|", "Cr|CASH||250"}
                     Dim part = line.Split("|"c)
                     frm.Text58.Text = part(0)
                     frm.Text3.Text = part(1)
@@ -258,9 +258,9 @@ Public Class MasterScreenTests
             End Using
 
             Assert.Equal("1|2", Row("Select mno, noofitem From journal"))
-            Assert.Equal("250|0", Row("Select debit, credit From party Where pcode = 5"))
-            Assert.Equal("0|250", Row("Select debit, credit From party Where pcode = 6"))
-            Assert.Equal("Dr|250|0", Row("Select acctype, dramount, cramount From journaldetail Where pcode = 5"))
+            Assert.Equal("250|0", Row("Select debit, credit From party Where pcode = 11"))
+            Assert.Equal("0|250", Row("Select debit, credit From party Where pcode = 1"))
+            Assert.Equal("Dr|250|0", Row("Select acctype, dramount, cramount From journaldetail Where pcode = 11"))
         Finally
             Using New ModalAnswers()
                 frm.Close()
