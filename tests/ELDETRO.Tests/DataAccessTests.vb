@@ -48,6 +48,7 @@ Public Class DataAccessTests
         Finally
             frm.Close()
             pms.MDIForm1.Dispose()
+            pms.MDIForm1 = Nothing
         End Try
     End Sub
 
@@ -59,23 +60,23 @@ Public Class DataAccessTests
         Using New ModalAnswers()
             pms.Dbopen(1)
         End Using
-        pms.G_Con.Execute("Insert Into party (pcode, pname, monthlygross) Values (5, 'Ram Traders', 50000)")
-        pms.G_Con.Execute("Insert Into party (pcode, pname, monthlygross) Values (6, 'Shyam Stores', 0)")
-        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('1', #05/04/2026#, 5, 20000)")
-        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('2', #05/31/2026#, 5, 25000)")
-        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('3', #04/30/2026#, 5, 30000)")
-        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('4', #05/10/2026#, 6, 90000)")
-        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('7', #05/10/2026#, 5, 9000)")
+        pms.G_Con.Execute("Insert Into party (pcode, pname, monthlygross) Values (11, 'Ram Traders', 50000)")
+        pms.G_Con.Execute("Insert Into party (pcode, pname, monthlygross) Values (12, 'Shyam Stores', 0)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('1', #05/04/2026#, 11, 20000)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('2', #05/31/2026#, 11, 25000)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('3', #04/30/2026#, 11, 30000)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('4', #05/10/2026#, 12, 90000)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, pcode, gross) Values ('7', #05/10/2026#, 11, 9000)")
 
         Using answers As New ModalAnswers()
             ' Bill 7 is being saved again: its old gross does not count, the new 6000 does (45000 + 6000 > 50000).
-            Assert.False(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(5, "7", #5/20/2026#, "", 6000, "sale", 1))
+            Assert.False(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(11, "7", #5/20/2026#, "", 6000, "sale", 1))
             Dim shown = Assert.Single(answers.Seen)
             Assert.Contains("Party: Ram Traders", shown)
             Assert.Contains("45000.00", shown)
             Assert.Contains("1000.00", shown)
-            Assert.True(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(5, "7", #5/20/2026#, "", 5000, "sale", 1))
-            Assert.True(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(6, "8", #5/20/2026#, "", 5000, "sale", 1))
+            Assert.True(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(11, "7", #5/20/2026#, "", 5000, "sale", 1))
+            Assert.True(Sk_Mod_Req_Globalfunction.asPartyMonthlyGrossCheck(12, "8", #5/20/2026#, "", 5000, "sale", 1))
             Assert.Single(answers.Seen)
         End Using
     End Sub

@@ -14,6 +14,8 @@ Public Class DialogTests
     <Fact>
     Public Sub GroupLedgerShowsOnlyTheGroupAndPartyTickedInItsOptionDialogs()
         CompanyFile.Open(CompanyFile.Create())
+        ' Only these two groups (not the template's), so the option dialog offers just them.
+        pms.Db.Execute("Delete From groupaccount")
         pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname) Values (1, 'Sundry Debtors')")
         pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname) Values (2, 'Sundry Creditors')")
         pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")

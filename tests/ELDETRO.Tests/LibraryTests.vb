@@ -32,6 +32,7 @@ Public Class LibraryTests
             Assert.True(frm.Check3.Focused)
         End Using
         pms.MDIForm1.Dispose()
+        pms.MDIForm1 = Nothing
     End Sub
 
     <Fact>
@@ -52,6 +53,7 @@ Public Class LibraryTests
             frm.Close()
         Next
         pms.MDIForm1.Dispose()
+        pms.MDIForm1 = Nothing
         Assert.Equal(New Object() {0, Windows.Forms.Keys.PageUp, Windows.Forms.Keys.Insert, Windows.Forms.Keys.PageUp}, keys.ToArray())
     End Sub
 

@@ -38,7 +38,7 @@ Public Class MasterScreenTests
     <Fact>
     Public Sub AccountMasterEntrySavesTheAccountAndReadsItBackForModify()
         OpenCompany()
-        pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname, grouptype) Values (12, 'CASH-IN-HAND', 'A')")
+        pms.Db.Execute("Insert Into groupaccount (groupaccno, groupname, grouptype) Values (40, 'CASH-IN-HAND', 'A')")
         pms.UseMultiWindow = True
         pms.Menu16 = 701
         Dim frm As New Form16
@@ -48,14 +48,14 @@ Public Class MasterScreenTests
                 Assert.Equal("11", frm.Text1.Text)
                 frm.Text2.Text = "Ram Medicals"
                 frm.Combo2.Text = "CASH-IN-HAND"
-                frm.TxtgroupNo.Text = "12"
+                frm.TxtgroupNo.Text = "40"
                 frm.Text5.Text = "Agra"
                 frm.Text27.Text = "5000"
                 frm.Command1.PerformClick()
                 Assert.Contains(answers.Seen, Function(s) s.Contains("Accept !!!"))
             End Using
 
-            Assert.Equal("Ram Medicals|12|Agra|5000", Row("Select pname, accounttype, city, creditlimit From party Where pcode = 11"))
+            Assert.Equal("Ram Medicals|40|Agra|5000", Row("Select pname, accounttype, city, creditlimit From party Where pcode = 11"))
             Assert.Equal("12", frm.Text1.Text)
 
             pms.Menu16 = 702

@@ -34,13 +34,13 @@ Public Class ReportLibraryTests
     End Function
 
     Private Shared Sub AddSaleBills()
-        pms.Db.Execute("Insert Into party (pcode, pname, city, msrno) Values (5, 'Ram Medicals', 'Agra', 1)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, msrno) Values (15, 'Ram Medicals', 'Agra', 1)")
         pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype) Values (30, 'Mohan', 'Agra', 30)")
         pms.Db.Execute("Insert Into msr (msrno, msrname) Values (1, 'Sohan')")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('2', #04/09/2026#, 5, 50, 0, 5, 30)")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('1', #04/02/2026#, 5, 100, 40, 10, 30)")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('4', #04/09/2026#, 5, 20, 0, 2, 30)")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('3', #05/01/2026#, 5, 70, 0, 7, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('2', #04/09/2026#, 15, 50, 0, 5, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('1', #04/02/2026#, 15, 100, 40, 10, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('4', #04/09/2026#, 15, 20, 0, 2, 30)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid, prodwisetax, salespersonno) Values ('3', #05/01/2026#, 15, 70, 0, 7, 30)")
     End Sub
 
     <Fact>
@@ -105,12 +105,12 @@ Public Class ReportLibraryTests
     <Fact>
     Public Sub BreakageExpiryReportSumsTheCreditNotesByPartyCompanyAndProduct()
         OpenCompanyForPeriod()
-        pms.Db.Execute("Insert Into party (pcode, pname) Values (5, 'Ram Medicals')")
-        pms.Db.Execute("Insert Into party (pcode, pname) Values (9, 'Cipla')")
-        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (11, 'Crocin', 9)")
-        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('1', #04/05/2026#, 5, 30)")
-        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('2', #04/20/2026#, 5, 12)")
-        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('3', #05/02/2026#, 5, 99)")
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (15, 'Ram Medicals')")
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (19, 'Cipla')")
+        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (11, 'Crocin', 19)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('1', #04/05/2026#, 15, 30)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('2', #04/20/2026#, 15, 12)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('3', #05/02/2026#, 15, 99)")
         pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (1, 11, 3, 1, 30)")
         pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (2, 11, 1, 0, 12)")
         pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, quantityfree, amount) Values (3, 11, 9, 0, 99)")

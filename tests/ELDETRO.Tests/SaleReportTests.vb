@@ -8,10 +8,10 @@ Public Class SaleReportTests
     Public Sub BillWiseSaleReportShowsThePeriodsBillsWithTheirBalance()
         Dim company = CompanyFile.Create()
         CompanyFile.Open(company)
-        pms.Db.Execute("Insert Into party (pcode, pname, city) Values (5, 'Ram Medicals', 'Agra')")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('2', #04/09/2026#, 5, 50, 0)")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('1', #04/02/2026#, 5, 100, 40)")
-        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('3', #05/01/2026#, 5, 70, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city) Values (11, 'Ram Medicals', 'Agra')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('2', #04/09/2026#, 11, 50, 0)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('1', #04/02/2026#, 11, 100, 40)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('3', #05/01/2026#, 11, 70, 0)")
         Dim window As New Form11New
         Dim record(100, 40) As Object
 
