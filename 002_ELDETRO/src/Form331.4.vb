@@ -301,7 +301,7 @@ err_handler:
         Text9.BackColor = System.Drawing.ColorTranslator.FromOle(&HC0FFFF)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, Command2.Click
         On Error Resume Next
         Dim Msg As MsgBoxResult
         Dim StrMessage As String = String.Empty
@@ -369,6 +369,29 @@ err_handler:
         Exit Sub
 ' Resume Next continues with the statement after a failing one, so the steps after a failed call
 ' still run.
+err_handler:
+        Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' Accept: the same save as BtnAcceptPrint_Click without the printed slip.
+    ''' </summary>
+    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
+        On Error GoTo err_handler
+        Dim BILLNOW As String = String.Empty
+        If MsgBox("Are You Sure", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Entry for Another Invoice") = vbYes Then
+            BILLNOW = Text1.Text
+            WriteUserlog(Me.Text, BILLNOW, "", "", "", "", "", "", Nothing, 1, 0)
+            CommittAdd(Me)
+            If Menu331 = 102 Then
+                Text1.Text = BILLNOW
+                Text1_TextChanged(Text1, New System.EventArgs())
+                Text1.Focus()
+            Else
+                CommittLoad(Me)
+            End If
+        End If
+        Exit Sub
 err_handler:
         Resume Next
     End Sub

@@ -359,5 +359,16 @@ L0:
         txtCommperQty.Text = Format(Val(txtCommperQty.Text), "########0.00")
         txtCommperQty.BackColor = System.Drawing.Color.White
     End Sub
+    ''' <summary>
+    ''' Accept / Modify (the caption Sk_GetCommissionsno sets) saves the scheme in Text1.
+    ''' </summary>
+    Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
+        On Error Resume Next
+        Call Sk_AcceptcommissionSno()
+    End Sub
+    Private Sub SK_FrmPrdComission_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        On Error Resume Next
+        Call Sk_PrepareCommissionform()
+    End Sub
 
 End Class
