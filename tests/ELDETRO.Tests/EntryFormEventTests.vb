@@ -1,0 +1,79 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' Buttons and fields of entry screens that nothing attached (issue 13, shared/EVENTS.md):
+' Utility > Reports Analysis > Commitment (mnuutlrptanacommittment_Click → CommittLoad(Form331), Accept = Command1 →
+' CommittAdd); Utility > Commission Entry (mnuutlcommissionent_Click → SK_FrmPrdComission, Load →
+' Sk_PrepareCommissionform, Accept = Command2 → Sk_AcceptcommissionSno).
+Public Class EntryFormEventTests
+    Private Shared Sub OpenCompany()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'Ram Medicals', 1, 0, 0)")
+        pms.Db.Execute("Insert Into product (pno, pname) Values (7, 'Paracetamol 500')")
+        pms.Dbopen(0)
+    End Sub
+
+    Private Shared Sub Press(button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Rows(sql As String) As List(Of String)
+        Dim found = pms.Db.OpenRecordset(sql)
+        Dim shown As New List(Of String)
+        Do Until found.EOF
+            Dim fields As New List(Of String)
+            For i = 0 To found.Fields.Count - 1
+                fields.Add(CStr(If(IsDBNull(found.Fields(i).Value), "", found.Fields(i).Value)))
+            Next
+            shown.Add(String.Join("|", fields))
+            found.MoveNext()
+        Loop
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub CommitmentIsSavedThroughItsAcceptButton()
+        OpenCompany()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen As New Form331()
+            pms.Menu331 = 101
+            CommittLoad(screen)
+            Assert.Equal("1", screen.Text1.Text)
+            screen.Text7.Text = "1"
+            screen.Text8.Text = "250"
+            screen.MSHFlexGrid1.Rows = 1
+            screen.MSHFlexGrid1.Cols = 8
+            For Each cell In {"Distribution", "12", Format(Today, "dd/MM/yyyy"), "400", "100", "300", "250", Format(Today, "dd/MM/yyyy")}.Select(Function(t, i) New With {t, i})
+                screen.MSHFlexGrid1.set_TextMatrix(0, cell.i, cell.t)
+            Next
+            Press(screen.Command1)
+            screen.Close()
+        End Using
+        Assert.Equal({"1|1|250"}, Rows("Select commttno, noofitem, amount From commtt"))
+        Assert.Equal({"1|12|250"}, Rows("Select commttno, invno, commttamt From commttdetail"))
+    End Sub
+
+    <Fact>
+    Public Sub CommissionIsSavedThroughItsAcceptButton()
+        OpenCompany()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen = Global.ELDETRO.My.MyProject.Forms.SK_FrmPrdComission
+            screen.Show()
+            Application.DoEvents()
+            Dim number = screen.Text1.Text
+            Assert.NotEqual("", number)
+            screen.Text11.Text = "Ram Medicals"
+            screen.Text5.Text = "5"
+            screen.MSHFlexGrid1.Rows = 2
+            screen.MSHFlexGrid1.Cols = 16
+            screen.MSHFlexGrid1.set_TextMatrix(1, 5, "2.5")
+            screen.MSHFlexGrid1.set_TextMatrix(1, 8, "7")
+            Press(screen.Command2)
+            screen.Close()
+            Assert.Equal({number & "|5|1"}, Rows("Select Sno, Pcode, Noofitems From commission"))
+        End Using
+        Assert.Equal({"7|2.5"}, Rows("Select pno1, Commissionper From commissiondetail"))
+    End Sub
+End Class
