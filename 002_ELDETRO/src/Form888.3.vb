@@ -66,6 +66,21 @@ Partial Friend Class Form888
         KeyF(eventArgs)
     End Sub
 
+    Private Sub Combo2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo2.Enter
+        On Error Resume Next
+        DropCombo(Combo2)
+    End Sub
+
+    Private Sub Combo2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Combo2.KeyPress
+        On Error Resume Next
+        KeyF(eventArgs)
+    End Sub
+
+    Private Sub Combo5_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo5.Enter
+        On Error Resume Next
+        DropCombo(Combo5)
+    End Sub
+
     Private Sub Combo7_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo7.Enter
         On Error Resume Next
         ' The bill type is locked once a bill number is typed or bills are listed. This keeps the

@@ -47,6 +47,29 @@ err_Renamed:
     End Sub
 
 
+    ' The From date keys as the To date (MaskEdBox3) does.
+    Private Sub MaskEdBox2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox2.Enter
+        On Error Resume Next
+        MaskEdBox2.SelectAll()
+        MaskEdBox2.BackColor = System.Drawing.Color.Lime
+    End Sub
+
+    Private Sub MaskEdBox2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MaskEdBox2.KeyDown
+        On Error Resume Next
+        Call Keyb((eventArgs))
+    End Sub
+
+    Private Sub MaskEdBox2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox2.KeyPress
+        On Error Resume Next
+        KeyF((eventArgs))
+        eventArgs.KeyChar = ChrW(KeyValidate(Asc(eventArgs.KeyChar)))
+    End Sub
+
+    Private Sub MaskEdBox2_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox2.Leave
+        On Error Resume Next
+        MaskEdBox2.BackColor = System.Drawing.Color.White
+    End Sub
+
     Private Sub MaskEdBox3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MaskEdBox3.Enter
         On Error Resume Next
         MaskEdBox3.SelectAll()

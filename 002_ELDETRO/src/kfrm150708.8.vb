@@ -56,4 +56,31 @@ Partial Friend Class kfrm150708
     Private Sub lstMaster_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstMaster.DoubleClick
         lstMaster_KeyDown(lstMaster, New KeyEventArgs(Keys.Return))
     End Sub
+
+    ' The fields show lime while they have focus and white after, and Enter moves on, as Text6 does.
+    Private Sub Fields_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.Enter, Text3.Enter, Text4.Enter, Text5.Enter, Text6.Enter, Text25.Enter
+        On Error Resume Next
+        eventSender.BackColor = System.Drawing.Color.Lime
+    End Sub
+
+    Private Sub Fields_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.Leave, Text3.Leave, Text4.Leave, Text5.Leave, Text25.Leave
+        On Error Resume Next
+        eventSender.BackColor = System.Drawing.Color.White
+    End Sub
+
+    Private Sub Fields_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text3.KeyPress, Text4.KeyPress, Text5.KeyPress, Text25.KeyPress
+        On Error Resume Next
+        DateFormatDll.KeyF(eventArgs)
+    End Sub
+
+    ' Command4 turns red with focus and lime after, as Command1-3 do.
+    Private Sub Command4_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Enter
+        On Error Resume Next
+        Command4.BackColor = Color.Red
+    End Sub
+
+    Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Leave
+        On Error Resume Next
+        Command4.BackColor = Color.Lime
+    End Sub
 End Class
