@@ -4,7 +4,8 @@ Imports ELDETRO
 ' Buttons and fields of entry screens that nothing attached (issue 13, shared/EVENTS.md):
 ' Utility > Reports Analysis > Commitment (mnuutlrptanacommittment_Click → CommittLoad(Form331), Accept = Command1 →
 ' CommittAdd); Utility > Commission Entry (mnuutlcommissionent_Click → SK_FrmPrdComission, Load →
-' Sk_PrepareCommissionform, Accept = Command2 → Sk_AcceptcommissionSno).
+' Sk_PrepareCommissionform, Accept = Command2 → Sk_AcceptcommissionSno); Account > Journal (mnuaccjouent_Click →
+' JournalLoad → Form888), Enter on the adjusted-invoice box Combo2.
 Public Class EntryFormEventTests
     Private Shared Sub OpenCompany()
         CompanyFile.Open(CompanyFile.Create())
@@ -75,5 +76,29 @@ Public Class EntryFormEventTests
             Assert.Equal({number & "|5|1"}, Rows("Select Sno, Pcode, Noofitems From commission"))
         End Using
         Assert.Equal({"7|2.5"}, Rows("Select pno1, Commissionper From commissiondetail"))
+    End Sub
+
+    <Fact>
+    Public Sub EnterOnTheJournalsInvoiceBoxMovesToTheNextField()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Dbopen(0)
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            pms.Menu888 = 8011
+            P_ModJournal.JournalLoad(0, Nothing, "", Nothing)
+            Dim screen = Application.OpenForms.OfType(Of Form888)().Single()
+            screen.Combo2.Focus()
+            Application.DoEvents()
+            Assert.True(screen.Combo2.Focused)
+            Dim enter As New KeyPressEventArgs(ChrW(13))
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(screen.Combo2, {enter})
+            Application.DoEvents()
+            Assert.True(enter.Handled)
+            Assert.False(screen.Combo2.Focused)
+            screen.Close()
+        End Using
+        pms.MDIForm1.Close()
     End Sub
 End Class
