@@ -366,6 +366,13 @@ L0:
         On Error Resume Next
         Call Sk_AcceptcommissionSno()
     End Sub
+    ' Accept / Modify &Print: the same save, then the scheme's slip (print type COMMISSION).
+    Private Sub Command6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
+        On Error Resume Next
+        Dim Sno As String = Text1.Text
+        Call Sk_AcceptcommissionSno()
+        dorlelioShowPrintDialog("COMMISSION", "", "COMMISSION", Sno, "00", "", "", False)
+    End Sub
     Private Sub SK_FrmPrdComission_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error Resume Next
         Call Sk_PrepareCommissionform()

@@ -31,6 +31,11 @@ Partial Friend Class kfrm150708
         lstMaster.Focus()
     End Sub
 
+    ''' <summary>Problem list (ProblemMaster) for Text4.</summary>
+    Private Sub Label35_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Label35.Click
+        ShowMasterList("ProblemMaster", Text4)
+    End Sub
+
     ''' <summary>Diagnosis list (DiagDoneMaster) for Text8.</summary>
     Private Sub Label36_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Label36.Click
         ShowMasterList("DiagDoneMaster", Text8)
@@ -44,7 +49,7 @@ Partial Friend Class kfrm150708
     Private Sub lstMaster_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lstMaster.KeyDown
         If e.KeyCode <> Keys.Return And e.KeyCode <> Keys.Escape Then Exit Sub
         e.Handled = True
-        Dim target As TextBox = If(CStr(lstMaster.Tag) = Text9.Name, Text9, Text8)
+        Dim target As TextBox = Me.Controls.Find(CStr(lstMaster.Tag), True)(0)
         If e.KeyCode = Keys.Return And lstMaster.SelectedIndex >= 0 Then
             target.Text = If(target.Text = "", "", target.Text & vbCrLf) & lstMaster.SelectedItem.ToString
         End If
@@ -82,5 +87,11 @@ Partial Friend Class kfrm150708
     Private Sub Command4_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Leave
         On Error Resume Next
         Command4.BackColor = Color.Lime
+    End Sub
+
+    ' The next-visit picker writes MaskEdBox2 as DTPicker1 writes MaskEdBox1.
+    Private Sub DTPicker2_CloseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DTPicker2.CloseUp
+        On Error Resume Next
+        MaskEdBox2.Text = Format(DTPicker2.Value, "dd/MM/yyyy")
     End Sub
 End Class

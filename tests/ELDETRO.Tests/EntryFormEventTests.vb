@@ -89,6 +89,11 @@ Public Class EntryFormEventTests
             pms.Menu888 = 8011
             P_ModJournal.JournalLoad(0, Nothing, "", Nothing)
             Dim screen = Application.OpenForms.OfType(Of Form888)().Single()
+            ' The number worker writes Text1 on its own; it is let finish before the form closes.
+            Dim waited = Stopwatch.StartNew()
+            Do While screen.Text1.Text = "" AndAlso waited.ElapsedMilliseconds < 20000
+                Application.DoEvents()
+            Loop
             screen.Combo2.Focus()
             Application.DoEvents()
             Assert.True(screen.Combo2.Focused)
