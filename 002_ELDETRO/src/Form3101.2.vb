@@ -29,7 +29,7 @@ Partial Public Class Form3101
     Public WithEvents Label46 As Label
     Public WithEvents Label44 As Label
 
-    Private Module3101 As Module3101
+    Private Module3101 As New Module3101
 
     Public dtMUnitBreakage As DataTable
     Public useMultiUnit As Integer
