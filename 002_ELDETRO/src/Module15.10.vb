@@ -23,6 +23,11 @@ Partial Module Module15
             frm.Show()
             frm.BringToFront()
         End If
+        ' A new order takes the next number of companyorder.sno, as the other order screen does.
+        If Menu1001 = 1001 Then
+            Call pmsessgballCompanyOrder.Main(ADOStrcnn, ADOStrcnn3, LoginOperator, asLoginDate, asLoginTime, Module1.RunFromNode, NOMISSINGINVONCLIENT)
+            Call pmsessgballCompanyOrder.JK_NewMultiSeriesNo_All(frm.Text1, "", frm.Text2.Text, frm.Text21.Text, "companyorder", "sno", "date", False, 0, CStr(frm.Handle.ToInt32), 0)
+        End If
         frm.Text1.Focus()
     End Sub
 End Module
