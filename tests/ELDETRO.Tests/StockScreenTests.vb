@@ -50,6 +50,7 @@ Public Class StockScreenTests
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2) Values (1, 'Paracetamol', 1, 10)")
         pms.Db.Execute("Insert Into stock (pno1, batchno, quantity, purchaserate, pno2) Values (1, 'B1', 50, 2, 7)")
         pms.Dbopen(0)
+        Dim mainWindow = pms.MDIForm1
         pms.MDIForm1 = New Form With {.IsMdiContainer = True}
         pms.MDIForm1.Show()
         Using answers As New ModalAnswers(DialogResult.Yes)
@@ -72,6 +73,7 @@ Public Class StockScreenTests
             screen.Close()
         End Using
         pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow  ' a shown window is gone once closed; later screens must not take it as parent
     End Sub
     <Fact>
     Public Sub PurchaseOrderIsNumberedAndSavedWithItsLine()
@@ -82,6 +84,7 @@ Public Class StockScreenTests
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2) Values (1, 'Paracetamol', 1, 10)")
         pms.Dbopen(0)
         KbModCommonForAll.GetParameterDataTable("", True)  ' the parameter row is read once and kept
+        Dim mainWindow = pms.MDIForm1
         pms.MDIForm1 = New Form With {.IsMdiContainer = True}
         pms.MDIForm1.Show()
         Using answers As New ModalAnswers(DialogResult.Yes)
@@ -106,5 +109,6 @@ Public Class StockScreenTests
             screen.Close()
         End Using
         pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow  ' a shown window is gone once closed; later screens must not take it as parent
     End Sub
 End Class
