@@ -10,6 +10,7 @@ Public Class EntryFormEventTests
     Private Shared Sub OpenCompany()
         CompanyFile.Open(CompanyFile.Create())
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'Ram Medicals', 1, 0, 0)")
         pms.Db.Execute("Insert Into product (pno, pname) Values (7, 'Paracetamol 500')")
         pms.Dbopen(0)

@@ -171,6 +171,7 @@ Public Class FormEventTests
     <Fact>
     Public Sub OldReportWindowPurchaseBillCopyByCompanyRunsTheReport()
         CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Delete From party Where pcode = 7")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname) Values (7, 'Sun Pharma')")
         pms.Db.Execute("Insert Into purchase (invno, invdate, pcode, gross) Values ('P1', #04/09/2026#, 7, 500)")
         pms.cdt1 = #4/1/2026#
@@ -191,6 +192,7 @@ Public Class FormEventTests
     <Fact>
     Public Sub MultiJournalCreditAdjustOpensTheCreditPartysBillAdjustment()
         CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname) Values (5, 'Ram Medicals')")
         pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('9', #04/05/2026#, 5, 30, 0)")
         pms.MDIForm1 = New Form With {.IsMdiContainer = True}

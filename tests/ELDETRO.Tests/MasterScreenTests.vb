@@ -346,6 +346,7 @@ Public Class MasterScreenTests
     <Fact>
     Public Sub MultiVoucherTypeIsSavedWithItsAccountGroups()
         OpenCompany()
+        pms.Db.Execute("Delete From party Where pcode = 6")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname) Values (6, 'Cash')")
         Dim frm = Global.ELDETRO.My.MyProject.Forms.SK_FrmMultiVchType
         Try

@@ -26,6 +26,7 @@ Public Class ReportWindowTests
     <Fact>
     Public Sub StockAndAccountWindowShowsItsAccountsMenuOnScreenAndItsSaleRegisterByDate()
         CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, city) Values (5, 'Ram Medicals', 'Agra')")
         pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('1', #04/02/2026#, 5, 100, 40)")
         pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('2', #04/09/2026#, 5, 50, 0)")

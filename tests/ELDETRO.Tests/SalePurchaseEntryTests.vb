@@ -21,6 +21,7 @@ Public Class SalePurchaseEntryTests
         pms.G_Con.Execute("Insert Into company (name, yearfrom, yearto) Values ('Main Branch', #" & Format(Today.AddYears(-1), "MM/dd/yyyy") & "#, #" & Format(Today.AddYears(1), "MM/dd/yyyy") & "#)")
         ' The table recordsets the program opens with the company (pms.Dbopen: Mytable1000 = company, …).
         pms.Dbopen()
+        pms.G_Con.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.G_Con.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'ALPHA TRADERS', 1, 0, 0)")
         pms.G_Con.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, saletax, Purchasetax) Values (1, 'PARACETAMOL', '1', 1, 10, 5, '', '')")
         pms.G_Con.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, saletax, Purchasetax) Values (2, 'CETIRIZINE', '2', 1, 10, 5, '', '')")

@@ -47,8 +47,8 @@ Public Class VoucherScreenTests
     <Fact>
     Public Sub MoneyReceiptIsSavedWithItsLinesAndPartyTotals()
         OpenCompany()
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'Ram Medicals', 1, 0, 0)")
-        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (6, 'Cash', 2, 0, 0)")
         pms.Dbopen(0)
         Using answers As New ModalAnswers(DialogResult.Yes)
             Dim screen As New Form8
@@ -65,8 +65,8 @@ Public Class VoucherScreenTests
 
             Assert.Equal("1", number)
             Assert.Equal({"1|C"}, Rows("Select mno, mop From [money]"))
-            Assert.Equal({"Dr|6|150|0", "Cr|5|0|150"}, Rows("Select acctype, pcode, dramount, cramount From moneydetail Order By mno2"))
-            Assert.Equal({"5|0|150", "6|150|0"}, Rows("Select pcode, debit, credit From party Order By pcode"))
+            Assert.Equal({"Dr|1|150|0", "Cr|5|0|150"}, Rows("Select acctype, pcode, dramount, cramount From moneydetail Order By mno2"))
+            Assert.Equal({"1|150|0", "5|0|150"}, Rows("Select pcode, debit, credit From party Where debit <> 0 Or credit <> 0 Order By pcode"))
             Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
             screen.Close()
         End Using
@@ -75,8 +75,8 @@ Public Class VoucherScreenTests
     <Fact>
     Public Sub PaymentVoucherIsSavedWithItsLinesAndPartyTotals()
         OpenCompany()
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'Shyam Pharma', 1, 0, 0)")
-        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (6, 'Cash', 2, 0, 0)")
         pms.Dbopen(0)
         Using answers As New ModalAnswers(DialogResult.Yes)
             P_ModVoucher.jkShowVoucherEntry(pms.G_Con, "", Nothing, "")
@@ -92,8 +92,8 @@ Public Class VoucherScreenTests
 
             Assert.Equal("1", number)
             Assert.Equal({"1|C"}, Rows("Select mno, mop From voucher"))
-            Assert.Equal({"Dr|5|80|0", "Cr|6|0|80"}, Rows("Select acctype, pcode, dramount, cramount From voucherdetail Order By mno2"))
-            Assert.Equal({"5|80|0", "6|0|80"}, Rows("Select pcode, debit, credit From party Order By pcode"))
+            Assert.Equal({"Dr|5|80|0", "Cr|1|0|80"}, Rows("Select acctype, pcode, dramount, cramount From voucherdetail Order By mno2"))
+            Assert.Equal({"1|0|80", "5|80|0"}, Rows("Select pcode, debit, credit From party Where debit <> 0 Or credit <> 0 Order By pcode"))
             Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
             screen.Close()
         End Using
@@ -102,7 +102,9 @@ Public Class VoucherScreenTests
     <Fact>
     Public Sub JournalLinesAddedOnTheScreenAreSavedWithThePartyTotals()
         OpenCompany()
+        pms.Db.Execute("Delete From party Where pcode = 5")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (5, 'Ram Medicals', 1, 0, 0)")
+        pms.Db.Execute("Delete From party Where pcode = 7")   ' the template's default account gives way
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (7, 'Discount Allowed', 3, 0, 0)")
         pms.Dbopen(0)
         pms.MDIForm1 = New Form With {.IsMdiContainer = True}
@@ -121,7 +123,7 @@ Public Class VoucherScreenTests
             Assert.Equal("1", number)
             Assert.Equal({"1"}, Rows("Select mno From journal"))
             Assert.Equal({"Dr|7|25|0", "Cr|5|0|25"}, Rows("Select acctype, pcode, dramount, cramount From journaldetail"))
-            Assert.Equal({"5|0|25", "7|25|0"}, Rows("Select pcode, debit, credit From party Order By pcode"))
+            Assert.Equal({"5|0|25", "7|25|0"}, Rows("Select pcode, debit, credit From party Where debit <> 0 Or credit <> 0 Order By pcode"))
             Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
             screen.Close()
         End Using
