@@ -5,8 +5,8 @@
 ' to, DispStack, DispRecord, operator, options…) returning "1" = the new DispStack and "2" = DispRecord.
 ' Production, protocol and charge reports read the manufacturing file; stock, bill and QC reports read the
 ' company file (the program's ADOStrcnn), which holds product, stock, sale, purchase and QC entries.
-' Reports whose tables neither file holds (washing master, dated intimation slips, protocol equipment and
-' procedure detail, rejection prices, untested materials) raise NotSupportedException.
+' Reports whose tables neither file holds (pending intimation slips, rejection prices, untested materials)
+' raise NotSupportedException.
 Imports ELDETRO.ReportLibraryBuilders
 Imports ELDETRO.ReportLibraryCore
 
@@ -45,6 +45,10 @@ Namespace Global.PmsEssReportMNet4v2
             Add("K_ReportFreqMaster_List", DefineReport("Test Frequency List", "SELECT freqmaster.Sno, freqmaster.Sname FROM freqmaster ORDER BY freqmaster.Sname", "", "No|Frequency", "1000|4000"))
             Add("SK_BMREquipmentsList", DefineReport("Equipment List", "SELECT eqmaster.Sno, eqmaster.Sname FROM eqmaster ORDER BY eqmaster.Sname", "", "No|Equipment", "1000|4000"))
             Add("SK_ISliptypeList", DefineReport("Intimation Slip Type List", "SELECT isliptype.Sno, isliptype.Sname FROM isliptype ORDER BY isliptype.Sname", "", "No|Slip Type", "1000|4000"))
+            Add("functionMising", DefineReport("Washing Master List", "SELECT wasting.Sno, wasting.Sname FROM wasting ORDER BY wasting.Sname", "", "No|Washing", "1000|4000"))
+            Add("SK_ISlipRegisterSeriesWise", DefineReport("Intimation Slip Register", "SELECT islip.Sno, islip.Sname FROM islip ORDER BY islip.Sno", "", "No|Intimation Slip", "1000|4000"))
+            Add("SK_ProtocolBMREquipmentsDetail", DefineReport("Protocol BMR Equipment Detail", "SELECT bmreqdetail.Sno, bmreqdetail.Sname FROM bmreqdetail ORDER BY bmreqdetail.Sno", "", "No|BMR Equipment", "1000|4000"))
+            Add("SK_ProtocolMFGProcedureDetail", DefineReport("Protocol Manufacturing Procedure Detail", "SELECT BatchMfgrecorddetail.Sno, BatchMfgrecorddetail.Procedure, bmrprocedure.sname FROM BatchMfgrecorddetail LEFT JOIN bmrprocedure ON Val(BatchMfgrecorddetail.Procedure) = Val(bmrprocedure.sno) ORDER BY BatchMfgrecorddetail.Sno", "", "No|Procedure No|Procedure", "1000|1200|4000"))
             Add("SK_ROrdertypeList", DefineReport("Release Order Type List", "SELECT rordertype.Sno, rordertype.Sname FROM rordertype ORDER BY rordertype.Sname", "", "No|Order Type", "1000|4000"))
             Add("SK_RqtabletypeList", DefineReport("Requisition Slip Type List", "SELECT rqtabletype.Sno, rqtabletype.Sname FROM rqtabletype ORDER BY rqtabletype.Sname", "", "No|Slip Type", "1000|4000"))
 
@@ -264,7 +268,7 @@ Namespace Global.PmsEssReportMNet4v2
         ' Master lists, and reports whose tables are in neither file (NotHeld).
 
         Public Function functionMising(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("functionMising", "washing master")
+            Return Run("functionMising", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function K_ReportFreqMaster_List(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
@@ -280,7 +284,7 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function SK_ISlipRegisterSeriesWise(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_ISlipRegisterSeriesWise", "intimation slips")
+            Return Run("SK_ISlipRegisterSeriesWise", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_ISliptypeList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
@@ -292,11 +296,11 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function SK_ProtocolBMREquipmentsDetail(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_ProtocolBMREquipmentsDetail", "protocol equipment detail")
+            Return Run("SK_ProtocolBMREquipmentsDetail", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_ProtocolMFGProcedureDetail(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("SK_ProtocolMFGProcedureDetail", "batch manufacturing record detail (BatchMfgrecorddetail)")
+            Return Run("SK_ProtocolMFGProcedureDetail", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_ROrdertypeList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
