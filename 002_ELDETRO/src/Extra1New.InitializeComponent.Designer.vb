@@ -638,6 +638,7 @@ Partial Friend Class Extra1New
         Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFavorite, Me.mnuFrequent})
         Me.MainMenu1.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu1.Name = "MainMenu1"
+        Me.MainMenu1.AllowMerge = False
         Me.MainMenu1.Size = New System.Drawing.Size(1101, 28)
         Me.MainMenu1.TabIndex = 21
         Me.mnurptotherreportmrreceiptIssue.Name = "mnurptotherreportmrreceiptIssue"
