@@ -1329,6 +1329,8 @@ Partial Friend Class pmsdisplayMfgNew
         Me.ToolStripContainer1.PerformLayout()
         Me.ToolBar.ResumeLayout(False)
         Me.ToolBar.PerformLayout()
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.PerformLayout()
         Me.pnlMenuArrangement.ResumeLayout(False)
         Me.pnlMenuArrangement.PerformLayout()
         Me.SettingBox.ResumeLayout(False)

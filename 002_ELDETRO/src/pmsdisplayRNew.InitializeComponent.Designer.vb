@@ -1125,6 +1125,8 @@ Partial Friend Class pmsdisplayRNew
         Me.ToolStripContainer1.PerformLayout()
         Me.ToolBar.ResumeLayout(False)
         Me.ToolBar.PerformLayout()
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.PerformLayout()
         Me.SettingBox.ResumeLayout(False)
         Me.SettingBox.PerformLayout()
         Me.Frame2.ResumeLayout(False)
