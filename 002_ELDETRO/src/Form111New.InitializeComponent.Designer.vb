@@ -6,6 +6,11 @@ Partial Class Form111New
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.SettingMakeDefault = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DelSetting = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MenuSaveMakeDefaultSetting = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ComboSavedBox = New System.Windows.Forms.ToolStripComboBox()
+        Me.MenuOverwriteSetting = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuterritorycriticalanalysissamplehqtr = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuterritorycriticalanalysissample = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuterritorycriticalprofitanalysisheadqtr = New System.Windows.Forms.ToolStripMenuItem()
@@ -399,7 +404,17 @@ Partial Class Form111New
         '
         'MainMenu1
         '
-        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuterritorycriticalprofitanalysis, Me.mnuinventoryhqtrstockhold, Me.mnuinventoryareastockhold, Me.mnuinventorySecondarySaleReportCompanyWise, Me.mnuinventoryDetail, Me.mnumonthly, Me.mnuproductledbyinv, Me.mnuterrtarget, Me.mnuterrstate, Me.mnumgtlist, Me.mnuanalyticalmsr, Me.mnuanalyticaloverallasm, Me.mnuanalyticalrsm, Me.mnuanalyticaloverallall, Me.mnuanalyticoverall, Me.mnuterranalysis, Me.mnuterritorycriticalanalysis, Me.RSMToolStripMenuItem, Me.ASMToolStripMenuItem, Me.MSRToolStripMenuItem, Me.HeirarchyToolStripMenuItem, Me.PopupMenuOpenNew, Me.PopupMenuUnfreeze, Me.PopupMenuChangeDate, Me.PopupMenuCurrentReportPeriod, Me.mnumgtcritical, Me.mnuterrhqtrbudget, Me.OutletTargetVsAchievementToolStripMenuItem, Me.SharingReportToolStripMenuItem1, Me.TargetReportToolStripMenuItem1, Me.MSRAnalysisToolStripMenuItem1, Me.ALLToolStripMenuItem1, Me.mnucriticaltargetmsr, Me.mnucriticaltargetasm, Me.mnuasmrsmdsmwise, Me.MasterReportToolStripMenuItem, Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem, Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem, Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem, Me.TargetListingToolStripMenuItem, Me.MSRASMWISEToolStripMenuItem, Me.ToolStripBtnClose, Me.SplitBtnSort, Me.AscendingToolStripMenuItem, Me.DescendingToolStripMenuItem, Me.ToolStripSplitBtnExport, Me.ToExcelToolStripMenuItem, Me.ToWordToolStripMenuItem, Me.ToHTMLToolStripMenuItem, Me.ToPDFToolStripMenuItem, Me.ToolStripSplitBtnSearch, Me.FindToolStripMenuItem, Me.ReplaceToolStripMenuItem, Me.ToolStripSplitBtnSetting, Me.SaveDefaultColPosToolStripMenuItem, Me.GetDefaultColPosToolStripMenuItem, Me.ToolStripSplitBtnGrid, Me.EditableToolStripMenuItem, Me.SplitToolStripMenuItem, Me.FreezeToolStripMenuItem, Me.InsertRowToolStripMenuItem, Me.InsertColToolStripMenuItem, Me.RemoveRowToolStripMenuItem, Me.RemoveColToolStripMenuItem, Me.ToolStripSplitBtnSTotal, Me.SubTotalToolStripMenuItem, Me.ClearSubTotalToolStripMenuItem, Me.ToolStripSplitBtnFunction, Me.SUMRowToolStripMenuItem, Me.SUMColumnToolStripMenuItem, Me.MaxRowToolStripMenuItem, Me.MaxColumnToolStripMenuItem, Me.MinRowToolStripMenuItem, Me.MinColumnToolStripMenuItem, Me.ToolStripBtnPrint, Me.ToolStripBtnMail, Me.ToolStripBtnExit, Me.btnOption, Me.ToolStripDDButton, Me.ProductWiseToolStripMenuItem, Me.DSMToolStripMenuItem, Me.mnuFavorite, Me.mnuFrequent})
+        Me.mnumgtlist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnumgtlistall, Me.RSMToolStripMenuItem, Me.ASMToolStripMenuItem, Me.MSRToolStripMenuItem, Me.HeirarchyToolStripMenuItem})
+        Me.SharingReportToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ASMToolStripMenuItem1, Me.ALLToolStripMenuItem1})
+        Me.TargetReportToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnucriticaltargetmsr, Me.mnucriticaltargetasm})
+        Me.MSRAnalysisToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuanalyticalmsr, Me.mnuanalyticaloverallasm, Me.mnuanalyticalrsm, Me.mnuanalyticaloverallall})
+        Me.MasterReportToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem, Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem, Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem})
+        Me.TargetListingToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RSMToolStripMenuItem1, Me.ASMToolStripMenuItem2, Me.MSRToolStripMenuItem1, Me.MSRASMWISEToolStripMenuItem})
+        Me.ProductWiseToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RSMToolStripMenuItem2, Me.ASMToolStripMenuItem3, Me.MSRToolStripMenuItem2, Me.DSMToolStripMenuItem, Me.mnuasmrsmdsmwise})
+        Me.MainMenu1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.MainMenu1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
+        Me.MainMenu1.Font = New System.Drawing.Font("Segoe UI", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuterritorycriticalprofitanalysis, Me.mnuinventoryhqtrstockhold, Me.mnuinventoryareastockhold, Me.mnuinventorySecondarySaleReportCompanyWise, Me.mnuinventoryDetail, Me.mnumonthly, Me.mnuproductledbyinv, Me.mnuterrtarget, Me.mnuterrstate, Me.mnumgtlist, Me.mnuanalyticoverall, Me.mnuterranalysis, Me.mnuterritorycriticalanalysis, Me.mnumgtcritical, Me.mnuterrhqtrbudget, Me.OutletTargetVsAchievementToolStripMenuItem, Me.SharingReportToolStripMenuItem1, Me.TargetReportToolStripMenuItem1, Me.MSRAnalysisToolStripMenuItem1, Me.MasterReportToolStripMenuItem, Me.TargetListingToolStripMenuItem, Me.ProductWiseToolStripMenuItem, Me.mnuFavorite, Me.mnuFrequent})
         Me.MainMenu1.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu1.Name = "MainMenu1"
         Me.MainMenu1.AllowMerge = False
@@ -439,20 +454,11 @@ Partial Class Form111New
         '
         'ToolBar
         '
-        Me.ToolBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel1, Me.ToolStripLabel2})
-        Me.ToolBar.Name = "ToolBar"
         '
         'ToolStripContainer1
         '
         Me.ToolStripContainer1.Location = New System.Drawing.Point(12, 142)
         Me.ToolStripContainer1.Size = New System.Drawing.Size(110, 60)
-        Me.ToolStripContainer1.Name = "ToolStripContainer1"
-        Me.ToolStripContainer1.BottomToolStripPanel.Controls.Add(Me.SettingBox)
-        Me.SettingBox.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.SettingBox.Items.Add(Me.ColReportSavedBox)
-        Me.SettingBox.Name = "SettingBox"
-        Me.ColReportSavedBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ColReportSavedBox.Name = "ColReportSavedBox"
         '
         'MSHFlexGrid1
         '
@@ -517,7 +523,6 @@ Partial Class Form111New
         '
         'mnumgtlist
         '
-        Me.mnumgtlist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnumgtlistall})
         '
         'mnumgtcriticalbill
         '
@@ -605,7 +610,6 @@ Partial Class Form111New
         '
         'ASMToolStripMenuItem
         '
-        Me.ASMToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ASMToolStripMenuItem1, Me.ASMToolStripMenuItem2, Me.ASMToolStripMenuItem3})
         '
         'mnumgtcriticalmsranalmsrTarget
         '
@@ -613,11 +617,9 @@ Partial Class Form111New
         '
         'MSRToolStripMenuItem
         '
-        Me.MSRToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MSRToolStripMenuItem1, Me.MSRToolStripMenuItem2})
         '
         'RSMToolStripMenuItem
         '
-        Me.RSMToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RSMToolStripMenuItem1, Me.RSMToolStripMenuItem2})
         Me.mnuterritorycriticalanalysissamplehqtr.Name = "mnuterritorycriticalanalysissamplehqtr"
         Me.mnuterritorycriticalanalysissamplehqtr.Text = "Hqtr"
         Me.mnuterritorycriticalanalysissample.Name = "mnuterritorycriticalanalysissample"
@@ -777,21 +779,21 @@ Partial Class Form111New
         Me.mnuterritorycriticalanalysis.Name = "mnuterritorycriticalanalysis"
         Me.mnuterritorycriticalanalysis.Text = "Territorycriticalanalysis"
         Me.RSMToolStripMenuItem.Name = "RSMToolStripMenuItem"
-        Me.RSMToolStripMenuItem.Text = "RSMTool Strip Menu Item"
+        Me.RSMToolStripMenuItem.Text = "RSM"
         Me.ASMToolStripMenuItem.Name = "ASMToolStripMenuItem"
-        Me.ASMToolStripMenuItem.Text = "ASMTool Strip Menu Item"
+        Me.ASMToolStripMenuItem.Text = "ASM"
         Me.MSRToolStripMenuItem.Name = "MSRToolStripMenuItem"
-        Me.MSRToolStripMenuItem.Text = "MSRTool Strip Menu Item"
+        Me.MSRToolStripMenuItem.Text = "MSR"
         Me.HeirarchyToolStripMenuItem.Name = "HeirarchyToolStripMenuItem"
-        Me.HeirarchyToolStripMenuItem.Text = "Heirarchy Tool Strip Menu Item"
+        Me.HeirarchyToolStripMenuItem.Text = "Heirarchy"
         Me.PopupMenuOpenNew.Name = "PopupMenuOpenNew"
-        Me.PopupMenuOpenNew.Text = "Popup Menu Open New"
+        Me.PopupMenuOpenNew.Text = "Open Reports In New Window"
         Me.PopupMenuUnfreeze.Name = "PopupMenuUnfreeze"
-        Me.PopupMenuUnfreeze.Text = "Popup Menu Unfreeze"
+        Me.PopupMenuUnfreeze.Text = "UnFreeze Grid"
         Me.PopupMenuChangeDate.Name = "PopupMenuChangeDate"
-        Me.PopupMenuChangeDate.Text = "Popup Menu Change Date"
+        Me.PopupMenuChangeDate.Text = "Change Date"
         Me.PopupMenuCurrentReportPeriod.Name = "PopupMenuCurrentReportPeriod"
-        Me.PopupMenuCurrentReportPeriod.Text = "Popup Menu Current Report Period"
+        Me.PopupMenuCurrentReportPeriod.Text = "Use Current Report Period"
         Me.mnumgtcriticalmsroutstandingoveralldetail.Name = "mnumgtcriticalmsroutstandingoveralldetail"
         Me.mnumgtcriticalmsroutstandingoveralldetail.Text = "Detail"
         Me.mnumgtcriticalmsrperformancecopy.Name = "mnumgtcriticalmsrperformancecopy"
@@ -871,17 +873,17 @@ Partial Class Form111New
         Me.mnuterritorycriticalanalysissamplestate.Name = "mnuterritorycriticalanalysissamplestate"
         Me.mnuterritorycriticalanalysissamplestate.Text = "State"
         Me.OutletTargetVsAchievementToolStripMenuItem.Name = "OutletTargetVsAchievementToolStripMenuItem"
-        Me.OutletTargetVsAchievementToolStripMenuItem.Text = "Outlet Target Vs Achievement Tool Strip Menu Item"
+        Me.OutletTargetVsAchievementToolStripMenuItem.Text = "Outlet Target Vs Achievement"
         Me.SharingReportToolStripMenuItem1.Name = "SharingReportToolStripMenuItem1"
-        Me.SharingReportToolStripMenuItem1.Text = "Sharing Report Tool Strip Menu Item1"
+        Me.SharingReportToolStripMenuItem1.Text = "Sharing Report"
         Me.TargetReportToolStripMenuItem1.Name = "TargetReportToolStripMenuItem1"
-        Me.TargetReportToolStripMenuItem1.Text = "Target Report Tool Strip Menu Item1"
+        Me.TargetReportToolStripMenuItem1.Text = "Target Report"
         Me.MSRAnalysisToolStripMenuItem1.Name = "MSRAnalysisToolStripMenuItem1"
-        Me.MSRAnalysisToolStripMenuItem1.Text = "MSRAnalysis Tool Strip Menu Item1"
+        Me.MSRAnalysisToolStripMenuItem1.Text = "MSRAnalysis"
         Me.ASMToolStripMenuItem1.Name = "ASMToolStripMenuItem1"
-        Me.ASMToolStripMenuItem1.Text = "1"
+        Me.ASMToolStripMenuItem1.Text = "ASM"
         Me.ALLToolStripMenuItem1.Name = "ALLToolStripMenuItem1"
-        Me.ALLToolStripMenuItem1.Text = "ALLTool Strip Menu Item1"
+        Me.ALLToolStripMenuItem1.Text = "ALL"
         Me.mnucriticaltargetmsr.Name = "mnucriticaltargetmsr"
         Me.mnucriticaltargetmsr.Text = "Criticaltargetmsr"
         Me.mnucriticaltargetasm.Name = "mnucriticaltargetasm"
@@ -905,109 +907,33 @@ Partial Class Form111New
         Me.mnuasmrsmdsmwise.Name = "mnuasmrsmdsmwise"
         Me.mnuasmrsmdsmwise.Text = "Asmrsmdsmwise"
         Me.MasterReportToolStripMenuItem.Name = "MasterReportToolStripMenuItem"
-        Me.MasterReportToolStripMenuItem.Text = "Master Report Tool Strip Menu Item"
+        Me.MasterReportToolStripMenuItem.Text = "Master Report"
         Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem.Name = "SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem"
-        Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem.Text = "Sale Tout Party Monthly Master HQTRWise Report Tool Strip Menu Item"
+        Me.SaleToutPartyMonthlyMasterHQTRWiseReportToolStripMenuItem.Text = "Sale Tout Party Monthly Master HQTRWise Report"
         Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem.Name = "SaleToutHQTRMonthlyMasterReportToolStripMenuItem"
-        Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem.Text = "Sale Tout HQTRMonthly Master Report Tool Strip Menu Item"
+        Me.SaleToutHQTRMonthlyMasterReportToolStripMenuItem.Text = "Sale Tout HQTRMonthly Master Report"
         Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem.Name = "SaleToutAreaMonthlyMasterReportToolStripMenuItem"
-        Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem.Text = "Sale Tout Area Monthly Master Report Tool Strip Menu Item"
+        Me.SaleToutAreaMonthlyMasterReportToolStripMenuItem.Text = "Sale Tout Area Monthly Master Report"
         Me.TargetListingToolStripMenuItem.Name = "TargetListingToolStripMenuItem"
-        Me.TargetListingToolStripMenuItem.Text = "Target Listing Tool Strip Menu Item"
+        Me.TargetListingToolStripMenuItem.Text = "Target Listing"
         Me.MSRToolStripMenuItem1.Name = "MSRToolStripMenuItem1"
-        Me.MSRToolStripMenuItem1.Text = "1"
+        Me.MSRToolStripMenuItem1.Text = "MSR"
         Me.ASMToolStripMenuItem2.Name = "ASMToolStripMenuItem2"
-        Me.ASMToolStripMenuItem2.Text = "2"
+        Me.ASMToolStripMenuItem2.Text = "ASM"
         Me.MSRASMWISEToolStripMenuItem.Name = "MSRASMWISEToolStripMenuItem"
-        Me.MSRASMWISEToolStripMenuItem.Text = "MSRASMWISETool Strip Menu Item"
+        Me.MSRASMWISEToolStripMenuItem.Text = "MSRASMWISE"
         Me.RSMToolStripMenuItem1.Name = "RSMToolStripMenuItem1"
-        Me.RSMToolStripMenuItem1.Text = "1"
-        Me.ToolStripBtnClose.Name = "ToolStripBtnClose"
-        Me.ToolStripBtnClose.Text = "Tool Strip Btn Close"
-        Me.SplitBtnSort.Name = "SplitBtnSort"
-        Me.SplitBtnSort.Text = "Split Btn Sort"
-        Me.AscendingToolStripMenuItem.Name = "AscendingToolStripMenuItem"
-        Me.AscendingToolStripMenuItem.Text = "Ascending Tool Strip Menu Item"
-        Me.DescendingToolStripMenuItem.Name = "DescendingToolStripMenuItem"
-        Me.DescendingToolStripMenuItem.Text = "Descending Tool Strip Menu Item"
-        Me.ToolStripSplitBtnExport.Name = "ToolStripSplitBtnExport"
-        Me.ToolStripSplitBtnExport.Text = "Tool Strip Split Btn Export"
-        Me.ToExcelToolStripMenuItem.Name = "ToExcelToolStripMenuItem"
-        Me.ToExcelToolStripMenuItem.Text = "To Excel Tool Strip Menu Item"
-        Me.ToWordToolStripMenuItem.Name = "ToWordToolStripMenuItem"
-        Me.ToWordToolStripMenuItem.Text = "To Word Tool Strip Menu Item"
-        Me.ToHTMLToolStripMenuItem.Name = "ToHTMLToolStripMenuItem"
-        Me.ToHTMLToolStripMenuItem.Text = "To HTMLTool Strip Menu Item"
-        Me.ToPDFToolStripMenuItem.Name = "ToPDFToolStripMenuItem"
-        Me.ToPDFToolStripMenuItem.Text = "To PDFTool Strip Menu Item"
-        Me.ToolStripSplitBtnSearch.Name = "ToolStripSplitBtnSearch"
-        Me.ToolStripSplitBtnSearch.Text = "Tool Strip Split Btn Search"
-        Me.FindToolStripMenuItem.Name = "FindToolStripMenuItem"
-        Me.FindToolStripMenuItem.Text = "Find Tool Strip Menu Item"
-        Me.ReplaceToolStripMenuItem.Name = "ReplaceToolStripMenuItem"
-        Me.ReplaceToolStripMenuItem.Text = "Replace Tool Strip Menu Item"
-        Me.ToolStripSplitBtnSetting.Name = "ToolStripSplitBtnSetting"
-        Me.ToolStripSplitBtnSetting.Text = "Tool Strip Split Btn Setting"
-        Me.SaveDefaultColPosToolStripMenuItem.Name = "SaveDefaultColPosToolStripMenuItem"
-        Me.SaveDefaultColPosToolStripMenuItem.Text = "Save Default Col Pos Tool Strip Menu Item"
-        Me.GetDefaultColPosToolStripMenuItem.Name = "GetDefaultColPosToolStripMenuItem"
-        Me.GetDefaultColPosToolStripMenuItem.Text = "Get Default Col Pos Tool Strip Menu Item"
-        Me.ToolStripSplitBtnGrid.Name = "ToolStripSplitBtnGrid"
-        Me.ToolStripSplitBtnGrid.Text = "Tool Strip Split Btn Grid"
-        Me.EditableToolStripMenuItem.Name = "EditableToolStripMenuItem"
-        Me.EditableToolStripMenuItem.Text = "Editable Tool Strip Menu Item"
-        Me.SplitToolStripMenuItem.Name = "SplitToolStripMenuItem"
-        Me.SplitToolStripMenuItem.Text = "Split Tool Strip Menu Item"
-        Me.FreezeToolStripMenuItem.Name = "FreezeToolStripMenuItem"
-        Me.FreezeToolStripMenuItem.Text = "Freeze Tool Strip Menu Item"
-        Me.InsertRowToolStripMenuItem.Name = "InsertRowToolStripMenuItem"
-        Me.InsertRowToolStripMenuItem.Text = "Insert Row Tool Strip Menu Item"
-        Me.InsertColToolStripMenuItem.Name = "InsertColToolStripMenuItem"
-        Me.InsertColToolStripMenuItem.Text = "Insert Col Tool Strip Menu Item"
-        Me.RemoveRowToolStripMenuItem.Name = "RemoveRowToolStripMenuItem"
-        Me.RemoveRowToolStripMenuItem.Text = "Remove Row Tool Strip Menu Item"
-        Me.RemoveColToolStripMenuItem.Name = "RemoveColToolStripMenuItem"
-        Me.RemoveColToolStripMenuItem.Text = "Remove Col Tool Strip Menu Item"
-        Me.ToolStripSplitBtnSTotal.Name = "ToolStripSplitBtnSTotal"
-        Me.ToolStripSplitBtnSTotal.Text = "Tool Strip Split Btn STotal"
-        Me.SubTotalToolStripMenuItem.Name = "SubTotalToolStripMenuItem"
-        Me.SubTotalToolStripMenuItem.Text = "Sub Total Tool Strip Menu Item"
-        Me.ClearSubTotalToolStripMenuItem.Name = "ClearSubTotalToolStripMenuItem"
-        Me.ClearSubTotalToolStripMenuItem.Text = "Clear Sub Total Tool Strip Menu Item"
-        Me.ToolStripSplitBtnFunction.Name = "ToolStripSplitBtnFunction"
-        Me.ToolStripSplitBtnFunction.Text = "Tool Strip Split Btn Function"
-        Me.SUMRowToolStripMenuItem.Name = "SUMRowToolStripMenuItem"
-        Me.SUMRowToolStripMenuItem.Text = "SUMRow Tool Strip Menu Item"
-        Me.SUMColumnToolStripMenuItem.Name = "SUMColumnToolStripMenuItem"
-        Me.SUMColumnToolStripMenuItem.Text = "SUMColumn Tool Strip Menu Item"
-        Me.MaxRowToolStripMenuItem.Name = "MaxRowToolStripMenuItem"
-        Me.MaxRowToolStripMenuItem.Text = "Max Row Tool Strip Menu Item"
-        Me.MaxColumnToolStripMenuItem.Name = "MaxColumnToolStripMenuItem"
-        Me.MaxColumnToolStripMenuItem.Text = "Max Column Tool Strip Menu Item"
-        Me.MinRowToolStripMenuItem.Name = "MinRowToolStripMenuItem"
-        Me.MinRowToolStripMenuItem.Text = "Min Row Tool Strip Menu Item"
-        Me.MinColumnToolStripMenuItem.Name = "MinColumnToolStripMenuItem"
-        Me.MinColumnToolStripMenuItem.Text = "Min Column Tool Strip Menu Item"
-        Me.ToolStripBtnPrint.Name = "ToolStripBtnPrint"
-        Me.ToolStripBtnPrint.Text = "Tool Strip Btn Print"
-        Me.ToolStripBtnMail.Name = "ToolStripBtnMail"
-        Me.ToolStripBtnMail.Text = "Tool Strip Btn Mail"
-        Me.ToolStripBtnExit.Name = "ToolStripBtnExit"
-        Me.ToolStripBtnExit.Text = "Tool Strip Btn Exit"
-        Me.btnOption.Name = "btnOption"
-        Me.btnOption.Text = "Btn Option"
-        Me.ToolStripDDButton.Name = "ToolStripDDButton"
-        Me.ToolStripDDButton.Text = "Tool Strip DDButton"
+        Me.RSMToolStripMenuItem1.Text = "RSM"
         Me.ProductWiseToolStripMenuItem.Name = "ProductWiseToolStripMenuItem"
-        Me.ProductWiseToolStripMenuItem.Text = "Product Wise Tool Strip Menu Item"
+        Me.ProductWiseToolStripMenuItem.Text = "Product Wise"
         Me.MSRToolStripMenuItem2.Name = "MSRToolStripMenuItem2"
-        Me.MSRToolStripMenuItem2.Text = "2"
+        Me.MSRToolStripMenuItem2.Text = "MSR"
         Me.ASMToolStripMenuItem3.Name = "ASMToolStripMenuItem3"
-        Me.ASMToolStripMenuItem3.Text = "3"
+        Me.ASMToolStripMenuItem3.Text = "ASM"
         Me.RSMToolStripMenuItem2.Name = "RSMToolStripMenuItem2"
-        Me.RSMToolStripMenuItem2.Text = "2"
+        Me.RSMToolStripMenuItem2.Text = "RSM"
         Me.DSMToolStripMenuItem.Name = "DSMToolStripMenuItem"
-        Me.DSMToolStripMenuItem.Text = "DSMTool Strip Menu Item"
+        Me.DSMToolStripMenuItem.Text = "DSM"
         Me.mnuFav1.Name = "mnuFav1"
         Me.mnuFav1.Text = "Fav1"
         Me.mnuFavorite.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFav1})
@@ -1024,66 +950,430 @@ Partial Class Form111New
         Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
         Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
         Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
-        Me.ToolStripSeparator48.Name = "ToolStripSeparator48"
-        Me.ToolStripSeparator290.Name = "ToolStripSeparator290"
-        Me.ToolStripSeparator300.Name = "ToolStripSeparator300"
-        Me.ToolStripSeparator310.Name = "ToolStripSeparator310"
-        Me.ToolStripSeparator320.Name = "ToolStripSeparator320"
+        '
+        Me.MSHFlexGrid1.AllowDrop = True
+        Me.MSHFlexGrid1.DataSource = Nothing
+        Me.MSHFlexGrid1.Name = "MSHFlexGrid1"
+        Me.MSHFlexGrid1.TabIndex = 5
+        Me.SaveDefaultColPosToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.SaveDefaultColPosToolStripMenuItem.Image = My.Resources.save_tool
+        Me.SaveDefaultColPosToolStripMenuItem.Name = "SaveDefaultColPosToolStripMenuItem"
+        Me.SaveDefaultColPosToolStripMenuItem.Tag = "sdefcp"
+        Me.SaveDefaultColPosToolStripMenuItem.Text = "Save Default Col/Pos"
+        Me.GetDefaultColPosToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.GetDefaultColPosToolStripMenuItem.Name = "GetDefaultColPosToolStripMenuItem"
+        Me.GetDefaultColPosToolStripMenuItem.Tag = "gdefcp"
+        Me.GetDefaultColPosToolStripMenuItem.Text = "Get Default Col/Pos"
         Me.ToolStripSeparator330.Name = "ToolStripSeparator330"
+        Me.ToolStripSplitBtnGrid.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditableToolStripMenuItem, Me.SplitToolStripMenuItem, Me.FreezeToolStripMenuItem, Me.ToolStripSeparator34, Me.InsertRowToolStripMenuItem, Me.InsertColToolStripMenuItem, Me.RemoveRowToolStripMenuItem, Me.RemoveColToolStripMenuItem})
+        Me.ToolStripSplitBtnGrid.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnGrid.Image = My.Resources.grid_tool
+        Me.ToolStripSplitBtnGrid.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnGrid.Name = "ToolStripSplitBtnGrid"
+        Me.ToolStripSplitBtnGrid.Text = "Grid"
+        Me.ToolStripSplitBtnGrid.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.EditableToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.EditableToolStripMenuItem.Name = "EditableToolStripMenuItem"
+        Me.EditableToolStripMenuItem.Tag = "EditGrid"
+        Me.EditableToolStripMenuItem.Text = "Editable"
+        Me.SplitToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.SplitToolStripMenuItem.Name = "SplitToolStripMenuItem"
+        Me.SplitToolStripMenuItem.Tag = "SplitGrid"
+        Me.SplitToolStripMenuItem.Text = "Split"
+        Me.FreezeToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.FreezeToolStripMenuItem.Name = "FreezeToolStripMenuItem"
+        Me.FreezeToolStripMenuItem.Tag = "FreezeGrid"
+        Me.FreezeToolStripMenuItem.Text = "Freeze"
+        Me.ToolStripSeparator34.BackColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSeparator34.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
         Me.ToolStripSeparator34.Name = "ToolStripSeparator34"
+        Me.InsertRowToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.InsertRowToolStripMenuItem.Name = "InsertRowToolStripMenuItem"
+        Me.InsertRowToolStripMenuItem.Tag = "irow"
+        Me.InsertRowToolStripMenuItem.Text = "Insert Row"
+        Me.InsertColToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.InsertColToolStripMenuItem.Name = "InsertColToolStripMenuItem"
+        Me.InsertColToolStripMenuItem.Tag = "icol"
+        Me.InsertColToolStripMenuItem.Text = "Insert Col"
+        Me.RemoveRowToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.RemoveRowToolStripMenuItem.Name = "RemoveRowToolStripMenuItem"
+        Me.RemoveRowToolStripMenuItem.Tag = "rrow"
+        Me.RemoveRowToolStripMenuItem.Text = "Remove Row"
+        Me.RemoveColToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.RemoveColToolStripMenuItem.Name = "RemoveColToolStripMenuItem"
+        Me.RemoveColToolStripMenuItem.Tag = "rcol"
+        Me.RemoveColToolStripMenuItem.Text = "Remove Col"
         Me.ToolStripSeparator35.Name = "ToolStripSeparator35"
+        Me.ToolStripSplitBtnSTotal.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SubTotalToolStripMenuItem, Me.ClearSubTotalToolStripMenuItem})
+        Me.ToolStripSplitBtnSTotal.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnSTotal.Image = My.Resources.sum
+        Me.ToolStripSplitBtnSTotal.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnSTotal.Name = "ToolStripSplitBtnSTotal"
+        Me.ToolStripSplitBtnSTotal.Text = "S. Tota&l"
+        Me.ToolStripSplitBtnSTotal.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.SubTotalToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.SubTotalToolStripMenuItem.Name = "SubTotalToolStripMenuItem"
+        Me.SubTotalToolStripMenuItem.Tag = "stotal"
+        Me.SubTotalToolStripMenuItem.Text = "Sub Total"
+        Me.ClearSubTotalToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ClearSubTotalToolStripMenuItem.Name = "ClearSubTotalToolStripMenuItem"
+        Me.ClearSubTotalToolStripMenuItem.Tag = "ctotal"
+        Me.ClearSubTotalToolStripMenuItem.Text = "Clear Sub Total"
         Me.ToolStripSeparator36.Name = "ToolStripSeparator36"
+        Me.ToolStripSplitBtnFunction.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SUMRowToolStripMenuItem, Me.SUMColumnToolStripMenuItem, Me.ToolStripSeparator37, Me.MaxRowToolStripMenuItem, Me.MaxColumnToolStripMenuItem, Me.ToolStripSeparator38, Me.MinRowToolStripMenuItem, Me.MinColumnToolStripMenuItem})
+        Me.ToolStripSplitBtnFunction.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnFunction.Image = My.Resources.function_tool
+        Me.ToolStripSplitBtnFunction.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnFunction.Name = "ToolStripSplitBtnFunction"
+        Me.ToolStripSplitBtnFunction.Text = "Function"
+        Me.ToolStripSplitBtnFunction.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.SUMRowToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.SUMRowToolStripMenuItem.Name = "SUMRowToolStripMenuItem"
+        Me.SUMRowToolStripMenuItem.Tag = "fsumr"
+        Me.SUMRowToolStripMenuItem.Text = "SUM(Row)"
+        Me.SUMColumnToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.SUMColumnToolStripMenuItem.Name = "SUMColumnToolStripMenuItem"
+        Me.SUMColumnToolStripMenuItem.Tag = "fsumc"
+        Me.SUMColumnToolStripMenuItem.Text = "SUM(Column)"
+        Me.ToolStripSeparator37.BackColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSeparator37.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
         Me.ToolStripSeparator37.Name = "ToolStripSeparator37"
+        Me.MaxRowToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.MaxRowToolStripMenuItem.Name = "MaxRowToolStripMenuItem"
+        Me.MaxRowToolStripMenuItem.Tag = "fmaxr"
+        Me.MaxRowToolStripMenuItem.Text = "Max(Row)"
+        Me.MaxColumnToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.MaxColumnToolStripMenuItem.Name = "MaxColumnToolStripMenuItem"
+        Me.MaxColumnToolStripMenuItem.Tag = "fmaxc"
+        Me.MaxColumnToolStripMenuItem.Text = "Max(Column)"
+        Me.ToolStripSeparator38.BackColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSeparator38.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
         Me.ToolStripSeparator38.Name = "ToolStripSeparator38"
+        Me.MinRowToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.MinRowToolStripMenuItem.Name = "MinRowToolStripMenuItem"
+        Me.MinRowToolStripMenuItem.Tag = "fminr"
+        Me.MinRowToolStripMenuItem.Text = "Min(Row)"
+        Me.MinColumnToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.MinColumnToolStripMenuItem.Name = "MinColumnToolStripMenuItem"
+        Me.MinColumnToolStripMenuItem.Tag = "fminc"
+        Me.MinColumnToolStripMenuItem.Text = "Min(Column)"
         Me.ToolStripSeparator39.Name = "ToolStripSeparator39"
+        Me.ToolStripBtnPrint.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripBtnPrint.Image = My.Resources.print_tool
+        Me.ToolStripBtnPrint.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripBtnPrint.Name = "ToolStripBtnPrint"
+        Me.ToolStripBtnPrint.Text = "&Print"
+        Me.ToolStripBtnPrint.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolStripSeparator40.Name = "ToolStripSeparator40"
+        Me.ToolStripBtnMail.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripBtnMail.Image = My.Resources.mailPng
+        Me.ToolStripBtnMail.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripBtnMail.Name = "ToolStripBtnMail"
+        Me.ToolStripBtnMail.Text = "E-Mail"
+        Me.ToolStripBtnMail.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.ToolStripSeparator51.Name = "ToolStripSeparator51"
+        Me.ToolStripBtnExit.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripBtnExit.Image = My.Resources.exit_tool
+        Me.ToolStripBtnExit.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripBtnExit.Name = "ToolStripBtnExit"
+        Me.ToolStripBtnExit.Text = "&Close"
+        Me.ToolStripBtnExit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.SettingBox.Dock = System.Windows.Forms.DockStyle.None
+        Me.SettingBox.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.SettingBox.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator47, Me.ToolStripLabel1, Me.ColReportSavedBox, Me.ToolStripSeparator41, Me.btnOption, Me.ToolStripSeparator42, Me.ToolStripDDButton, Me.ToolStripSeparator43, Me.ToolStripLabel2})
+        Me.SettingBox.Name = "SettingBox"
+        Me.SettingBox.TabIndex = 0
         Me.ToolStripSeparator47.Name = "ToolStripSeparator47"
         Me.ToolStripLabel1.Name = "ToolStripLabel1"
+        Me.ToolStripLabel1.Text = "Custom Settings"
+        Me.ColReportSavedBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ColReportSavedBox.Name = "ColReportSavedBox"
         Me.ToolStripSeparator41.Name = "ToolStripSeparator41"
+        Me.btnOption.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.btnOption.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SettingMakeDefault, Me.ToolStripSeparator45, Me.DelSetting})
+        Me.btnOption.Image = My.Resources.Resources.EMIPART
+        Me.btnOption.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.btnOption.Name = "btnOption"
+        Me.btnOption.Text = "Option"
+        Me.btnOption.ToolTipText = "Option For Selected Setting"
+        Me.SettingMakeDefault.Name = "SettingMakeDefault"
+        Me.SettingMakeDefault.Text = "Make Default"
         Me.ToolStripSeparator45.Name = "ToolStripSeparator45"
+        Me.DelSetting.Name = "DelSetting"
+        Me.DelSetting.Text = "Delete Selected Setting"
         Me.ToolStripSeparator42.Name = "ToolStripSeparator42"
+        Me.ToolStripDDButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.ToolStripDDButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuSaveMakeDefaultSetting, Me.ToolStripSeparator44, Me.ComboSavedBox, Me.MenuOverwriteSetting, Me.ToolStripSeparator46})
+        Me.ToolStripDDButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripDDButton.Name = "ToolStripDDButton"
+        Me.ToolStripDDButton.Text = "Save Setting"
+        Me.MenuSaveMakeDefaultSetting.Image = My.Resources.Resources.save_tool
+        Me.MenuSaveMakeDefaultSetting.Name = "MenuSaveMakeDefaultSetting"
+        Me.MenuSaveMakeDefaultSetting.Text = "Save As New"
         Me.ToolStripSeparator44.Name = "ToolStripSeparator44"
+        Me.ComboSavedBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboSavedBox.Name = "ComboSavedBox"
+        Me.ComboSavedBox.ToolTipText = "Select Custom Setting To Overwrite"
+        Me.MenuOverwriteSetting.Enabled = False
+        Me.MenuOverwriteSetting.Image = My.Resources.Resources.Notebook_Save
+        Me.MenuOverwriteSetting.Name = "MenuOverwriteSetting"
+        Me.MenuOverwriteSetting.Text = "Save As Selected"
         Me.ToolStripSeparator46.Name = "ToolStripSeparator46"
         Me.ToolStripSeparator43.Name = "ToolStripSeparator43"
         Me.ToolStripLabel2.Name = "ToolStripLabel2"
-        '
+        Me.ToolStripLabel2.Text = "                                          "
+        Me.ToolStripContainer1.AllowDrop = True
+        Me.ToolStripContainer1.BottomToolStripPanel.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(229, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.ToolStripContainer1.BottomToolStripPanel.Controls.Add(Me.SettingBox)
+        Me.ToolStripContainer1.ContentPanel.AutoScroll = True
+        Me.ToolStripContainer1.ContentPanel.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(229, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Command3)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.UseDate2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.UseDate1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Command2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.List1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Combo2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Frame2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.MSHFlexGrid1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.RichTextBox1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Combo1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Command1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Label3)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Label4)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Label2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Label1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.pnlMenuArrangement)
+        Me.ToolStripContainer1.ContentPanel.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ToolStripContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolStripContainer1.Name = "ToolStripContainer1"
+        Me.ToolStripContainer1.RightToolStripPanel.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(229, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.ToolStripContainer1.RightToolStripPanel.Controls.Add(Me.ToolBar)
+        Me.ToolStripContainer1.TabIndex = 41
+        Me.ToolStripContainer1.Text = "ToolStripContainer1"
+        Me.Command3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command3.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Command3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command3.Name = "Command3"
+        Me.Command3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command3.TabIndex = 16
+        Me.Command3.TabStop = False
+        Me.Command3.Text = "Tool&Bar"
+        Me.Command3.UseVisualStyleBackColor = False
+        Me.Command2.BackColor = System.Drawing.Color.Lime
+        Me.Command2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command2.Name = "Command2"
+        Me.Command2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command2.TabIndex = 7
+        Me.Command2.Text = "&Print / Preview"
+        Me.Command2.UseVisualStyleBackColor = False
+        Me.List1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.List1.Name = "List1"
+        Me.List1.Sorted = True
+        Me.List1.TabIndex = 13
+        Me.List1.Visible = False
+        Me.Frame2.BackColor = System.Drawing.Color.Transparent
+        Me.Frame2.Controls.Add(Me.Command7)
+        Me.Frame2.Controls.Add(Me.OptionButton2)
+        Me.Frame2.Controls.Add(Me.OptionButton1)
+        Me.Frame2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame2.Name = "Frame2"
+        Me.Frame2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame2.TabIndex = 11
+        Me.RichTextBox1.Name = "RichTextBox1"
+        Me.RichTextBox1.ScrollBars = System.Windows.Forms.RichTextBoxScrollBars.None
+        Me.RichTextBox1.TabIndex = 12
+        Me.RichTextBox1.TabStop = False
+        Me.RichTextBox1.Text = "RichTextBox1"
+        Me.RichTextBox1.Visible = False
+        Me.Command1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.Command1.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Command1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Command1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command1.Name = "Command1"
+        Me.Command1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command1.TabIndex = 6
+        Me.Command1.Text = "Re&Ject"
+        Me.Command1.UseVisualStyleBackColor = False
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label4.Name = "Label4"
+        Me.Label4.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label4.TabIndex = 16
+        Me.Label4.Visible = False
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label2.Name = "Label2"
+        Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label2.TabIndex = 14
+        Me.Label2.Visible = False
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label1.Name = "Label1"
+        Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label1.TabIndex = 13
+        Me.Label1.Visible = False
+        Me.pnlMenuArrangement.BackgroundImage = My.Resources.Resources.rptBack
+        Me.pnlMenuArrangement.Controls.Add(Me.PictureBox3)
+        Me.pnlMenuArrangement.Controls.Add(Me.lblCallHelp)
+        Me.pnlMenuArrangement.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.pnlMenuArrangement.Name = "pnlMenuArrangement"
+        Me.pnlMenuArrangement.TabIndex = 99
+        Me.PictureBox3.BackColor = System.Drawing.Color.Transparent
+        Me.PictureBox3.Image = My.Resources.Resources.cms_faq
+        Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox3.TabIndex = 1
+        Me.PictureBox3.TabStop = False
+        Me.lblCallHelp.AutoSize = True
+        Me.lblCallHelp.BackColor = System.Drawing.Color.Transparent
+        Me.lblCallHelp.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.lblCallHelp.ForeColor = System.Drawing.Color.Black
+        Me.lblCallHelp.Name = "lblCallHelp"
+        Me.lblCallHelp.TabIndex = 0
+        Me.lblCallHelp.Text = "Help For Menu Arrangement"
+        Me.ToolBar.BackColor = System.Drawing.Color.Transparent
+        Me.ToolBar.Dock = System.Windows.Forms.DockStyle.None
+        Me.ToolBar.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator48, Me.ToolStripBtnClose, Me.ToolStripSeparator290, Me.SplitBtnSort, Me.ToolStripSeparator300, Me.ToolStripSplitBtnExport, Me.ToolStripSeparator310, Me.ToolStripSplitBtnSearch, Me.ToolStripSeparator320, Me.ToolStripSplitBtnSetting, Me.ToolStripSeparator330, Me.ToolStripSplitBtnGrid, Me.ToolStripSeparator35, Me.ToolStripSplitBtnSTotal, Me.ToolStripSeparator36, Me.ToolStripSplitBtnFunction, Me.ToolStripSeparator39, Me.ToolStripBtnPrint, Me.ToolStripSeparator40, Me.ToolStripBtnMail, Me.ToolStripSeparator51, Me.ToolStripBtnExit})
+        Me.ToolBar.Name = "ToolBar"
+        Me.ToolBar.TabIndex = 25
+        Me.ToolStripSeparator48.Name = "ToolStripSeparator48"
+        Me.ToolStripBtnClose.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripBtnClose.ForeColor = System.Drawing.Color.FromArgb(CType(CType(21, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(129, Byte), Integer))
+        Me.ToolStripBtnClose.Image = My.Resources.Resources.remove
+        Me.ToolStripBtnClose.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolStripBtnClose.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripBtnClose.Name = "ToolStripBtnClose"
+        Me.ToolStripBtnClose.Text = " Close "
+        Me.ToolStripBtnClose.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolStripSeparator290.Name = "ToolStripSeparator290"
+        Me.SplitBtnSort.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AscendingToolStripMenuItem, Me.DescendingToolStripMenuItem})
+        Me.SplitBtnSort.ForeColor = System.Drawing.Color.FromArgb(CType(CType(21, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(129, Byte), Integer))
+        Me.SplitBtnSort.Image = My.Resources.Resources.sort_tool
+        Me.SplitBtnSort.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.SplitBtnSort.Name = "SplitBtnSort"
+        Me.SplitBtnSort.Text = "Sor&t"
+        Me.SplitBtnSort.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.AscendingToolStripMenuItem.Name = "AscendingToolStripMenuItem"
+        Me.AscendingToolStripMenuItem.Tag = "sortasc"
+        Me.AscendingToolStripMenuItem.Text = "Ascending"
+        Me.DescendingToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.DescendingToolStripMenuItem.Image = My.Resources.descending_tool
+        Me.DescendingToolStripMenuItem.Name = "DescendingToolStripMenuItem"
+        Me.DescendingToolStripMenuItem.Tag = "sortdesc"
+        Me.DescendingToolStripMenuItem.Text = "Descending"
+        Me.ToolStripSeparator300.Name = "ToolStripSeparator300"
+        Me.ToolStripSplitBtnExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToExcelToolStripMenuItem, Me.ToWordToolStripMenuItem, Me.ToHTMLToolStripMenuItem, Me.ToPDFToolStripMenuItem})
+        Me.ToolStripSplitBtnExport.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnExport.Image = My.Resources.Export
+        Me.ToolStripSplitBtnExport.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnExport.Name = "ToolStripSplitBtnExport"
+        Me.ToolStripSplitBtnExport.Text = "Export"
+        Me.ToolStripSplitBtnExport.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ToExcelToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToExcelToolStripMenuItem.Image = My.Resources.excelExport
+        Me.ToExcelToolStripMenuItem.Name = "ToExcelToolStripMenuItem"
+        Me.ToExcelToolStripMenuItem.Tag = "excel"
+        Me.ToExcelToolStripMenuItem.Text = "To Excel"
+        Me.ToWordToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToWordToolStripMenuItem.Image = My.Resources.wordexport
+        Me.ToWordToolStripMenuItem.Name = "ToWordToolStripMenuItem"
+        Me.ToWordToolStripMenuItem.Tag = "word"
+        Me.ToWordToolStripMenuItem.Text = "To Word"
+        Me.ToHTMLToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToHTMLToolStripMenuItem.Image = My.Resources.html_tool
+        Me.ToHTMLToolStripMenuItem.Name = "ToHTMLToolStripMenuItem"
+        Me.ToHTMLToolStripMenuItem.Tag = "html"
+        Me.ToHTMLToolStripMenuItem.Text = "To HTML"
+        Me.ToPDFToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToPDFToolStripMenuItem.Image = My.Resources.pdf_tool
+        Me.ToPDFToolStripMenuItem.Name = "ToPDFToolStripMenuItem"
+        Me.ToPDFToolStripMenuItem.Tag = "pdf"
+        Me.ToPDFToolStripMenuItem.Text = "To PDF"
+        Me.ToolStripSeparator310.Name = "ToolStripSeparator310"
+        Me.ToolStripSplitBtnSearch.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FindToolStripMenuItem, Me.ReplaceToolStripMenuItem})
+        Me.ToolStripSplitBtnSearch.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnSearch.Image = My.Resources.search_tool
+        Me.ToolStripSplitBtnSearch.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnSearch.Name = "ToolStripSplitBtnSearch"
+        Me.ToolStripSplitBtnSearch.Text = "Searc&h"
+        Me.ToolStripSplitBtnSearch.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.FindToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.FindToolStripMenuItem.Image = My.Resources.find_tool
+        Me.FindToolStripMenuItem.Name = "FindToolStripMenuItem"
+        Me.FindToolStripMenuItem.Tag = "find"
+        Me.FindToolStripMenuItem.Text = "Find"
+        Me.ReplaceToolStripMenuItem.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ReplaceToolStripMenuItem.Name = "ReplaceToolStripMenuItem"
+        Me.ReplaceToolStripMenuItem.Tag = "replace"
+        Me.ReplaceToolStripMenuItem.Text = "Replace"
+        Me.ToolStripSeparator320.Name = "ToolStripSeparator320"
+        Me.ToolStripSplitBtnSetting.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveDefaultColPosToolStripMenuItem, Me.GetDefaultColPosToolStripMenuItem})
+        Me.ToolStripSplitBtnSetting.ForeColor = System.Drawing.Color.FromArgb(21, 66, 129)
+        Me.ToolStripSplitBtnSetting.Image = My.Resources.tools_tool
+        Me.ToolStripSplitBtnSetting.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripSplitBtnSetting.Name = "ToolStripSplitBtnSetting"
+        Me.ToolStripSplitBtnSetting.Text = "C&ustom"
+        Me.ToolStripSplitBtnSetting.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.ForeColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(65, Byte), Integer), CType(CType(127, Byte), Integer))
+        Me.Label3.Name = "Label3"
+        Me.Label3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label3.TabIndex = 15
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Combo2.AllowDrop = True
+        Me.Combo2.BackColor = System.Drawing.SystemColors.Window
+        Me.Combo2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Combo2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Combo2.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.Combo2.Name = "Combo2"
+        Me.Combo2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Combo2.Sorted = True
+        Me.Combo2.TabIndex = 3
+        Me.Combo2.Visible = False
+        Me.Combo1.AllowDrop = True
+        Me.Combo1.BackColor = System.Drawing.SystemColors.Window
+        Me.Combo1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Combo1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Combo1.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.Combo1.Name = "Combo1"
+        Me.Combo1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Combo1.Sorted = True
+        Me.Combo1.TabIndex = 2
+        Me.Combo1.Visible = False
+        Me.UseDate2.AllowPromptAsInput = False
+        Me.UseDate2.Mask = "##/##/####"
+        Me.UseDate2.Name = "UseDate2"
+        Me.UseDate2.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.UseDate2.TabIndex = 1
+        Me.UseDate2.TabStop = False
+        Me.UseDate1.AllowPromptAsInput = False
+        Me.UseDate1.Mask = "##/##/####"
+        Me.UseDate1.Name = "UseDate1"
+        Me.UseDate1.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.UseDate1.TabIndex = 0
+        Me.UseDate1.TabStop = False
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.OptionButton1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.OptionButton2)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Command7)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.ComboBox1)
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.Label5)
+        Me.PopupMenuForm11.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PopupMenuOpenNew, Me.PopupMenuUnfreeze, Me.PopupMenuChangeDate, Me.PopupMenuCurrentReportPeriod})
+        Me.Controls.Add(Me.ToolStripContainer1)
         'Form111New
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(790, 382)
-        Me.Controls.Add(Me.MSHFlexGrid1)
-        Me.Controls.Add(Me.ToolStripContainer1)
-        Me.Controls.Add(Me.ToolBar)
-        Me.Controls.Add(Me.lblCallHelp)
-        Me.Controls.Add(Me.PictureBox3)
-        Me.Controls.Add(Me.pnlMenuArrangement)
-        Me.Controls.Add(Me.ComboBox1)
-        Me.Controls.Add(Me.Label5)
+        Me.ClientSize = New System.Drawing.Size(1101, 620)
         Me.Controls.Add(Me.MainMenu1)
-        Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.Label3)
-        Me.Controls.Add(Me.Label4)
-        Me.Controls.Add(Me.UseDate1)
-        Me.Controls.Add(Me.UseDate2)
-        Me.Controls.Add(Me.Command1)
-        Me.Controls.Add(Me.Combo1)
-        Me.Controls.Add(Me.RichTextBox1)
-        Me.Controls.Add(Me.Frame2)
-        Me.Controls.Add(Me.OptionButton1)
-        Me.Controls.Add(Me.OptionButton2)
-        Me.Controls.Add(Me.Command7)
-        Me.Controls.Add(Me.Combo2)
-        Me.Controls.Add(Me.List1)
-        Me.Controls.Add(Me.Command2)
-        Me.Controls.Add(Me.Command3)
         Me.MainMenuStrip = Me.MainMenu1
-        Me.AutoScroll = True
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
         Me.Name = "Form111New"
         Me.Text = "Reports"
         CType(Me.MSHFlexGrid1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ToolBar.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
+        Me.ToolStripContainer1.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
