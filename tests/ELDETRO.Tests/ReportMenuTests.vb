@@ -1,7 +1,7 @@
 Imports ELDETRO
 
 ' Reports > Production Section (MDIFormNew.mnuProductionSection_Click → pmsdisplayMfgNew): the window's own menu
-' item QCRegister > Washing Master List, clicked, runs ReportEssMfg.functionMising over the washing master that
+' item Listing Register > Washing Master List, clicked, runs ReportEssMfg.functionMising over the washing master that
 ' Washing Master (PmsConversionNet4 kfrmwasting) writes in the manufacturing file, and shows its rows in the grid.
 Public Class ReportMenuTests
     Private Shared Function FindItem(items As Windows.Forms.ToolStripItemCollection, ParamArray path() As String) As Windows.Forms.ToolStripMenuItem
@@ -34,7 +34,7 @@ Public Class ReportMenuTests
             Windows.Forms.Application.DoEvents()
             Dim window = mdi.MdiChildren.OfType(Of pmsdisplayMfgNew)().Single()
             Try
-                FindItem(window.MainMenu1.Items, "QCRegister", "Washing Master List").PerformClick()
+                FindItem(window.MainMenu1.Items, "Listing Register", "Washing Master List").PerformClick()
 
                 Dim shown As New List(Of String)
                 For Each row As Windows.Forms.DataGridViewRow In window.dg.Rows
