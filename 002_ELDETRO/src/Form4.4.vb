@@ -22,6 +22,17 @@ Partial Friend Class Form4
         eventArgs.KeyChar = Chr(Asc(eventArgs.KeyChar))
     End Sub
 
+    Private Sub Check1_CheckStateChanged(eventSender As Object, eventArgs As EventArgs) Handles Check1.CheckStateChanged
+        On Error Resume Next
+        ' Product Wise Opening Stock shows the Opening Stock frame (Frame2, from Text12 on), as
+        ' Check3 does for Frame6.
+        If Check1.CheckState = 0 Then
+            Frame2.Visible = False
+        ElseIf Check1.CheckState = 1 Then
+            Frame2.Visible = True
+        End If
+    End Sub
+
     Private Sub Check2_KeyPress(eventSender As Object, eventArgs As KeyPressEventArgs) Handles Check2.KeyPress
         On Error Resume Next
         Call KeyF(eventArgs)
