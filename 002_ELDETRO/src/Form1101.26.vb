@@ -281,6 +281,20 @@ Partial Friend Class Form1101
             MsgBox("Please enter code number between  1 To 5") : eventArgs.Cancel = True
         End If
     End Sub
+    ' As Form3's (sale): the box loses its Enter colour, a percent box drops the tab stop Enter gave it and
+    ' keeps only its number, and the combined discount (Text32) is worked out again from boxes 4 to 7.
+    Private Sub txtDiscCommon_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDiscCommon.Leave
+        On Error Resume Next
+        Dim Index As Short = txtDiscCommon.GetIndex(eventSender)
+        txtDiscCommon.Item(Index).BackColor = System.Drawing.Color.White
+        Select Case Index
+            Case 4, 5, 6, 7
+                If saleStopOnDiscount = False Then txtDiscCommon.Item(Index).TabStop = False
+                If IsNumeric(txtDiscCommon.Item(Index).Text) Then txtDiscCommon.Item(Index).Text = Val(txtDiscCommon.Item(Index).Text).ToString
+                Text32.Text = dmCalculateMultiDiscountBasedOnPlan(Me, txtSalePlan.Text, Val(txtDiscCommon(4).Text), Val(txtDiscCommon(5).Text), Val(txtDiscCommon(6).Text), Val(txtDiscCommon(7).Text))
+        End Select
+    End Sub
+
     Private Sub txtDiscCommon_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDiscCommon.Enter
         On Error Resume Next
         Dim Index As Short = txtDiscCommon.GetIndex(eventSender)

@@ -209,6 +209,31 @@ Partial Friend Class Form3
         Dim Index As Short = txtDiscCommon.GetIndex(eventSender)
     End Sub
 
+    ' As Form1101's (Transfer Out): only digits, Back, '-', '.' and 'M' pass; Enter works out an
+    ' "M" (or discount code 5) entry on the MRP and moves to the next visible percent box.
+    Private Sub txtDiscCommon_KeyPress(ByVal eventSender As Object, ByVal e As Windows.Forms.KeyPressEventArgs) Handles txtDiscCommon.KeyPress
+        On Error Resume Next
+        Dim Index As Short = txtDiscCommon.GetIndex(eventSender)
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        Select Case KeyAscii
+            Case System.Windows.Forms.Keys.D0 To System.Windows.Forms.Keys.D9, System.Windows.Forms.Keys.Back, 45, 46, 77, 109
+            Case Else
+                e.Handled = True
+        End Select
+        If KeyAscii <> 13 Then Exit Sub
+        Select Case Index
+            Case 4, 5, 6, 7
+                If Mid(Trim(txtDiscCommon(Index).Text), 1, 1).ToUpper = "M" Then
+                    txtDiscCommon(Index).Text = calculateDiscountOnMRP(Val(Text43.Text), Val(Text8.Text), Val(Mid(Trim(txtDiscCommon(Index).Text), 2, Trim(txtDiscCommon(Index).Text).Length)))
+                ElseIf Val(txtDiscCode.Text) = 5 Then
+                    txtDiscCommon(Index).Text = calculateDiscountOnMRP(Val(Text43.Text), Val(Text8.Text), Val(txtDiscCommon(Index).Text))
+                End If
+                If Index < 7 AndAlso txtDiscCommon(Index + 1).Visible Then
+                    txtDiscCommon(Index + 1).Focus()
+                End If
+        End Select
+    End Sub
+
     Public Sub txtDiscCommon_Leave(ByVal eventSender As Object, ByVal e As System.EventArgs) Handles txtDiscCommon.Leave
         On Error Resume Next
         Dim Index As Short = txtDiscCommon.GetIndex(eventSender)
