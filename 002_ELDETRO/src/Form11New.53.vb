@@ -439,4 +439,71 @@ Partial Friend Class Form11New
 
     End Sub
 
+    ''' <summary>
+    ''' The first three of the All Advance Registers: register codes 1 to 3 of Form11Registers, the
+    ''' codes the credit note (4) to company-wise sale (8) handlers above leave to them, in menu order.
+    ''' </summary>
+    Public Sub SaleMonthlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaleMonthlyToolStripMenuItem.Click
+        Call Form11AdvanceRegister(1)
+    End Sub
+
+    Public Sub PurchaseMonthlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PurchaseMonthlyToolStripMenuItem.Click
+        Call Form11AdvanceRegister(2)
+    End Sub
+
+    Public Sub CreditNoteRegisterMonthlyPartyWiseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreditNoteRegisterMonthlyPartyWiseToolStripMenuItem.Click
+        Call Form11AdvanceRegister(3)
+    End Sub
+
+    ' Same steps as the credit note handler, with the register code given.
+    Private Sub Form11AdvanceRegister(ByVal RegisterCode As Integer)
+        On Error Resume Next
+        Call Form11Clear()
+
+        Dim ty As Object
+        Dim Reply As Object
+        Dim j As Object
+        Dim K As Date
+        Dim C As Date
+        Dim Ty2 As New Form11New
+        Dim tjf As New Form11New
+        Dim EssacJsonObject As New PmsEssacNet.PmsEssac4
+
+        If Val(SK_FrmCusparty.MSHFlexGrid1.TextMatrix(1, 1)) = 1 Then
+            K = cdt1
+            C = cdt2
+            If NewWinFlag > 0 Then
+                Ty2 = tjf
+                retval2 = EssacJsonObject.Form11Registers(Ty2, ADOStrcnn, UseReportDateUniv, K, C, DispStack, DispRecord, LoginOperator, D_pwd, WArea, "", "", 0, RegisterCode)
+            Else
+                Call Form11Clear()
+                Combo1.Visible = False
+                Combo2.Visible = False
+                retval2 = EssacJsonObject.Form11Registers(Me, ADOStrcnn, UseReportDateUniv, K, C, DispStack, DispRecord, LoginOperator, D_pwd, WArea, "", "", 0, RegisterCode)
+            End If
+            Reply = retval2.Item("2")
+            For ty = LBound(Reply, 1) To UBound(Reply, 1)
+                For j = LBound(Reply, 2) To UBound(Reply, 2)
+                    DispRecord(ty, j) = Reply(ty, j)
+                Next j
+            Next ty
+            If NewWinFlag > 0 Then tjf.MSHFlexGrid1.Focus()
+            Me.MSHFlexGrid1.Focus()
+        End If
+
+        DispStack = retval2.Item("1")
+
+        Dim LinePart() As String
+        Dim Year As Integer
+        Year = retval2.Item("1")
+        LinePart = Split(DispRecord(Year, 0), "|PMS|")
+        K = DispRecord(Year, LinePart(1))
+        C = DispRecord(Year, LinePart(1) + 1)
+        cdt1 = K
+        cdt2 = C
+
+        Call JK_SettingDisplayBoard(IIf(NewWinFlag > 0, Ty2, Me), 0)
+        SK_FrmCusparty.Close()
+    End Sub
+
 End Class

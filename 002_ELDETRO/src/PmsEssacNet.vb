@@ -75,6 +75,9 @@ Namespace Global.PmsEssacNet
 
             ' Registers picked by the last argument of Form11Registers
             Add("Form11Registers|Form11Registers#0", LinesReport("Sale Register", "sale.invno|sale.invdate|party.pname|party.bstno|sale.prodwisetax|sale.gross", "Inv No|Date|Party|GSTIN|Tax|Amount", SaleBills, "sale.invdate", "", "sale.invdate, sale.invno", "", "4,5"))
+            Add("Form11Registers#1", GroupedReport("Sale Daily / Monthly", "sale.invdate", "Date", "sale", "sale.invdate", "COUNT(sale.invno)|SUM(sale.gross)", "Bills|Amount"))
+            Add("Form11Registers#2", GroupedReport("Purchase Daily / Monthly", "purchase.sdate", "Date", "purchase", "purchase.sdate", "COUNT(purchase.sno)|SUM(purchase.gross)", "Bills|Amount"))
+            Add("Form11Registers#3", GroupedReport("Credit Note Register Monthly Party Wise", "party.pname|Year(credit.creditdate)|Month(credit.creditdate)", "Party|Year|Month", "(credit LEFT JOIN party ON credit.pcode = party.pcode)", "credit.creditdate", "COUNT(credit.creditno)|SUM(credit.gross)", "Notes|Amount"))
             Add("Form11Registers#4", GroupedReport("Credit Note Daily / Monthly", "credit.creditdate", "Date", "credit", "credit.creditdate", "COUNT(credit.creditno)|SUM(credit.gross)", "Notes|Amount"))
             Add("Form11Registers#5", GroupedReport("Debit Note Daily / Monthly", "debit.creditdate", "Date", "debit", "debit.creditdate", "COUNT(debit.creditno)|SUM(debit.gross)", "Notes|Amount"))
             Add("Form11Registers#6|Sk_MoneyReceiptRegister_NOV2009_Main", GroupedReport("Account Books Register Money Receipt", "[money].mdate", "Date", "([money] INNER JOIN moneydetail ON [money].mno = moneydetail.mno)", "[money].mdate", "COUNT(moneydetail.mno)|SUM(moneydetail.cramount)", "Entries|Received", "moneydetail.cramount > 0"))
