@@ -6,9 +6,10 @@ Partial Friend Class Extra1
     ''' <summary>
     ''' Loads the sales-by-product report into a new Extra1 window when NewWinFlag &gt; 0, otherwise
     ''' into this form's grid. It then copies the result into DispRecord and takes the report's date
-    ''' range from it for the display board.
+    ''' range from it for the display board. Other Report > Product Wise Salesman Report runs the same
+    ''' report (Sk_ProductWiseSalesmanSale).
     ''' </summary>
-    Public Sub mnurptsalesmanwisebyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisebyproduct.Click
+    Public Sub mnurptsalesmanwisebyproduct_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnurptsalesmanwisebyproduct.Click, mnuproductwisesalesman.Click
         ' With On Error Resume Next a failing step is skipped. If the report call fails, retval2
         ' keeps its earlier value, so the date lookup below can read an older result.
         On Error Resume Next
