@@ -196,6 +196,40 @@ Partial Public Class FrmMultiUtility
         Sk_FrmChangeInvoice.Show()
         Sk_FrmChangeInvoice.BringToFront()
     End Sub
+    'Description: Change Tax Plan, Change Master Rate and Change Group open the utility screen in the
+    'mode the Utility menu's Old choice sets (MDIFormNew mnuservicechangetaxplan, mnuservicechangemasterrate, mnuchangegroup).
+    Private Sub Label29_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label29.Click
+        On Error Resume Next
+        Menu_Renamed = -3333
+        UtilityComboAddTaxPlan()
+        Utility.MdiParent = Me.MdiParent
+        Utility.Show()
+        Utility.BringToFront()
+    End Sub
+    Private Sub Label7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label7.Click
+        On Error Resume Next
+        Menu_Renamed = -3334
+        UtilityComboAddInterChangeRate()
+        Utility.MdiParent = Me.MdiParent
+        Utility.Show()
+        Utility.BringToFront()
+    End Sub
+    Private Sub lblChngGroup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblChngGroup.Click
+        On Error Resume Next
+        Menu_Renamed = -3336
+        UtilityComboAddInterChangeProductGroup()
+        Utility.MdiParent = Me.MdiParent
+        Utility.Show()
+        Utility.BringToFront()
+    End Sub
+    'Description: More utilities > Tax Account Prepairation > All refreshes the tax account database, as
+    'the report window's Refresh Tax Account Database does.
+    Private Sub AllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AllToolStripMenuItem.Click
+        On Error Resume Next
+        If MsgBox("!!! Start Refresh Tax Account Database !!!", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, MsgBoxStyle)) = vbYes Then
+            Call JK_CopyDbForTaxAcDetailsTable(True, Me, False, 0)
+        End If
+    End Sub
     'Description: Shows the more-utilities menu at the clicked point of the label.
     Private Sub lblmoreutlity_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lblmoreutlity.MouseClick
         On Error Resume Next
@@ -219,6 +253,11 @@ Partial Public Class FrmMultiUtility
             imgCFYear.ContextMenuStrip = cmsClosing
             cmsClosing.Show(imgCFYear, e.Location)
         End If
+    End Sub
+    'Description: The Close Financial Year label shows the closing menu under itself, as its image does.
+    Private Sub Label11_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label11.Click
+        On Error Resume Next
+        cmsClosing.Show(Label11, New Point(0, Label11.Height))
     End Sub
 #End Region
 

@@ -433,6 +433,25 @@ Partial Class SK_FrmReplaceInOut
         cmdAddlInfo.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
     End Sub
 
+    ''' <summary>
+    ''' OK of the replace-out line: the replace-in OK (Command4) for the out side, totals first and
+    ''' then the replace-out detail grid.
+    ''' </summary>
+    Private Sub Command10_Click(eventSender As Object, eventArgs As EventArgs) Handles Command10.Click
+        On Error Resume Next
+        Call Sk_RplOutProdTotal(Me)
+        Call SK_FillReplOutdetailgrid(Me)
+    End Sub
+    Private Sub Command10_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles Command10.KeyDown
+        On Error Resume Next
+        ' PageUp steps back to the replace-out product (Text53), the field the out entries jump to.
+        If eventArgs.KeyCode = System.Windows.Forms.Keys.PageUp Then Text53.Focus()
+    End Sub
+    Private Sub Command10_MouseDown(eventSender As Object, eventArgs As MouseEventArgs) Handles Command10.MouseDown
+        On Error Resume Next
+        Call SK_FrmReplaceInOut_MouseDown(Me, New System.Windows.Forms.MouseEventArgs(CType(eventArgs.Button * &H100000, System.Windows.Forms.MouseButtons), 0, CInt(VB6.TwipsToPixelsX(eventArgs.X)), CInt(VB6.TwipsToPixelsY(eventArgs.Y)), 0))
+    End Sub
+
     Private Sub CommandButton_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Enter
         On Error Resume Next
         ' The focused button turns Red and turns back on Leave, as for Command12 to Command14.

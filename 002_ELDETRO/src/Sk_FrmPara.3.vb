@@ -643,6 +643,48 @@ Partial Friend Class Sk_FrmPara
         Label5.Text = ""
     End Sub
 
+    ' The help these options show on Enter, as the same options of Sk_FrmParaNew show it.
+    Private Sub ChkAppBillSlipDeleteafterconv_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAppBillSlipDeleteafterconv.Enter
+        On Error Resume Next
+        Label5.Text = "APP BILL SLIP DELETE AFTER CONV:->" & vbCr & "Check True The CheckBox To Delete Bill After Conversion in PackingSlip/Challan Entry" ' ver 2.1
+    End Sub
+    Private Sub ChkAppShowBillSlipOption_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAppShowBillSlipOption.Enter
+        On Error Resume Next
+        Label5.Text = "APP SHOW BILL SLIP OPTION:->" & vbCr & "Check True The CheckBox To Display BillSlip in PackingSlip/Challan Entry"
+    End Sub
+    Private Sub ChkAppShowCashDiscount_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAppShowCashDiscount.Enter
+        On Error Resume Next
+        Label5.Text = "APP SHOW CASH DISCOUNT:->" & vbCr & "Check True The CheckBox To Display Cash Discount Column in PackingSlip/Challan Entry" ' ver 2.1
+    End Sub
+    Private Sub ChkAppShowdiscountRs_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAppShowdiscountRs.Enter
+        On Error Resume Next
+        Label5.Text = "APP SHOW DISCOUNT RS:->" & vbCr & "Check True The CheckBox To Display Rs Dis Column in PackingSlip/Challan Entry" ' ver 2.1
+    End Sub
+    Private Sub ChkApprateshowautoonqty_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkApprateshowautoonqty.Enter
+        On Error Resume Next
+        Label5.Text = "SHOW AUTO RATE ON QTY:->" & vbCr & "IF VALUE=-1 THEN SHOW THE LAST TRANSACTION DETAIL OF PRODUCT IN PACKING SLIP ENTRY." ' ver 2.1
+    End Sub
+    Private Sub ChkAutoAdjustment_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAutoAdjustment.Enter
+        On Error Resume Next
+        Label5.Text = "Auto Adjustment Of Bills In Money Receipt :" & vbCr & "Check True The Checkbox For Auto Selection (Bill No) In Money Receipt Entry."
+    End Sub
+    Private Sub ChkAutoSelectionMR_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAutoSelectionMR.Enter
+        On Error Resume Next
+        Label5.Text = "Auto Selection Debit Account Side Type In Money Receipt : " & vbCr & "Check True The Checkbox For Auto Selection (Dr) In Money Receipt Entry."
+    End Sub
+    Private Sub ChkAutoSelectionVR_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkAutoSelectionVR.Enter
+        On Error Resume Next
+        Label5.Text = "Auto Selection Credit Account Side Type In Voucher :" & vbCr & "Check True The Checkbox For Auto Selection (Dr) In Voucher Entry."
+    End Sub
+    Private Sub chkCcredit_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkCcredit.Enter
+        On Error Resume Next
+        Label5.Text = "STOPONCASHCREDIT:->" & vbCr & "Check true the Checkbox for Stop On Cash/Credit Column in Sale Entry"
+    End Sub
+    Private Sub chkMaster_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkMaster.Enter
+        On Error Resume Next
+        Label5.Text = "STOPONMASTER:->" & vbCr & "(-1) DURING SALE ENTRY IN STOP ON DIS IN %  COLUMN."
+    End Sub
+
     ''' <summary>
     ''' The shared key and Leave handling of the options above, for the options that have no
     ''' handlers of their own: KeyDown goes to Keyb, KeyPress to KeyF, and Leave blanks the help.
