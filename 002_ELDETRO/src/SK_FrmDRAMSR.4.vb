@@ -25,6 +25,44 @@ Partial Friend Class SK_FrmDRAMSR
         Call SK_ModDSMRSMASM.SK_AcceptNewDSMNO(Me)
     End Sub
 
+    ' The other frames' Accept and every frame's Delete, with the module routine of their level:
+    ' R.S.M (Frame4: Command6, Command5), A.S.M (Frame5: Command9, Command8), M.S.R (Frame12:
+    ' Command4, Command7); Command1 deletes the D.S.M.
+    Private Sub Command6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_AcceptNewRSMNO(Me)
+    End Sub
+
+    Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_AcceptNewASMNO()
+    End Sub
+
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_AcceptNewMSRNO()
+    End Sub
+
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_DeletePrevDSMNO(Me)
+    End Sub
+
+    Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_DeletePrevRSMNO(Me)
+    End Sub
+
+    Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_DeletePrevASMNO()
+    End Sub
+
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
+        On Error Resume Next
+        Call SK_ModDSMRSMASM.SK_DeletePrevMSRNO()
+    End Sub
+
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
         Me.Close()

@@ -9,7 +9,7 @@ Imports DAO = Microsoft.Office.Interop.Access.Dao
 '   Master > Product (Form4) > Product Wise Opening Stock; Sale (Form3) / Transfer Out (Form1101) discount boxes
 '   Credit Note (Form12) adjustment bill; Settlement > Replacement Out (Form4103) line list
 '   Replace In/Out (SK_FrmReplaceInOut) out-line OK; Utility > Multi Utility (FrmMultiUtility, Ctrl+Q)
-'   Master > D.S.M / R.S.M / A.S.M / M.S.R (SK_FrmDRAMSR); Parameters (Sk_FrmPara)
+'   Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR); Parameters (Sk_FrmPara)
 Public Class ScreenEventTests
     Private Shared Sub Fire(target As Control, method As String, args As EventArgs)
         Dim found = target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {args.GetType()}, Nothing)
@@ -257,10 +257,11 @@ Public Class ScreenEventTests
         End Using
     End Sub
 
-    ' Master > D.S.M / R.S.M / A.S.M / M.S.R: the screen opens on the next free numbers, Accept of the D.S.M frame saves
-    ' the D.S.M and moves to the next number, Close closes.
+    ' Utility > Other Utility > Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR): the screen opens on the next free
+    ' numbers, Accept of the D.S.M frame saves the D.S.M and moves to the next number, Delete removes a D.S.M with no
+    ' R.S.M under it, Close closes.
     <Fact>
-    Public Sub DsmScreenOpensOnTheNextNumberAndAcceptSavesTheDsm()
+    Public Sub DsmScreenOpensOnTheNextNumberAcceptSavesAndDeleteRemovesTheDsm()
         OpenCompany()
         pms.G_Con.Execute("Insert Into dsm (dsmno, dsmname) Values (1, 'East')")
         Using answers As New ModalAnswers(DialogResult.Yes)
@@ -273,6 +274,9 @@ Public Class ScreenEventTests
             Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept ???" & Chr(13) & "Are You Sure ?"))
             Assert.Equal({"1|East", "2|North"}, Rows("Select dsmno, dsmname From dsm Order By dsmno"))
             Assert.Equal("3", screen.Text1.Text)
+            screen.Text1.Text = "1"
+            screen.Command1.PerformClick()
+            Assert.Equal({"2|North"}, Rows("Select dsmno, dsmname From dsm Order By dsmno"))
             screen.Command3.PerformClick()
             Assert.False(screen.Visible)
         End Using
