@@ -344,6 +344,13 @@ Partial Public Class FrmMultiUtility
         pnlWait.Visible = False
     End Sub
 
+    ' More utilities > Delete Product Batches With Zero Stock and Non-Transaction: the routine written for it, which
+    ' backs the company file up, lists the zero-stock batches no transaction names and deletes them once confirmed.
+    Private Sub DeleteProductBatchesWithZeroStockAndNonTransactionToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DeleteProductBatchesWithZeroStockAndNonTransactionToolStripMenuItem.Click
+        On Error Resume Next
+        Call pmsdeleteuntransactedbatchWithzeroStock()
+    End Sub
+
     Private Sub RemoveNullValuesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RemoveNullValuesToolStripMenuItem.Click
         On Error Resume Next
         lblMessage.Text = "Removing Of Null Values From Masters Is Started..."

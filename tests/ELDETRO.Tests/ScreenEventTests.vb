@@ -8,7 +8,7 @@ Imports DAO = Microsoft.Office.Interop.Access.Dao
 '   Reports > Inventory / Stock & Account (Form11New) > Accounts > All Advance Registers > Sale Daily Monthly
 '   Master > Product (Form4) > Product Wise Opening Stock; Sale (Form3) / Transfer Out (Form1101) discount boxes
 '   Credit Note (Form12) adjustment bill; Settlement > Replacement Out (Form4103) line list
-'   Replace In/Out (SK_FrmReplaceInOut) out-line OK; Utility > Multi Utility (FrmMultiUtility, Ctrl+Q)
+'   Replace In/Out (SK_FrmReplaceInOut) out-line OK; Utility > Data Maintenance Manager > Maintenance & Refresh (FrmMultiUtility)
 '   Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR); Parameters (Sk_FrmPara)
 Public Class ScreenEventTests
     Private Shared Sub Fire(target As Control, method As String, args As EventArgs)
@@ -233,10 +233,11 @@ Public Class ScreenEventTests
                      End Sub)
     End Sub
 
-    ' Utility > Multi Utility: Change Tax Plan and Change Master Rate open the utility screen in their mode, as the
-    ' Utility menu's Old choice does.
+    ' Utility > Data Maintenance Manager > Maintenance & Refresh Database (FrmMultiUtility): Change Tax Plan and Change
+    ' Master Rate open the utility screen in their mode, as the Utility menu's Old choice does; More utilities > Delete
+    ' Product Batches With Zero Stock and Non-Transaction deletes only the zero-stock batches no transaction names.
     <Fact>
-    Public Sub MultiUtilityChangeTaxPlanAndMasterRateOpenTheUtilityScreen()
+    Public Sub MultiUtilityOpensTheUtilityScreenAndDeletesUntransactedEmptyBatches()
         OpenCompany()
         Using answers As New ModalAnswers(DialogResult.OK)
             Dim multi As New FrmMultiUtility
@@ -251,6 +252,14 @@ Public Class ScreenEventTests
                 utility = ELDETRO.My.MyProject.Forms.Utility
                 Assert.Equal("Change Master Rate|-3334", utility.Text & "|" & pms.Menu_Renamed)
                 utility.Close()
+
+                pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity) Values (11, 1, 'OLD', 0)")
+                pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity) Values (11, 2, 'SOLD', 0)")
+                pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity) Values (11, 3, 'LEFT', 5)")
+                pms.Db.Execute("Insert Into saledetail (invno, pno1, batchno, quantity) Values ('1', 11, 'SOLD', 2)")
+                multi.DeleteProductBatchesWithZeroStockAndNonTransactionToolStripMenuItem.PerformClick()
+                Assert.Contains(answers.Seen, Function(s) s.StartsWith("Untransacted Batch With Zero Stock Found"))
+                Assert.Equal({"LEFT", "SOLD"}, Rows("Select batchno From stock Where pno1 = 11 Order By batchno"))
             Finally
                 multi.Dispose()
             End Try
