@@ -230,6 +230,7 @@ Partial Class Sk_FrmBillCollection
         Me.Text8.Size = New System.Drawing.Size(120, 20)
         Me.Text8.Name = "Text8"
         Me.Text8.TabIndex = 19
+        Me.Text8.Text = "1"
         Me.Text9.Location = New System.Drawing.Point(755, 44)
         Me.Text9.Size = New System.Drawing.Size(60, 20)
         Me.Text9.Name = "Text9"

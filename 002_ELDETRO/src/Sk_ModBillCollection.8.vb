@@ -23,7 +23,7 @@ Partial Module Sk_ModBillCollection
         Dim mBillAmountPaid As Double
         Dim mBillAmountPaidAfterPersonalCash As Double
 
-        Dim frm As Object = Sk_FrmBillCollection
+        Dim frm As Sk_FrmBillCollection = Sk_FrmBillCollection
 
         mBillAmountPaidAfterPersonalCash = 0
         mBillAmountBalance = 0

@@ -1,0 +1,151 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' The screens whose layout was rebuilt (issue 12), each opened as its menu handler opens it, filled and saved
+' through its own button, and read back from the company file:
+' Account > Money Receipt (Bill Wise) (mnusalebillwisecoll_Click → Sk_FrmBillCollection, Load →
+' SK_OpenBillCollectionForm lists the pending bills, Accept = Command3 → Sk_AcceptCurrBillColl);
+' Purchase > Purchase Scheme Circular (mnupurschcirent_Click: Menu1003 1001, CompanySchemeLoad(Form1003), a line by
+' Command1, Accept = Command2 → CompanySchemeAdd);
+' Sale > Doctor Prescription (kfrm150708, Accept = Command1 → K_EditAdd_150708);
+' Utility > Other Utility > Custom Forms & Reports > Form Master (mnuutlcustomformmaster_Click → Sk_FrmPartyQCmaster, a text
+' box drawn with Command8 and a click on the canvas Picture7, Accept = Command2 → SK_AcceptQCmasterno).
+Public Class LayoutScreenTests
+    ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
+    ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
+    Private Shared Sub OpenCompany(ParamArray templates As String())
+        CompanyFile.Open(CompanyFile.Create(templates))
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (11, 'Ram Medicals', 1, 0, 0)")
+        pms.Dbopen(0)
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()   ' the main window is up when a menu item opens a screen
+    End Sub
+
+    ' The next number is proposed by a worker thread that writes it into the screen's number box.
+    Private Shared Function ProposedNumber(box As TextBox) As String
+        Dim waited = Stopwatch.StartNew()
+        Do While box.Text = "" AndAlso waited.ElapsedMilliseconds < 20000
+            Application.DoEvents()
+        Loop
+        Return box.Text
+    End Function
+
+    Private Shared Sub Press(button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Rows(sql As String) As List(Of String)
+        Dim found = pms.Db.OpenRecordset(sql)
+        Dim shown As New List(Of String)
+        Do Until found.EOF
+            Dim fields As New List(Of String)
+            For i = 0 To found.Fields.Count - 1
+                fields.Add(CStr(If(IsDBNull(found.Fields(i).Value), "", found.Fields(i).Value)))
+            Next
+            shown.Add(String.Join("|", fields))
+            found.MoveNext()
+        Loop
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub BillWiseCollectionOfAPendingBillIsSavedAsAReceiptAndMarksTheBillPaid()
+        OpenCompany()
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, gross, paid) Values ('A1', #" & Today.ToString("MM/dd/yyyy") & "#, 11, 500, 0)")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen As New Sk_FrmBillCollection()
+            screen.Show()
+            Application.DoEvents()
+            Dim number = ProposedNumber(screen.Text1)
+            screen.Text15.Text = "A"   ' the bill number typed lists the pending bills it starts
+            Assert.Equal(2, screen.MSHFlexGrid1.Rows)
+            Assert.Equal("A1", screen.MSHFlexGrid1.get_TextMatrix(1, 15))
+            screen.MSHFlexGrid1.set_TextMatrix(1, 6, "500")
+            screen.MSHFlexGrid1.set_TextMatrix(1, 8, "CASH")
+            Sk_ModBillCollection.SK_GetTotalBillCollection(screen)
+
+            Press(screen.Command3)
+            screen.Close()
+
+            Assert.Equal("1", number)
+            Assert.Equal({"1"}, Rows("Select sno From billadjustment"))
+            Assert.Equal({"A1|500"}, Rows("Select invno, paid From sale"))
+            Assert.Equal({"Cr|11|500|", "Dr|1||500"}, Rows("Select acctype, pcode, cramount, dramount From moneydetail Order By acctype"))
+        End Using
+        pms.MDIForm1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SchemeCircularLineAddedOnTheScreenIsSavedWithTheScheme()
+        OpenCompany()
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, 7, 'Paracetamol 500')")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            pms.Menu1003 = 1001
+            Dim screen As New Form1003()
+            screen.MdiParent = pms.MDIForm1
+            CompanySchemeLoad(screen, 1)
+            Assert.Equal("1", screen.Text1.Text)
+            screen.TxtCompany.Text = "Ram Medicals" : screen.txtcompanyno.Text = "11"
+            screen.txtfdate.Text = Format(Today, "dd/MM/yyyy") : screen.txttdate.Text = Format(Today.AddDays(30), "dd/MM/yyyy")
+            screen.TextPrd.Text = "Paracetamol 500" : screen.textprdno.Text = "7"
+            screen.Text4.Text = "10" : screen.Text5.Text = "1"
+            screen.Text6.Text = Format(Today, "dd/MM/yyyy") : screen.Text7.Text = Format(Today.AddDays(30), "dd/MM/yyyy")
+            Press(screen.Command1)
+            Assert.Equal("1", screen.Text8.Text)
+
+            Press(screen.Command2)
+            screen.Close()
+        End Using
+        Assert.Equal({"1|11|1|PurchaseRate"}, Rows("Select sno, pcode, noofitem, calculationon From companyscheme"))
+        Assert.Equal({"1|7|10|1"}, Rows("Select sno, pno1, quantity, free From companyschemedetail"))
+        pms.MDIForm1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DoctorPrescriptionIsSavedThroughItsAcceptButton()
+        OpenCompany("st_pmsw", "st_pmsur")   ' the prescriptions are kept in the tables of st_pmsur
+        pms.Db.Execute("Insert Into doctor (sno, pname) Values (3, 'Dr Sen')")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen = Global.ELDETRO.My.MyProject.Forms.kfrm150708
+            screen.MdiParent = pms.MDIForm1
+            screen.Show()
+            Application.DoEvents()
+            screen.Text12.Text = "NEW"
+            screen.Text6.Text = "Mohan Das"
+            screen.Text14.Text = "R7"
+            screen.Option1.Checked = True
+            screen.Text16.Text = "Dr Sen" : screen.Text17.Text = "3"
+            screen.Text4.Text = "Fever"
+            screen.Text9.Text = "Paracetamol 500 twice a day"
+            screen.Text28.Text = Format(Today.AddDays(10), "dd/MM/yyyy")
+
+            Press(screen.Command1)
+            screen.Close()
+        End Using
+        Assert.Equal({"N-1|3|R7|Mohan Das|Fever|Paracetamol 500 twice a day"}, Rows("Select sno, doctorname, regno, patientname, problem, prescription From doctorprescription"))
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub CustomQCFormDrawnOnTheMasterIsSavedWithItsFields()
+        OpenCompany()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen = Global.ELDETRO.My.MyProject.Forms.Sk_FrmPartyQCmaster
+            screen.MdiParent = pms.MDIForm1
+            screen.Show()
+            Application.DoEvents()
+            Assert.Equal("1", screen.Text1.Text)
+            screen.Text2.Text = "Dispatch QC" : screen.Text3.Text = "100" : screen.Text4.Text = "QC"
+            Press(screen.Command8)   ' the text box tool, then a click on the canvas places one
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(screen.Picture7, {New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)})
+
+            Press(screen.Command2)
+            screen.Close()
+        End Using
+        Assert.Equal({"1|Dispatch QC|QC|100"}, Rows("Select sno, formname, prefix, startno From qcmaster"))
+        Assert.Equal({"1|TXT|TextBox1|40|30"}, Rows("Select sno, type, designtext, [left], [top] From qcmasterdetail"))
+        pms.MDIForm1.Close()
+    End Sub
+End Class
