@@ -424,14 +424,14 @@ Partial Class kfrm150708
         '
         Me.Command5.Location = New System.Drawing.Point(310, 66)
         Me.Command5.Name = "Command5"
-        Me.Command5.Size = New System.Drawing.Size(90, 20)
+        Me.Command5.Size = New System.Drawing.Size(90, 22)
         Me.Command5.TabIndex = 15
         '
         'Command6
         '
         Me.Command6.Location = New System.Drawing.Point(406, 66)
         Me.Command6.Name = "Command6"
-        Me.Command6.Size = New System.Drawing.Size(90, 20)
+        Me.Command6.Size = New System.Drawing.Size(90, 22)
         Me.Command6.TabIndex = 16
         Me.Frame4.Controls.Add(Me.Label29)
         Me.Frame4.Controls.Add(Me.Text14)
@@ -584,7 +584,7 @@ Partial Class kfrm150708
         '
         Me.Command8.Location = New System.Drawing.Point(658, 40)
         Me.Command8.Name = "Command8"
-        Me.Command8.Size = New System.Drawing.Size(90, 20)
+        Me.Command8.Size = New System.Drawing.Size(90, 22)
         Me.Command8.TabIndex = 25
         '
         'txtConsultAfter
@@ -784,7 +784,7 @@ Partial Class kfrm150708
         '
         Me._Command10_1.Location = New System.Drawing.Point(314, 14)
         Me._Command10_1.Name = "_Command10_1"
-        Me._Command10_1.Size = New System.Drawing.Size(90, 20)
+        Me._Command10_1.Size = New System.Drawing.Size(90, 22)
         Me._Command10_1.TabIndex = 36
         Me._Command10_1.Text = "Add"
         '
@@ -818,7 +818,7 @@ Partial Class kfrm150708
         '
         Me.Command1.Location = New System.Drawing.Point(6, 14)
         Me.Command1.Name = "Command1"
-        Me.Command1.Size = New System.Drawing.Size(90, 20)
+        Me.Command1.Size = New System.Drawing.Size(90, 22)
         Me.Command1.TabIndex = 39
         Me.Command1.Text = "&Accept"
         '
@@ -826,7 +826,7 @@ Partial Class kfrm150708
         '
         Me.Command4.Location = New System.Drawing.Point(102, 14)
         Me.Command4.Name = "Command4"
-        Me.Command4.Size = New System.Drawing.Size(90, 20)
+        Me.Command4.Size = New System.Drawing.Size(90, 22)
         Me.Command4.TabIndex = 40
         Me.Command4.Text = "Accept &Print"
         '
@@ -834,7 +834,7 @@ Partial Class kfrm150708
         '
         Me.Command2.Location = New System.Drawing.Point(198, 14)
         Me.Command2.Name = "Command2"
-        Me.Command2.Size = New System.Drawing.Size(90, 20)
+        Me.Command2.Size = New System.Drawing.Size(90, 22)
         Me.Command2.TabIndex = 41
         Me.Command2.Text = "&Reject"
         '
@@ -842,7 +842,7 @@ Partial Class kfrm150708
         '
         Me.Command3.Location = New System.Drawing.Point(294, 14)
         Me.Command3.Name = "Command3"
-        Me.Command3.Size = New System.Drawing.Size(90, 20)
+        Me.Command3.Size = New System.Drawing.Size(90, 22)
         Me.Command3.TabIndex = 42
         Me.Command3.Text = "&Delete"
         '
@@ -1035,7 +1035,7 @@ Partial Class kfrm150708
         '
         Me.Command13.Location = New System.Drawing.Point(4, 700)
         Me.Command13.Name = "Command13"
-        Me.Command13.Size = New System.Drawing.Size(90, 20)
+        Me.Command13.Size = New System.Drawing.Size(90, 22)
         Me.Command13.TabIndex = 53
         '
         'chkReceipt
@@ -1065,14 +1065,14 @@ Partial Class kfrm150708
         '
         Me.Command12.Location = New System.Drawing.Point(448, 700)
         Me.Command12.Name = "Command12"
-        Me.Command12.Size = New System.Drawing.Size(90, 20)
+        Me.Command12.Size = New System.Drawing.Size(90, 22)
         Me.Command12.TabIndex = 57
         '
         'Command11
         '
         Me.Command11.Location = New System.Drawing.Point(544, 700)
         Me.Command11.Name = "Command11"
-        Me.Command11.Size = New System.Drawing.Size(90, 20)
+        Me.Command11.Size = New System.Drawing.Size(90, 22)
         Me.Command11.TabIndex = 58
         '
         'txtMIndex
@@ -1184,7 +1184,7 @@ Partial Class kfrm150708
         '
         Me.Command9.Location = New System.Drawing.Point(468, 752)
         Me.Command9.Name = "Command9"
-        Me.Command9.Size = New System.Drawing.Size(90, 20)
+        Me.Command9.Size = New System.Drawing.Size(90, 22)
         Me.Command9.TabIndex = 74
         '
         'Text20
@@ -1205,7 +1205,7 @@ Partial Class kfrm150708
         '
         Me.Command7.Location = New System.Drawing.Point(796, 752)
         Me.Command7.Name = "Command7"
-        Me.Command7.Size = New System.Drawing.Size(90, 20)
+        Me.Command7.Size = New System.Drawing.Size(90, 22)
         Me.Command7.TabIndex = 77
         '
         'Text11
@@ -1232,8 +1232,9 @@ Partial Class kfrm150708
         '
         Me.btnClose.Location = New System.Drawing.Point(312, 778)
         Me.btnClose.Name = "btnClose"
-        Me.btnClose.Size = New System.Drawing.Size(90, 20)
+        Me.btnClose.Size = New System.Drawing.Size(90, 22)
         Me.btnClose.TabIndex = 80
+        Me.btnClose.Text = "&Close"
         '
         'Txtmobileno
         '
