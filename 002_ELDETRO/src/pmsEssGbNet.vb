@@ -98,8 +98,7 @@ Public Class pmsEssGbNet
     End Sub
     Public Sub dmThrChk(ByVal SNO As Object)
         Try
-            While thr.IsAlive
-            End While
+            thr.Join()
 
             If jkinvno.Trim = "" Then
                 thr.Abort()

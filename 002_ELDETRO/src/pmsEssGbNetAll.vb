@@ -238,8 +238,7 @@ Public Class pmsEssGbNetAll
                 Exit Sub
             End If
 
-            While thr.IsAlive = True
-            End While
+            thr.Join()
             If jkinvno.Trim = "" Then
 
                 DisposeThread()
