@@ -102,284 +102,284 @@ Partial Class Form1003
         '
         'Delete
         '
-        Me.Delete.Location = New System.Drawing.Point(12, 12)
-        Me.Delete.Size = New System.Drawing.Size(110, 20)
+        Me.Delete.Location = New System.Drawing.Point(232, 500)
+        Me.Delete.Size = New System.Drawing.Size(100, 26)
         Me.Delete.Name = "Delete"
         Me.Delete.TabIndex = 0
-        Me.Delete.Text = "Delete"
+        Me.Delete.Text = "&Delete"
         '
         'txtcompanyno
         '
-        Me.txtcompanyno.Location = New System.Drawing.Point(132, 12)
-        Me.txtcompanyno.Size = New System.Drawing.Size(110, 20)
+        Me.txtcompanyno.Location = New System.Drawing.Point(628, 10)
+        Me.txtcompanyno.Size = New System.Drawing.Size(40, 20)
         Me.txtcompanyno.Name = "txtcompanyno"
         Me.txtcompanyno.TabIndex = 1
         '
         'TextPrd
         '
-        Me.TextPrd.Location = New System.Drawing.Point(252, 12)
-        Me.TextPrd.Size = New System.Drawing.Size(110, 20)
+        Me.TextPrd.Location = New System.Drawing.Point(10, 134)
+        Me.TextPrd.Size = New System.Drawing.Size(200, 20)
         Me.TextPrd.Name = "TextPrd"
         Me.TextPrd.TabIndex = 2
         '
         'textprdno
         '
-        Me.textprdno.Location = New System.Drawing.Point(372, 12)
-        Me.textprdno.Size = New System.Drawing.Size(110, 20)
+        Me.textprdno.Location = New System.Drawing.Point(212, 134)
+        Me.textprdno.Size = New System.Drawing.Size(40, 20)
         Me.textprdno.Name = "textprdno"
         Me.textprdno.TabIndex = 3
         '
         'TxtCompany
         '
-        Me.TxtCompany.Location = New System.Drawing.Point(492, 12)
-        Me.TxtCompany.Size = New System.Drawing.Size(110, 20)
+        Me.TxtCompany.Location = New System.Drawing.Point(385, 10)
+        Me.TxtCompany.Size = New System.Drawing.Size(240, 20)
         Me.TxtCompany.Name = "TxtCompany"
         Me.TxtCompany.TabIndex = 4
         '
         'Txtgroup
         '
-        Me.Txtgroup.Location = New System.Drawing.Point(612, 12)
-        Me.Txtgroup.Size = New System.Drawing.Size(110, 20)
+        Me.Txtgroup.Location = New System.Drawing.Point(258, 134)
+        Me.Txtgroup.Size = New System.Drawing.Size(120, 20)
         Me.Txtgroup.Name = "Txtgroup"
         Me.Txtgroup.TabIndex = 5
         '
         'Label24
         '
-        Me.Label24.Location = New System.Drawing.Point(12, 40)
-        Me.Label24.Size = New System.Drawing.Size(110, 20)
+        Me.Label24.Location = New System.Drawing.Point(0, 0)
+        Me.Label24.Size = New System.Drawing.Size(0, 0)
         Me.Label24.Name = "Label24"
-        Me.Label24.Text = "Label24"
+        Me.Label24.Text = ""
         '
         'ListBox1
         '
-        Me.ListBox1.Location = New System.Drawing.Point(132, 40)
-        Me.ListBox1.Size = New System.Drawing.Size(200, 60)
+        Me.ListBox1.Location = New System.Drawing.Point(258, 160)
+        Me.ListBox1.Size = New System.Drawing.Size(120, 160)
         Me.ListBox1.Name = "ListBox1"
         Me.ListBox1.TabIndex = 6
         '
         'Txtqty2
         '
-        Me.Txtqty2.Location = New System.Drawing.Point(342, 40)
-        Me.Txtqty2.Size = New System.Drawing.Size(110, 20)
+        Me.Txtqty2.Location = New System.Drawing.Point(807, 350)
+        Me.Txtqty2.Size = New System.Drawing.Size(60, 20)
         Me.Txtqty2.Name = "Txtqty2"
         Me.Txtqty2.TabIndex = 7
         '
         'Product2Free
         '
-        Me.Product2Free.Location = New System.Drawing.Point(462, 40)
-        Me.Product2Free.Size = New System.Drawing.Size(110, 20)
+        Me.Product2Free.Location = New System.Drawing.Point(560, 350)
+        Me.Product2Free.Size = New System.Drawing.Size(200, 20)
         Me.Product2Free.Name = "Product2Free"
         Me.Product2Free.TabIndex = 8
         '
         'txtqty1
         '
-        Me.txtqty1.Location = New System.Drawing.Point(582, 40)
-        Me.txtqty1.Size = New System.Drawing.Size(110, 20)
+        Me.txtqty1.Location = New System.Drawing.Point(372, 350)
+        Me.txtqty1.Size = New System.Drawing.Size(60, 20)
         Me.txtqty1.Name = "txtqty1"
         Me.txtqty1.TabIndex = 9
         '
         'Product1Free
         '
-        Me.Product1Free.Location = New System.Drawing.Point(12, 68)
-        Me.Product1Free.Size = New System.Drawing.Size(110, 20)
+        Me.Product1Free.Location = New System.Drawing.Point(125, 350)
+        Me.Product1Free.Size = New System.Drawing.Size(200, 20)
         Me.Product1Free.Name = "Product1Free"
         Me.Product1Free.TabIndex = 10
         '
         'Lstqty2
         '
-        Me.Lstqty2.Location = New System.Drawing.Point(132, 68)
-        Me.Lstqty2.Size = New System.Drawing.Size(200, 60)
+        Me.Lstqty2.Location = New System.Drawing.Point(807, 376)
+        Me.Lstqty2.Size = New System.Drawing.Size(60, 80)
         Me.Lstqty2.Name = "Lstqty2"
         Me.Lstqty2.TabIndex = 11
         '
         'Lstproduct2free
         '
-        Me.Lstproduct2free.Location = New System.Drawing.Point(342, 68)
-        Me.Lstproduct2free.Size = New System.Drawing.Size(200, 60)
+        Me.Lstproduct2free.Location = New System.Drawing.Point(560, 376)
+        Me.Lstproduct2free.Size = New System.Drawing.Size(243, 80)
         Me.Lstproduct2free.Name = "Lstproduct2free"
         Me.Lstproduct2free.TabIndex = 12
         '
         'Lstqty1
         '
-        Me.Lstqty1.Location = New System.Drawing.Point(552, 68)
-        Me.Lstqty1.Size = New System.Drawing.Size(200, 60)
+        Me.Lstqty1.Location = New System.Drawing.Point(372, 376)
+        Me.Lstqty1.Size = New System.Drawing.Size(60, 80)
         Me.Lstqty1.Name = "Lstqty1"
         Me.Lstqty1.TabIndex = 13
         '
         'Lstproduct1free
         '
-        Me.Lstproduct1free.Location = New System.Drawing.Point(12, 136)
-        Me.Lstproduct1free.Size = New System.Drawing.Size(200, 60)
+        Me.Lstproduct1free.Location = New System.Drawing.Point(125, 376)
+        Me.Lstproduct1free.Size = New System.Drawing.Size(243, 80)
         Me.Lstproduct1free.Name = "Lstproduct1free"
         Me.Lstproduct1free.TabIndex = 14
         '
         'txtproduct2freeno
         '
-        Me.txtproduct2freeno.Location = New System.Drawing.Point(222, 136)
-        Me.txtproduct2freeno.Size = New System.Drawing.Size(110, 20)
+        Me.txtproduct2freeno.Location = New System.Drawing.Point(763, 350)
+        Me.txtproduct2freeno.Size = New System.Drawing.Size(40, 20)
         Me.txtproduct2freeno.Name = "txtproduct2freeno"
         Me.txtproduct2freeno.TabIndex = 15
         '
         'txtproduct1freeno
         '
-        Me.txtproduct1freeno.Location = New System.Drawing.Point(342, 136)
-        Me.txtproduct1freeno.Size = New System.Drawing.Size(110, 20)
+        Me.txtproduct1freeno.Location = New System.Drawing.Point(328, 350)
+        Me.txtproduct1freeno.Size = New System.Drawing.Size(40, 20)
         Me.txtproduct1freeno.Name = "txtproduct1freeno"
         Me.txtproduct1freeno.TabIndex = 16
         '
         'txttdate
         '
-        Me.txttdate.Location = New System.Drawing.Point(462, 136)
-        Me.txttdate.Size = New System.Drawing.Size(110, 20)
+        Me.txttdate.Location = New System.Drawing.Point(222, 38)
+        Me.txttdate.Size = New System.Drawing.Size(90, 20)
         Me.txttdate.Name = "txttdate"
         Me.txttdate.TabIndex = 17
         '
         'txtfdate
         '
-        Me.txtfdate.Location = New System.Drawing.Point(582, 136)
-        Me.txtfdate.Size = New System.Drawing.Size(110, 20)
+        Me.txtfdate.Location = New System.Drawing.Point(90, 38)
+        Me.txtfdate.Size = New System.Drawing.Size(80, 20)
         Me.txtfdate.Name = "txtfdate"
         Me.txtfdate.TabIndex = 18
         '
         'List6
         '
-        Me.List6.Location = New System.Drawing.Point(12, 164)
-        Me.List6.Size = New System.Drawing.Size(200, 60)
+        Me.List6.Location = New System.Drawing.Point(698, 160)
+        Me.List6.Size = New System.Drawing.Size(90, 160)
         Me.List6.Name = "List6"
         Me.List6.TabIndex = 19
         '
         'Text10
         '
-        Me.Text10.Location = New System.Drawing.Point(222, 164)
-        Me.Text10.Size = New System.Drawing.Size(110, 20)
+        Me.Text10.Location = New System.Drawing.Point(300, 470)
+        Me.Text10.Size = New System.Drawing.Size(60, 20)
         Me.Text10.Name = "Text10"
         Me.Text10.TabIndex = 20
         '
         'Text8
         '
-        Me.Text8.Location = New System.Drawing.Point(342, 164)
-        Me.Text8.Size = New System.Drawing.Size(110, 20)
+        Me.Text8.Location = New System.Drawing.Point(90, 470)
+        Me.Text8.Size = New System.Drawing.Size(60, 20)
         Me.Text8.Name = "Text8"
         Me.Text8.TabIndex = 21
         '
         'List5
         '
-        Me.List5.Location = New System.Drawing.Point(462, 164)
-        Me.List5.Size = New System.Drawing.Size(200, 60)
+        Me.List5.Location = New System.Drawing.Point(607, 160)
+        Me.List5.Size = New System.Drawing.Size(85, 160)
         Me.List5.Name = "List5"
         Me.List5.TabIndex = 22
         '
         'List4
         '
-        Me.List4.Location = New System.Drawing.Point(12, 232)
-        Me.List4.Size = New System.Drawing.Size(200, 60)
+        Me.List4.Location = New System.Drawing.Point(516, 160)
+        Me.List4.Size = New System.Drawing.Size(85, 160)
         Me.List4.Name = "List4"
         Me.List4.TabIndex = 23
         '
         'List3
         '
-        Me.List3.Location = New System.Drawing.Point(222, 232)
-        Me.List3.Size = New System.Drawing.Size(200, 60)
+        Me.List3.Location = New System.Drawing.Point(450, 160)
+        Me.List3.Size = New System.Drawing.Size(60, 160)
         Me.List3.Name = "List3"
         Me.List3.TabIndex = 24
         '
         'List2
         '
-        Me.List2.Location = New System.Drawing.Point(432, 232)
-        Me.List2.Size = New System.Drawing.Size(200, 60)
+        Me.List2.Location = New System.Drawing.Point(384, 160)
+        Me.List2.Size = New System.Drawing.Size(60, 160)
         Me.List2.Name = "List2"
         Me.List2.TabIndex = 25
         '
         'List1
         '
-        Me.List1.Location = New System.Drawing.Point(12, 300)
-        Me.List1.Size = New System.Drawing.Size(200, 60)
+        Me.List1.Location = New System.Drawing.Point(10, 160)
+        Me.List1.Size = New System.Drawing.Size(242, 160)
         Me.List1.Name = "List1"
         Me.List1.TabIndex = 26
         '
         'Combo3
         '
-        Me.Combo3.Location = New System.Drawing.Point(222, 300)
-        Me.Combo3.Size = New System.Drawing.Size(110, 20)
+        Me.Combo3.Location = New System.Drawing.Point(845, 10)
+        Me.Combo3.Size = New System.Drawing.Size(120, 21)
         Me.Combo3.Name = "Combo3"
         Me.Combo3.TabIndex = 27
         '
         'Combo2
         '
-        Me.Combo2.Location = New System.Drawing.Point(342, 300)
-        Me.Combo2.Size = New System.Drawing.Size(110, 20)
+        Me.Combo2.Location = New System.Drawing.Point(685, 66)
+        Me.Combo2.Size = New System.Drawing.Size(135, 21)
         Me.Combo2.Name = "Combo2"
         Me.Combo2.TabIndex = 28
         '
         'Label17
         '
-        Me.Label17.Location = New System.Drawing.Point(462, 300)
-        Me.Label17.Size = New System.Drawing.Size(110, 20)
+        Me.Label17.Location = New System.Drawing.Point(10, 472)
+        Me.Label17.Size = New System.Drawing.Size(75, 20)
         Me.Label17.Name = "Label17"
-        Me.Label17.Text = "Label17"
+        Me.Label17.Text = "No. of Items"
         '
         'Label5
         '
-        Me.Label5.Location = New System.Drawing.Point(582, 300)
-        Me.Label5.Size = New System.Drawing.Size(110, 20)
+        Me.Label5.Location = New System.Drawing.Point(10, 40)
+        Me.Label5.Size = New System.Drawing.Size(75, 20)
         Me.Label5.Name = "Label5"
-        Me.Label5.Text = "Label5"
+        Me.Label5.Text = "Valid From"
         '
         'Label4
         '
-        Me.Label4.Location = New System.Drawing.Point(12, 328)
-        Me.Label4.Size = New System.Drawing.Size(110, 20)
+        Me.Label4.Location = New System.Drawing.Point(772, 12)
+        Me.Label4.Size = New System.Drawing.Size(70, 20)
         Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
+        Me.Label4.Text = "Calc. On"
         '
         'Label3
         '
-        Me.Label3.Location = New System.Drawing.Point(132, 328)
-        Me.Label3.Size = New System.Drawing.Size(110, 20)
+        Me.Label3.Location = New System.Drawing.Point(322, 12)
+        Me.Label3.Size = New System.Drawing.Size(60, 20)
         Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
+        Me.Label3.Text = "Company"
         '
         'Frame2
         '
-        Me.Frame2.Location = New System.Drawing.Point(252, 328)
-        Me.Frame2.Size = New System.Drawing.Size(110, 60)
+        Me.Frame2.Location = New System.Drawing.Point(4, 112)
+        Me.Frame2.Size = New System.Drawing.Size(966, 236)
         Me.Frame2.Name = "Frame2"
-        Me.Frame2.Text = "Frame2"
+        Me.Frame2.Text = ""
         '
         'Text2
         '
-        Me.Text2.Location = New System.Drawing.Point(372, 328)
-        Me.Text2.Size = New System.Drawing.Size(110, 20)
+        Me.Text2.Location = New System.Drawing.Point(222, 10)
+        Me.Text2.Size = New System.Drawing.Size(90, 20)
         Me.Text2.Name = "Text2"
         Me.Text2.TabIndex = 29
         '
         'Text1
         '
-        Me.Text1.Location = New System.Drawing.Point(492, 328)
-        Me.Text1.Size = New System.Drawing.Size(110, 20)
+        Me.Text1.Location = New System.Drawing.Point(90, 10)
+        Me.Text1.Size = New System.Drawing.Size(80, 20)
         Me.Text1.Name = "Text1"
         Me.Text1.TabIndex = 30
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(612, 328)
-        Me.Label2.Size = New System.Drawing.Size(110, 20)
+        Me.Label2.Location = New System.Drawing.Point(180, 12)
+        Me.Label2.Size = New System.Drawing.Size(40, 20)
         Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
+        Me.Label2.Text = "Date"
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(12, 356)
-        Me.Label1.Size = New System.Drawing.Size(110, 20)
+        Me.Label1.Location = New System.Drawing.Point(10, 12)
+        Me.Label1.Size = New System.Drawing.Size(75, 20)
         Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
+        Me.Label1.Text = "Scheme No."
         '
         'Frame1
         '
-        Me.Frame1.Location = New System.Drawing.Point(132, 356)
-        Me.Frame1.Size = New System.Drawing.Size(110, 60)
+        Me.Frame1.Location = New System.Drawing.Point(4, 0)
+        Me.Frame1.Size = New System.Drawing.Size(966, 112)
         Me.Frame1.Name = "Frame1"
-        Me.Frame1.Text = "Frame1"
+        Me.Frame1.Text = ""
         '
         'MSHFlexGrid1
         '
@@ -388,350 +388,350 @@ Partial Class Form1003
         '
         'Command4
         '
-        Me.Command4.Location = New System.Drawing.Point(252, 356)
-        Me.Command4.Size = New System.Drawing.Size(110, 20)
+        Me.Command4.Location = New System.Drawing.Point(338, 500)
+        Me.Command4.Size = New System.Drawing.Size(100, 26)
         Me.Command4.Name = "Command4"
         Me.Command4.TabIndex = 32
-        Me.Command4.Text = "Command4"
+        Me.Command4.Text = "&Close"
         '
         'Command3
         '
-        Me.Command3.Location = New System.Drawing.Point(372, 356)
-        Me.Command3.Size = New System.Drawing.Size(110, 20)
+        Me.Command3.Location = New System.Drawing.Point(116, 500)
+        Me.Command3.Size = New System.Drawing.Size(110, 26)
         Me.Command3.Name = "Command3"
         Me.Command3.TabIndex = 33
-        Me.Command3.Text = "Command3"
+        Me.Command3.Text = "Accept &Print"
         '
         'Command2
         '
-        Me.Command2.Location = New System.Drawing.Point(492, 356)
-        Me.Command2.Size = New System.Drawing.Size(110, 20)
+        Me.Command2.Location = New System.Drawing.Point(10, 500)
+        Me.Command2.Size = New System.Drawing.Size(100, 26)
         Me.Command2.Name = "Command2"
         Me.Command2.TabIndex = 34
-        Me.Command2.Text = "Command2"
+        Me.Command2.Text = "&Accept"
         '
         'Frame5
         '
-        Me.Frame5.Location = New System.Drawing.Point(612, 356)
-        Me.Frame5.Size = New System.Drawing.Size(110, 60)
+        Me.Frame5.Location = New System.Drawing.Point(0, 0)
+        Me.Frame5.Size = New System.Drawing.Size(0, 0)
         Me.Frame5.Name = "Frame5"
         '
         'Text14
         '
-        Me.Text14.Location = New System.Drawing.Point(12, 424)
-        Me.Text14.Size = New System.Drawing.Size(110, 20)
+        Me.Text14.Location = New System.Drawing.Point(685, 38)
+        Me.Text14.Size = New System.Drawing.Size(280, 20)
         Me.Text14.Name = "Text14"
         Me.Text14.TabIndex = 35
         '
         'Label18
         '
-        Me.Label18.Location = New System.Drawing.Point(132, 424)
-        Me.Label18.Size = New System.Drawing.Size(110, 20)
+        Me.Label18.Location = New System.Drawing.Point(160, 472)
+        Me.Label18.Size = New System.Drawing.Size(60, 20)
         Me.Label18.Name = "Label18"
-        Me.Label18.Text = "Label18"
+        Me.Label18.Text = "Total Qty"
         '
         'Frame4
         '
-        Me.Frame4.Location = New System.Drawing.Point(252, 424)
-        Me.Frame4.Size = New System.Drawing.Size(110, 60)
+        Me.Frame4.Location = New System.Drawing.Point(4, 466)
+        Me.Frame4.Size = New System.Drawing.Size(966, 30)
         Me.Frame4.Name = "Frame4"
-        Me.Frame4.Text = "Frame4"
+        Me.Frame4.Text = ""
         '
         'Command6
         '
-        Me.Command6.Location = New System.Drawing.Point(372, 424)
-        Me.Command6.Size = New System.Drawing.Size(110, 20)
+        Me.Command6.Location = New System.Drawing.Point(10, 324)
+        Me.Command6.Size = New System.Drawing.Size(110, 22)
         Me.Command6.Name = "Command6"
         Me.Command6.TabIndex = 36
-        Me.Command6.Text = "Command6"
+        Me.Command6.Text = "New &Product"
         '
         'Text7
         '
-        Me.Text7.Location = New System.Drawing.Point(492, 424)
-        Me.Text7.Size = New System.Drawing.Size(110, 20)
+        Me.Text7.Location = New System.Drawing.Point(607, 134)
+        Me.Text7.Size = New System.Drawing.Size(85, 20)
         Me.Text7.Name = "Text7"
         Me.Text7.TabIndex = 37
         '
         'Text6
         '
-        Me.Text6.Location = New System.Drawing.Point(612, 424)
-        Me.Text6.Size = New System.Drawing.Size(110, 20)
+        Me.Text6.Location = New System.Drawing.Point(516, 134)
+        Me.Text6.Size = New System.Drawing.Size(85, 20)
         Me.Text6.Name = "Text6"
         Me.Text6.TabIndex = 38
         '
         'Label23
         '
-        Me.Label23.Location = New System.Drawing.Point(12, 452)
-        Me.Label23.Size = New System.Drawing.Size(110, 20)
+        Me.Label23.Location = New System.Drawing.Point(807, 334)
+        Me.Label23.Size = New System.Drawing.Size(60, 16)
         Me.Label23.Name = "Label23"
-        Me.Label23.Text = "Label23"
+        Me.Label23.Text = "Qty"
         '
         'Label22
         '
-        Me.Label22.Location = New System.Drawing.Point(132, 452)
-        Me.Label22.Size = New System.Drawing.Size(110, 20)
+        Me.Label22.Location = New System.Drawing.Point(372, 334)
+        Me.Label22.Size = New System.Drawing.Size(60, 16)
         Me.Label22.Name = "Label22"
-        Me.Label22.Text = "Label22"
+        Me.Label22.Text = "Qty"
         '
         'Label21
         '
-        Me.Label21.Location = New System.Drawing.Point(252, 452)
-        Me.Label21.Size = New System.Drawing.Size(110, 20)
+        Me.Label21.Location = New System.Drawing.Point(0, 0)
+        Me.Label21.Size = New System.Drawing.Size(0, 0)
         Me.Label21.Name = "Label21"
-        Me.Label21.Text = "Label21"
+        Me.Label21.Text = ""
         '
         'Label20
         '
-        Me.Label20.Location = New System.Drawing.Point(372, 452)
-        Me.Label20.Size = New System.Drawing.Size(110, 20)
+        Me.Label20.Location = New System.Drawing.Point(0, 0)
+        Me.Label20.Size = New System.Drawing.Size(0, 0)
         Me.Label20.Name = "Label20"
-        Me.Label20.Text = "Label20"
+        Me.Label20.Text = ""
         '
         'Frame6
         '
-        Me.Frame6.Location = New System.Drawing.Point(492, 452)
-        Me.Frame6.Size = New System.Drawing.Size(110, 60)
+        Me.Frame6.Location = New System.Drawing.Point(0, 0)
+        Me.Frame6.Size = New System.Drawing.Size(0, 0)
         Me.Frame6.Name = "Frame6"
         Me.Frame6.Text = "Frame6"
         '
         'Text15
         '
-        Me.Text15.Location = New System.Drawing.Point(612, 452)
-        Me.Text15.Size = New System.Drawing.Size(110, 20)
+        Me.Text15.Location = New System.Drawing.Point(698, 134)
+        Me.Text15.Size = New System.Drawing.Size(90, 20)
         Me.Text15.Name = "Text15"
         Me.Text15.TabIndex = 39
         '
         'Text12
         '
-        Me.Text12.Location = New System.Drawing.Point(12, 480)
-        Me.Text12.Size = New System.Drawing.Size(110, 20)
+        Me.Text12.Location = New System.Drawing.Point(432, 470)
+        Me.Text12.Size = New System.Drawing.Size(60, 20)
         Me.Text12.Name = "Text12"
         Me.Text12.TabIndex = 40
         '
         'Text11
         '
-        Me.Text11.Location = New System.Drawing.Point(132, 480)
-        Me.Text11.Size = New System.Drawing.Size(110, 20)
+        Me.Text11.Location = New System.Drawing.Point(366, 470)
+        Me.Text11.Size = New System.Drawing.Size(60, 20)
         Me.Text11.Name = "Text11"
         Me.Text11.TabIndex = 41
         '
         'Text9
         '
-        Me.Text9.Location = New System.Drawing.Point(252, 480)
-        Me.Text9.Size = New System.Drawing.Size(110, 20)
+        Me.Text9.Location = New System.Drawing.Point(222, 470)
+        Me.Text9.Size = New System.Drawing.Size(60, 20)
         Me.Text9.Name = "Text9"
         Me.Text9.TabIndex = 42
         '
         'Command1
         '
-        Me.Command1.Location = New System.Drawing.Point(372, 480)
-        Me.Command1.Size = New System.Drawing.Size(110, 20)
+        Me.Command1.Location = New System.Drawing.Point(795, 133)
+        Me.Command1.Size = New System.Drawing.Size(70, 22)
         Me.Command1.Name = "Command1"
         Me.Command1.TabIndex = 43
-        Me.Command1.Text = "Command1"
+        Me.Command1.Text = "&Add"
         '
         'Text5
         '
-        Me.Text5.Location = New System.Drawing.Point(492, 480)
-        Me.Text5.Size = New System.Drawing.Size(110, 20)
+        Me.Text5.Location = New System.Drawing.Point(450, 134)
+        Me.Text5.Size = New System.Drawing.Size(60, 20)
         Me.Text5.Name = "Text5"
         Me.Text5.TabIndex = 44
         '
         'Text4
         '
-        Me.Text4.Location = New System.Drawing.Point(612, 480)
-        Me.Text4.Size = New System.Drawing.Size(110, 20)
+        Me.Text4.Location = New System.Drawing.Point(384, 134)
+        Me.Text4.Size = New System.Drawing.Size(60, 20)
         Me.Text4.Name = "Text4"
         Me.Text4.TabIndex = 45
         '
         'Combo4
         '
-        Me.Combo4.Location = New System.Drawing.Point(12, 508)
-        Me.Combo4.Size = New System.Drawing.Size(110, 20)
+        Me.Combo4.Location = New System.Drawing.Point(830, 66)
+        Me.Combo4.Size = New System.Drawing.Size(135, 21)
         Me.Combo4.Name = "Combo4"
         Me.Combo4.TabIndex = 46
         '
         'Text3
         '
-        Me.Text3.Location = New System.Drawing.Point(132, 508)
-        Me.Text3.Size = New System.Drawing.Size(200, 60)
+        Me.Text3.Location = New System.Drawing.Point(90, 66)
+        Me.Text3.Size = New System.Drawing.Size(535, 40)
         Me.Text3.Name = "Text3"
         Me.Text3.TabIndex = 47
         '
         'Label6
         '
-        Me.Label6.Location = New System.Drawing.Point(342, 508)
-        Me.Label6.Size = New System.Drawing.Size(110, 20)
+        Me.Label6.Location = New System.Drawing.Point(180, 40)
+        Me.Label6.Size = New System.Drawing.Size(40, 20)
         Me.Label6.Name = "Label6"
-        Me.Label6.Text = "Label6"
+        Me.Label6.Text = "To"
         '
         'Label19
         '
-        Me.Label19.Location = New System.Drawing.Point(462, 508)
-        Me.Label19.Size = New System.Drawing.Size(110, 20)
+        Me.Label19.Location = New System.Drawing.Point(0, 0)
+        Me.Label19.Size = New System.Drawing.Size(0, 0)
         Me.Label19.Name = "Label19"
-        Me.Label19.Text = "Label19"
+        Me.Label19.Text = ""
         '
         'Label16
         '
-        Me.Label16.Location = New System.Drawing.Point(582, 508)
-        Me.Label16.Size = New System.Drawing.Size(110, 20)
+        Me.Label16.Location = New System.Drawing.Point(698, 116)
+        Me.Label16.Size = New System.Drawing.Size(90, 16)
         Me.Label16.Name = "Label16"
-        Me.Label16.Text = "Label16"
+        Me.Label16.Text = "Packing"
         '
         'Label15
         '
-        Me.Label15.Location = New System.Drawing.Point(12, 536)
-        Me.Label15.Size = New System.Drawing.Size(110, 20)
+        Me.Label15.Location = New System.Drawing.Point(607, 116)
+        Me.Label15.Size = New System.Drawing.Size(85, 16)
         Me.Label15.Name = "Label15"
-        Me.Label15.Text = "Label15"
+        Me.Label15.Text = "To"
         '
         'Label14
         '
-        Me.Label14.Location = New System.Drawing.Point(132, 536)
-        Me.Label14.Size = New System.Drawing.Size(110, 20)
+        Me.Label14.Location = New System.Drawing.Point(516, 116)
+        Me.Label14.Size = New System.Drawing.Size(85, 16)
         Me.Label14.Name = "Label14"
-        Me.Label14.Text = "Label14"
+        Me.Label14.Text = "From"
         '
         'Label13
         '
-        Me.Label13.Location = New System.Drawing.Point(252, 536)
-        Me.Label13.Size = New System.Drawing.Size(110, 20)
+        Me.Label13.Location = New System.Drawing.Point(450, 116)
+        Me.Label13.Size = New System.Drawing.Size(60, 16)
         Me.Label13.Name = "Label13"
-        Me.Label13.Text = "Label13"
+        Me.Label13.Text = "Free"
         '
         'Label12
         '
-        Me.Label12.Location = New System.Drawing.Point(372, 536)
-        Me.Label12.Size = New System.Drawing.Size(110, 20)
+        Me.Label12.Location = New System.Drawing.Point(384, 116)
+        Me.Label12.Size = New System.Drawing.Size(60, 16)
         Me.Label12.Name = "Label12"
-        Me.Label12.Text = "Label12"
+        Me.Label12.Text = "Qty"
         '
         'Label11
         '
-        Me.Label11.Location = New System.Drawing.Point(492, 536)
-        Me.Label11.Size = New System.Drawing.Size(110, 20)
+        Me.Label11.Location = New System.Drawing.Point(258, 116)
+        Me.Label11.Size = New System.Drawing.Size(120, 16)
         Me.Label11.Name = "Label11"
-        Me.Label11.Text = "Label11"
+        Me.Label11.Text = "Group"
         '
         'Label10
         '
-        Me.Label10.Location = New System.Drawing.Point(612, 536)
-        Me.Label10.Size = New System.Drawing.Size(110, 20)
+        Me.Label10.Location = New System.Drawing.Point(10, 116)
+        Me.Label10.Size = New System.Drawing.Size(200, 16)
         Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Label10"
+        Me.Label10.Text = "Product"
         '
         'Label9
         '
-        Me.Label9.Location = New System.Drawing.Point(12, 12)
-        Me.Label9.Size = New System.Drawing.Size(110, 20)
+        Me.Label9.Location = New System.Drawing.Point(10, 68)
+        Me.Label9.Size = New System.Drawing.Size(75, 20)
         Me.Label9.Name = "Label9"
-        Me.Label9.Text = "Label9"
+        Me.Label9.Text = "Remarks"
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(132, 12)
-        Me.Label8.Size = New System.Drawing.Size(110, 20)
+        Me.Label8.Location = New System.Drawing.Point(632, 40)
+        Me.Label8.Size = New System.Drawing.Size(50, 20)
         Me.Label8.Name = "Label8"
-        Me.Label8.Text = "Label8"
+        Me.Label8.Text = "Footer"
         '
         'Label7
         '
-        Me.Label7.Location = New System.Drawing.Point(252, 12)
-        Me.Label7.Size = New System.Drawing.Size(110, 20)
+        Me.Label7.Location = New System.Drawing.Point(322, 40)
+        Me.Label7.Size = New System.Drawing.Size(60, 20)
         Me.Label7.Name = "Label7"
-        Me.Label7.Text = "Label7"
+        Me.Label7.Text = "Header"
         '
         'Frame3
         '
-        Me.Frame3.Location = New System.Drawing.Point(372, 12)
-        Me.Frame3.Size = New System.Drawing.Size(110, 60)
+        Me.Frame3.Location = New System.Drawing.Point(4, 332)
+        Me.Frame3.Size = New System.Drawing.Size(966, 134)
         Me.Frame3.Name = "Frame3"
-        Me.Frame3.Text = "Frame3"
+        Me.Frame3.Text = ""
         '
         'Command5
         '
-        Me.Command5.Location = New System.Drawing.Point(492, 12)
-        Me.Command5.Size = New System.Drawing.Size(110, 20)
+        Me.Command5.Location = New System.Drawing.Point(672, 9)
+        Me.Command5.Size = New System.Drawing.Size(90, 22)
         Me.Command5.Name = "Command5"
         Me.Command5.TabIndex = 48
-        Me.Command5.Text = "Command5"
+        Me.Command5.Text = "New Compan&y"
         '
         'Text13
         '
-        Me.Text13.Location = New System.Drawing.Point(612, 12)
-        Me.Text13.Size = New System.Drawing.Size(110, 20)
+        Me.Text13.Location = New System.Drawing.Point(385, 38)
+        Me.Text13.Size = New System.Drawing.Size(240, 20)
         Me.Text13.Name = "Text13"
         Me.Text13.TabIndex = 49
         '
         'txtno
         '
-        Me.txtno.Location = New System.Drawing.Point(12, 40)
-        Me.txtno.Size = New System.Drawing.Size(110, 20)
+        Me.txtno.Location = New System.Drawing.Point(498, 470)
+        Me.txtno.Size = New System.Drawing.Size(60, 20)
         Me.txtno.Name = "txtno"
         Me.txtno.TabIndex = 50
         '
         'Label28
         '
-        Me.Label28.Location = New System.Drawing.Point(132, 40)
-        Me.Label28.Size = New System.Drawing.Size(110, 20)
+        Me.Label28.Location = New System.Drawing.Point(0, 0)
+        Me.Label28.Size = New System.Drawing.Size(0, 0)
         Me.Label28.Name = "Label28"
-        Me.Label28.Text = "Label28"
+        Me.Label28.Text = ""
         '
         'Label26
         '
-        Me.Label26.Location = New System.Drawing.Point(252, 40)
-        Me.Label26.Size = New System.Drawing.Size(110, 20)
+        Me.Label26.Location = New System.Drawing.Point(0, 0)
+        Me.Label26.Size = New System.Drawing.Size(0, 0)
         Me.Label26.Name = "Label26"
-        Me.Label26.Text = "Label26"
+        Me.Label26.Text = ""
         '
         'Panel1
         '
-        Me.Panel1.Location = New System.Drawing.Point(372, 40)
-        Me.Panel1.Size = New System.Drawing.Size(110, 60)
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Size = New System.Drawing.Size(0, 0)
         Me.Panel1.Name = "Panel1"
         '
         'Panel2
         '
-        Me.Panel2.Location = New System.Drawing.Point(492, 40)
-        Me.Panel2.Size = New System.Drawing.Size(110, 60)
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
+        Me.Panel2.Size = New System.Drawing.Size(0, 0)
         Me.Panel2.Name = "Panel2"
         '
         'CheckBox1
         '
-        Me.CheckBox1.Location = New System.Drawing.Point(612, 40)
+        Me.CheckBox1.Location = New System.Drawing.Point(10, 350)
         Me.CheckBox1.Size = New System.Drawing.Size(110, 20)
         Me.CheckBox1.Name = "CheckBox1"
         Me.CheckBox1.TabIndex = 51
-        Me.CheckBox1.Text = "CheckBox1"
+        Me.CheckBox1.Text = "Free Product 1"
         '
         'CheckBox2
         '
-        Me.CheckBox2.Location = New System.Drawing.Point(12, 68)
+        Me.CheckBox2.Location = New System.Drawing.Point(445, 350)
         Me.CheckBox2.Size = New System.Drawing.Size(110, 20)
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.TabIndex = 52
-        Me.CheckBox2.Text = "CheckBox2"
+        Me.CheckBox2.Text = "Free Product 2"
         '
         'Panel3
         '
-        Me.Panel3.Location = New System.Drawing.Point(132, 68)
-        Me.Panel3.Size = New System.Drawing.Size(110, 60)
+        Me.Panel3.Location = New System.Drawing.Point(0, 0)
+        Me.Panel3.Size = New System.Drawing.Size(0, 0)
         Me.Panel3.Name = "Panel3"
         '
         'Label27
         '
-        Me.Label27.Location = New System.Drawing.Point(252, 68)
-        Me.Label27.Size = New System.Drawing.Size(110, 20)
+        Me.Label27.Location = New System.Drawing.Point(0, 0)
+        Me.Label27.Size = New System.Drawing.Size(0, 0)
         Me.Label27.Name = "Label27"
-        Me.Label27.Text = "Label27"
+        Me.Label27.Text = ""
         '
         'Label25
         '
-        Me.Label25.Location = New System.Drawing.Point(372, 68)
-        Me.Label25.Size = New System.Drawing.Size(110, 20)
+        Me.Label25.Location = New System.Drawing.Point(0, 0)
+        Me.Label25.Size = New System.Drawing.Size(0, 0)
         Me.Label25.Name = "Label25"
-        Me.Label25.Text = "Label25"
+        Me.Label25.Text = ""
         '
         'MSHFlexGrid1
         '
@@ -742,21 +742,17 @@ Partial Class Form1003
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(790, 308)
+        Me.ClientSize = New System.Drawing.Size(975, 535)
         Me.Controls.Add(Me.MSHFlexGrid1)
         Me.Controls.Add(Me.Label25)
         Me.Controls.Add(Me.Label27)
-        Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.CheckBox2)
         Me.Controls.Add(Me.CheckBox1)
-        Me.Controls.Add(Me.Panel2)
-        Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.Label26)
         Me.Controls.Add(Me.Label28)
         Me.Controls.Add(Me.txtno)
         Me.Controls.Add(Me.Text13)
         Me.Controls.Add(Me.Command5)
-        Me.Controls.Add(Me.Frame3)
         Me.Controls.Add(Me.Label7)
         Me.Controls.Add(Me.Label8)
         Me.Controls.Add(Me.Label9)
@@ -778,7 +774,6 @@ Partial Class Form1003
         Me.Controls.Add(Me.Text11)
         Me.Controls.Add(Me.Text12)
         Me.Controls.Add(Me.Text15)
-        Me.Controls.Add(Me.Frame6)
         Me.Controls.Add(Me.Label20)
         Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.Label22)
@@ -786,19 +781,15 @@ Partial Class Form1003
         Me.Controls.Add(Me.Text6)
         Me.Controls.Add(Me.Text7)
         Me.Controls.Add(Me.Command6)
-        Me.Controls.Add(Me.Frame4)
         Me.Controls.Add(Me.Label18)
         Me.Controls.Add(Me.Text14)
-        Me.Controls.Add(Me.Frame5)
         Me.Controls.Add(Me.Command2)
         Me.Controls.Add(Me.Command3)
         Me.Controls.Add(Me.Command4)
-        Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Text1)
         Me.Controls.Add(Me.Text2)
-        Me.Controls.Add(Me.Frame2)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Label5)
@@ -833,6 +824,15 @@ Partial Class Form1003
         Me.Controls.Add(Me.TextPrd)
         Me.Controls.Add(Me.txtcompanyno)
         Me.Controls.Add(Me.Delete)
+        Me.Controls.Add(Me.Panel3)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.Frame3)
+        Me.Controls.Add(Me.Frame6)
+        Me.Controls.Add(Me.Frame4)
+        Me.Controls.Add(Me.Frame5)
+        Me.Controls.Add(Me.Frame1)
+        Me.Controls.Add(Me.Frame2)
         Me.AutoScroll = True
         Me.Name = "Form1003"
         Me.Text = "Scheme Circular"
