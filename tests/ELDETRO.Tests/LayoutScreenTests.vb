@@ -9,7 +9,9 @@ Imports ELDETRO
 ' Command1, Accept = Command2 → CompanySchemeAdd);
 ' Sale > Doctor Prescription (kfrm150708, Accept = Command1 → K_EditAdd_150708);
 ' Utility > Other Utility > Custom Forms & Reports > Form Master (mnuutlcustomformmaster_Click → Sk_FrmPartyQCmaster, a text
-' box drawn with Command8 and a click on the canvas Picture7, Accept = Command2 → SK_AcceptQCmasterno).
+' box drawn with Command8 and a click on the canvas Picture7, Accept = Command2 → SK_AcceptQCmasterno);
+' … > Custom Form Entry (mnuutlcustomformentry_Click → Sk_FrmPartyQCEntry on a saved design, Accept = Command2 →
+' Sk_AcceptQCentrySno).
 Public Class LayoutScreenTests
     ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
     ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
@@ -146,6 +148,28 @@ Public Class LayoutScreenTests
         End Using
         Assert.Equal({"1|Dispatch QC|QC|100"}, Rows("Select sno, formname, prefix, startno From qcmaster"))
         Assert.Equal({"1|TXT|TextBox1|40|30"}, Rows("Select sno, type, designtext, [left], [top] From qcmasterdetail"))
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub QCEntryOnAFormDesignedInTheMasterIsSavedWithItsFieldValues()
+        OpenCompany()
+        pms.Db.Execute("Insert Into qcmaster (sno, formname, prefix, startno) Values ('1', 'Dispatch QC', 'QC', 1)")
+        pms.Db.Execute("Insert Into qcmasterdetail (sno, type, designtext, viewtext, [left], [top], height, width, tabindex, alignment) Values ('1', 'TXT', 'TextBox1', 'Moisture', 40, 30, 20, 100, 0, 0)")
+        Using answers As New ModalAnswers(DialogResult.No)
+            Dim screen = Global.ELDETRO.My.MyProject.Forms.Sk_FrmPartyQCEntry
+            screen.Show()
+            Application.DoEvents()
+            Assert.Equal("Dispatch QC", screen.Text21.Text)
+            Dim number = screen.Text1.Text
+            Assert.NotEqual("", number)
+            screen.Text19.Text = "Ram Medicals" : screen.Text2.Text = "11"
+            screen.Text5(1).Text = "12.5"
+
+            Press(screen.Command2)
+            screen.Close()
+            Assert.Equal({number & "|1|11"}, Rows("Select sno, qctype, pcode From qcentry"))
+            Assert.Equal({number & "|TXT|1|12.5"}, Rows("Select sno, type, indno, indvalue From qcentrydetail"))
+        End Using
         pms.MDIForm1.Close()
     End Sub
 End Class
