@@ -468,6 +468,8 @@ Namespace Global.PmsConversionNet4
         Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click
             Try
                 DG.EndEdit()
+                ' The row being typed in is still open on its binding (Mono's grid does not close it when Save is clicked).
+                Me.BindingContext(_dt).EndCurrentEdit()
                 SaveRows()
                 LoadRows()
             Catch ex As Exception

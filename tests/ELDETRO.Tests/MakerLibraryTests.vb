@@ -223,8 +223,9 @@ Public Class MakerLibraryTests
         OpenCompany()
         pms.G_Con.Execute("Insert Into party (pcode, pname, city) Values (11, 'Ram Medicals', 'Agra')")
         Dim frm = MainWindowChild(Of PmsConversionNet4.FrmMasterList)(Function(m) m.mnuaccmaster)
-        Dim row = Grid(frm).Select("pcode = 11").Single()
-        row("city") = "Jaipur"
+        Grid(frm)
+        Dim row = frm.DG.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "11")
+        row.Cells(3).Value = "Jaipur"
         Raise(frm.cmdSave, "OnClick", EventArgs.Empty)
         frm.Close()
         Assert.Equal({"Ram Medicals|Jaipur"}, Rows("Select pname, city From party Where pcode = 11"))
