@@ -489,6 +489,8 @@ Namespace Global.PmsConversionNet4
                     Dim cmd As New OleDbCommand("", cn)
                     Select Case r.RowState
                         Case DataRowState.Added
+                            ' The grid's empty new row (closed on its binding by Save) is no record.
+                            If _cols.All(Function(c) Convert.ToString(r(c)).Trim = "") Then Continue For
                             ' A new row left without a code gets the next one.
                             If Convert.ToString(r(key)).Trim = "" Then nextNo += 1 : r(key) = nextNo
                             If FilterColumn <> "" AndAlso Not _cols.Contains(FilterColumn, StringComparer.OrdinalIgnoreCase) Then
