@@ -26,7 +26,7 @@ Partial Friend Class SK_FrmMSRTOMSR
     Private Sub SK_FrmMSRTOMSR_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
         Call Sk_PrepareMSRTOMSRForm(Me)
-        Call Sk_GetMSRTOMSRSno()
+        Call Sk_GetMSRTOMSRSno(Me)
         Call FillNames(Msrs, "select msrname, msrno from msr", Text2, Text3)
         Call FillNames(Hqrs, "select districtname, districtno from district", Text4, Text5)
         Call FillNames(Products, "select pname, pno1 from product", Text11)
@@ -66,7 +66,7 @@ Partial Friend Class SK_FrmMSRTOMSR
     Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
         On Error Resume Next
         If AscW(eventArgs.KeyChar) = 13 Then
-            Call Sk_GetMSRTOMSRSno()
+            Call Sk_GetMSRTOMSRSno(Me)
             KeyF(eventArgs)
         ElseIf Not Char.IsDigit(eventArgs.KeyChar) And AscW(eventArgs.KeyChar) <> 8 Then
             eventArgs.Handled = True
@@ -144,24 +144,24 @@ Partial Friend Class SK_FrmMSRTOMSR
             Text11.Focus()
             Exit Sub
         End If
-        Call SK_FillMSRTOMSRDetailGrid()
+        Call SK_FillMSRTOMSRDetailGrid(Me)
     End Sub
 
     Private Sub MSHFlexGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexGrid1.DblClick
         On Error Resume Next
-        Call SK_RemoveMSRTOMSRdetailgridItem()
+        Call SK_RemoveMSRTOMSRdetailgridItem(Me)
     End Sub
 
     Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         On Error Resume Next
-        Call Sk_AcceptMSRTOMSRSno()
-        Call Sk_GetMSRTOMSRSno()
+        Call Sk_AcceptMSRTOMSRSno(Me)
+        Call Sk_GetMSRTOMSRSno(Me)
     End Sub
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         On Error Resume Next
-        Call Sk_DeleteMSRTOMSRSno()
-        Call Sk_GetMSRTOMSRSno()
+        Call Sk_DeleteMSRTOMSRSno(Me)
+        Call Sk_GetMSRTOMSRSno(Me)
     End Sub
 
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click

@@ -6,10 +6,10 @@ Module SK_ModMSRTOMSR
             ' The serial number is requested for the date just placed in MaskEdBox1, so the date
             ' has to be set first.
             .Text1.Text = SK_NewMultiIntSNo("Sno", "MSRTOMSR", G_Con, .MaskEdBox1.Text, "Sdate")
-            Call Sk_ResizeMSRTOMSRDetailGrid()
+            Call Sk_ResizeMSRTOMSRDetailGrid(SK_FrmMSRTOMSR)
         End With
     End Sub
-    Public Sub Sk_ResizeMSRTOMSRDetailGrid()
+    Public Sub Sk_ResizeMSRTOMSRDetailGrid(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim i As Integer
         ' Any run-time error resumes at the next statement, so a failing step does not stop the
         ' steps after it.
@@ -89,7 +89,7 @@ Module SK_ModMSRTOMSR
 errhand:
         Resume Next
     End Sub
-    Public Sub SK_FillMSRTOMSRDetailGrid()
+    Public Sub SK_FillMSRTOMSRDetailGrid(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim i As Integer
         On Error GoTo errhand
         With SK_FrmMSRTOMSR
@@ -174,7 +174,7 @@ errhand:
 errhand:
         Resume Next
     End Sub
-    Public Sub SK_RemoveMSRTOMSRdetailgridItem()
+    Public Sub SK_RemoveMSRTOMSRdetailgridItem(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim i As Integer
         On Error GoTo errhand
         With SK_FrmMSRTOMSR
@@ -219,7 +219,7 @@ errhand:
 errhand:
         Resume Next
     End Sub
-    Public Sub Sk_AcceptMSRTOMSRSno()
+    Public Sub Sk_AcceptMSRTOMSRSno(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim i As Integer, rcnt As Integer, msg As String, ans As MsgBoxResult, sMsg As MsgBoxStyle
         Dim dtbk3 As Recordset, srch As String
         Dim msrdetailsql As String
@@ -380,7 +380,7 @@ errhand:
 errhand:
         Resume Next
     End Sub
-    Public Sub Sk_DeleteMSRTOMSRSno()
+    Public Sub Sk_DeleteMSRTOMSRSno(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim rcnt As Integer, s As Integer
         Dim dtbk3 As Recordset
         Dim sSql As String, msrsql As String
@@ -418,7 +418,7 @@ errhand:
 errhand:
         Resume Next
     End Sub
-    Public Sub Sk_GetMSRTOMSRSno()
+    Public Sub Sk_GetMSRTOMSRSno(ByVal SK_FrmMSRTOMSR As SK_FrmMSRTOMSR)
         Dim i As Integer, j As Integer
         Dim dbk1 As Recordset
 
@@ -455,7 +455,7 @@ errhand:
 
             ' The grid is rebuilt to the header row alone, so a serial with no detail rows shows
             ' an empty grid.
-            Call Sk_ResizeMSRTOMSRDetailGrid()
+            Call Sk_ResizeMSRTOMSRDetailGrid(SK_FrmMSRTOMSR)
 
             dbk1 = New Recordset
             ' The left join keeps a detail row even when no product matches its Pno1.
