@@ -31,7 +31,7 @@ Namespace AccessEngine
         Private _hole As Boolean
         Private _tableColumns As HashSet(Of String)
 
-        Private Shared ReadOnly SingleTable As New Regex("^\s*SELECT\s+(?!DISTINCT\b)(?<list>.*?)\s+FROM\s+(?<t>\[[^\]]+\]|""[^""]+""|[\w$]+)(\s+(AS\s+)?(?<a>(?!WHERE\b|ORDER\b|LIMIT\b|GROUP\b)[\w$]+))?\s*($|(?<rest>(WHERE|ORDER\s+BY|LIMIT)\b.*))$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Private Shared ReadOnly SingleTable As New Regex("^\s*SELECT(\s+|(?=\*))(?!DISTINCT\b)(?<list>.*?)\s+FROM\s+(?<t>\[[^\]]+\]|""[^""]+""|[\w$]+)(\s+(AS\s+)?(?<a>(?!WHERE\b|ORDER\b|LIMIT\b|GROUP\b)[\w$]+))?\s*($|(?<rest>(WHERE|ORDER\s+BY|LIMIT)\b.*))$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
 
         Public Sub New()
             Table = New DataTable With {.CaseSensitive = False, .Locale = CultureInfo.InvariantCulture}
@@ -52,7 +52,7 @@ Namespace AccessEngine
                 If Not db.IsView(t) AndAlso db.TableExists(t) Then
                     Dim q = If(m.Groups("a").Success, m.Groups("a").Value, Engine.Quote(t))
                     rs.TableName = t
-                    sql = Regex.Replace(sql, "^\s*SELECT\s+", "SELECT " & q & ".rowid AS " & RowIdColumn & ", ", RegexOptions.IgnoreCase)
+                    sql = Regex.Replace(sql, "^\s*SELECT(\s+|(?=\*))", "SELECT " & q & ".rowid AS " & RowIdColumn & ", ", RegexOptions.IgnoreCase)
                 End If
             End If
             rs.Sql = sql
