@@ -50,6 +50,36 @@ CREATE TABLE balancesheet (
   clbalance DOUBLE
 );
 
+-- The conversion (recipe) master (JK_ModRecipeMaster) and the export (SK_ModExportData) keep these in the company file too.
+CREATE TABLE batchtable (
+  batchtablename TEXT COLLATE NOCASE,
+  sno TEXT COLLATE NOCASE,
+  BatchSizeUnit TEXT COLLATE NOCASE,
+  BatchSizeLt TEXT COLLATE NOCASE,
+  fnoofitems TEXT COLLATE NOCASE,
+  finout BOOLEAN,
+  snoofitems DOUBLE,
+  convchargeperunit DOUBLE,
+  aa TEXT COLLATE NOCASE,
+  ProductNo TEXT COLLATE NOCASE,
+  sinout TEXT COLLATE NOCASE
+);
+
+CREATE TABLE batchtabledetail1 (
+  Sno TEXT COLLATE NOCASE,
+  pno TEXT COLLATE NOCASE,
+  batchtablename TEXT COLLATE NOCASE,
+  quantity DOUBLE
+);
+
+CREATE TABLE batchtabledetail2 (
+  Pno TEXT COLLATE NOCASE,
+  batchtablename TEXT COLLATE NOCASE,
+  Sno TEXT COLLATE NOCASE,
+  quantity DOUBLE,
+  Unit TEXT COLLATE NOCASE
+);
+
 CREATE TABLE billadjustment (
   Billdetails TEXT COLLATE NOCASE,
   BillType TEXT COLLATE NOCASE,
@@ -2731,7 +2761,7 @@ CREATE TABLE partydetail (
   bankpincode TEXT COLLATE NOCASE,
   cadd1 TEXT COLLATE NOCASE,
   cadd2 TEXT COLLATE NOCASE,
-  Commissionerate DOUBLE,
+  Commissionerate TEXT COLLATE NOCASE,
   cpincode TEXT COLLATE NOCASE,
   destination TEXT COLLATE NOCASE,
   division TEXT COLLATE NOCASE,
