@@ -559,7 +559,7 @@ Partial Friend Class kfrm310308
         '
         'MSHFlexGrid4
         '
-        Me.MSHFlexGrid4.SetBounds(8, 730, 320, 90)
+        Me.MSHFlexGrid4.SetBounds(8, 730, 320, 34)
         Me.MSHFlexGrid4.TabIndex = 40
         '
         'Text28
@@ -594,25 +594,25 @@ Partial Friend Class kfrm310308
         '
         'Command1
         '
-        Me.Command1.SetBounds(340, 826, 100, 28)
+        Me.Command1.SetBounds(340, 736, 100, 28)
         Me.Command1.Text = "&Accept"
         Me.Command1.TabIndex = 46
         '
         'Command2
         '
-        Me.Command2.SetBounds(450, 826, 100, 28)
+        Me.Command2.SetBounds(450, 736, 100, 28)
         Me.Command2.Text = "&Delete"
         Me.Command2.TabIndex = 47
         '
         'Command3
         '
-        Me.Command3.SetBounds(570, 826, 100, 28)
+        Me.Command3.SetBounds(570, 736, 100, 28)
         Me.Command3.Text = "E&xit"
         Me.Command3.TabIndex = 48
         '
         'kfrm310308
         '
-        Me.ClientSize = New System.Drawing.Size(680, 862)
+        Me.ClientSize = New System.Drawing.Size(680, 772)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label2, Me.TxtPartyName, Me.Text29, Me.lbladd1, Me.lbladd2, Me.lblcity, Me.lbldistrict, Me.lblbst, Me.lblcst, Me.lbldl, Me.Label1, Me.Text20, Me.Label21, Me.Text21, Me.Label3, Me.Text2, Me.Label4, Me.Text4, Me.Label5, Me.Text6, Me.Label6, Me.Text8, Me.Label22, Me.Text1, Me.Label19, Me.Text14, Me.Label7, Me.Text3, Me.Label8, Me.Text5, Me.Label9, Me.Text7, Me.Label10, Me.Text9, Me.Label11, Me.Text10, Me.Label12, Me.Text11, Me.Label18, Me.Text18, Me.Label13, Me.Text12, Me.Label14, Me.Text13, Me.Text30, Me.Text31, Me.Label27, Me.Text25, Me.Label28, Me.Text26, Me.Check1, Me.Check2, Me.Check3, Me.MSHFlexGrid2, Me.Text15, Me.Text16, Me.MSHFlexGrid3, Me.Text19, Me.Text17, Me.Text27, Me.MSHFlexGrid1, Me.Text22, Me.Text23, Me.Text24, Me.MSHFlexGrid5, Me.TxtOperatorName, Me.Text32, Me.MSHFlexGrid4, Me.Text28, Me.Text33, Me.Text34, Me.Text35, Me.Text36, Me.Label15, Me.Label16, Me.Label17, Me.Label20, Me.Label23, Me.Command1, Me.Command2, Me.Command3})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.KeyPreview = True
