@@ -39,6 +39,10 @@ Module pmsModGridMaster
 
     Public Sub pmsSaveGridMaster(ByVal dt As DataTable, ByVal TableName As String, Optional ByVal ConStr As String = "", Optional ByVal Where As String = "", Optional ByVal WhereValues() As Object = Nothing)
         If ConStr = "" Then ConStr = ADOStrcnn
+        ' A row still being typed in the grid joins the table only when its edit ends.
+        For Each v As DataRowView In dt.DefaultView.Cast(Of DataRowView)().ToList()
+            If v.IsNew Or v.IsEdit Then v.EndEdit()
+        Next
         Dim Cols As New List(Of String)
         For Each c As DataColumn In dt.Columns
             Cols.Add("[" & c.ColumnName & "]")

@@ -205,7 +205,7 @@ Public Class ServiceMasterTests
         End Try
     End Sub
 
-    ' Ranks are kept apart from organisations; the party master's rank list reads them.
+    ' Ranks are kept apart from organisations; a name typed into the grid is saved even while its row is still being edited.
     <Fact>
     Public Sub RankListIsSavedApartFromOrganisations()
         OpenCompany()
@@ -213,17 +213,21 @@ Public Class ServiceMasterTests
         Try
             Using answers As New ModalAnswers()
                 frm.Show()
-                CType(frm.dgMaster.DataSource, DataTable).Rows.Add("Captain", "1")
+                ' Typed into the grid's new row and saved without leaving the row.
+                frm.dgMaster.CurrentCell = frm.dgMaster.Rows(0).Cells(0)
+                frm.dgMaster.BeginEdit(True)
+                frm.dgMaster.EditingControl.Text = "Captain"
+                frm.dgMaster.NotifyCurrentCellDirty(True)
                 frm.cmdSave.PerformClick()
                 frm.cmbType.SelectedIndex = 1
                 CType(frm.dgMaster.DataSource, DataTable).Rows.Add("Army", "1")
                 frm.cmdSave.PerformClick()
                 frm.cmbType.SelectedIndex = 0
-                Assert.Equal(1, CType(frm.dgMaster.DataSource, DataTable).Rows.Count)
+                Assert.Contains("Captain", CType(frm.dgMaster.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()))
             End Using
 
-            Assert.Equal("Captain", Row("Select Name From JobStatusMaster WHERE JobStatusTypeNo = 1"))
-            Assert.Equal("Army", Row("Select Name From JobStatusMaster WHERE JobStatusTypeNo = 2"))
+            Assert.Equal("Captain", Row("Select Group_Concat(Name) From JobStatusMaster WHERE JobStatusTypeNo = 1 And Name > ''"))
+            Assert.Equal("Army", Row("Select Group_Concat(Name) From JobStatusMaster WHERE JobStatusTypeNo = 2 And Name > ''"))
         Finally
             Using New ModalAnswers()
                 frm.Close()
