@@ -39,9 +39,13 @@ Module pmsModGridMaster
 
     Public Sub pmsSaveGridMaster(ByVal dt As DataTable, ByVal TableName As String, Optional ByVal ConStr As String = "", Optional ByVal Where As String = "", Optional ByVal WhereValues() As Object = Nothing)
         If ConStr = "" Then ConStr = ADOStrcnn
-        ' A row still being typed in the grid joins the table only when its edit ends.
+        ' A row still being typed in the grid joins the table only when its edit ends (the grid's blank new row stays out).
         For Each v As DataRowView In dt.DefaultView.Cast(Of DataRowView)().ToList()
-            If v.IsNew Or v.IsEdit Then v.EndEdit()
+            If v.IsNew Then
+                If dt.Columns.Cast(Of DataColumn)().Any(Function(c) IsDBNull(c.DefaultValue) AndAlso Not IsDBNull(v(c.ColumnName))) Then v.EndEdit()
+            ElseIf v.IsEdit Then
+                v.EndEdit()
+            End If
         Next
         Dim Cols As New List(Of String)
         For Each c As DataColumn In dt.Columns
