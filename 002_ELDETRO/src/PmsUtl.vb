@@ -276,6 +276,7 @@ Partial Module PmsUtl
         KeyCode = Val(AS_FrmPopUp.Label3.Text)
         AS_FrmPopUp.Label2.Text = KeyCode.ToString
         AS_FrmPopUp.Hide()
+        AS_FrmPopUp.DialogResult = DialogResult.OK ' ends the modal showing also under Mono, which leaves the other windows disabled when a modal form is only hidden
         KeyCode = 0
     End Sub
     Public Sub JK_SetValueForPopUp(Optional ByRef e As Short = Keys.Escape)
@@ -284,6 +285,7 @@ Partial Module PmsUtl
         KeyCode = Val(JK_FrmPopUp.Label3.Text)
         JK_FrmPopUp.Label2.Text = KeyCode.ToString
         JK_FrmPopUp.Hide()
+        JK_FrmPopUp.DialogResult = DialogResult.OK ' ends the modal showing also under Mono, which leaves the other windows disabled when a modal form is only hidden
         KeyCode = 0
     End Sub
     ''' <summary>

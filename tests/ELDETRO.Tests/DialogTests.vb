@@ -116,6 +116,24 @@ Public Class DialogTests
         sale.Dispose()
     End Sub
 
+    ' The Old/New popup (PmsUtl.AS_LoadPopUp_081011, ~65 menu items): its Ok hands back the ticked option and
+    ' leaves the program's other windows usable (Mono kept them disabled when the modal popup was only hidden).
+    <Fact>
+    Public Sub OldNewPopupHandsBackTheTickedOptionAndFreesTheOtherWindows()
+        Dim other As New Form
+        other.Show()
+        Dim choice As Short
+        Using New WhenShown(Function(f) TypeOf f Is AS_FrmPopUp, Sub(shown)
+                                                                    CType(shown, AS_FrmPopUp).Option1.Checked = True
+                                                                    CType(shown, AS_FrmPopUp).Command1.PerformClick()
+                                                                End Sub)
+            choice = PmsUtl.AS_LoadPopUp_081011(1, "Print Control Panel")
+        End Using
+        Assert.Equal(1S, choice)
+        Assert.True(other.Enabled)
+        other.Dispose()
+    End Sub
+
     Private Shared Sub Press(grid As Control, key As Keys)
         grid.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New KeyEventArgs(key)})
     End Sub
