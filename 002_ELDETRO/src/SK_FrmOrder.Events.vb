@@ -19,6 +19,29 @@ Partial Friend Class SK_FrmOrder
         On Error Resume Next
         If eventArgs.Button = MouseButtons.Right Then asShowFavouritMenu(Me, "Purchase Order Entry", "mnupurorderform_Click", "MDI")
     End Sub
+    ' Accept / Modify. A new order goes out as one companyorder per supplier picked on its rows
+    ' (Sk_AcceptOrderSNoMultiSpl: it reads the row supplier columns, Check11, the sale-effective date, and proposes the
+    ' next number when done); an order read back for edit (Command2 "&Modify") keeps its number and the supplier in
+    ' Text6 (Sk_AcceptOrderSNoSingleSpl). The number is taken from the pool on Accept as Command1's Delete gives it back.
+    Private Sub Command2_Click(eventSender As Object, eventArgs As EventArgs) Handles Command2.Click
+        On Error Resume Next
+        Dim lstvalue As New List(Of PmsUtl.UserLogModel)
+        Dim d As String = Command2.Text.Trim
+        If MsgBox(Space(4) & Mid(d, 2) & " !!! " & Chr(13) & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
+        Dim orderNo As String = Text1.Text
+        Dim entryMode As Integer = IIf(d.Replace("&", "") = "Accept", 1, 2)
+        Text1.Tag = ""
+        If entryMode = 1 Then
+            pmsessgballPOrder.JK_AcceptAll(orderNo, "companyorder", Me.Handle.ToInt32())
+            Sk_AcceptOrderSNoMultiSpl(Me, lstvalue)
+        Else
+            Sk_AcceptOrderSNoSingleSpl(Me)
+        End If
+        If Text1.Tag = "1" Then Exit Sub
+        PmsUtl.WriteUserlog_Thread("Purchase Order " & IIf(entryMode = 1, "Entry", "Modify"), orderNo, "PURCHASE ORDER", Val(txtGross.Text),
+        Val(txtProdTAx.Text), Val(txtPrdDis.Text), Val(txtOtherAdj.Text), "", lstvalue, entryMode, 2401)
+    End Sub
+
     ' Up from the criteria Ok moves back, as the form's fields do through Keyb.
     Private Sub Command5_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles Command5.KeyDown
         On Error Resume Next

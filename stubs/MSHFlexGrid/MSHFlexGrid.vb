@@ -414,16 +414,26 @@ Namespace MSHierarchicalFlexGridLib
         Private m_FormatString As String = ""
 
         ' ---- current cell and selection ----
+        ' Handlers of the cell events move the current cell themselves (LeaveCell paints column 0 by setting Col
+        ' and puts it back): as in the control, a move made inside a cell event raises no cell events again.
+        Private m_InCellEvent As Boolean
+
         Private Sub MoveTo(ByVal r As Integer, ByVal c As Integer, ByVal rs As Integer, ByVal cs As Integer, ByVal scrollIntoView As Boolean)
             Dim cellChanged As Boolean = (r <> m_Row OrElse c <> m_Col)
             Dim selChanged As Boolean = cellChanged OrElse rs <> m_RowSel OrElse cs <> m_ColSel
-            If cellChanged Then RaiseEvent LeaveCell(Me, EventArgs.Empty)
-            m_Row = r : m_Col = c : m_RowSel = rs : m_ColSel = cs
-            If scrollIntoView Then ShowCell(r, c)
-            If cellChanged Then
-                RaiseEvent RowColChange(Me, EventArgs.Empty)
-                RaiseEvent EnterCell(Me, EventArgs.Empty)
-            End If
+            Dim raiseCell As Boolean = cellChanged AndAlso Not m_InCellEvent
+            m_InCellEvent = m_InCellEvent OrElse raiseCell
+            Try
+                If raiseCell Then RaiseEvent LeaveCell(Me, EventArgs.Empty)
+                m_Row = r : m_Col = c : m_RowSel = rs : m_ColSel = cs
+                If scrollIntoView Then ShowCell(r, c)
+                If raiseCell Then
+                    RaiseEvent RowColChange(Me, EventArgs.Empty)
+                    RaiseEvent EnterCell(Me, EventArgs.Empty)
+                End If
+            Finally
+                If raiseCell Then m_InCellEvent = False
+            End Try
             If selChanged Then RaiseEvent SelChange(Me, EventArgs.Empty)
             If m_Redraw Then Invalidate()
         End Sub

@@ -1,0 +1,127 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' Purchase documents (issue 10), each screen opened the way its menu handler opens it, a supplier (party code 21)
+' and two items entered, its own Accept pressed, and the rows read back from the company file:
+'  Purchase > Purchase Invoice > New / Edit (MDIForm1.mnupurent_Click → Form2, PurchaseLoad; item boxes →
+'    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
+'  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
+'    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
+Public Class PurchaseEntryTests
+    ' A company in its financial year with a supplier (21), two products and one batch of the first in stock.
+    Private Shared Sub OpenCompanyWithSupplierAndProducts()
+        Dim file = CompanyFile.Create()
+        CompanyFile.Open(file)
+        pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        ' The OleDb connection the program opens with the company (its OleDb stand-in is compiled into the program).
+        pms.G_OleCon = Activator.CreateInstance(GetType(pms).GetField("G_OleCon").FieldType, pms.ADOStrcnn)
+        pms.G_OleCon.Open()
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #04/01/" & (Today.Year - 1) & "#, #03/31/" & (Today.Year + 1) & "#, '09')")
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, city, statecode, debit, credit) Values (21, 'Shyam Pharma', 2, 'Agra', '09', 0, 0)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (1, 'Alpha Tab', '1', 10, 1, 5)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (2, 'Beta Syrup', '2', 1, 1, 5)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
+        pms.Dbopen()
+    End Sub
+
+    Private Shared Function Rows(sql As String) As List(Of String)
+        Dim found As New List(Of String)
+        Dim rs = pms.Db.OpenRecordset(sql)
+        Do Until rs.EOF
+            Dim cells As New List(Of String)
+            For i = 0 To rs.Fields.Count - 1
+                cells.Add(Convert.ToString(rs.Fields(i).Value))
+            Next
+            found.Add(String.Join("|", cells))
+            rs.MoveNext()
+        Loop
+        Return found
+    End Function
+
+    ' The next number is proposed by a worker thread (pmsEssGbNetAll) that writes it into the screen's number box.
+    Private Shared Function ProposedNumber(box As TextBox) As String
+        Dim waited = Stopwatch.StartNew()
+        Do While box.Text = "" AndAlso waited.ElapsedMilliseconds < 20000
+            Application.DoEvents()
+        Loop
+        Return box.Text
+    End Function
+
+    <Fact>
+    Public Sub PurchaseInvoiceIsSavedWithTwoItemsAddsStockCreditsTheSupplierAndReadsBackForEdit()
+        OpenCompanyWithSupplierAndProducts()
+        pms.Menu2 = 105
+        Dim frm As New Form2
+        PurchaseLoad(frm, Nothing, "", Nothing)
+        frm.Text26.Text = "P1"
+        frm.Text5.Text = "INV-9"
+        frm.Text51.Text = "21" : frm.Text52.Text = "Shyam Pharma"
+        frm.Combo9.Text = "Credit"
+        ' The item boxes as the product and batch pickers leave them (product number in TextPrd's description),
+        ' each line added to the grid by the screen's own routine: more of batch A1 and a new batch B7.
+        For Each item In {({"Alpha Tab", "1", "A1", "12", "8", "10", "2", "80"}), ({"Beta Syrup", "2", "B7", "60", "40", "4", "0", "160"})}
+            frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1)
+            frm.Text13.Text = item(2) : frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
+            frm.Text22.Text = item(5) : frm.Text21.Text = item(6) : frm.Text9.Text = item(7)
+            frm.Text3.Text = "06/2028"
+            dm_AddProductItemInGrid(frm)
+        Next
+        RebuildPurchaseHeaderTotalsFromGrid(frm)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
+        End Using
+
+        Assert.Equal({"P1|INV-9|21|2|240|2"}, Rows("Select sno, invno, pcode, noitem, gross, invoicetype From purchase").ToArray())
+        Assert.Equal({"1|A1|10|2|80", "2|B7|4|0|160"}, Rows("Select pno1, batchno, qtybilled, qtyfree, total From purchasedetail Where sno = 'P1' Order By pno1").ToArray())
+        Assert.Equal({"1|A1|22", "2|B7|4"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno").ToArray())
+        Assert.Equal({"240"}, Rows("Select credit From party Where pcode = 21").ToArray())
+        Assert.Equal("", frm.Text26.Text)   ' ready for the next purchase
+
+        ' Purchase > Purchase Invoice, edit: the number and Enter read it back (PurEditRead).
+        pms.Menu2 = 102
+        Dim edit As New Form2
+        PurchaseLoad(edit, Nothing, "", Nothing)
+        edit.Text26.Text = "P1"
+        edit.Text26_KeyUp(edit.Text26, New KeyEventArgs(Keys.Return))
+        Assert.Equal("&Modify|21|Shyam Pharma|A1|B7", edit.Command2.Text & "|" & edit.Text51.Text & "|" & edit.Text52.Text & "|" & edit.MSHFlexItemList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexItemList.get_TextMatrix(2, 1))
+        frm.Close() : edit.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseOrderScreenOpensAndSavesTheSuppliersOrder()
+        OpenCompanyWithSupplierAndProducts()
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            ' Opening it ran into a stack overflow: the grid's LeaveCell handler moves the current cell.
+            Dim screen As New SK_FrmOrder
+            screen.MdiParent = pms.MDIForm1
+            OrderLoad(screen)
+            Dim number = ProposedNumber(screen.Text1)
+            screen.Text2.Text = "Shyam Pharma" : screen.Text6.Text = "21"
+            ' The order grid as the criteria Ok fills it: 0 name, 4 order qty, 16 rate, 18 amount; product in RowData.
+            screen.MSHFlexGrid1.Rows = 3
+            For Each item In {({"1", "Alpha Tab", "1", "20", "8", "160"}), ({"2", "Beta Syrup", "2", "5", "40", "200"})}
+                Dim r = CInt(item(0))
+                screen.MSHFlexGrid1.set_RowData(r, CInt(item(2)))
+                screen.MSHFlexGrid1.set_TextMatrix(r, 0, item(1)) : screen.MSHFlexGrid1.set_TextMatrix(r, 4, item(3))
+                screen.MSHFlexGrid1.set_TextMatrix(r, 16, item(4)) : screen.MSHFlexGrid1.set_TextMatrix(r, 18, item(5))
+            Next
+            screen.Command2.PerformClick()
+            Application.DoEvents()
+
+            Assert.Equal("1", number)
+            Assert.Equal({"1|21|2|360"}, Rows("Select sno, pcode, noofitem, total From companyorder").ToArray())
+            Assert.Equal({"1|20|8|160", "2|5|40|200"}, Rows("Select pno1, quantity, rate, amount From companyorderdetail Order By pno1").ToArray())
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
+            screen.Close()
+        End Using
+        pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow  ' a shown window is gone once closed; later screens must not take it as parent
+    End Sub
+End Class
