@@ -31,6 +31,15 @@ Partial Friend Class strans
     End Function
 
     ''' <summary>
+    ''' Enter on the quantity, the last box of a line, puts the line (product, batch, from and to godown,
+    ''' quantity) into the grid (GridAdd), as the other stock screens add a line from their last box.
+    ''' </summary>
+    Private Sub txtqtyG_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtqtyG.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode = Keys.Return Then Call GridAdd(Me)
+    End Sub
+
+    ''' <summary>
     ''' Accept: AddRec saves the transfer (stock of both godowns and the journal), and the screen is
     ''' made ready for the next one.
     ''' </summary>

@@ -7,6 +7,8 @@ Imports ELDETRO
 '    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
 '    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
+'  Settlement > Godown Stock Transfer (N.7:244 → strans, StockTraLoad; Enter on the quantity → GridAdd;
+'    Accept = Command2 → AddRec)
 Public Class PurchaseEntryTests
     ' A company in its financial year with a supplier (21), two products and one batch of the first in stock.
     Private Shared Sub OpenCompanyWithSupplierAndProducts()
@@ -123,5 +125,31 @@ Public Class PurchaseEntryTests
         End Using
         pms.MDIForm1.Close()
         pms.MDIForm1 = mainWindow  ' a shown window is gone once closed; later screens must not take it as parent
+    End Sub
+    <Fact>
+    Public Sub GodownTransferAddsTwoLinesFromTheQuantityBoxAndSavesThem()
+        OpenCompanyWithSupplierAndProducts()
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (2, 1, 'B1', 5, 60, 50, 40)")
+        pms.Db.Execute("Insert Into stockgodown (pno1, batchno, quantity, godownname) Values (1, 'A1', 10, 'MAIN')")
+        pms.Db.Execute("Insert Into stockgodown (pno1, batchno, quantity, godownname) Values (2, 'B1', 5, 'MAIN')")
+        Dim frm As New strans
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            StockTraLoad(frm, 0)
+            frm.txttno.Text = "1"
+            ' The line's boxes as the product and batch pickers leave them, then Enter on the quantity.
+            For Each item In {({"Alpha Tab", "1", "A1", "4"}), ({"Beta Syrup", "2", "B1", "2"})}
+                frm.Text10.Text = item(0) : frm.Text11.Text = item(1) : frm.Text1.Text = item(2)
+                frm.Text6.Text = "MAIN" : frm.Text8.Text = "SHOP"
+                frm.txtqtyG.Text = item(3)
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.txtqtyG, {New KeyEventArgs(Keys.Return)})
+            Next
+            Assert.Equal("", frm.txtqtyG.Text)   ' the line went into the grid and the box is free for the next
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
+        End Using
+
+        Assert.Equal({"1|1|A1|MAIN|SHOP|4", "1|2|B1|MAIN|SHOP|2"}, Rows("Select transferno, pno1, batchno, FromGno, ToGno, quantity From stocktransfer Order By pno1").ToArray())
+        frm.Close()
     End Sub
 End Class
