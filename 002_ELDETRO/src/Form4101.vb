@@ -30,6 +30,16 @@ Partial Friend Class Form4101
     End Function
 
     ''' <summary>
+    ''' Ctrl+D or F11 in the batch box lists the product's batches (what the party was sold, else the stock) and takes
+    ''' the chosen one's batch, expiry, rate, scheme and MRP into the line (ReplaceInGridAdd, which nothing called),
+    ''' as the replacement out screen lists its batches from its batch box.
+    ''' </summary>
+    Private Sub Text13_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text13.KeyDown
+        On Error Resume Next
+        If eventArgs.Control = True And eventArgs.KeyCode = Keys.D Or eventArgs.KeyCode = Keys.F11 Then Call ReplaceInGridAdd(Me)
+    End Sub
+
+    ''' <summary>
     ''' Accept / Modify / Delete: ReplaceInAdd saves the lines of dg, and the screen is reloaded.
     ''' </summary>
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click

@@ -7,6 +7,7 @@ Imports ELDETRO
 '    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
 '    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
+'  Settlement > Replacement In (N.7:414 → Form4101, ReplaceInLoad; F11 / Ctrl+D in the batch box → ReplaceInGridAdd)
 '  Settlement > Godown Stock Transfer (N.7:244 → strans, StockTraLoad; Enter on the quantity → GridAdd;
 '    Accept = Command2 → AddRec)
 Public Class PurchaseEntryTests
@@ -150,6 +151,21 @@ Public Class PurchaseEntryTests
         End Using
 
         Assert.Equal({"1|1|A1|MAIN|SHOP|4", "1|2|B1|MAIN|SHOP|2"}, Rows("Select transferno, pno1, batchno, FromGno, ToGno, quantity From stocktransfer Order By pno1").ToArray())
+        frm.Close()
+    End Sub
+    <Fact>
+    Public Sub ReplacementInBatchBoxListsTheProductsBatchesAndTakesTheChosenOne()
+        OpenCompanyWithSupplierAndProducts()
+        Dim frm As New Form4101
+        ReplaceInLoad(frm)
+        frm.TextParty.Text = "Shyam Pharma" : frm.TextParty.Tag = "21"
+        frm.textprd.Text = "Alpha Tab" : frm.textprd.Tag = "1"
+        ' F11 in the batch box; the batch list (the party bought none of it, so the stock) is closed on its first row.
+        Using answers As New ModalAnswers(DialogResult.OK)
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.Text13, {New KeyEventArgs(Keys.F11)})
+            Application.DoEvents()
+        End Using
+        Assert.Equal("A1|12.00", frm.Text13.Text & "|" & frm.text21.Text)
         frm.Close()
     End Sub
 End Class
