@@ -43,7 +43,7 @@ Partial Friend Class Form3107
         Form3107_MouseDown(Me, New MouseEventArgs(e.Button * &H100000, 0, CInt(VB6.ToPixelsUserX(e.X, 500, 2.87503E+09, 808)), CInt(VB6.ToPixelsUserHeight(e.Y, 35413, 443)), 0))
     End Sub
 
-    Private Sub Command4_MouseDown(sender As Object, e As MouseEventArgs) Handles Command4.MouseDown
+    Private Sub Command4_MouseDown(sender As Object, e As MouseEventArgs) Handles Command4.MouseDown, Command7.MouseDown
         On Error Resume Next
         Form3107_MouseDown(Me, New MouseEventArgs(e.Button * &H100000, 0, CInt(VB6.ToPixelsUserX(e.X, 500, 2.87503E+09, 808)), CInt(VB6.ToPixelsUserHeight(e.Y, 35413, 443)), 0))
     End Sub

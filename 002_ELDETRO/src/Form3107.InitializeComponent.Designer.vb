@@ -289,7 +289,7 @@ Partial Class Form3107
         Me.Command5.Size = New System.Drawing.Size(110, 20)
         Me.Command5.Name = "Command5"
         Me.Command5.TabIndex = 10
-        Me.Command5.Text = "Command5"
+        Me.Command5.Text = "&Delete"
         '
         'Command3
         '
@@ -297,7 +297,7 @@ Partial Class Form3107
         Me.Command3.Size = New System.Drawing.Size(110, 20)
         Me.Command3.Name = "Command3"
         Me.Command3.TabIndex = 11
-        Me.Command3.Text = "Command3"
+        Me.Command3.Text = "&Close"
         '
         'Command4
         '
@@ -305,7 +305,7 @@ Partial Class Form3107
         Me.Command4.Size = New System.Drawing.Size(110, 20)
         Me.Command4.Name = "Command4"
         Me.Command4.TabIndex = 12
-        Me.Command4.Text = "Command4"
+        Me.Command4.Text = "Accept &Print"
         '
         'Command2
         '

@@ -478,7 +478,7 @@ Partial Friend Class Form3109
         Command2.BackColor = System.Drawing.Color.Red
 
     End Sub
-    Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command2.KeyPress
+    Private Sub Command2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Command2.KeyPress, Command3.KeyPress, Command4.KeyPress
         On Error Resume Next
         Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
         ' 27 is Escape.
@@ -492,7 +492,7 @@ Partial Friend Class Form3109
         Command2.BackColor = System.Drawing.Color.Lime
 
     End Sub
-    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown
+    Private Sub Command2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown, Command3.KeyDown, Command4.KeyDown, Command5.KeyDown
         On Error Resume Next
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Text5.Focus()
     End Sub
