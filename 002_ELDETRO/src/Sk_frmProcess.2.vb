@@ -195,10 +195,14 @@ Partial Friend Class Sk_frmProcess
         Tempcon.Close()
     End Sub
 
-    Private Sub Command1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command1.KeyDown, Command2.KeyDown, Command3.KeyDown
+    Private Sub Command1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Command1.KeyDown, Command2.KeyDown, Command3.KeyDown, Command5.KeyDown, Command6.KeyDown
         On Error Resume Next
         ' Escape returns to Text41, where a new entry starts.
         If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Text41.Focus()
+    End Sub
+    ' Accept & Print: the entry is accepted as by Accept; the code has no print layout for a production entry.
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+        Call Command1_Click(Command1, eventArgs)
     End Sub
 
 End Class

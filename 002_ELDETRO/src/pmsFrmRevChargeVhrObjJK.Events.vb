@@ -40,10 +40,14 @@ Partial Friend Class pmsFrmRevChargeVhrObjJK
         RkFlexGrid.CellBackColor = Color.White
     End Sub
 
-    ' The discount and amount boxes behave as the rate box does.
+    ' The discount and amount boxes behave as the rate box does; the discount box's tip is its twin's (dorlelioFrmRevChargeVhrObj).
     Private Sub txtdiscount_TextChanged(sender As Object, e As System.EventArgs) Handles txtdiscount.TextChanged
         On Error Resume Next
         Call rkProductCalculation()
+    End Sub
+    Private Sub txtdiscount_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles txtdiscount.MouseMove
+        On Error Resume Next
+        Call mdlToolTip.ShowToolTip((txtdiscount.Handle.ToInt32), "Please Enter The Dis%", ("Voucher RCM"), mdlToolTip.ToolTipStyleEnum.Tip_Balloon, mdlToolTip.ToolTipTypeEnum.Tip_Info, -1, -1)
     End Sub
     Private Sub EntryBox_Enter(sender As Object, e As System.EventArgs) Handles txtdiscount.Enter, txtAmount.Enter, txtDiscAmt.Enter
         On Error Resume Next
