@@ -114,4 +114,9 @@ Partial Friend Class Form3107
         On Error Resume Next
         If Asc(eventArgs.KeyChar) = 27 Then Text5.Focus()
     End Sub
+    ' Close turns validation off first; Mono's Close validates every field regardless (Windows does not), so an
+    ' empty box refused and the window stayed open.
+    Public Overloads Overrides Function ValidateChildren() As Boolean
+        Return AutoValidate = Windows.Forms.AutoValidate.Disable OrElse MyBase.ValidateChildren()
+    End Function
 End Class

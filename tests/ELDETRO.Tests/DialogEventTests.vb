@@ -11,9 +11,9 @@ Public Class DialogEventTests
 
     ' Settlement > Stock Hold (MDIFormNew.mnusethold_Click → Form3107, HoldLoad): Load prepares the screen
     ' (SA_Prepare_PmsHold_Form), the date picker fills the date box, Esc on a footer button returns to the number and
-    ' Close asks to close the window.
+    ' Close asks and shuts the window.
     <Fact>
-    Public Sub StockHoldLoadsTakesThePickedDateAndAsksToClose()
+    Public Sub StockHoldLoadsTakesThePickedDateAndClosesWhenAsked()
         CompanyFile.Open(CompanyFile.Create())
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto) Values ('Test', #04/01/2026#, #03/31/2027#)")
         pms.Mytable1000 = pms.Db.OpenRecordset("company", DAO.RecordsetTypeEnum.dbOpenTable)
@@ -34,9 +34,10 @@ Public Class DialogEventTests
             Fire(form.Command4, "OnKeyPress", New KeyPressEventArgs(ChrW(27)))
             Assert.True(form.Text5.Focused)
 
+            form.Text5.Text = "1"
             form.Command3.PerformClick()
             Assert.Contains(answers.Seen, Function(s) s.Contains("Close !!!"))
-            form.Dispose()
+            Assert.True(form.IsDisposed)
             pms.MDIForm1.Close()
         End Using
     End Sub
