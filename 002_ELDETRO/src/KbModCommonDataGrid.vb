@@ -22,6 +22,8 @@ Module KbModCommonDataGrid
         If (DT Is Nothing OrElse DT.Rows.Count = 0) AndAlso Query <> "" Then DT = pmsFillDataTable(Query, pms.G_Con.ConnectionString)
         If DT Is Nothing Then Return ""
         Dim dg As DataGridView = Frm.dg
+        ' Under Mono a grid first made at Show binds again and loses the headings and widths set below.
+        If Not dg.IsHandleCreated Then Dim made As IntPtr = dg.Handle
         dg.DataSource = DT
         Dim w() As String = Split(ColWidth, ","), a() As String = Split(ColAlign, ","), h() As String = Split(KbModCommonForAll.ColHeaderText, ","), f() As String = Split(ColFormat, ",")
         For i As Integer = 0 To dg.Columns.Count - 1

@@ -16,22 +16,22 @@ Partial Class asFrmDialog
 
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
-	Friend WithEvents dg As System.Windows.Forms.DataGridView
-	Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-	Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+	Public WithEvents dg As System.Windows.Forms.DataGridView
+	Public WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+	Public WithEvents PictureBox4 As System.Windows.Forms.PictureBox
 	Friend WithEvents Panel1 As System.Windows.Forms.Panel
 	Friend WithEvents Panel2 As System.Windows.Forms.Panel
-	Friend WithEvents lblTitle As System.Windows.Forms.Label
-	Friend WithEvents lblSearch As System.Windows.Forms.Label
-	Friend WithEvents lblSearchStyle As System.Windows.Forms.Label
-	Friend WithEvents lblAllowSearch As System.Windows.Forms.Label
-	Friend WithEvents lblReturnColumnIndex As System.Windows.Forms.Label
-	Friend WithEvents lblSelectedCell As System.Windows.Forms.Label
-	Friend WithEvents lblTotRec As System.Windows.Forms.Label
-	Friend WithEvents lblWidth As System.Windows.Forms.Label
-	Friend WithEvents lblAlign As System.Windows.Forms.Label
-	Friend WithEvents lblHeaderText As System.Windows.Forms.Label
-	Friend WithEvents lblReturnText As System.Windows.Forms.Label
+	Public WithEvents lblTitle As System.Windows.Forms.Label
+	Public WithEvents lblSearch As System.Windows.Forms.Label
+	Public WithEvents lblSearchStyle As System.Windows.Forms.Label
+	Public WithEvents lblAllowSearch As System.Windows.Forms.Label
+	Public WithEvents lblReturnColumnIndex As System.Windows.Forms.Label
+	Public WithEvents lblSelectedCell As System.Windows.Forms.Label
+	Public WithEvents lblTotRec As System.Windows.Forms.Label
+	Public WithEvents lblWidth As System.Windows.Forms.Label
+	Public WithEvents lblAlign As System.Windows.Forms.Label
+	Public WithEvents lblHeaderText As System.Windows.Forms.Label
+	Public WithEvents lblReturnText As System.Windows.Forms.Label
 
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.

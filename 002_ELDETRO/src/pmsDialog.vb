@@ -136,6 +136,8 @@ Public Class pmsDialog
         strHeaderText = Split(asHeaderText, ",")
         strColumnWidh = Split(asColumnWidth, ",")
         strColAlign = Split(asColAlign, ",")
+        ' Under Mono a grid first made at Show binds again and loses the headings and widths set below.
+        If Not asDialogForm.dg.IsHandleCreated Then Dim made As IntPtr = asDialogForm.dg.Handle
         ' Rows.Clear throws on a data-bound grid, so the grid is unbound first.
         asDialogForm.dg.DataSource = Nothing
         asDialogForm.dg.Rows.Clear()
@@ -258,6 +260,7 @@ Public Class pmsDialog
         Dim ArrFieldNme As String() = FieldName.Split(New Char() {","c})
         ' list all the fields you want, and only those.
         Loc_Tbl_StockingDataTable = dview.ToTable(False, FieldName.Split(New Char() {","c}))
+        If Not asDialogForm.dg.IsHandleCreated Then Dim made As IntPtr = asDialogForm.dg.Handle
         asDialogForm.dg.DataSource = Nothing
         asDialogForm.dg.Rows.Clear()
 

@@ -1,0 +1,143 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' The shared pick-lists not covered by DialogTests / PickListTests, driven through their own callers:
+' - Utility > Message & Remarks (MDIForm1.mnuutlmessrema_Click → Sk_FrmHolidayManagement) > Clear (Command7 →
+'   SK_ClearMettingDetail): the list dialog cusParty offers what to clear; the line picked decides which
+'   meetings are deleted.
+' - Sale > Quick Sale (MDIForm1.mnuQuickSale_Click → pmsFrmSale): a double click on the salesman box opens the
+'   grid pick-list asFrmDialog (pmsDialog.asShowDialog) over the salesmen the screen's Load reads in the
+'   background; Enter on a row puts that salesman's code and name into the screen.
+' - Sale > Invoice (Form3) > F2 in the invoice number box: the invoice list (KbBindDataGrid) shows the screen's
+'   own column headings and widths, not the query's field names.
+Public Class SelectionDialogTests
+    <Fact>
+    Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into meeting (sno, narration, [continue], mdate) Values ('1', 'Stock audit', True, #05/02/2026#)")
+        pms.Db.Execute("Insert Into meeting (sno, narration, [continue], mdate) Values ('2', 'Old visit', False, #04/02/2026#)")
+        Dim screen = Global.ELDETRO.My.MyProject.Forms.Sk_FrmHolidayManagement
+        screen.Show()
+        Dim offered As New List(Of String)
+        ' The dialog offers its choices in List2; Down to the second (the discontinued ones), Enter keeps it.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim dialog = CType(shown, cusParty)
+                                          For Each item In dialog.List2.Items
+                                              offered.Add(CStr(item))
+                                          Next
+                                          dialog.List2.SelectedIndex = 1
+                                          Press(dialog, Keys.Return)
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is cusParty, pick)
+            screen.Command7.PerformClick()
+        End Using
+
+        Assert.Equal({"All Messages", "All Discontiued Messages", "All Messages UpTo Date"}, offered)
+        Assert.Equal({"Stock audit"}, Meetings())
+
+        ' Escape: nothing is deleted.
+        Using New WhenShown(Function(f) TypeOf f Is cusParty, Sub(shown) Press(shown, Keys.Escape))
+            screen.Command7.PerformClick()
+        End Using
+        Assert.Equal({"Stock audit"}, Meetings())
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SalesmanListOfQuickSalePutsTheChosenSalesmanIntoTheScreen()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (21, 'Anil Kumar', 'Agra', 2, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (22, 'Vijay Singh', 'Mathura', 2, 'Continue')")
+        Dim sale As New pmsFrmSale
+        sale.Show()
+        ' The Load reads the salesmen in the background (a cached copy first, then the file).
+        Dim waited = Stopwatch.StartNew()
+        Do Until waited.ElapsedMilliseconds > 20000 OrElse (pmsMdlBackGroundWorker.pmsSalesPersonDataTable.Columns.Contains("pname") AndAlso
+                                                           pmsMdlBackGroundWorker.pmsSalesPersonDataTable.Select("pname = 'Vijay Singh'").Length > 0)
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Dim offered As New List(Of String)
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim list = CType(shown, asFrmDialog)
+                                          offered.Add(list.dg.Columns(0).HeaderText & "," & list.dg.Columns(1).HeaderText)
+                                          For Each row As DataGridViewRow In list.dg.Rows
+                                              offered.Add(CStr(row.Cells(1).Value))
+                                          Next
+                                          list.dg.CurrentCell = list.dg.Rows(1).Cells(1)
+                                          Dim key As New Message
+                                          list.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, {key, Keys.Return})
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is asFrmDialog, pick)
+            sale.txtSalesManName.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sale.txtSalesManName, {EventArgs.Empty})
+        End Using
+
+        Assert.Equal({"CODE,SALESPERSON NAME", "Anil Kumar", "Vijay Singh"}, offered)
+        Assert.Equal("22|Vijay Singh", sale.txtSaleManCode.Text & "|" & sale.txtSalesManName.Text)
+        sale.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceListOfTheSaleScreenShowsItsOwnHeadingsAndWidths()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, noitem, invoicetype) Values ('7', #05/02/2026#, #10:00:00#, 11, 100, 1, 1)")
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
+        Dim sale As New Form3
+        Dim heads As New List(Of String)
+        Dim look As Action(Of Form) = Sub(shown)
+                                          Dim list = CType(shown, KbFrmCommonDataGrid)
+                                          For c = 0 To 3
+                                              heads.Add(list.dg.Columns(c).HeaderText & "=" & list.dg.Columns(c).Width)
+                                          Next
+                                          Press(list.dg, Keys.Escape)
+                                          shown.DialogResult = DialogResult.Cancel
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is KbFrmCommonDataGrid, look)
+            sale.Text5_KeyUp(sale.Text5, New KeyEventArgs(Keys.F2))
+        End Using
+        ' The layout of Text5_KeyUp (KbSetColWidthAndColAlign "DataF2": twips / 15).
+        Assert.Equal({"INVNO=100", "Date=86", "TIME=86", "PARTY NAME=200"}, heads)
+        sale.Dispose()
+    End Sub
+
+    Private Shared Function Meetings() As String()
+        Dim rs = pms.Db.OpenRecordset("Select narration From meeting Order By sno")
+        Dim left As New List(Of String)
+        Do Until rs.EOF
+            left.Add(CStr(rs.Fields("narration").Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return left.ToArray()
+    End Function
+
+    Private Shared Sub Press(target As Control, key As Keys)
+        target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyEventArgs(key)})
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+End Class
