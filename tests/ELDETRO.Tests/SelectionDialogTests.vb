@@ -10,6 +10,12 @@ Imports ELDETRO
 '   background; Enter on a row puts that salesman's code and name into the screen.
 ' - Sale > Invoice (Form3) > F2 in the invoice number box: the invoice list (KbBindDataGrid) shows the screen's
 '   own column headings and widths, not the query's field names.
+' - Utility > Other Utility > Claim Entry (MDIForm1.mnuutlclaim_Click → SK_FrmClaimMaintenance): the supplier, its
+'   purchase and the product are picked on SK_FrmMulticolSelection (Sk_MultiColSelectionWindow: typing searches,
+'   Enter keeps the row; Sk_Selectionwindow: the one-column product list of that purchase); each choice lands in
+'   the claim's boxes with its code.
+' - Master > Account > Account Master (PartyLoad(Form16)): the status box's list (Sk_SelectionwindowTx over a
+'   comma list) puts the chosen status into the box.
 Public Class SelectionDialogTests
     <Fact>
     Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
@@ -102,6 +108,77 @@ Public Class SelectionDialogTests
         sale.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub ClaimEntryTakesTheSupplierPurchaseAndProductPickedInItsLists()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 2, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (12, 'Shyam Pharma', 'Mathura', 2, 'Continue')")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2) Values (101, 'Paracetamol 500', 'P1', 10, 10)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2) Values (102, 'Cetrizine 10', 'C1', 10, 10)")
+        pms.Db.Execute("Insert Into purchase (sno, type, sdate, invno, invdate, pcode, gross) Values ('5', 'PUR', #05/02/2026#, 'A-77', #05/01/2026#, 12, 500)")
+        pms.Db.Execute("Insert Into purchasedetail (sno, pno1) Values ('5', 101)")
+        pms.Db.Execute("Insert Into purchasedetail (sno, pno1) Values ('5', 102)")
+        Dim claim = Global.ELDETRO.My.MyProject.Forms.SK_FrmClaimMaintenance
+        claim.Show()
+        Dim seen As New List(Of String)
+        ' Party list: "SH" typed finds Shyam Pharma. Purchase list: its only row. Product list: the purchase's two
+        ' products, Down to the second.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim grid = CType(shown, SK_FrmMulticolSelection).MSHFlexGrid1
+                                          seen.Add(grid.get_TextMatrix(0, If(grid.Cols > 1, 1, 0)) & ":" & (grid.Rows - 1))
+                                          Select Case seen.Count
+                                              Case 1
+                                                  TypeKey(grid, "S"c)
+                                                  TypeKey(grid, "H"c)
+                                              Case 3
+                                                  Press(grid, Keys.Down)
+                                          End Select
+                                          Press(shown, Keys.Return)
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection, pick)
+            DoubleClick(claim.Text2)
+            DoubleClick(claim.Text16)
+            DoubleClick(claim.Text7)
+        End Using
+
+        Assert.Equal({"PARTY NAME:12", "NO:1", "PRODUCT LIST:2"}, seen)
+        Assert.Equal("Shyam Pharma|12", claim.Text2.Text & "|" & claim.Text13.Text)
+        Assert.Equal("5|PUR-5|A-77", claim.Text6.Text & "|" & claim.Text16.Text & "|" & claim.Text14.Text)
+        Assert.Equal("Paracetamol 500|101", claim.Text7.Text & "|" & claim.Text12.Text)
+        claim.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StatusListOfTheAccountMasterPutsTheChosenStatusIntoTheBox()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.UseMultiWindow = True
+        Dim master As New Form16
+        Using New ModalAnswers(DialogResult.Yes)
+            PartyLoad(master)
+        End Using
+        master.Show()
+        Dim offered As New List(Of String)
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim grid = CType(shown, SK_FrmMulticolSelection).MSHFlexGrid1
+                                          For r = 1 To grid.Rows - 1
+                                              offered.Add(grid.get_TextMatrix(r, 0))
+                                          Next
+                                          grid.Row = 1
+                                          Press(grid, Keys.Down)
+                                          Press(shown, Keys.Return)
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection, pick)
+            master.TxtStatus.Text = ""
+            DoubleClick(master.TxtStatus)
+        End Using
+
+        Assert.Equal({"Continue", "Dis Continue"}, offered)
+        Assert.Equal("Dis Continue", master.TxtStatus.Text)
+        Using New ModalAnswers(DialogResult.OK)
+            master.Close()
+        End Using
+    End Sub
+
     Private Shared Function Meetings() As String()
         Dim rs = pms.Db.OpenRecordset("Select narration From meeting Order By sno")
         Dim left As New List(Of String)
@@ -112,6 +189,14 @@ Public Class SelectionDialogTests
         rs.Close()
         Return left.ToArray()
     End Function
+
+    Private Shared Sub DoubleClick(box As Control)
+        box.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub TypeKey(target As Control, ch As Char)
+        target.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyPressEventArgs(ch)})
+    End Sub
 
     Private Shared Sub Press(target As Control, key As Keys)
         target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyEventArgs(key)})
