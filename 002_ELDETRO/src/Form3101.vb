@@ -45,7 +45,7 @@ Partial Public Class Form3101
     Public WithEvents lblbreakage As System.Windows.Forms.Label
     Public WithEvents txtProdPos As System.Windows.Forms.TextBox
 
-    Private pmsFrmOtherInfoBreakage As JK_FrmSaleOtherInfo
+    Private pmsFrmOtherInfoBreakage As New JK_FrmSaleOtherInfo
     Private Sub Check1_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Check1.KeyUp
         On Error Resume Next
         ' Shift+Escape re-enables Frame2 and moves focus back to Command2.

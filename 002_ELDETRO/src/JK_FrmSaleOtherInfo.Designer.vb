@@ -18,7 +18,7 @@ Partial Class JK_FrmSaleOtherInfo
 	Private components As System.ComponentModel.IContainer
 	Friend WithEvents lblOtherInfoType As System.Windows.Forms.Label
 	Friend WithEvents Label1 As System.Windows.Forms.Label
-	Friend WithEvents Text1 As System.Windows.Forms.TextBox
+	Public WithEvents Text1 As System.Windows.Forms.TextBox
 	Friend WithEvents Command1 As System.Windows.Forms.Button
 	Friend WithEvents Command2 As System.Windows.Forms.Button
 

@@ -16,6 +16,8 @@ Imports ELDETRO
 '   the claim's boxes with its code.
 ' - Master > Account > Account Master (PartyLoad(Form16)): the status box's list (Sk_SelectionwindowTx over a
 '   comma list) puts the chosen status into the box.
+' - Settlement > Stock Breakage/Expiry (Module3101.BreakageLoad → Form3101) with SHOWSALEOTHERINFO on: the extra-info
+'   button opens JK_FrmSaleOtherInfo; its text is saved with the entry (asSaveOtherInfoForm → saleotherinfo).
 Public Class SelectionDialogTests
     <Fact>
     Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
@@ -177,6 +179,57 @@ Public Class SelectionDialogTests
         Using New ModalAnswers(DialogResult.OK)
             master.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExtraInfoTypedInTheOtherInfoDialogIsSavedWithTheBreakageEntry()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
+        pms.Db.Execute("Insert Into parameter2 (fieldname1, FieldValue1) Values ('SHOWSALEOTHERINFO', 1)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2) Values (1, 'Paracetamol', 1, 10)")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, quantity, purchaserate, pno2) Values (1, 'B1', 50, 2, 7)")
+        pms.Dbopen(0)
+        KbModCommonForAll.GetParameter2DataTable("", True)
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()
+        Dim screen As Form3101
+        Using New ModalAnswers(DialogResult.Yes)
+            pms.Menu3101 = 201
+            Call New Module3101().BreakageLoad(Nothing)
+            screen = Application.OpenForms.OfType(Of Form3101)().Single()
+            Dim waited = Stopwatch.StartNew()
+            Do While screen.Text5.Text = "" AndAlso waited.ElapsedMilliseconds < 20000
+                Application.DoEvents()
+            Loop
+            screen.TextPrd.Text = "Paracetamol" : screen.TextPrd.AccessibleDescription = "1"
+            screen.Text13.Text = "B1" : screen.Text23.Text = "10" : screen.Text8.Text = "2.00"
+            screen.Command1.PerformClick()
+        End Using
+        Assert.True(screen.cmdAddlInfo.Visible)
+        Dim kinds As New List(Of String)
+        Using New WhenShown(Function(f) TypeOf f Is JK_FrmSaleOtherInfo, Sub(shown)
+                                                                            Dim info = CType(shown, JK_FrmSaleOtherInfo)
+                                                                            kinds.Add(info.lblOtherInfoType.Text)
+                                                                            info.Text1.Text = "Expired in transit"
+                                                                            info.Command1.PerformClick()
+                                                                        End Sub)
+            screen.cmdAddlInfo.PerformClick()
+        End Using
+        Using New ModalAnswers(DialogResult.Yes)
+            screen.Command2.PerformClick()
+            Application.DoEvents()
+            screen.Close()
+        End Using
+        pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow
+
+        Assert.Equal({"BREAKAGE"}, kinds)
+        Dim rs = pms.Db.OpenRecordset("Select invno, invtype, otherinfo From saleotherinfo")
+        Assert.False(rs.EOF)
+        Assert.Equal("1|BREAKAGE|Expired in transit", rs.Fields("invno").Value & "|" & rs.Fields("invtype").Value & "|" & rs.Fields("otherinfo").Value)
+        rs.Close()
     End Sub
 
     Private Shared Function Meetings() As String()
