@@ -4127,7 +4127,13 @@ CREATE TABLE shortage (
   Invdate DATETIME,
   calculationon TEXT COLLATE NOCASE,
   gross DOUBLE,
-  noitem DOUBLE
+  noitem DOUBLE,
+  total DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  postinginaccount DOUBLE,
+  postinginreport DOUBLE
 );
 CREATE INDEX "shortage_sale1" ON shortage (invno);
 

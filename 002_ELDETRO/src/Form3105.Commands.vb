@@ -85,6 +85,33 @@ Partial Friend Class Form3105
     End Sub
 
     ''' <summary>
+    ''' Accept / Modify, as on the surplus screen: after confirmation a new number is claimed
+    ''' (JK_AcceptAll), ShortageAdd saves the voucher and its stock, the user log is written and the
+    ''' screen is made ready for the next voucher (an edited one is shown again).
+    ''' </summary>
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+        On Error Resume Next
+        Dim strCommand As String = Command2.Text.Trim
+        If MsgBox(Space(4) & Mid(strCommand, 2, strCommand.Length) & " !!! " & vbCr & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
+        Dim varCalling As String = Text5.Text
+        Dim _logs As New List(Of UserLogModel)
+        If Command2.Text = "&Accept" Then pmsessgballShortage.JK_AcceptAll(Text5.Text, "shortage", Me.Handle.ToInt32)
+        upstackmodify = (Command2.Text = "&Modify")
+        ShortageAdd(pmsFrmOtherInfoShortage, Me, _logs)
+        PmsUtl.WriteUserlog_Thread(IIf(Command2.Text = "&Accept", "Stock Shortage Entry", "Stock Shortage Edit"), varCalling, "SHORTAGE", Val(Text12.Text), "", "", "", "", _logs,
+                                   IIf(Command2.Text = "&Accept", UserLogEntryType.Add, UserLogEntryType.Modify), 3601)
+        If Menu3105 = 202 Then
+            Text5.Text = varCalling
+            Text5_TextChanged(Text5, New System.EventArgs)
+        Else
+            ShortageClear(Me)
+            Call ShortageLoad(Me)
+        End If
+        pmsFrmOtherInfoShortage.Close()
+        pmsFrmOtherInfoShortage = New JK_FrmSaleOtherInfo
+    End Sub
+
+    ''' <summary>
     ''' Close: after confirmation the pending number is released (FormClosing rejects it) and the
     ''' window closes.
     ''' </summary>

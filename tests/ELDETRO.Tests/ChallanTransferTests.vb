@@ -1,0 +1,118 @@
+Imports System.Windows.Forms
+Imports ELDETRO
+
+' Documents whose save was missing (issue 10), each screen opened the way its menu handler opens it, a party
+' (code above 10) and two items entered, its own Accept pressed, and the header, detail, stock and party rows
+' read back from the company file; a saved document opened again for edit shows its lines.
+'  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad; Accept = Command2 → ShortageAdd)
+'  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad; Accept = Command2 → TransferInAdd;
+'   edit: TransferInLoad "Modify" + TransferInEditRead)
+Public Class ChallanTransferTests
+    ' A company in its financial year with a party (pcode 11) and two products, each with one batch in stock.
+    Private Shared Sub OpenCompany()
+        Dim file = CompanyFile.Create()
+        CompanyFile.Open(file)
+        pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #" & Format(Today.AddYears(-1), "MM/dd/yyyy") & "#, #" & Format(Today.AddYears(1), "MM/dd/yyyy") & "#, '09')")
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, statecode, accounttype, debit, credit) Values (11, 'Ram Medicals', 'Agra', '09', 1, 0, 0)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (1, 'Alpha Tab', 10, 1, 1)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (2, 'Beta Syrup', 1, 1, 1)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (2, 1, 'B1', 5, 60, 50, 40)")
+        pms.Dbopen()
+        KbModCommonForAll.GetParameterDataTable("", True)  ' the parameter row is read once and kept
+    End Sub
+
+    Private Shared Function Rows(sql As String) As List(Of String)
+        Dim found As New List(Of String)
+        Dim rs = pms.Db.OpenRecordset(sql)
+        Do Until rs.EOF
+            Dim cells As New List(Of String)
+            For i = 0 To rs.Fields.Count - 1
+                cells.Add(Convert.ToString(rs.Fields(i).Value))
+            Next
+            found.Add(String.Join("|", cells))
+            rs.MoveNext()
+        Loop
+        Return found
+    End Function
+
+    ' The screens size themselves to the main window and become its children.
+    Private Shared Function MainWindow() As Form
+        Dim main As New Form With {.IsMdiContainer = True}
+        main.Show()
+        pms.MDIForm1 = main
+        Return main
+    End Function
+
+    <Fact>
+    Public Sub ShortageSavesHeaderDetailsAndTakesTheQuantityOutOfStock()
+        OpenCompany()
+        Dim main = MainWindow()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form3105
+            frm.MdiParent = main
+            frm.Text6.Text = Format(Now, "dd/MM/yyyy")
+            pms.Menu3105 = 201
+            ShortageLoad(frm)
+            frm.Text5.Text = "1"
+            For Each item In {({"Alpha Tab", "1", "A1", "3", "8"}), ({"Beta Syrup", "2", "B1", "2", "40"})}
+                frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text13.Text = item(2)
+                frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
+                frm.Command1.PerformClick()
+            Next
+            frm.Text14.Text = frm.Text12.Text
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+
+            Assert.Equal({"1|2|104|104"}, Rows("Select invno, noitem, total, gross From shortage"))
+            Assert.Equal({"1|1|A1|3|8|24|1", "1|2|B1|2|40|80|1"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2 From shortagedetail Order By pno1"))
+            Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+            ' Typing the number again brings the voucher back for edit.
+            frm.Text5.Text = ""
+            frm.Text5.Text = "1"
+            Assert.Equal("&Modify|2", frm.Command2.Text & "|" & frm.List1.Items.Count)
+            frm.Close()
+        End Using
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TransferInSavesHeaderDetailsAddsStockCreditsThePartyAndOpensForEdit()
+        OpenCompany()
+        Dim main = MainWindow()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form1201
+            frm.MdiParent = main
+            TransferInLoad(frm, "")
+            frm.Text26.Text = "1" : frm.Text5.Text = "BR-77"
+            frm.Text47.Text = "11" : frm.Text45.Text = "Ram Medicals" : frm.Text48.Text = "Credit"
+            ' The item boxes as the product and batch pickers leave them; dm_TINAddProductItemInGrid puts them in the grid.
+            For Each item In {({"Alpha Tab", "1", "A1", "12", "8", "5", "40"}), ({"Beta Syrup", "2", "N9", "60", "40", "2", "80"})}
+                frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text13.Text = item(2)
+                frm.Text23.Text = item(3) : frm.Text8.Text = item(4) : frm.Text22.Text = item(5) : frm.Text9.Text = item(6)
+                dm_TINAddProductItemInGrid(frm)
+            Next
+            frm.Text20.Text = "2" : frm.Text14.Text = "120"
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+
+            Assert.Equal({"1|BR-77|11|2|120"}, Rows("Select sno, invno, pcode, noitem, gross From transferin"))
+            Assert.Equal({"1|1|A1|5|8|40|1", "1|2|N9|2|40|80|2"}, Rows("Select sno, pno1, batchno, qtybilled, purchaserate, total, pno2 From transferindetail Order By pno1"))
+            Assert.Equal({"1|A1|15", "2|B1|5", "2|N9|2"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno"))
+            Assert.Equal({"120"}, Rows("Select credit From party Where pcode = 11"))
+
+            ' Settlement > Transfer In, edit: the entry number read back fills the party and the grid.
+            Dim edit As New Form1201
+            edit.MdiParent = main
+            TransferInLoad(edit, "Modify")
+            edit.Text26.Text = "1"
+            TransferInEditRead(edit, New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
+            Assert.Equal("11|Ram Medicals|A1|N9", edit.Text47.Text & "|" & edit.Text45.Text & "|" & edit.MSHFlexItemList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexItemList.get_TextMatrix(2, 1))
+            frm.Close() : edit.Close()
+        End Using
+        main.Close()
+    End Sub
+End Class
