@@ -2397,7 +2397,10 @@ CREATE TABLE packdetail (
   discountrs DOUBLE,
   orgmrp DOUBLE,
   Con_InvType TEXT COLLATE NOCASE,
-  pcount DOUBLE
+  pcount DOUBLE,
+  ExpToPrint DATETIME,
+  packingrate DOUBLE,
+  poldari TEXT COLLATE NOCASE
 );
 
 CREATE TABLE packreturndetail (

@@ -4,6 +4,8 @@ Imports ELDETRO
 ' Documents whose save was missing (issue 10), each screen opened the way its menu handler opens it, a party
 ' (code above 10) and two items entered, its own Accept pressed, and the header, detail, stock and party rows
 ' read back from the company file; a saved document opened again for edit shows its lines.
+'  Sale > Sale Challan (mnusalepacking_Click → Form333, DistributionLoad_SP; Accept = Command2 → DistributionAdd_SP;
+'   edit: DistributionEditRead_SP)
 '  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad; Accept = Command2 → ShortageAdd)
 '  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad; Accept = Command2 → TransferInAdd;
 '   edit: TransferInLoad "Modify" + TransferInEditRead)
@@ -114,5 +116,43 @@ Public Class ChallanTransferTests
             frm.Close() : edit.Close()
         End Using
         main.Close()
+    End Sub
+    <Fact>
+    Public Sub SaleChallanSavesHeaderDetailsTakesStockAndOpensForEdit()
+        OpenCompany()
+        pms.Menu301 = 201
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form333
+            frm.Top = 0 : frm.Left = 0
+            DistributionLoad_SP(frm)
+            frm.Text5.Text = "P1"
+            frm.TextParty.Text = "Ram Medicals   Agra   11" : frm.Text99.Text = "11" : frm.Text36.Text = "Credit"
+            frm.Text20.Text = "2" : frm.Text12.Text = "104" : frm.Text14.Text = "104"
+            ' The item grid as DistributionEditRead_SP lays it out (0 name, 1 batch, 2 mrp, 3 rate, 4 qty, 8 amount,
+            ' 14 position, 20 product); the screen's own item entry is not in the tree.
+            frm.ListGrid.Cols = 46
+            frm.ListGrid.Rows = 2
+            For Each item In {({"0", "Alpha Tab", "A1", "12", "8", "3", "24", "1"}), ({"1", "Beta Syrup", "B1", "60", "40", "2", "80", "2"})}
+                Dim r = CInt(item(0))
+                frm.ListGrid.set_TextMatrix(r, 0, item(1)) : frm.ListGrid.set_TextMatrix(r, 1, item(2))
+                frm.ListGrid.set_TextMatrix(r, 2, item(3)) : frm.ListGrid.set_TextMatrix(r, 3, item(4))
+                frm.ListGrid.set_TextMatrix(r, 4, item(5)) : frm.ListGrid.set_TextMatrix(r, 8, item(6))
+                frm.ListGrid.set_TextMatrix(r, 14, CStr(r + 1)) : frm.ListGrid.set_TextMatrix(r, 20, item(7))
+            Next
+            frm.Command2.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+
+            Assert.Equal({"P1|11|2|2|104"}, Rows("Select invno, pcode, invoicetype, noitem, gross From pack"))
+            Assert.Equal({"P1|1|A1|3|8|24|1", "P1|2|B1|2|40|80|1"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2 From packdetail Order By pno1"))
+            Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+            Assert.Equal({"0"}, Rows("Select credit From party Where pcode = 11"))
+
+            ' Sale > Sale Challan, edit: the slip number read back fills the party and the grid.
+            Dim edit As New Form333
+            DistributionLoad_SP(edit)
+            DistributionEditRead_SP(edit, "P1", New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
+            Assert.Equal("&Modify|11|A1|B1", edit.Command2.Text & "|" & edit.Text99.Text & "|" & edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
+            frm.Close() : edit.Close()
+        End Using
     End Sub
 End Class
