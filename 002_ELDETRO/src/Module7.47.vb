@@ -269,6 +269,9 @@ Partial Module Module7
                 If SaleCell(grid, row, 15) <> "" Then PmsUtl.asUpdateGodownStockFromInvoice(SaleCell(grid, row, 15), Val(SaleCell(grid, row, 23)), SaleCell(grid, row, 1), qty, 2, Val(SaleCell(grid, row, 2)), "")
             End If
         Next
+        ' The return lines taken in the F5 window go under the invoice number (salesreturndetail) and
+        ' put their stock back, as TransferOutAdd saves its own window's lines.
+        If frmSaleReturn IsNot Nothing Then RK_ReturnF5_Add(asFrm.Text6.Text, frmSaleReturn, "SALE", Nothing)
         ' The header is written last, after the lines and the stock.
         pms.Mytable5.Update()
     End Sub
@@ -300,6 +303,8 @@ Partial Module Module7
 
     ''' <summary>A temporary QueryDef whose [p0], [p1] … take values in order.</summary>
     Private Function SaleQuery(ByVal sqlText As String, ByVal ParamArray values() As Object) As QueryDef
+        ' [p0], [p1] … are declared, so they are bound as parameters and not read as columns.
+        If values.Length > 0 Then sqlText = "PARAMETERS " & String.Join(", ", Enumerable.Range(0, values.Length).Select(Function(n) "p" & n & " Value")) & "; " & sqlText
         Dim qdf As QueryDef = pms.Db.CreateQueryDef("", sqlText)
         For i As Integer = 0 To values.Length - 1
             qdf.Parameters("p" & i.ToString()).Value = values(i)

@@ -178,6 +178,7 @@ Partial Friend Class PmsfrmSaleReturn
         Me.Grid2.SetBounds(8, 216, 890, 180)
         Me.Grid2.TabIndex = 47
         Me.Grid2.ColumnCount = 23
+        Me.Grid2.AllowUserToAddRows = False   ' lines come from the return entry (Rows.Add); an empty window reads the saved returns
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(910, 412)
         Me.Controls.AddRange(entry)

@@ -6,6 +6,8 @@ Imports ELDETRO
 ' read back from the company file; a saved document opened again for edit shows its lines.
 '  Sale > Sale Challan (mnusalepacking_Click → Form333, DistributionLoad_SP; Accept = Command2 → DistributionAdd_SP;
 '   edit: DistributionEditRead_SP)
+'  Sale > Invoice, F5 return window (Form3 → PmsCallReturnF5 → PmsfrmSaleReturn; the invoice's Accept →
+'   DistributionAdd → RK_ReturnF5_Add "SALE"; F5 on the saved invoice reads its returns back, Rk_ReturnRead)
 '  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad; Accept = Command2 → ShortageAdd)
 '  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad; Accept = Command2 → TransferInAdd;
 '   edit: TransferInLoad "Modify" + TransferInEditRead)
@@ -17,7 +19,7 @@ Public Class ChallanTransferTests
         pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
         pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #" & Format(Today.AddYears(-1), "MM/dd/yyyy") & "#, #" & Format(Today.AddYears(1), "MM/dd/yyyy") & "#, '09')")
-        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling, showcurrencybox) Values (0, 0, 0, 0)")
         pms.Db.Execute("Insert Into party (pcode, pname, city, statecode, accounttype, debit, credit) Values (11, 'Ram Medicals', 'Agra', '09', 1, 0, 0)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (1, 'Alpha Tab', 10, 1, 1)")
         pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2, unit) Values (2, 'Beta Syrup', 1, 1, 1)")
@@ -154,5 +156,51 @@ Public Class ChallanTransferTests
             Assert.Equal("&Modify|11|A1|B1", edit.Command2.Text & "|" & edit.Text99.Text & "|" & edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
             frm.Close() : edit.Close()
         End Using
+    End Sub
+    <Fact>
+    Public Sub SaleReturnLinesOfTheF5WindowAreSavedWithTheInvoiceAndReadBack()
+        OpenCompany()
+        Dim sale As New Form3
+        sale.Text5.Text = "S1" : sale.Text6.Text = Format(Today, "dd/MM/yyyy")
+        sale.txtPcode.Text = "11" : sale.TextParty.Text = "Ram Medicals" : sale.Combo9.Text = "Credit"
+        sale.Text14.Text = "8" : sale.Command2.Text = "&Accept"
+        ' One sold line in the sale grid as the sale screen lays it out (0 name, 1 batch, 2 mrp, 3 rate, 4 qty, 8 amount, 23 product, 24 position).
+        DistributionGridResize(sale)
+        sale.ListGrid.Rows = 2   ' the line and the blank row the screen keeps under it
+        For Each cell In {({0, "Alpha Tab"}), ({1, "A1"}), ({2, "12"}), ({3, "8"}), ({4, "1"}), ({8, "8"}), ({23, "1"}), ({24, "1"})}
+            sale.ListGrid.set_TextMatrix(0, CInt(cell(0)), CStr(cell(1)))
+        Next
+        Dim returns As New PmsfrmSaleReturn
+        Using answers As New ModalAnswers(DialogResult.Cancel)
+            ' F5: the window opens for the invoice (nothing returned yet); two lines are taken as its line
+            ' entry leaves them (0 kind, 1 product, 3 batch, 4 mrp, 5 qty, 8 rate, 10 amount, 16 net amount).
+            Assert.Equal(0, PmsCallReturnF5(sale, returns, "S1", 11, "SALE", "Credit", "Ram Medicals", "&Accept", sale.Text6.Text, "", "09"))
+            For Each line In {({"Sale Return", "1", "A1", "12", "2", "8", "16"}), ({"Breakage", "2", "B1", "60", "1", "40", "40"})}
+                Dim r = returns.Grid2.Rows.Add()
+                For c = 0 To returns.Grid2.ColumnCount - 1
+                    returns.Grid2(c, r).Value = ""
+                Next
+                returns.Grid2(0, r).Value = line(0) : returns.Grid2(1, r).Value = line(1) : returns.Grid2(3, r).Value = line(2)
+                returns.Grid2(4, r).Value = line(3) : returns.Grid2(5, r).Value = line(4) : returns.Grid2(8, r).Value = line(5)
+                returns.Grid2(10, r).Value = line(6) : returns.Grid2(16, r).Value = line(6) : returns.Grid2(22, r).Value = CStr(r + 1)
+            Next
+            ' F5 again keeps the lines and gives the invoice their net amount.
+            Assert.Equal(56, PmsCallReturnF5(sale, returns, "S1", 11, "SALE", "Credit", "Ram Medicals", "&Accept", sale.Text6.Text, "", "09"))
+
+            Module7.DistributionAdd(sale, Nothing, New pmsFrmDistributionObj, New JK_FrmSaleOtherInfo, 0, True, Nothing, Nothing, 0, "", returns)
+
+            Assert.Equal({"S1|11"}, Rows("Select invno, pcode From sale"))
+            Assert.Equal({"S1|1|A1|1"}, Rows("Select invno, pno1, batchno, quantity From saledetail"))
+            Assert.Equal({"S1|1|A1|2|8|F", "S1|2|B1|1|40|B"}, Rows("Select creditno, pno1, batchno, quantity, rate1, status From salesreturndetail Order By pno1"))
+            ' One sold, two returned to the batch; the breakage does not go back into stock.
+            Assert.Equal({"1|A1|11", "2|B1|5"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+
+            ' F5 on the saved invoice (edit) reads its return lines back.
+            Dim again As New PmsfrmSaleReturn
+            Assert.Equal(56, PmsCallReturnF5(sale, again, "S1", 11, "SALE", "Credit", "Ram Medicals", "&Modify", sale.Text6.Text, "", "09"))
+            Assert.Equal("Sale Return|A1|Breakage|B1", again.Grid2(0, 0).Value & "|" & again.Grid2(3, 0).Value & "|" & again.Grid2(0, 1).Value & "|" & again.Grid2(3, 1).Value)
+            again.Dispose()
+        End Using
+        returns.Dispose() : sale.Dispose()
     End Sub
 End Class
