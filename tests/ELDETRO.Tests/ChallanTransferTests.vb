@@ -8,6 +8,8 @@ Imports ELDETRO
 '   edit: DistributionEditRead_SP)
 '  Sale > Invoice, F5 return window (Form3 → PmsCallReturnF5 → PmsfrmSaleReturn; the invoice's Accept →
 '   DistributionAdd → RK_ReturnF5_Add "SALE"; F5 on the saved invoice reads its returns back, Rk_ReturnRead)
+'  Settlement > Transfer Out, reopening a saved transfer for edit (mnusetttraoutent_Click → Form1101, TransferOutLoad;
+'   its number typed in → Text5_TextChanged → TransferOutEditRead)
 '  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad; Accept = Command2 → ShortageAdd)
 '  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad; Accept = Command2 → TransferInAdd;
 '   edit: TransferInLoad "Modify" + TransferInEditRead)
@@ -202,5 +204,32 @@ Public Class ChallanTransferTests
             again.Dispose()
         End Using
         returns.Dispose() : sale.Dispose()
+    End Sub
+    <Fact>
+    Public Sub SavedTransferOutOpensForEditWithItsPartyAndLines()
+        OpenCompany()
+        ' A transfer out as its Accept leaves it (header, two lines).
+        pms.Db.Execute("Insert Into transferout (invno, invdate, pcode, invoicetype, noitem, total, gross) Values ('7', #" & Format(Today, "MM/dd/yyyy") & "#, 11, 2, 2, 104, 104)")
+        pms.Db.Execute("Insert Into transferoutdetail (invno, pno1, pno2, batchno, quantity, freequantity, repqty, rate, amount, mrp, productpos) Values ('7', 1, 1, 'A1', 3, 0, 0, 8, 24, 12, 1)")
+        pms.Db.Execute("Insert Into transferoutdetail (invno, pno1, pno2, batchno, quantity, freequantity, repqty, rate, amount, mrp, productpos) Values ('7', 2, 1, 'B1', 2, 0, 0, 40, 80, 60, 2)")
+        pms.Dbopen()
+        pmsLockTOUTEntry_Reg = 0   ' a fresh company is inside its demo period: transfer out is not locked
+        pms.Menu1101 = 201
+        pms.MDIForm1 = New MDIFormNew   ' the screen makes itself a child of the main window
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form1101
+            TransferOutLoad(frm, 0)
+            frm.Text5.Text = "7"
+            Application.DoEvents()
+
+            Assert.Equal("&Modify", frm.Command2.Text)
+            Assert.StartsWith("Ram Medicals", frm.TextParty.Text)
+            Dim lines As New List(Of String)
+            For r = 0 To frm.ListGrid.Rows - 1
+                If frm.ListGrid.get_TextMatrix(r, 1) <> "" Then lines.Add(frm.ListGrid.get_TextMatrix(r, 1) & "|" & Val(frm.ListGrid.get_TextMatrix(r, 4)))
+            Next
+            Assert.Equal({"A1|3", "B1|2"}, lines)
+            frm.Close()
+        End Using
     End Sub
 End Class
