@@ -6,7 +6,7 @@ Partial Module Module1201
     ''' Saves the transfer in of Form1201, the undoing of TransferInDelete: the header (transferin,
     ''' keyed by sno in Text26) from the fields TransferInEditRead fills, one transferindetail row
     ''' per item-grid row (the columns TransferInEditRead reads back), billed + free + replacement
-    ''' quantity added to the batch's stock (a batch not yet in stock gets its row), and the gross
+    ''' quantity added to the batch's stock and godown (a batch not yet in stock gets its row), and the gross
     ''' credited to the party. On Modify the old entry's stock, lines and credit are taken back first.
     ''' </summary>
     Public Sub TransferInAdd(ByRef frmTIN As Object, Optional ByRef userLogProduct As List(Of PmsUtl.UserLogModel) = Nothing)
@@ -23,7 +23,9 @@ Partial Module Module1201
                 pms.Mytable3.Update()
             End If
             Do While Not rsLine.EOF
-                TinStock(rsLine.Fields("pno1").Value, rsLine.Fields("batchno").Value & "", -(Val(rsLine.Fields("qtybilled").Value & "") + Val(rsLine.Fields("qtyfree").Value & "") + Val(rsLine.Fields("qtyrepl").Value & "")), Nothing)
+                Dim oldQty As Double = Val(rsLine.Fields("qtybilled").Value & "") + Val(rsLine.Fields("qtyfree").Value & "") + Val(rsLine.Fields("qtyrepl").Value & "")
+                TinStock(rsLine.Fields("pno1").Value, rsLine.Fields("batchno").Value & "", -oldQty, Nothing)
+                If Trim(rsLine.Fields("godownname").Value & "") <> "" Then PmsUtl.asUpdateGodownStockFromInvoice(Trim(rsLine.Fields("godownname").Value & ""), rsLine.Fields("pno1").Value, Trim(rsLine.Fields("batchno").Value & ""), oldQty, 2)
                 rsLine.Delete()
                 rsLine.MoveNext()
             Loop
@@ -101,6 +103,7 @@ Partial Module Module1201
                 rsLine.Fields("productpos").Value = Val(.get_TextMatrix(r, 56))
                 rsLine.Fields("pno2").Value = TinStock(pno1, batch, Val(.get_TextMatrix(r, 4)) + Val(.get_TextMatrix(r, 5)) + Val(.get_TextMatrix(r, 8)), rsLine)
                 rsLine.Update()
+                If Trim(.get_TextMatrix(r, 18)) <> "" Then PmsUtl.asUpdateGodownStockFromInvoice(Trim(.get_TextMatrix(r, 18)), pno1, batch, Val(.get_TextMatrix(r, 4)) + Val(.get_TextMatrix(r, 5)) + Val(.get_TextMatrix(r, 8)), 1, Val(.get_TextMatrix(r, 2)), "")
             Next
         End With
         pms.Mytable3.Seek("=", Val(frmTIN.Text47.Text))

@@ -71,7 +71,7 @@ Partial Module Module3105
             If rsBatch.RecordCount > 0 Then Mytable3106.Fields.Item("pno2").Value = rsBatch.Fields("pno2").Value
             Mytable3106.Update(1)
             ' A shortage takes quantity plus free out of the batch (ShortageDelete puts it back).
-            Call asUpdateGodownStockFromInvoice(gdn, proId, batch, QTY, 0, 0, "")
+            Call asUpdateGodownStockFromInvoice(gdn, proId, batch, QTY, 2, 0, "")
             ShortageStock(-QTY, proId, batch)
         Next I
         Mytable3105.Update(1)

@@ -97,7 +97,7 @@ Partial Module Module333
                 rsLine.Fields("quotinvno").Value = myform.TxtQuotNo.Text
                 rsLine.Fields("pno2").Value = PackStock(pno1, batch, -qty)
                 rsLine.Update()
-                If Trim(.get_TextMatrix(r, 18)) <> "" Then PmsUtl.asUpdateGodownStockFromInvoice(Trim(.get_TextMatrix(r, 18)), pno1, batch, qty, 0, Val(.get_TextMatrix(r, 2)), "")
+                If Trim(.get_TextMatrix(r, 18)) <> "" Then PmsUtl.asUpdateGodownStockFromInvoice(Trim(.get_TextMatrix(r, 18)), pno1, batch, qty, 2, Val(.get_TextMatrix(r, 2)), "")
             Next
         End With
     End Sub
