@@ -2427,7 +2427,10 @@ CREATE TABLE packdetail (
   discountrs DOUBLE,
   orgmrp DOUBLE,
   Con_InvType TEXT COLLATE NOCASE,
-  pcount DOUBLE
+  pcount DOUBLE,
+  ExpToPrint DATETIME,
+  packingrate DOUBLE,
+  poldari TEXT COLLATE NOCASE
 );
 
 CREATE TABLE packreturndetail (
@@ -4157,7 +4160,13 @@ CREATE TABLE shortage (
   Invdate DATETIME,
   calculationon TEXT COLLATE NOCASE,
   gross DOUBLE,
-  noitem DOUBLE
+  noitem DOUBLE,
+  total DOUBLE,
+  remarks TEXT COLLATE NOCASE,
+  remarks2 TEXT COLLATE NOCASE,
+  INVMODE TEXT COLLATE NOCASE,
+  postinginaccount DOUBLE,
+  postinginreport DOUBLE
 );
 CREATE INDEX "shortage_sale1" ON shortage (invno);
 
