@@ -13,12 +13,11 @@ Partial Module Module15000
     Public Sub PurchaseAdd(ByVal frmpur As Object, Optional ByRef userLogProduct As List(Of PmsUtl.UserLogModel) = Nothing)
         On Error Resume Next
         Dim sno As String = frmpur.Text26.Text.Trim
-        Dim snoSql As String = Replace(sno, "'", "''")
         Dim pcode As Integer = Val(frmpur.Text51.Text)
         pms.Mytable3.Index = "party1"
         userLogProduct = New List(Of PmsUtl.UserLogModel)
 
-        Dim rsHead As Dao.Recordset = pms.Db.OpenRecordset("select purchase.* from purchase where sno ='" & snoSql & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+        Dim rsHead As Dao.Recordset = SaleQuery("select purchase.* from purchase where sno = [p0]", sno).OpenRecordset(Dao.RecordsetTypeEnum.dbOpenDynaset)
         If rsHead.RecordCount > 0 Then
             ' Modify: the supplier's credit loses the old gross, the old lines leave stock and are removed.
             pms.Mytable3.Seek("=", rsHead.Fields("pcode").Value)
@@ -27,14 +26,14 @@ Partial Module Module15000
                 pms.Mytable3.Fields("credit").Value = Val(pms.Mytable3.Fields("credit").Value & "") - Val(rsHead.Fields("gross").Value & "")
                 pms.Mytable3.Update()
             End If
-            Dim rsOld As Dao.Recordset = pms.Db.OpenRecordset("select purchasedetail.* from purchasedetail where sno ='" & snoSql & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+            Dim rsOld As Dao.Recordset = SaleQuery("select purchasedetail.* from purchasedetail where sno = [p0]", sno).OpenRecordset(Dao.RecordsetTypeEnum.dbOpenDynaset)
             Do While Not rsOld.EOF
                 Dim oldQty As Double = Val(rsOld("qtybilled").Value & "") + Val(rsOld("qtyfree").Value & "") + Val(rsOld("qtyrepl").Value & "")
                 If Val(rsOld("PackNo").Value & "") = 0 Then
                     If rsOld("godownname").Value & "" <> "" Then
                         dmSaveGodownStock(0, rsOld("pno1").Value, rsOld("batchno").Value & "", oldQty, 0, rsOld("godownname").Value & "", "M", "")
                     End If
-                    pms.Db.Execute("update stock set quantity=quantity-" & oldQty & " where pno1=" & Val(rsOld("pno1").Value & "") & " and batchno='" & Replace(Trim(rsOld("batchno").Value & ""), "'", "''") & "'")
+                    SaleQuery("update stock set quantity=quantity-[p0] where pno1=[p1] and batchno=[p2]", oldQty, Val(rsOld("pno1").Value & ""), Trim(rsOld("batchno").Value & "")).Execute()
                 End If
                 rsOld.Delete()
                 rsOld.MoveNext()
@@ -96,7 +95,7 @@ Partial Module Module15000
             pms.Mytable3.Update()
         End If
 
-        Dim rsLine As Dao.Recordset = pms.Db.OpenRecordset("select purchasedetail.* from purchasedetail where sno ='" & snoSql & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+        Dim rsLine As Dao.Recordset = SaleQuery("select purchasedetail.* from purchasedetail where sno = [p0]", sno).OpenRecordset(Dao.RecordsetTypeEnum.dbOpenDynaset)
         For ii As Integer = 1 To frmpur.MSHFlexItemList.Rows - 1
             Dim linePno As Integer = Val(frmpur.MSHFlexItemList.TextMatrix(ii, 38))
             If linePno = 0 Or Trim(frmpur.MSHFlexItemList.TextMatrix(ii, 0)) = "" Then Continue For
@@ -160,12 +159,12 @@ Partial Module Module15000
 
             ' A line brought from a challan (pack number) is in stock already.
             If Val(linePack) = 0 Then
-                Dim rsBatch As Dao.Recordset = pms.Db.OpenRecordset("select stock.* from stock where pno1=" & linePno & " and batchno='" & Replace(lineBatch, "'", "''") & "'", Dao.RecordsetTypeEnum.dbOpenDynaset)
+                Dim rsBatch As Dao.Recordset = SaleQuery("select stock.* from stock where pno1=[p0] and batchno=[p1]", linePno, lineBatch).OpenRecordset(Dao.RecordsetTypeEnum.dbOpenDynaset)
                 If rsBatch.RecordCount > 0 Then
                     rsLine("pno2").Value = rsBatch("pno2").Value
-                    pms.Db.Execute("update stock set quantity=quantity+" & lineQty & " where pno1=" & linePno & " and batchno='" & Replace(lineBatch, "'", "''") & "'")
+                    SaleQuery("update stock set quantity=quantity+[p0] where pno1=[p1] and batchno=[p2]", lineQty, linePno, lineBatch).Execute()
                 Else
-                    Dim rsPno2 As Dao.Recordset = pms.Db.OpenRecordset("select max(pno2) as m1 from stock where pno1=" & linePno, Dao.RecordsetTypeEnum.dbOpenDynaset)
+                    Dim rsPno2 As Dao.Recordset = SaleQuery("select max(pno2) as m1 from stock where pno1=[p0]", linePno).OpenRecordset(Dao.RecordsetTypeEnum.dbOpenDynaset)
                     Dim newPno2 As Integer = Val(rsPno2("m1").Value & "") + 1
                     rsLine("pno2").Value = newPno2
                     rsBatch.AddNew()

@@ -302,9 +302,7 @@ Partial Module Module7
     End Sub
 
     ''' <summary>A temporary QueryDef whose [p0], [p1] … take values in order.</summary>
-    Private Function SaleQuery(ByVal sqlText As String, ByVal ParamArray values() As Object) As QueryDef
-        ' [p0], [p1] … are declared, so they are bound as parameters and not read as columns.
-        If values.Length > 0 Then sqlText = "PARAMETERS " & String.Join(", ", Enumerable.Range(0, values.Length).Select(Function(n) "p" & n & " Value")) & "; " & sqlText
+    Friend Function SaleQuery(ByVal sqlText As String, ByVal ParamArray values() As Object) As QueryDef
         Dim qdf As QueryDef = pms.Db.CreateQueryDef("", sqlText)
         For i As Integer = 0 To values.Length - 1
             qdf.Parameters("p" & i.ToString()).Value = values(i)

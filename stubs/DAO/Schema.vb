@@ -323,7 +323,7 @@ Namespace Global.Microsoft.Office.Interop.Access.Dao
         ''' <summary>The SQL with each parameter name put as ?, and the values in that order.</summary>
         Private Function Bound(values As List(Of Object)) As String
             Dim order As New List(Of String)
-            Dim s = JetSql.NamedParameters(_sql, New List(Of String), order)
+            Dim s = JetSql.NamedParameters(_sql, Parameters.Cast(Of Parameter)().Select(Function(p) p.Name).ToList(), order)
             For Each n In order
                 values.Add(Parameters(n).Value)
             Next
@@ -416,7 +416,7 @@ Namespace Global.Microsoft.Office.Interop.Access.Dao
             Get
                 If TypeOf Index Is String Then
                     Dim p = _items.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If p Is Nothing Then Throw New JetException(3265, "Item not found in this collection.")
+                    If p Is Nothing Then p = New Parameter With {.Name = CStr(Index)} : _items.Add(p) ' Jet takes a name that is no column as a parameter
                     Return p
                 End If
                 Return _items(CInt(Index))
