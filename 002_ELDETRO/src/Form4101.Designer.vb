@@ -48,6 +48,9 @@ Partial Friend Class Form4101
     Public WithEvents Text33 As System.Windows.Forms.TextBox
     Public WithEvents TextParty As System.Windows.Forms.TextBox
     Public WithEvents textprd As System.Windows.Forms.TextBox
+    Public WithEvents Text23 As System.Windows.Forms.TextBox
+    Public WithEvents Text24 As System.Windows.Forms.TextBox
+    Public WithEvents Command1 As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
@@ -85,6 +88,9 @@ Partial Friend Class Form4101
         Me.Text33 = New System.Windows.Forms.TextBox()
         Me.TextParty = New System.Windows.Forms.TextBox()
         Me.textprd = New System.Windows.Forms.TextBox()
+        Me.Text23 = New System.Windows.Forms.TextBox()
+        Me.Text24 = New System.Windows.Forms.TextBox()
+        Me.Command1 = New System.Windows.Forms.Button()
         CType(Me.dg, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         Me.Check1.Name = "Check1"
@@ -120,17 +126,25 @@ Partial Friend Class Form4101
         Me.Text33.Name = "Text33"
         Me.TextParty.Name = "TextParty"
         Me.textprd.Name = "textprd"
+        Me.Text23.Name = "Text23"
+        Me.Text24.Name = "Text24"
+        Me.Command1.Name = "Command1"
+        Me.Command1.Text = "&Add"
+        ' The line's kinds, as ReplaceInEditRead shows them and ReplaceInAdd saves them.
+        Me.Combo5.Items.AddRange(New Object() {"Sale Return", "Breakage", "Expired", "Price Diff."})
         Me.Check1.Text = "Check1"
         Me.Command2.Text = "Command2"
         Me.Command4.Text = "Command4"
         ' Plain layout: the entry controls six to a row, the grids full width below them.
-        Dim entry() As System.Windows.Forms.Control = {Me.Check1, Me.Combo5, Me.Combo8, Me.Command2, Me.Command4, Me.Label40, Me.Text1, Me.Text2, Me.Text5, Me.Text6, Me.Text7, Me.Text9, Me.Text10, Me.text11, Me.Text12, Me.Text13, Me.text14, Me.Text16, Me.Text17, Me.Text18, Me.Text19, Me.text21, Me.Text22, Me.Text25, Me.Text28, Me.Text29, Me.Text30, Me.Text31, Me.Text32, Me.Text33, Me.TextParty, Me.textprd}
+        Dim entry() As System.Windows.Forms.Control = {Me.Check1, Me.Combo5, Me.Combo8, Me.Command2, Me.Command4, Me.Label40, Me.Text1, Me.Text2, Me.Text5, Me.Text6, Me.Text7, Me.Text9, Me.Text10, Me.text11, Me.Text12, Me.Text13, Me.text14, Me.Text16, Me.Text17, Me.Text18, Me.Text19, Me.text21, Me.Text22, Me.Text25, Me.Text28, Me.Text29, Me.Text30, Me.Text31, Me.Text32, Me.Text33, Me.TextParty, Me.textprd, Me.Text23, Me.Text24, Me.Command1}
         For i As Integer = 0 To entry.Length - 1
             entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
             entry(i).TabIndex = i
         Next
         Me.dg.SetBounds(8, 164, 890, 180)
-        Me.dg.TabIndex = 32
+        Me.dg.TabIndex = entry.Length
+        ' Lines come only from Command1 and ReplaceInEditRead (which fills the last row after Rows.Add).
+        Me.dg.AllowUserToAddRows = False
         Me.dg.ColumnCount = 21
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(910, 360)

@@ -40,6 +40,27 @@ Partial Friend Class Form4101
     End Sub
 
     ''' <summary>
+    ''' Add (reached by Enter from the line's last box, as Command1 of the replacement out screen): the line's boxes go
+    ''' into a new row of dg in the columns ReplaceInAdd saves and ReplaceInEditRead fills (kind, product, batch,
+    ''' expiry, MRP, quantity, free, scheme, rate, discount %, amount, rate 2, packing, discount, tax type, tax,
+    ''' batch to print, godown, product no., detail, position), the totals are recounted and the boxes cleared.
+    ''' </summary>
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+        On Error Resume Next
+        If textprd.Text.Trim = "" Or (Val(Text23.Text) + Val(Text24.Text)) <= 0 Then
+            MsgBox("Product Column Or Quantity Column Can not be Zero")
+            Text23.Focus()
+            Exit Sub
+        End If
+        Dim amount As Double = Val(Text23.Text) * Val(Text10.Text)
+        dg.Rows.Add(Combo5.Text, textprd.Text, Text13.Text, Text12.Text, Format(Val(text21.Text), "########0.00"), Val(Text23.Text), Val(Text24.Text), text11.Text, DecimalUpto24Num(Val(Text10.Text)), Format(Val(text14.Text), "########0.00"), Format(amount, "########0.00"), DecimalUpto24Num(Val(Text9.Text)), "", Format(amount * Val(text14.Text) / 100, "########0.00"), "", "0.00", Text13.Text, "", Val(textprd.Tag), "", dg.RowCount + 1)
+        Call ReplaceInGridCalculation(Me)
+        textprd.Text = "" : textprd.Tag = "" : Text13.Text = "" : Text12.Text = "" : text21.Text = "" : Text23.Text = "" : Text24.Text = ""
+        text11.Text = "" : Text10.Text = "" : Text9.Text = "" : text14.Text = ""
+        textprd.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Accept / Modify / Delete: ReplaceInAdd saves the lines of dg, and the screen is reloaded.
     ''' </summary>
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click

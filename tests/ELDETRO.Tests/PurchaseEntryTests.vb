@@ -7,7 +7,8 @@ Imports ELDETRO
 '    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
 '    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
-'  Settlement > Replacement In (N.7:414 → Form4101, ReplaceInLoad; F11 / Ctrl+D in the batch box → ReplaceInGridAdd)
+'  Settlement > Replacement In (N.7:414 → Form4101, ReplaceInLoad; F11 / Ctrl+D in the batch box → ReplaceInGridAdd;
+'    Add = Command1 puts the line into dg; Accept = Command2 → ReplaceInAdd)
 '  Settlement > Godown Stock Transfer (N.7:244 → strans, StockTraLoad; Enter on the quantity → GridAdd;
 '    Accept = Command2 → AddRec)
 Public Class PurchaseEntryTests
@@ -166,6 +167,36 @@ Public Class PurchaseEntryTests
             Application.DoEvents()
         End Using
         Assert.Equal("A1|12.00", frm.Text13.Text & "|" & frm.text21.Text)
+        frm.Close()
+    End Sub
+    <Fact>
+    Public Sub ReplacementInTwoLinesAddedAndAcceptedAreSavedWithTheirStock()
+        OpenCompanyWithSupplierAndProducts()
+        ' ReplaceInAdd writes through G_con1, which the program opens beside G_Con when a company is opened.
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
+        pms.Menu4101 = 8401
+        Dim frm As New Form4101
+        ReplaceInLoad(frm)
+        frm.Text6.Text = "1"
+        frm.TextParty.Text = "Shyam Pharma" : frm.TextParty.Tag = "21"
+        ' Each line's boxes as the product and batch pickers leave them, its quantity, then Add (Command1).
+        For Each item In {({"Alpha Tab", "1", "A1", "12", "10", "4"}), ({"Beta Syrup", "2", "B1", "50", "40", "2"})}
+            frm.Combo5.Text = "Sale Return"
+            frm.textprd.Text = item(0) : frm.textprd.Tag = item(1) : frm.Text13.Text = item(2)
+            frm.text21.Text = item(3) : frm.Text10.Text = item(4) : frm.Text23.Text = item(5)
+            frm.Command1.PerformClick()
+        Next
+        Assert.Equal("2|120.00|", frm.Text7.Text & "|" & frm.Text16.Text & "|" & frm.Text23.Text)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
+        End Using
+
+        Assert.Equal({"21|2|120"}, Rows("Select pcode, noofitem, gross From replacein").ToArray())
+        Assert.Equal({"1|A1|4|40|F|1", "2|B1|2|80|F|2"}, Rows("Select pno1, batchno, quantity, amount, status, ProductPos From replaceindetail Order By pno1").ToArray())
+        Assert.Equal({"1|A1|14", "2|B1|2"}, Rows("Select pno1, batchno, quantity From stock Order By pno1").ToArray())
         frm.Close()
     End Sub
 End Class
