@@ -296,7 +296,37 @@ CREATE TABLE smstemplate (
 
 CREATE TABLE stockVariety (
   pno1 DOUBLE,
-  batchno TEXT COLLATE NOCASE
+  batchno TEXT COLLATE NOCASE,
+  "1" DOUBLE,
+  "2" DOUBLE,
+  "3" DOUBLE,
+  "4" DOUBLE,
+  "5" DOUBLE,
+  "6" DOUBLE,
+  "7" DOUBLE,
+  "8" DOUBLE,
+  "9" DOUBLE,
+  "10" DOUBLE,
+  "11" DOUBLE,
+  "12" DOUBLE,
+  "13" DOUBLE,
+  "14" DOUBLE,
+  "15" DOUBLE,
+  "16" DOUBLE,
+  "17" DOUBLE,
+  "18" DOUBLE,
+  "19" DOUBLE,
+  "20" DOUBLE,
+  "21" DOUBLE,
+  "22" DOUBLE,
+  "23" DOUBLE,
+  "24" DOUBLE,
+  "25" DOUBLE,
+  "26" DOUBLE,
+  "27" DOUBLE,
+  "28" DOUBLE,
+  "29" DOUBLE,
+  "30" DOUBLE
 );
 
 CREATE TABLE Userlog (

@@ -122,6 +122,11 @@ Partial Class pmsUCMultiUnit
 		Me.dg.AllowUserToDeleteRows = False
 		Me.dg.AllowUserToResizeRows = False
 		Me.dg.RowHeadersVisible = False
+		' Header and one row fit the 45-pixel grid the loader sets: Mono counts the hidden factor rows when it scrolls
+		' to the entry row and fails when not even one row fits.
+		Me.dg.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+		Me.dg.ColumnHeadersHeight = 18
+		Me.dg.RowTemplate.Height = 18
 		Me.dg.Location = New System.Drawing.Point(0, 26)
 		Me.dg.Name = "dg"
 		Me.dg.Size = New System.Drawing.Size(546, 45)
