@@ -499,7 +499,7 @@ Partial Friend Class Form3
     ''' ReadOnly fixes which timer instance the field holds. Its Interval and Enabled can still
     ''' change.
     ''' </summary>
-    Private ReadOnly salePartySearchFocusTimer As System.Windows.Forms.Timer
+    Private ReadOnly salePartySearchFocusTimer As New System.Windows.Forms.Timer
     Private salePartySearchFocusAfterDateEnter As Boolean
 
 End Class
