@@ -18,6 +18,9 @@ Imports ELDETRO
 '   comma list) puts the chosen status into the box.
 ' - Settlement > Stock Breakage/Expiry (Module3101.BreakageLoad → Form3101) with SHOWSALEOTHERINFO on: the extra-info
 '   button opens JK_FrmSaleOtherInfo; its text is saved with the entry (asSaveOtherInfoForm → saleotherinfo).
+' - Sale > Invoice (Form3) with USECOMPOUNDUNIT on: entering the quantity box opens the multi-unit panel
+'   (pmsClsMultiUnit_UC.dmLoadMultiUnitPanelForRetail → pmsUCMultiUnit) over the product's units; Enter on the last
+'   unit puts the total in the primary unit into the quantity box.
 Public Class SelectionDialogTests
     <Fact>
     Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
@@ -230,6 +233,49 @@ Public Class SelectionDialogTests
         Assert.False(rs.EOF)
         Assert.Equal("1|BREAKAGE|Expired in transit", rs.Fields("invno").Value & "|" & rs.Fields("invtype").Value & "|" & rs.Fields("otherinfo").Value)
         rs.Close()
+    End Sub
+
+    <Fact>
+    Public Sub QuantityTypedInTheMultiUnitPanelLandsInTheSaleLine()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.ADOStrcnn4 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmsur"), "", "")
+        ' The batch's stock per unit (stockVariety, one column per unit number) shows in the panel's headings.
+        Dim units As New ADODB.Connection
+        units.Open(pms.ADOStrcnn4)
+        units.Execute("Insert Into stockVariety (pno1, batchno, [1], [2]) Values (101, 'B1', 5, 4)")
+        units.Close()
+        pms.Db.Execute("Insert Into parameter2 (fieldname1, FieldValue1) Values ('USECOMPOUNDUNIT', 1)")
+        pms.Db.Execute("Insert Into unit (unitno, unitname) Values (3, 'STRIP-TAB')")
+        pms.Db.Execute("Insert Into unitname (sno, unitname) Values (1, 'Strip')")
+        pms.Db.Execute("Insert Into unitname (sno, unitname) Values (2, 'Tab')")
+        pms.Db.Execute("Insert Into unitdetail (unitno, unitNameNo, factor, factorValue, primaryUnit, batchFactor, packFactor, unitPos) Values (3, 1, '10', 10, 0, '', '', 1)")
+        pms.Db.Execute("Insert Into unitdetail (unitno, unitNameNo, factor, factorValue, primaryUnit, batchFactor, packFactor, unitPos) Values (3, 2, '1', 1, 1, '', '', 2)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, groupname, mrp, salerate, prdblock, status) Values (101, 'Paracetamol 500', 'P1', 1, 10, 12, 'GENERAL', 20, 18, 0, 'Continue')")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, expdate, quantity, fquantity, mrp, salerate, traderate, purchaserate) Values (101, 'B1', #06/30/2027#, 50, 50, 20, 18, 17, 15)")
+        Dim sale As New Form3
+        Using New ModalAnswers(DialogResult.Yes)
+            sale.Show()
+            Application.DoEvents()
+            ' The product line as the batch list leaves it; entering the quantity box opens the panel.
+            sale.TextPrd.Text = "Paracetamol 500" : sale.TextPrd.AccessibleDescription = "101"
+            sale.Text13.Text = "B1" : sale.lblUnitNo.Text = "3" : sale.Text8.Text = "18.00" : sale.Text43.Text = "20.00"
+            sale.Text23.Focus()
+            Application.DoEvents()
+            Dim panel = sale.PmsUCMultiUnit1
+            Assert.True(panel.Visible)
+            Assert.Equal({"", "Strip (5)", "Tab (4)"}, panel.dg.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText).ToArray())
+            ' 2 strips of 10 and 3 tablets; Enter on the last unit hands the total to the quantity box.
+            panel.dg.Rows(2).Cells(1).Value = "2"
+            panel.dg.Rows(2).Cells(2).Value = "3"
+            panel.dg.CurrentCell = panel.dg.Rows(2).Cells(2)
+            Dim key As New Message
+            panel.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(panel, {key, Keys.Return})
+            Assert.False(panel.Visible)
+            ' The line's quantity in tablets, and the unit breakdown the line's Add (Command1 → dmAddMultiUnit) records.
+            Assert.Equal("23", sale.Text23.Text)
+            Assert.Equal("1=2:2=3:", panel.txtQty.Text)
+        End Using
+        sale.Dispose()
     End Sub
 
     Private Shared Function Meetings() As String()
