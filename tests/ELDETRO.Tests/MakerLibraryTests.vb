@@ -14,6 +14,7 @@ Imports ELDETRO
 '   pmsClosing.clsClosingMain.pmsOpenCompare: the opening-compare picture of the account master (Form16.pbOpng_Click)
 '   pmsMarqueeNet4.ExpiryMarquee: Utility > Highlighted Point > Near Expiry Product (mnuutlscrollexp_Click → pmsCallMarquee: the ticker file of the main window)
 '   PmsEngToHinConverterNet4: F9 on the product description of the credit note (Form12.txtPrdDisc_KeyDown)
+'   pmsCommonNet4v2.frmAcGroupHead: the account group heads of Account > Multi Voucher (SK_FrmMultiVoucher: Command8 saves them with the voucher, Text1_TextChanged reads them back)
 Public Class MakerLibraryTests
     Private Shared Sub OpenCompany(ParamArray templates As String())
         CompanyFile.Open(CompanyFile.Create(templates))
@@ -310,5 +311,52 @@ Public Class MakerLibraryTests
         frm.Dispose()
         pms.MDIForm1.Dispose()
         pms.MDIForm1 = Nothing
+    End Sub
+    <Fact>
+    Public Sub MultiVoucherKeepsTheAmountSetOnAnAccountGroupHead()
+        OpenCompany()
+        pms.G_Con.Execute("Insert Into ACCOUNTGROUPHEAD (Sno, Sname) Values ('1', 'ADVERTISEMENT')")
+        pms.G_Con.Execute("Insert Into ACCOUNTGROUPHEAD (Sno, Sname) Values ('2', 'REPAIRS')")
+        pms.G_Con.Execute("Insert Into vchtype (VchName, Entype, sno, AskMop, startno) Values ('JOURNAL', '1', '1', 0, '1')")
+        pms.G_Con.Execute("Insert Into party (pcode, pname) Values (11, 'Ram Medicals')")
+        pms.G_Con.Execute("Insert Into party (pcode, pname) Values (12, 'Shyam Stores')")
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        Dim frm As New SK_FrmMultiVoucher
+        Try
+            Using New ModalAnswers()
+                frm.Show()
+                frm.Text2.Text = "JOURNAL"
+                frm.Check2.Checked = True
+                Raise(frm.Text2, "OnValidating", New System.ComponentModel.CancelEventArgs)
+            End Using
+            Dim number = "1"
+            frm.Text1.Text = number
+            frm.MSHFlexGrid1.Rows = 3
+            If frm.MSHFlexGrid1.Cols < 5 Then frm.MSHFlexGrid1.Cols = 5
+            frm.MSHFlexGrid1.set_TextMatrix(1, 0, "CR") : frm.MSHFlexGrid1.set_TextMatrix(1, 1, "500.00") : frm.MSHFlexGrid1.set_TextMatrix(1, 2, "11") : frm.MSHFlexGrid1.set_TextMatrix(1, 4, "11")
+            frm.MSHFlexGrid1.set_TextMatrix(2, 0, "DR") : frm.MSHFlexGrid1.set_TextMatrix(2, 1, "500.00") : frm.MSHFlexGrid1.set_TextMatrix(2, 2, "12") : frm.MSHFlexGrid1.set_TextMatrix(2, 4, "12")
+            frm.Label22.Text = "500.00" : frm.Label20.Text = "500.00"
+            ' The heads window as its OK leaves it (its button, btnAcGroupHead_Click, stops in a test on its party look-up
+            ' PartyTableAll, which stays empty here).
+            Dim heads = CType(GetType(SK_FrmMultiVoucher).GetField("frmAcGroupHead_MJRL", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), pmsCommonNet4v2.frmAcGroupHead)
+            heads.DG.Rows(1).Cells(2).Value = "500.00"
+            ' "Are You Sure" after the save only prints: No.
+            Using New ModalAnswers(DialogResult.No)
+                frm.Command8.PerformClick()
+            End Using
+            Assert.Equal({"MJRL|" & number & "|2|500"}, Rows("Select VchType, VchNo, Sno, Amount From ACCOUNTGROUPHEADDETAILS"))
+            Dim shown As New List(Of String)
+            Using New ModalAnswers()
+                frm.Text1.Text = ""
+                frm.Text1.Text = number
+            End Using
+            heads = CType(GetType(SK_FrmMultiVoucher).GetField("frmAcGroupHead_MJRL", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), pmsCommonNet4v2.frmAcGroupHead)
+            shown.AddRange(heads.DG.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value) & "|" & CStr(r.Cells(2).Value)))
+            Assert.Equal({"ADVERTISEMENT|0.00", "REPAIRS|500.00"}, shown)
+        Finally
+            frm.Dispose()
+            pms.MDIForm1.Dispose()
+            pms.MDIForm1 = Nothing
+        End Try
     End Sub
 End Class
