@@ -196,7 +196,7 @@ Partial Friend Class Form1101
     Public asCheckSchemeOnLostFocus As Boolean
     Dim asDoNotClearScheme As Boolean
     Dim asDPackStatus As Integer
-    Dim asLastInvGross As pmsCommonNet4.clsSmallUtilities
+    Dim asLastInvGross As New pmsCommonNet4.clsSmallUtilities
     Public pmsFrmTaxDetail_TOUT As pmsFrmTaxDetails ''speed for OLAP BILL
     Public frmToutF5 As PmsfrmSaleReturn
     Public frmMultiUnit As pmsFrmMultiUnit

@@ -278,7 +278,7 @@ Partial Friend Class Form3
     Private asCheckSchemeOnLostFocus As Boolean
     Private asPartyVatNo As String
 
-    Private asLastInvGross As pmsCommonNet4.clsSmallUtilities
+    Private asLastInvGross As New pmsCommonNet4.clsSmallUtilities
     Private asDoNotClearScheme As Boolean
     Private asDPackStatus As Short
     Private asPaidAmtFromF3 As Double
