@@ -1044,14 +1044,14 @@ Partial Friend Class pmsdisplayRNew
         Me.CurrentToolStripMenuItem.Text = "Current"
         Me.SupplierToolStripMenuItem1.Name = "SupplierToolStripMenuItem1"
         Me.SupplierToolStripMenuItem1.Text = "Supplier"
-        Me.SupplierAnalysisToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RegularCustomerToolStripMenuItem, Me.PurchaseOrderToolStripMenuItem})
+        Me.SupplierAnalysisToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SupplierWiseProductListToolStripMenuItem1, Me.SupplierWiseCompanyListToolStripMenuItem, Me.CompanyWiseSupplierListToolStripMenuItem1, Me.SupplierListWithProductToolStripMenuItem1, Me.SupplierSummaryToolStripMenuItem, Me.NonMovingPartySupplierAccountToolStripMenuItem})
         Me.SupplierAnalysisToolStripMenuItem.Name = "SupplierAnalysisToolStripMenuItem"
         Me.SupplierAnalysisToolStripMenuItem.Text = "Supplier Analysis"
         Me.RegularCustomerToolStripMenuItem.Name = "RegularCustomerToolStripMenuItem"
         Me.RegularCustomerToolStripMenuItem.Text = "Regular Customer"
         Me.PurchaseOrderToolStripMenuItem.Name = "PurchaseOrderToolStripMenuItem"
         Me.PurchaseOrderToolStripMenuItem.Text = "Purchase Order"
-        Me.BreakageExpiryToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SupplierWiseProductListToolStripMenuItem1, Me.SupplierWiseCompanyListToolStripMenuItem, Me.CompanyWiseSupplierListToolStripMenuItem1, Me.PurchaseNetSummaryToolStripMenuItem1, Me.PurchaseNetDetailToolStripMenuItem1, Me.SupplierListWithProductToolStripMenuItem1, Me.PurchaseMarginComparisonToolStripMenuItem, Me.SupplierSummaryToolStripMenuItem, Me.ProductAnalysisReportToolStripMenuItem1, Me.CompanyGroupWiseToolStripMenuItem1, Me.PartyProductWiseToolStripMenuItem1, Me.RefBySaleToolStripMenuItem, Me.NonMovingPartySupplierAccountToolStripMenuItem, Me.CustomerWithNoBillingToolStripMenuItem1, Me.PrescriptionRegisterToolStripMenuItem1, Me.ShedualH1RegisterToolStripMenuItem, Me.SalePurchasePercentToolStripMenuItem})
+        Me.BreakageExpiryToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SupplierToolStripMenuItem1})
         Me.BreakageExpiryToolStripMenuItem.Name = "BreakageExpiryToolStripMenuItem"
         Me.BreakageExpiryToolStripMenuItem.Text = "Breakage Expiry"
         Me.SupplierWiseProductListToolStripMenuItem1.Name = "SupplierWiseProductListToolStripMenuItem1"
@@ -1094,8 +1094,12 @@ Partial Friend Class pmsdisplayRNew
         Me.lblGSTR.Size = New System.Drawing.Size(785, 22)
         Me.lblGSTR.TabIndex = 22
         Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.lblGSTR)
-        Me.mnuFrequent.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AreaToolStripMenuItem, Me.HeadQuaterToolStripMenuItem, Me.DiscountToolStripMenuItem, Me.SchemeToolStripMenuItem, Me.BillWiseToolStripMenuItem, Me.SummaryToolStripMenuItem, Me.CommissionProductToolStripMenuItem, Me.CommissionToolStripMenuItem, Me.ProductDetailToolStripMenuItem})
-        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RegularCustomerConjuctionToolStripMenuItem, Me.ListOfRegularCustomerToolStripMenuItem, Me.RegularCustomerMissingToolStripMenuItem, Me.ReffByToolStripMenuItem, Me.mnuSpecialReport, Me.StockReportToolStripMenuItem, Me.ShortListToolStripMenuItem, Me.ReportsToolStripMenuItem, Me.CompanyWiseToolStripMenuItem1, Me.CurrentToolStripMenuItem, Me.SupplierToolStripMenuItem1, Me.SupplierAnalysisToolStripMenuItem, Me.BreakageExpiryToolStripMenuItem})
+        Me.mnulist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AreaToolStripMenuItem, Me.HeadQuaterToolStripMenuItem, Me.DiscountToolStripMenuItem, Me.SchemeToolStripMenuItem, Me.ProductDetailToolStripMenuItem})
+        Me.ReffByToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BillWiseToolStripMenuItem, Me.ProductWiseToolStripMenuItem, Me.CompanyWiseToolStripMenuItem, Me.SummaryToolStripMenuItem, Me.CommissionProductToolStripMenuItem, Me.CommissionToolStripMenuItem, Me.RefBySaleToolStripMenuItem})
+        Me.ShortListToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CompanyWiseToolStripMenuItem1, Me.CurrentToolStripMenuItem})
+        Me.StockReportToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ALLToolStripMenuItem1})
+        Me.PurchaseReportToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PurchaseNetSummaryToolStripMenuItem1, Me.PurchaseNetDetailToolStripMenuItem1, Me.PurchaseMarginComparisonToolStripMenuItem, Me.PurchaseOrderToolStripMenuItem})
+        Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReffByToolStripMenuItem, Me.ShortListToolStripMenuItem, Me.StockReportToolStripMenuItem, Me.BreakageExpiryToolStripMenuItem, Me.SupplierAnalysisToolStripMenuItem, Me.PurchaseReportToolStripMenuItem1, Me.mnuSpecialReport, Me.ReportsToolStripMenuItem, Me.RegularCustomerToolStripMenuItem, Me.RegularCustomerConjuctionToolStripMenuItem, Me.ListOfRegularCustomerToolStripMenuItem, Me.RegularCustomerMissingToolStripMenuItem, Me.CompanyGroupWiseToolStripMenuItem1, Me.PartyProductWiseToolStripMenuItem1, Me.ToolStripMenuItem1, Me.ProductAnalysisReportToolStripMenuItem1, Me.CustomerWithNoBillingToolStripMenuItem1, Me.PrescriptionRegisterToolStripMenuItem1, Me.ShedualH1RegisterToolStripMenuItem, Me.SalePurchasePercentToolStripMenuItem})
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.CancelButton = Me.Command1
