@@ -5,7 +5,7 @@
 ' to, DispStack, DispRecord, operator, options…) returning "1" = the new DispStack and "2" = DispRecord.
 ' Production, protocol and charge reports read the manufacturing file; stock, bill and QC reports read the
 ' company file (the program's ADOStrcnn), which holds product, stock, sale, purchase and QC entries.
-' Reports whose tables neither file holds (pending intimation slips, rejection prices, untested materials)
+' Reports whose tables neither file holds (pending intimation slips, untested materials)
 ' raise NotSupportedException.
 Imports ELDETRO.ReportLibraryBuilders
 Imports ELDETRO.ReportLibraryCore
@@ -72,6 +72,9 @@ Namespace Global.PmsEssReportMNet4v2
             Add("RG_ProductionCostWise", DefineReport("Product Cost Charge Wise", "SELECT processingchargedetail.processingname, prodcharge.sname, processingchargedetail.percent, processingchargedetail.amount FROM processingchargedetail LEFT JOIN prodcharge ON processingchargedetail.chargeno = prodcharge.sno ORDER BY processingchargedetail.processingname, prodcharge.sname", "", "Process|Charge|Percent|Amount", "3000|3000|1000|1400", "3"))
             Add("SK_ProductionCost", DefineReport("Production Cost", "SELECT processingchargedetail.processingname, COUNT(processingchargedetail.chargeno), SUM(processingchargedetail.amount) FROM processingchargedetail GROUP BY processingchargedetail.processingname ORDER BY processingchargedetail.processingname", "", "Process|Charges|Cost", "3000|1000|1400", "1,2"))
             Add("SK_ProductionCostAnalysisReport", DefineReport("Production Cost Analysis", "SELECT prodcharge.sname, COUNT(processingchargedetail.processingname), SUM(processingchargedetail.amount) FROM processingchargedetail LEFT JOIN prodcharge ON processingchargedetail.chargeno = prodcharge.sno GROUP BY prodcharge.sname ORDER BY prodcharge.sname", "", "Charge|Processes|Amount", "3000|1000|1400", "1,2"))
+            ' Rejection prices: the rejected quantity and its rate that the processing (production) entry saves with each batch
+            ' (Sk_ModProcess: processing.rejqty, processing.rejrate).
+            Add("RejectionPriceList", LinesReport("Rejection Price List", "processing.dateofprocessing|processing.processingname|processing.BatchNo|processing.RejQty|processing.rejrate|processing.RejQty * processing.rejrate", "Date|Processing|Batch|Rejected Qty|Rate|Amount", "processing", "processing.dateofprocessing", "processing.RejQty <> 0", "processing.dateofprocessing, processing.processingname", "", "3,5"))
 
             ' Stock and QC of the company file (its product, stock, bills and QC entries)
             Add("StockStatusBatAll_Mfg", DefineReport("Stock Status Batch Wise", "SELECT product.pname, stock.batchno, stock.expdate, stock.quantity, stock.mrp FROM " & StockLines & " WHERE stock.quantity <> 0 ORDER BY product.pname, stock.batchno", "", "Product|Batch|Expiry|Stock|MRP", "3000|1200|1100|1200|1200", "3"))
@@ -276,7 +279,7 @@ Namespace Global.PmsEssReportMNet4v2
         End Function
 
         Public Function RejectionPriceList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
-            Throw NotHeld("RejectionPriceList", "rejection price list")
+            Return Run("RejectionPriceList", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         Public Function SK_BMREquipmentsList(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
