@@ -5,6 +5,9 @@ Imports ELDETRO
 ' Washing Master (PmsConversionNet4 kfrmwasting) writes in the manufacturing file, and shows its rows in the grid;
 ' Production > Rejection Price List runs ReportEssMfg.RejectionPriceList over the rejected quantity and rate that the
 ' processing entry (Sk_ModProcess) saves with each batch of the period.
+' Reports > Inventory / Stock & Account (Form11New): Breakage/Expiry > Party runs ReportEssNet.BreakageReportParty_Fast_Main
+' (called by name); GST > Advance Receipt Report > Adjust / UnAdjust run MR_Advancepayment_Main (late bound) over the
+' advance receipts of the period, split by whether a sale bill took them.
 Public Class ReportMenuTests
     Private Shared Function FindItem(items As Windows.Forms.ToolStripItemCollection, ParamArray path() As String) As Windows.Forms.ToolStripMenuItem
         For Each item In items.OfType(Of Windows.Forms.ToolStripMenuItem)()
@@ -89,5 +92,70 @@ Public Class ReportMenuTests
                 window.Dispose()
             End Try
         End Using
+    End Sub
+
+    Private Shared Function FlexRows(grid As Object) As String()
+        Dim shown As New List(Of String)
+        For r = 0 To grid.Rows - 1
+            Dim cells As New List(Of String)
+            For c = 0 To grid.Cols - 1
+                cells.Add(grid.get_TextMatrix(r, c))
+            Next
+            shown.Add(String.Join("|", cells))
+        Next
+        Return shown.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub StockWindowsBreakagePartyReportSumsTheCreditNotesOfThePeriod()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.UseReportDateUniv = True
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #4/30/2026#
+        pms.DispStack = -1
+        pms.DispRecord = New Object(100, 40) {}
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (15, 'Ram Medicals')")
+        pms.Db.Execute("Insert Into product (pno1, pname) Values (11, 'Crocin')")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('1', #04/05/2026#, 15, 30)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('2', #04/20/2026#, 15, 12)")
+        pms.Db.Execute("Insert Into credit (creditno, creditdate, pcode, Gross) Values ('3', #05/02/2026#, 15, 99)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, amount) Values (1, 11, 3, 30)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, amount) Values (2, 11, 1, 12)")
+        pms.Db.Execute("Insert Into creditdetail (creditno, pno1, quantity, amount) Values (3, 11, 9, 99)")
+        Dim window As New Form11New
+
+        window.mnurptsalebreakexpiryparty_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"Party|Product|Qty|Amount",
+                      "Ram Medicals|Crocin|4.00|42.00",
+                      "Total||4.00|42.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub StockWindowsAdvanceReceiptReportSplitsTheReceiptsASaleBillTookFromTheRest()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.UseReportDateUniv = True
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #4/30/2026#
+        pms.DispStack = -1
+        pms.DispRecord = New Object(100, 40) {}
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (15, 'Ram Medicals')")
+        pms.Db.Execute("Insert Into [money] (mno, mdate, pcode, isAdvancePayment, PlaceOfSupply, AdvanceTaxOnAmount, AdvanceTaxAmount, AdvanceAmount) Values ('1', #04/03/2026#, 15, 1, '09', 100, 18, 118)")
+        pms.Db.Execute("Insert Into [money] (mno, mdate, pcode, isAdvancePayment, PlaceOfSupply, AdvanceTaxOnAmount, AdvanceTaxAmount, AdvanceAmount) Values ('2', #04/09/2026#, 15, 1, '09', 50, 9, 59)")
+        pms.Db.Execute("Insert Into [money] (mno, mdate, pcode, isAdvancePayment) Values ('3', #04/10/2026#, 15, 0)")
+        pms.Db.Execute("Insert Into [money] (mno, mdate, pcode, isAdvancePayment, AdvanceTaxOnAmount, AdvanceTaxAmount, AdvanceAmount) Values ('4', #05/03/2026#, 15, 1, 10, 1, 11)")
+        pms.Db.Execute("Insert Into adjustvalue (fromno, tono, amount, type) Values ('7', '1', 118, 11)")
+        Dim window As New Form11New
+
+        window.AdjustToolStripMenuItem1_Click(Nothing, EventArgs.Empty)
+        Dim adjusted = FlexRows(window.MSHFlexGrid1)
+        window.UnAdjustToolStripMenuItem1_Click(Nothing, EventArgs.Empty)
+
+        Assert.Equal({"No|Date|Party|Place Of Supply|Taxable Amount|Tax|Advance Amount",
+                      "1|03/04/2026|Ram Medicals|09|100.00|18.00|118.00",
+                      "Total||||100.00|18.00|118.00"}, adjusted)
+        Assert.Equal({"No|Date|Party|Place Of Supply|Taxable Amount|Tax|Advance Amount",
+                      "2|09/04/2026|Ram Medicals|09|50.00|9.00|59.00",
+                      "Total||||50.00|9.00|59.00"}, FlexRows(window.MSHFlexGrid1))
     End Sub
 End Class
