@@ -3288,7 +3288,20 @@ CREATE TABLE purchasedetail (
   mfgdate DATETIME,
   FalseScheme TEXT COLLATE NOCASE,
   mfgby TEXT COLLATE NOCASE,
-  pcount DOUBLE
+  pcount DOUBLE,
+  BatchToPrint2 TEXT COLLATE NOCASE,
+  HSNCODE TEXT COLLATE NOCASE,
+  kot TEXT COLLATE NOCASE,
+  kotamount DOUBLE,
+  kotmaster TEXT COLLATE NOCASE,
+  LessPerExcise TEXT COLLATE NOCASE,
+  newmrp DOUBLE,
+  newsalerate DOUBLE,
+  OtherCharge DOUBLE,
+  ProdDetail TEXT COLLATE NOCASE,
+  saleTax TEXT COLLATE NOCASE,
+  toutTax DOUBLE,
+  TYPEOFHSNCODE TEXT COLLATE NOCASE
 );
 CREATE INDEX "purchasedetail_purchasedetail1" ON purchasedetail (sno);
 

@@ -512,10 +512,25 @@ Partial Friend Class Form2
         ' Plain layout: the entry controls six to a row, the grids full width below them.
         Dim entry() As System.Windows.Forms.Control = {Me.cbReverserChargeBasis, Me.Combo7, Me.Combo8, Me.Combo9, Me.Combo10, Me.Combo11, Me.Combo13, Me.Combo15, Me.Command2, Me.Command4, Me.LabelAdj, Me.lblPurImpFile, Me.lblQtyDesc, Me.lblTTlExAndAmt, Me.lblUnitf5, Me.MaskEdBox1, Me.MaskEdBox2, Me.Option1, Me.Option2, Me.P_LDisForNet, Me.P_LDisRS, Me.P_LDisRSQty, Me.P_LProd, Me.pb1, Me.PmsUCMultiUnit2, Me.Text1, Me.Text2, Me.Text3, Me.Text4, Me.Text5, Me.Text6, Me.Text8, Me.Text9, Me.Text10, Me.Text11, Me.Text12, Me.Text13, Me.Text14, Me.Text15, Me.Text16, Me.Text18, Me.Text19, Me.Text20, Me.Text21, Me.Text22, Me.Text23, Me.Text24, Me.Text25, Me.Text26, Me.Text28, Me.Text29, Me.Text33, Me.Text35, Me.Text36, Me.Text37, Me.Text38, Me.Text39, Me.Text41, Me.Text42, Me.Text43, Me.Text44, Me.Text45, Me.Text46, Me.Text47, Me.Text48, Me.Text49, Me.Text50, Me.Text51, Me.Text52, Me.Text60, Me.Text61, Me.Text62, Me.Text63, Me.Text65, Me.Text66, Me.Text67, Me.Text68, Me.Text69, Me.Text70, Me.Text71, Me.Text72, Me.Text73, Me.Text74, Me.Text75, Me.Text76, Me.Text77, Me.Text78, Me.Text79, Me.Text81, Me.Text82, Me.Text83, Me.Text84, Me.Text85, Me.Text88, Me.Text89, Me.Text90, Me.Text95, Me.Text96, Me.Text186, Me.Text187, Me.Text188, Me.Text189, Me.Text222, Me.Text223, Me.Text488, Me.Text666, Me.TextOrd, Me.TextPPlan, Me.TextPrd, Me.TextPType, Me.txtBatchTo, Me.txtFrt, Me.txtMUnitShow, Me.txtPrdDisc, Me.txtProdPack, Me.txtProdPos, Me.txtProdPosReturn, Me.txtReverseBasisGross, Me.txtStripBoxLocation, Me._CmbTax_0, Me._CmbTax_1, Me._Command24_1, Me._Label23_12, Me._Label23_14, Me._Label23_15, Me._Label23_16, Me._Label23_17, Me._LabelShow_39, Me._txtDiscCommon_0, Me._txtDiscCommon_1, Me._txtDiscCommon_2, Me._txtDiscCommon_3, Me._txtDiscCommon_4, Me._txtDiscCommon_5, Me._txtDiscCommon_6, Me._txtDiscCommon_7, Me._txtDiscCommon_8, Me._txtDiscCommon_9, Me._txtDiscCommon_10, Me._txtDiscCommon_11, Me._txtDiscCommon_12, Me._txtDiscCommon_13, Me._txtDiscCommon_14, Me._txtDiscCommon_15}
         For i As Integer = 0 To entry.Length - 1
-            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
-            entry(i).TabIndex = i
+            entry(i).SetBounds(8 + (i Mod 6) * 150, 440 + (i \ 6) * 26, 144, 22)
+            entry(i).TabIndex = 200 + i
         Next
-        Me.dgImport.SetBounds(8, 632, 890, 180)
+        ' The document itself on top, each box under its caption and in Enter order: header, item line, the
+        ' item grid, totals and Accept.
+        Dim shown() As System.Windows.Forms.Control = {Me.Text26, Me.Text5, Me.Text6, Me.Combo9, Me.Text52, Me.Text51, Me.TextPrd, Me.Text13, Me.Text3, Me.Text23, Me.Text8, Me.Text22, Me.Text21, Me.Text9, Me.Text12, Me.Text42, Me.Text14, Me.Command2}
+        Dim captions() As String = {"Pur. No.", "Inv. No.", "Inv. Date", "Cash/Credit", "Supplier", "Code", "Product", "Batch", "Exp.", "MRP", "Pur. Rate", "Qty.", "Free", "Amount", "Total", "Tax", "Net Amount", ""}
+        Dim place(,) As Integer = {{8, 24, 100}, {112, 24, 100}, {216, 24, 90}, {310, 24, 90}, {404, 24, 300}, {708, 24, 60}, {8, 72, 300}, {312, 72, 100}, {416, 72, 70}, {490, 72, 70}, {564, 72, 80}, {648, 72, 60}, {712, 72, 60}, {776, 72, 100}, {8, 384, 100}, {112, 384, 100}, {216, 384, 100}, {776, 380, 100}}
+        For i As Integer = 0 To shown.Length - 1
+            shown(i).SetBounds(place(i, 0), place(i, 1), place(i, 2), 22)
+            shown(i).TabIndex = i
+            Dim caption As New System.Windows.Forms.Label
+            caption.Text = captions(i)
+            caption.SetBounds(place(i, 0), place(i, 1) - 16, place(i, 2), 16)
+            Me.Controls.Add(caption)
+        Next
+        Me.Command2.Height = 28
+        Me.MSHFlexItemList.SetBounds(8, 100, 890, 260)
+        Me.dgImport.SetBounds(8, 1080, 890, 180)
         Me.dgImport.TabIndex = 144
         Me.dgImport.AllowUserToAddRows = False
         Me.dgImport.Columns.Add("Column1", "Column1")
@@ -524,17 +539,16 @@ Partial Friend Class Form2
         Me.dgImport.Columns.Add("Column4", "Column4")
         Me.dgImport.Columns.Add("Column5", "Column5")
         Me.dgImport.Columns.Add("Column6", "Column6")
-        Me.ListGrid.SetBounds(8, 818, 890, 180)
+        Me.ListGrid.SetBounds(8, 1266, 890, 180)
         Me.ListGrid.TabIndex = 145
-        Me.ListGrid2.SetBounds(8, 1004, 890, 180)
+        Me.ListGrid2.SetBounds(8, 1452, 890, 180)
         Me.ListGrid2.TabIndex = 146
-        Me.MSHFlexGrid2.SetBounds(8, 1190, 890, 180)
+        Me.MSHFlexGrid2.SetBounds(8, 1638, 890, 180)
         Me.MSHFlexGrid2.TabIndex = 147
-        Me.MSHFlexGrid4.SetBounds(8, 1376, 890, 180)
+        Me.MSHFlexGrid4.SetBounds(8, 1824, 890, 180)
         Me.MSHFlexGrid4.TabIndex = 148
-        Me.MSHFlexItemList.SetBounds(8, 1562, 890, 180)
         Me.MSHFlexItemList.TabIndex = 149
-        Me._FLX1_1.SetBounds(8, 1748, 890, 180)
+        Me._FLX1_1.SetBounds(8, 2010, 890, 180)
         Me._FLX1_1.TabIndex = 150
         Me.CmbTax.SetIndex(Me._CmbTax_0, CType(0, Short))
         Me.CmbTax.SetIndex(Me._CmbTax_1, CType(1, Short))
@@ -563,7 +577,7 @@ Partial Friend Class Form2
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_14, CType(14, Short))
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_15, CType(15, Short))
         Me.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(910, 1944)
+        Me.ClientSize = New System.Drawing.Size(910, 2200)
         Me.Controls.AddRange(entry)
         Me.Controls.Add(Me.dgImport)
         Me.Controls.Add(Me.FrameTaxDesc)

@@ -46,6 +46,63 @@ Partial Friend Class Form2
     End Sub
 
     ''' <summary>
+    ''' Supplier box: Enter (or Down) opens the list of parties at the name typed; the name picked stays in
+    ''' Text52, its code goes into Text51 and its GST number and state into the labels
+    ''' (pmsPurchasePartyDetailFill), and the entry moves on to the product box.
+    ''' </summary>
+    Private Sub Text52_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text52.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return And eventArgs.KeyCode <> Keys.Down Then Exit Sub
+        eventArgs.Handled = True
+        eventArgs.SuppressKeyPress = True
+        If Sk_ModSelection.Sk_MultiColSelectionWindow(Text52, "Select pname, city, pcode From party Order By pname", G_Con, TextPrd, "SUPPLIER NAME,CITY,CODE", "3500,1500,800", "1,1,7", 0, 0, Nothing, "LIST OF SUPPLIERS") = "" Then Exit Sub
+        pms.Mytable3.Index = "party2"
+        pms.Mytable3.Seek("=", Text52.Text.Trim)
+        If pms.Mytable3.NoMatch Then Exit Sub
+        Text51.Text = pms.Mytable3.Fields("pcode").Value
+        Call pmsPurchasePartyDetailFill(Me, Val(Text51.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Product box: Enter (or Down) opens the product list at the name typed (asBrowsProduct: the name into
+    ''' TextPrd, the product number into its AccessibleDescription, the batch box cleared); on a pick the entry
+    ''' moves on to the batch.
+    ''' </summary>
+    Private Sub TextPrd_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TextPrd.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return And eventArgs.KeyCode <> Keys.Down Then Exit Sub
+        eventArgs.Handled = True
+        eventArgs.SuppressKeyPress = True
+        If Sk_ModSelection.asBrowsProduct("PURCHASE", Nothing, TextPrd, Nothing, Nothing, Text13) = 0 Then Text13.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The line boxes (batch, expiry, MRP, rate, quantity, free): Enter moves on (KeyF); Enter in the rate or
+    ''' the quantity puts rate x quantity into the amount box.
+    ''' </summary>
+    Private Sub LineBox_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text13.KeyPress, Text3.KeyPress, Text23.KeyPress, Text8.KeyPress, Text22.KeyPress, Text21.KeyPress
+        On Error Resume Next
+        If Asc(eventArgs.KeyChar) <> 13 Then Exit Sub
+        If eventSender Is Text8 Or eventSender Is Text22 Then Text9.Text = Format(Val(Text8.Text) * Val(Text22.Text), "########0.00")
+        DateFormatDll.Module1.KeyF(eventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' Enter in the amount box ends the line: dm_AddProductItemInGrid puts the line boxes into the item grid,
+    ''' RebuildPurchaseHeaderTotalsFromGrid totals the bill, the line boxes are emptied and the entry goes
+    ''' back to the product box for the next item.
+    ''' </summary>
+    Private Sub Text9_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text9.KeyPress
+        On Error Resume Next
+        If Asc(eventArgs.KeyChar) <> 13 Then Exit Sub
+        eventArgs.Handled = True
+        Call dm_AddProductItemInGrid(Me)
+        Call RebuildPurchaseHeaderTotalsFromGrid(Me)
+        Call dmClearImportedPurchaseRowControls(Me)
+        TextPrd.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Reads the purchase numbered in Text26 into the form (PurEditRead). The edit links of the
     ''' report windows set Text26 and call this with Keys.Up.
     ''' </summary>

@@ -3,7 +3,8 @@ Imports ELDETRO
 
 ' Purchase documents (issue 10), each screen opened the way its menu handler opens it, a supplier (party code 21)
 ' and two items entered, its own Accept pressed, and the rows read back from the company file:
-'  Purchase > Purchase Invoice > New / Edit (MDIForm1.mnupurent_Click → Form2, PurchaseLoad; item boxes →
+'  Purchase > Purchase Invoice > New / Edit (MDIForm1.mnupurent_Click → Form2, PurchaseLoad; Enter in the supplier
+'    box → its list, in the product box → asBrowsProduct, Enter through the line boxes, on the amount →
 '    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
 '    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
@@ -53,6 +54,38 @@ Public Class PurchaseEntryTests
         Return box.Text
     End Function
 
+    Private Shared Sub Press(target As Control, key As Keys)
+        target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyEventArgs(key)})
+    End Sub
+
+    Private Shared Sub Enter(target As Control)
+        target.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyPressEventArgs(ChrW(13))})
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
+
     <Fact>
     Public Sub PurchaseInvoiceIsSavedWithTwoItemsAddsStockCreditsTheSupplierAndReadsBackForEdit()
         OpenCompanyWithSupplierAndProducts()
@@ -63,16 +96,28 @@ Public Class PurchaseEntryTests
         frm.Text5.Text = "INV-9"
         frm.Text51.Text = "21" : frm.Text52.Text = "Shyam Pharma"
         frm.Combo9.Text = "Credit"
-        ' The item boxes as the product and batch pickers leave them (product number in TextPrd's description),
-        ' each line added to the grid by the screen's own routine: more of batch A1 and a new batch B7.
-        For Each item In {({"Alpha Tab", "1", "A1", "12", "8", "10", "2", "80"}), ({"Beta Syrup", "2", "B7", "60", "40", "4", "0", "160"})}
-            frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1)
-            frm.Text13.Text = item(2) : frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
-            frm.Text22.Text = item(5) : frm.Text21.Text = item(6) : frm.Text9.Text = item(7)
-            frm.Text3.Text = "06/2028"
-            dm_AddProductItemInGrid(frm)
+        ' By keyboard: the supplier typed and picked from its list (Enter), then each item: the product typed and
+        ' picked (Enter), batch, expiry, MRP, rate, quantity and free, each with Enter; Enter on the amount adds the
+        ' line (more of batch A1 and a new batch B7).
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection, Sub(list) Press(list, Keys.Return))
+            frm.Text52.Text = "Shyam"
+            Press(frm.Text52, Keys.Return)
+            For Each item In {({"Alpha", "A1", "06/2028", "12", "8", "10", "2"}), ({"Beta", "B7", "06/2028", "60", "40", "4", "0"})}
+                frm.TextPrd.Text = item(0)
+                Press(frm.TextPrd, Keys.Return)
+                Dim boxes = {frm.Text13, frm.Text3, frm.Text23, frm.Text8, frm.Text22, frm.Text21}
+                For k = 0 To boxes.Length - 1
+                    boxes(k).Text = item(k + 1)
+                    Enter(boxes(k))
+                Next
+                Enter(frm.Text9)
+            Next
+        End Using
+        Dim lines As New List(Of String)
+        For r = 1 To frm.MSHFlexItemList.Rows - 1
+            If frm.MSHFlexItemList.get_TextMatrix(r, 0) <> "" Then lines.Add(frm.MSHFlexItemList.get_TextMatrix(r, 0) & "/" & frm.MSHFlexItemList.get_TextMatrix(r, 9))
         Next
-        RebuildPurchaseHeaderTotalsFromGrid(frm)
+        Assert.Equal("21|Shyam Pharma|Alpha Tab/80.00|Beta Syrup/160.00|240.00", frm.Text51.Text & "|" & frm.Text52.Text & "|" & String.Join("|", lines) & "|" & frm.Text12.Text)
         Using answers As New ModalAnswers(DialogResult.Yes)
             frm.Command2.PerformClick()
             Application.DoEvents()
