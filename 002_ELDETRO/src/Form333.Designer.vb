@@ -440,14 +440,29 @@ Partial Friend Class Form333
         ' Plain layout: the entry controls six to a row, the grids full width below them.
         Dim entry() As System.Windows.Forms.Control = {Me.asFrameF2, Me.Check1, Me.Check8, Me.Check33, Me.cmdAddlInfo, Me.Combo5, Me.Command2, Me.Command4, Me.Label7, Me.Label13, Me.Label14, Me.Label15, Me.Label16, Me.Label17, Me.Label18, Me.Label20, Me.Label21, Me.Label24, Me.Label25, Me.Label26, Me.Label34, Me.Label48, Me.Label52, Me.Label60, Me.Label61, Me.Label72, Me.Label73, Me.Label78, Me.lblPack, Me.lblUnitNo, Me.MaskEdBox1, Me.PmsUCMultiUnit1, Me.PmsUCPatient1, Me.Text1, Me.Text2, Me.Text3, Me.Text4, Me.Text5, Me.Text6, Me.Text8, Me.Text9, Me.Text10, Me.Text11, Me.Text12, Me.Text13, Me.Text14, Me.Text16, Me.Text17, Me.Text18, Me.Text19, Me.Text20, Me.Text21, Me.Text23, Me.Text31, Me.Text32, Me.Text33, Me.Text34, Me.Text35, Me.Text36, Me.Text37, Me.Text38, Me.Text39, Me.Text40, Me.Text41, Me.Text42, Me.Text43, Me.Text44, Me.Text45, Me.Text46, Me.Text47, Me.Text50, Me.Text51, Me.Text52, Me.Text54, Me.Text56, Me.Text57, Me.Text59, Me.Text63, Me.Text64, Me.Text65, Me.Text66, Me.Text67, Me.Text70, Me.Text80, Me.Text99, Me.TextParty, Me.TextPrd, Me.Textprddetail, Me.txtBatchToPrint2, Me.txtchallantype, Me.txtDiscountOn, Me.txtMobileNo, Me.txtProdPos, Me.TxtQuotNo, Me.txtSalePlan, Me.txtStripBoxLocation, Me.txtTime, Me._Label3_27, Me._Label80_7, Me._txtCommon_0, Me._txtCommon_1, Me._txtCommon_2, Me._txtCommon_3, Me._txtCommon_4, Me._txtCommon_5, Me._txtCommon_6, Me._txtDiscCommon_0, Me._txtDiscCommon_1, Me._txtDiscCommon_2, Me._txtDiscCommon_3, Me._txtDiscCommon_4, Me._txtDiscCommon_5, Me._txtDiscCommon_6, Me._txtDiscCommon_7, Me._txtDiscCommon_8, Me._txtDiscCommon_9, Me._txtDiscCommon_10, Me._txtDiscCommon_11, Me._txtDiscCommon_12, Me._txtDiscCommon_13, Me._txtDiscCommon_14, Me._txtDiscCommon_15}
         For i As Integer = 0 To entry.Length - 1
-            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
-            entry(i).TabIndex = i
+            entry(i).SetBounds(8 + (i Mod 6) * 150, 440 + (i \ 6) * 26, 144, 22)
+            entry(i).TabIndex = 200 + i
         Next
-        Me.flxDetails.SetBounds(8, 554, 890, 180)
+        ' The slip itself on top, each box under its caption and in Enter order: header, item line, the item
+        ' grid (the batch list Grid1 over it while a product's batches are offered), totals and Accept.
+        Dim shown() As System.Windows.Forms.Control = {Me.Text5, Me.Text6, Me.TextParty, Me.Text99, Me.Text36, Me.TextPrd, Me.Text13, Me.Text43, Me.Text8, Me.Text23, Me.Text19, Me.Text9, Me.Text20, Me.Text12, Me.Text14, Me.Command2}
+        Dim captions() As String = {"Slip No.", "Date", "Party", "Code", "Cash/Credit", "Product", "Batch", "MRP", "Rate", "Qty.", "Free", "Amount", "Items", "Total", "Net Amount", ""}
+        Dim place(,) As Integer = {{8, 24, 100}, {112, 24, 90}, {206, 24, 400}, {610, 24, 60}, {674, 24, 90}, {8, 72, 300}, {312, 72, 100}, {416, 72, 80}, {500, 72, 80}, {584, 72, 70}, {658, 72, 70}, {732, 72, 100}, {8, 384, 60}, {72, 384, 100}, {176, 384, 100}, {776, 380, 100}}
+        For i As Integer = 0 To shown.Length - 1
+            shown(i).SetBounds(place(i, 0), place(i, 1), place(i, 2), 22)
+            shown(i).TabIndex = i
+            Dim caption As New System.Windows.Forms.Label
+            caption.Text = captions(i)
+            caption.SetBounds(place(i, 0), place(i, 1) - 16, place(i, 2), 16)
+            Me.Controls.Add(caption)
+        Next
+        Me.Command2.Height = 28
+        Me.flxDetails.SetBounds(8, 1000, 890, 180)
         Me.flxDetails.TabIndex = 122
-        Me.Grid1.SetBounds(8, 740, 890, 180)
+        Me.Grid1.SetBounds(8, 100, 890, 260)
         Me.Grid1.TabIndex = 123
-        Me.ListGrid.SetBounds(8, 926, 890, 180)
+        Me.Grid1.Visible = False
+        Me.ListGrid.SetBounds(8, 100, 890, 260)
         Me.ListGrid.TabIndex = 124
         Me.Frame1.SetIndex(Me._Frame1_2, CType(2, Short))
         Me.Frame1.SetIndex(Me._Frame1_3, CType(3, Short))
@@ -477,7 +492,7 @@ Partial Friend Class Form333
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_14, CType(14, Short))
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_15, CType(15, Short))
         Me.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(910, 1122)
+        Me.ClientSize = New System.Drawing.Size(910, 1190)
         Me.Controls.AddRange(entry)
         Me.Controls.Add(Me.flxDetails)
         Me.Controls.Add(Me.Frame2)

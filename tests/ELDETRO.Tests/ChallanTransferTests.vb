@@ -4,7 +4,9 @@ Imports ELDETRO
 ' Documents whose save was missing (issue 10), each screen opened the way its menu handler opens it, a party
 ' (code above 10) and two items entered, its own Accept pressed, and the header, detail, stock and party rows
 ' read back from the company file; a saved document opened again for edit shows its lines.
-'  Sale > Sale Challan (mnusalepacking_Click → Form333, DistributionLoad_SP; Accept = Command2 → DistributionAdd_SP;
+'  Sale > Sale Challan (mnusalepacking_Click → Form333, DistributionLoad_SP; Enter in the party box → its list, in the
+'   product box → asBrowsProduct + DistributionGridAdd_SP (batch list Grid1, Enter takes a batch), Enter on the
+'   quantity → DistributionCalTotal_SP, on the amount → the line into ListGrid; Accept = Command2 → DistributionAdd_SP;
 '   edit: DistributionEditRead_SP)
 '  Sale > Invoice, F5 return window (Form3 → PmsCallReturnF5 → PmsfrmSaleReturn; the invoice's Accept →
 '   DistributionAdd → RK_ReturnF5_Add "SALE"; F5 on the saved invoice reads its returns back, Rk_ReturnRead)
@@ -52,6 +54,38 @@ Public Class ChallanTransferTests
         pms.MDIForm1 = main
         Return main
     End Function
+
+    Private Shared Sub Press(target As Control, key As Keys)
+        target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyEventArgs(key)})
+    End Sub
+
+    Private Shared Sub Enter(target As Control)
+        target.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyPressEventArgs(ChrW(13))})
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
 
     <Fact>
     Public Sub ShortageSavesHeaderDetailsAndTakesTheQuantityOutOfStock()
@@ -125,29 +159,33 @@ Public Class ChallanTransferTests
     Public Sub SaleChallanSavesHeaderDetailsTakesStockAndOpensForEdit()
         OpenCompany()
         pms.Menu301 = 201
-        Using answers As New ModalAnswers(DialogResult.Yes)
-            Dim frm As New Form333
-            frm.Top = 0 : frm.Left = 0
-            DistributionLoad_SP(frm)
-            frm.Text5.Text = "P1"
-            frm.TextParty.Text = "Ram Medicals   Agra   11" : frm.Text99.Text = "11" : frm.Text36.Text = "Credit"
-            frm.Text20.Text = "2" : frm.Text12.Text = "104" : frm.Text14.Text = "104"
-            ' The item grid as DistributionEditRead_SP lays it out (0 name, 1 batch, 2 mrp, 3 rate, 4 qty, 8 amount,
-            ' 14 position, 20 product); the screen's own item entry is not in the tree.
-            frm.ListGrid.Cols = 46
-            frm.ListGrid.Rows = 2
-            For Each item In {({"0", "Alpha Tab", "A1", "12", "8", "3", "24", "1"}), ({"1", "Beta Syrup", "B1", "60", "40", "2", "80", "2"})}
-                Dim r = CInt(item(0))
-                frm.ListGrid.set_TextMatrix(r, 0, item(1)) : frm.ListGrid.set_TextMatrix(r, 1, item(2))
-                frm.ListGrid.set_TextMatrix(r, 2, item(3)) : frm.ListGrid.set_TextMatrix(r, 3, item(4))
-                frm.ListGrid.set_TextMatrix(r, 4, item(5)) : frm.ListGrid.set_TextMatrix(r, 8, item(6))
-                frm.ListGrid.set_TextMatrix(r, 14, CStr(r + 1)) : frm.ListGrid.set_TextMatrix(r, 20, item(7))
+        Dim frm As New Form333
+        frm.Top = 0 : frm.Left = 0
+        DistributionLoad_SP(frm)
+        frm.Text5.Text = "P1"
+        frm.Text36.Text = "Credit"
+        ' By keyboard: the party typed and picked from its list (Enter), then each item: the product typed and
+        ' picked (Enter), its batch taken from the batch list Grid1 (Enter: batch, MRP and billing rate), the
+        ' quantity with Enter, and Enter on the amount adds the line.
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection, Sub(list) Press(list, Keys.Return))
+            frm.TextParty.Text = "Ram"
+            Press(frm.TextParty, Keys.Return)
+            For Each item In {({"Alpha", "3"}), ({"Beta", "2"})}
+                frm.TextPrd.Text = item(0)
+                Press(frm.TextPrd, Keys.Return)
+                Enter(frm.Grid1)
+                frm.Text23.Text = item(1)
+                Enter(frm.Text23)
+                Enter(frm.Text9)
             Next
+        End Using
+        Assert.Equal("11|Ram Medicals   Agra   11|2|130.00|130.00", frm.Text99.Text & "|" & frm.TextParty.Text & "|" & frm.Text20.Text & "|" & frm.Text12.Text & "|" & frm.Text14.Text)
+        Using answers As New ModalAnswers(DialogResult.Yes)
             frm.Command2.PerformClick()
             Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
 
-            Assert.Equal({"P1|11|2|2|104"}, Rows("Select invno, pcode, invoicetype, noitem, gross From pack"))
-            Assert.Equal({"P1|1|A1|3|8|24|1", "P1|2|B1|2|40|80|1"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2 From packdetail Order By pno1"))
+            Assert.Equal({"P1|11|2|2|130"}, Rows("Select invno, pcode, invoicetype, noitem, gross From pack"))
+            Assert.Equal({"P1|1|A1|3|10|30|1|1", "P1|2|B1|2|50|100|1|2"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2, productpos From packdetail Order By pno1"))
             Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
             Assert.Equal({"0"}, Rows("Select credit From party Where pcode = 11"))
 
