@@ -10,6 +10,8 @@ Partial Friend Class Form333
     Public dtMUnitPack As New DataTable
     Public pmsFrmTaxDetail_pack As New pmsFrmTaxDetails
     Public useMultiUnit As Integer
+    Dim pmsFrmOInfoPack As New JK_FrmSaleOtherInfo
+    Dim pmsFrmPackObj As New pmsFrmDistributionObj
 
     Public Sub New()
         MyBase.New()
@@ -21,6 +23,17 @@ Partial Friend Class Form333
     ''' </summary>
     Private Sub Form333_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If eventArgs.KeyCode = Keys.Escape Then Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The slip number: each change reads the slip of that number into the screen (DistributionEditRead_SP:
+    ''' an existing slip opens for Modify, a new number is set up for Accept), as the report's drill-down
+    ''' expects when it sets Text5.
+    ''' </summary>
+    Private Sub Text5_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text5.TextChanged
+        On Error Resume Next
+        If Text5.Text.Trim = "" Then Exit Sub
+        Call DistributionEditRead_SP(Me, Text5.Text.Trim, pmsFrmOInfoPack, pmsFrmPackObj)
     End Sub
 
     ''' <summary>

@@ -7,7 +7,7 @@ Imports ELDETRO
 '  Sale > Sale Challan (mnusalepacking_Click → Form333, DistributionLoad_SP; Enter in the party box → its list, in the
 '   product box → asBrowsProduct + DistributionGridAdd_SP (batch list Grid1, Enter takes a batch), Enter on the
 '   quantity → DistributionCalTotal_SP, on the amount → the line into ListGrid; Accept = Command2 → DistributionAdd_SP;
-'   edit: DistributionEditRead_SP)
+'   edit: the number typed in → Text5_TextChanged → DistributionEditRead_SP)
 '  Sale > Invoice, F5 return window (Form3 → PmsCallReturnF5 → PmsfrmSaleReturn; the invoice's Accept →
 '   DistributionAdd → RK_ReturnF5_Add "SALE"; F5 on the saved invoice reads its returns back, Rk_ReturnRead)
 '  Settlement > Transfer Out, reopening a saved transfer for edit (mnusetttraoutent_Click → Form1101, TransferOutLoad;
@@ -189,10 +189,11 @@ Public Class ChallanTransferTests
             Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
             Assert.Equal({"0"}, Rows("Select credit From party Where pcode = 11"))
 
-            ' Sale > Sale Challan, edit: the slip number read back fills the party and the grid.
+            ' Sale > Sale Challan, edit: the slip number typed in (Text5_TextChanged → DistributionEditRead_SP) fills
+            ' the party and the grid.
             Dim edit As New Form333
             DistributionLoad_SP(edit)
-            DistributionEditRead_SP(edit, "P1", New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
+            edit.Text5.Text = "P1"
             Assert.Equal("&Modify|11|A1|B1", edit.Command2.Text & "|" & edit.Text99.Text & "|" & edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
             frm.Close() : edit.Close()
         End Using
