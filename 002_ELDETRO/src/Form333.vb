@@ -77,7 +77,9 @@ Partial Friend Class Form333
         If eventArgs.keyAscii <> 13 Then Exit Sub
         Dim z As Integer = Grid1.Row
         If Grid1.get_TextMatrix(z, 1).Trim.Length = 0 Then Exit Sub
-        Dim c As Integer = IIf(GetParameterDataTable("useexpdate", False, 0) = True, 1, 0)
+        ' Tested as DistributionGridAdd_SP tests it when it lays out the list, so both agree on the columns.
+        Dim c As Integer = 0
+        If GetParameterDataTable("useexpdate", False, 0) = True Then c = 1
         Text13.Text = Grid1.get_TextMatrix(z, 1)
         Text43.Text = Format(Val(Grid1.get_TextMatrix(z, 3 + c)), "########0.00")
         Text8.Text = pms.DecimalUpto24Num(Val(Grid1.get_TextMatrix(z, 5 + c)))

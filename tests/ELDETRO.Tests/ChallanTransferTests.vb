@@ -183,6 +183,7 @@ Public Class ChallanTransferTests
         Using answers As New ModalAnswers(DialogResult.Yes)
             frm.Command2.PerformClick()
             Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+            Assert.Equal("|0", frm.Text5.Text & "|" & frm.ListGrid.Rows)   ' ready for the next slip
 
             Assert.Equal({"P1|11|2|2|130"}, Rows("Select invno, pcode, invoicetype, noitem, gross From pack"))
             Assert.Equal({"P1|1|A1|3|10|30|1|1", "P1|2|B1|2|50|100|1|2"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2, productpos From packdetail Order By pno1"))
