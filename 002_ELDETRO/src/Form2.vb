@@ -96,6 +96,8 @@ Partial Friend Class Form2
         On Error Resume Next
         If Asc(eventArgs.KeyChar) <> 13 Then Exit Sub
         eventArgs.Handled = True
+        ' As the sale screen's Command1: a line without quantity, free or replacement goes back to the quantity.
+        If Val(Text22.Text) + Val(Text21.Text) + Val(Text1.Text) <= 0 Then Text22.Focus() : Exit Sub
         Call dm_AddProductItemInGrid(Me)
         Call RebuildPurchaseHeaderTotalsFromGrid(Me)
         Call dmClearImportedPurchaseRowControls(Me)

@@ -109,6 +109,8 @@ Partial Friend Class Form333
         On Error Resume Next
         If Asc(eventArgs.KeyChar) <> 13 Then Exit Sub
         eventArgs.Handled = True
+        ' As the sale screen's Command1: a line without quantity, free or replacement goes back to the quantity.
+        If Val(Text23.Text) + Val(Text19.Text) + Val(Text45.Text) <= 0 Then Text23.Focus() : Exit Sub
         If ListGrid.Cols < 46 Then ListGrid.Cols = 46
         ListGrid.Rows = ListGrid.Rows + 1
         Dim iss As Integer = ListGrid.Rows - 1
