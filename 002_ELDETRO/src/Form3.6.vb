@@ -19,7 +19,7 @@ Partial Friend Class Form3
 	''' Saves the invoice on screen, then posts loyalty, receipts, tax details and dues adjustment,
 	''' and prints it. Nothing happens while the invoice number box is empty.
 	''' </summary>
-	Private Sub Command18_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command18_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command18.Click
 		' Any failing statement is skipped and the next one runs, so a failed step does not stop
 		' the later saving or printing steps.
 		On Error Resume Next

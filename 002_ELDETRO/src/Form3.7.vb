@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class Form3
 	Inherits System.Windows.Forms.Form
 	
-	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         ' With On Error Resume Next, a failing statement is skipped and the next one runs, so
         ' later steps still execute after an error.
         On Error Resume Next

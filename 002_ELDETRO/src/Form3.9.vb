@@ -7,7 +7,7 @@ Imports Dao = Microsoft.Office.Interop.Access.Dao
 Partial Friend Class Form3
 	Inherits System.Windows.Forms.Form
 	
-	    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
         ' Any runtime error makes execution continue with the next statement. Each step is gated
         ' only by the values the checks return, so a failed call does not stop the steps after it.
         On Error Resume Next

@@ -14,6 +14,7 @@ Imports ELDETRO
 '   pmsClosing.clsClosingMain.pmsOpenCompare: the opening-compare picture of the account master (Form16.pbOpng_Click)
 '   pmsMarqueeNet4.ExpiryMarquee: Utility > Highlighted Point > Near Expiry Product (mnuutlscrollexp_Click → pmsCallMarquee: the ticker file of the main window)
 '   PmsEngToHinConverterNet4: F9 on the product description of the credit note (Form12.txtPrdDisc_KeyDown)
+'   pmsCommonNet4.clsSmallUtilities.asShowLastFinishedInvoiceAndGross: the last invoice panel of Sale > Sale Entry (mnusaleent_Click → Form3_Load_1)
 '   pmsCommonNet4v2.frmAcGroupHead: the account group heads of Account > Multi Voucher (SK_FrmMultiVoucher: Command8 saves them with the voucher, Text1_TextChanged reads them back)
 Public Class MakerLibraryTests
     Private Shared Sub OpenCompany(ParamArray templates As String())
@@ -355,6 +356,29 @@ Public Class MakerLibraryTests
             Assert.Equal({"ADVERTISEMENT|0.00", "REPAIRS|500.00"}, shown)
         Finally
             frm.Dispose()
+            pms.MDIForm1.Dispose()
+            pms.MDIForm1 = Nothing
+        End Try
+    End Sub
+    <Fact>
+    Public Sub SaleScreenShowsTheLastSavedInvoiceWithItsPartyAndGross()
+        OpenCompany("st_pmsw", "pms")
+        pms.G_Con.Execute("Insert Into party (pcode, pname) Values (11, 'Ram Medicals')")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, paid) Values ('6', #04/01/2026#, #10:00:00#, 1, 80, 0)")
+        pms.G_Con.Execute("Insert Into sale (invno, invdate, invtime, pcode, gross, paid) Values ('7', #04/02/2026#, #11:00:00#, 11, 250, 0)")
+        ' The sale window makes itself a child of the main window, which is on screen.
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()
+        Using New ModalAnswers()
+            Call New MDIFormNew().mnusaleent.PerformClick()
+        End Using
+        Application.DoEvents()
+        Dim sale = Application.OpenForms.OfType(Of Form3)().Single()
+        Try
+            Dim panel = sale._FLX1_2
+            Assert.Equal("7|02/04/2026|Ram Medicals|250.00", String.Join("|", Enumerable.Range(0, 4).Select(Function(c) panel.get_TextMatrix(1, c))))
+        Finally
+            sale.Dispose()
             pms.MDIForm1.Dispose()
             pms.MDIForm1 = Nothing
         End Try
