@@ -3095,28 +3095,28 @@ CREATE TABLE productserve (
 );
 
 CREATE TABLE propertybill (
-  sno TEXT COLLATE NOCASE,
+  sno DOUBLE,
   sdate DATETIME,
-  blockno TEXT COLLATE NOCASE,
+  blockno DOUBLE,
   invdate DATETIME,
-  flatno TEXT COLLATE NOCASE,
+  flatno DOUBLE,
   remarks TEXT COLLATE NOCASE
 );
 
 CREATE TABLE propertybilldetails (
-  sno TEXT COLLATE NOCASE,
-  PropertyNo TEXT COLLATE NOCASE,
+  sno DOUBLE,
+  PropertyNo DOUBLE,
   BillTo DOUBLE,
-  BillToWhon TEXT COLLATE NOCASE,
+  BillToWhon DOUBLE,
   MobileNo TEXT COLLATE NOCASE,
   MonthDate DATETIME,
-  Size TEXT COLLATE NOCASE,
+  Size DOUBLE,
   Gross DOUBLE,
   InvNo TEXT COLLATE NOCASE
 );
 
 CREATE TABLE propertybillproductdetails (
-  sno TEXT COLLATE NOCASE,
+  sno DOUBLE,
   pno1 DOUBLE,
   QTYType DOUBLE,
   QTY DOUBLE,
@@ -3140,7 +3140,9 @@ CREATE TABLE propertymaster (
   propertyname TEXT COLLATE NOCASE,
   rentercode TEXT COLLATE NOCASE,
   BILLTO DOUBLE,
-  propertysize TEXT COLLATE NOCASE
+  propertysize TEXT COLLATE NOCASE,
+  blockno DOUBLE,
+  flattype DOUBLE
 );
 
 CREATE TABLE purchase (

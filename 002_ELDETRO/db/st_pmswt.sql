@@ -54,7 +54,7 @@ CREATE TABLE debitinvnolist (
 CREATE TABLE invnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,

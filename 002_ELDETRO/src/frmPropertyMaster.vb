@@ -1,13 +1,13 @@
 ''' <summary>
 ''' Rented properties billed monthly by frmPropertyBillGeneration: serial, name, size, owner and
-''' renter account codes, and the account billed (BILLTO).
+''' renter account codes, the account billed (BILLTO), and the block and flat type codes the billing filters on.
 ''' </summary>
 Partial Class frmPropertyMaster
     Private dtProperty As DataTable
 
     Private Sub frmPropertyMaster_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        dtProperty = pmsLoadGridMaster(dgMaster, "Select sno, propertyname, propertysize, onwercode, rentercode, BILLTO From PropertyMaster Order By sno",
-                                       "Sno,Property Name,Size,Owner Code,Renter Code,Bill To")
+        dtProperty = pmsLoadGridMaster(dgMaster, "Select sno, propertyname, propertysize, onwercode, rentercode, BILLTO, blockno, flattype From PropertyMaster Order By sno",
+                                       "Sno,Property Name,Size,Owner Code,Renter Code,Bill To,Block No,Flat Type")
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSave.Click

@@ -11,7 +11,10 @@ Imports ELDETRO
 ' Utility > Other Utility > Custom Forms & Reports > Form Master (mnuutlcustomformmaster_Click → Sk_FrmPartyQCmaster, a text
 ' box drawn with Command8 and a click on the canvas Picture7, Accept = Command2 → SK_AcceptQCmasterno);
 ' … > Custom Form Entry (mnuutlcustomformentry_Click → Sk_FrmPartyQCEntry on a saved design, Accept = Command2 →
-' Sk_AcceptQCentrySno).
+' Sk_AcceptQCentrySno);
+' Master Creation > Monthly Rental > Rental Master (PropertyMasterToolStripMenuItem_Click → frmPropertyMaster, Save =
+' cmdSave) and > Rental Billing (PropertyBillingToolStripMenuItem_Click → frmPropertyBillGeneration: a charge by btnOk,
+' the block's properties listed by btnshowrecord, invoice numbers by btnGeneratebill, Save = btnsavebill).
 Public Class LayoutScreenTests
     ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
     ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
@@ -169,6 +172,52 @@ Public Class LayoutScreenTests
             screen.Close()
             Assert.Equal({number & "|1|11"}, Rows("Select sno, qctype, pcode From qcentry"))
             Assert.Equal({number & "|TXT|1|12.5"}, Rows("Select sno, type, indno, indvalue From qcentrydetail"))
+        End Using
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub PropertyOfTheRentalMasterIsBilledForTheMonthByRentalBilling()
+        OpenCompany()
+        ' The bills are written through G_con1, which the program opens beside G_Con when a company is opened.
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
+        pms.Db.Execute("Insert Into propertyblockmaster (sno, PropertyBlockName) Values ('1', 'A Block')")
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, 7, 'Rent')")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim master As New frmPropertyMaster With {.MdiParent = pms.MDIForm1}
+            master.Show()
+            Application.DoEvents()
+            Dim properties = DirectCast(master.dgMaster.DataSource, Data.DataTable)
+            Dim flat = properties.NewRow()
+            flat("sno") = "1" : flat("propertyname") = "Flat A-1" : flat("propertysize") = "100"
+            flat("onwercode") = "11" : flat("rentercode") = "0" : flat("BILLTO") = 11 : flat("blockno") = 1
+            properties.Rows.Add(flat)
+            Press(master.cmdSave)
+            master.Close()
+
+            Dim screen As New frmPropertyBillGeneration With {.MdiParent = pms.MDIForm1}
+            screen.Show()
+            Application.DoEvents()
+            Assert.Equal("1", screen.txtSno.Text)
+            screen.txtBlock.Text = "A Block" : screen.txtBlockno.Text = "1"
+            screen.txtInvdate.Text = Format(Today, "dd/MM/yyyy")
+            screen.txtpno1.Text = "7" : screen.txtitem.Text = "Rent"
+            screen.txtQty.Text = "PROPERTY SIZE" : screen.txtRate.Text = "2.00"
+            Press(screen.btnOk)
+            Press(screen.btnshowrecord)
+            Assert.Equal(1, screen.DGrid1.RowCount)
+            Assert.Equal("Flat A-1|Ram Medicals|200.00", screen.DGrid1(1, 0).Value & "|" & screen.DGrid1(2, 0).Value & "|" & screen.DGrid1(8, 0).Value)
+            Press(screen.btnGeneratebill)
+            Dim invno = CStr(screen.DGrid1(9, 0).Value)
+            Assert.NotEqual("", invno)
+
+            Press(screen.btnsavebill)
+            screen.Close()
+
+            Assert.Equal({"1|1"}, Rows("Select sno, blockno From propertybill"))
+            Assert.Equal({"1|1|11|200|" & invno}, Rows("Select sno, PropertyNo, BillTo, Gross, InvNo From propertybilldetails"))
+            Assert.Equal({invno & "|11|200|Flat A-1"}, Rows("Select invno, pcode, gross, remarks From sale"))
+            Assert.Equal({invno & "|7|100|200"}, Rows("Select invno, pno1, quantity, amount From saledetail"))
         End Using
         pms.MDIForm1.Close()
     End Sub
