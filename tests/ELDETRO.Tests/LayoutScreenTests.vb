@@ -14,7 +14,11 @@ Imports ELDETRO
 ' Sk_AcceptQCentrySno);
 ' Master Creation > Monthly Rental > Rental Master (PropertyMasterToolStripMenuItem_Click → frmPropertyMaster, Save =
 ' cmdSave) and > Rental Billing (PropertyBillingToolStripMenuItem_Click → frmPropertyBillGeneration: a charge by btnOk,
-' the block's properties listed by btnshowrecord, invoice numbers by btnGeneratebill, Save = btnsavebill).
+' the block's properties listed by btnshowrecord, invoice numbers by btnGeneratebill, Save = btnsavebill);
+' Services > Print Control Panel, style Old (mnuservicesdpara_Click → PmsFrmDistributionPara, Accept = ButtonAccept →
+' RK_BillControlAdd, RK_BillHeaderAdd …);
+' the old main window's Reports > Territory / Management Reports (MDIFormOld.mnuutlrptanamanagement → Form111) >
+' Mgtlist > All (mnumgtlistall_Click → PmsMGTReportNet4.listing_Main).
 Public Class LayoutScreenTests
     ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
     ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
@@ -218,6 +222,56 @@ Public Class LayoutScreenTests
             Assert.Equal({"1|1|11|200|" & invno}, Rows("Select sno, PropertyNo, BillTo, Gross, InvNo From propertybilldetails"))
             Assert.Equal({invno & "|11|200|Flat A-1"}, Rows("Select invno, pcode, gross, remarks From sale"))
             Assert.Equal({invno & "|7|100|200"}, Rows("Select invno, pno1, quantity, amount From saledetail"))
+        End Using
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub PrintParametersOfTheOldPrintControlPanelAreSavedUnderTheirRecordName()
+        OpenCompany()
+        ' The menu's "Old" choice opens the panel in the main window.
+        Dim screen As New PmsFrmDistributionPara With {.MdiParent = pms.MDIForm1}
+        screen.Show()
+        Application.DoEvents()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            screen.TextInvoiceType.Text = "SALE"
+            screen.TextReCordName.Text = "MYSALE"
+            screen.TextPageLength.Text = "66"
+            screen.TextHeaderSize.Text = "14"
+            screen.TextQtyFormat.Text = "0.00"
+            Press(screen.ButtonAccept)
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Are You Sure"))
+            screen.Close()
+        End Using
+        Assert.Equal({"MYSALE|11|4444|66|14|True"}, Rows("Select recordname, RemarksStyle, invoiceprintno, pagelength, headersize, Customhead From distributionparameter"))
+        Assert.Equal({"MYSALE|0.00"}, Rows("Select recordname, QtyFormat From distributionpara"))
+        pms.MDIForm1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OldTerritoryReportWindowListsTheStaffFromItsMgtlistMenu()
+        OpenCompany()
+        pms.UseReportDateUniv = True
+        pms.cdt1 = Today.AddDays(-30) : pms.cdt2 = Today
+        pms.DispStack = -1
+        pms.DispRecord = New Object(100, 40) {}
+        pms.Db.Execute("Insert Into dsm (dsmno, dsmname) Values (1, 'Dinesh')")
+        pms.Db.Execute("Insert Into rsm (rsmno, rsmname, dsmno) Values (1, 'Ramesh', 1)")
+        pms.Db.Execute("Insert Into asm (asmno, asmname, rsmno) Values (1, 'Anil', 1)")
+        pms.Db.Execute("Insert Into msr (msrno, msrname, asmno) Values (1, 'Sohan', 1)")
+        Dim oldMain As New MDIFormOld
+        Using answers As New ModalAnswers(DialogResult.OK)
+            oldMain.mnuutlrptanamanagement.PerformClick()
+            Application.DoEvents()
+            Dim window = Application.OpenForms.OfType(Of Form111)().Single()
+            Assert.Same(oldMain, window.Owner)
+            window.mnumgtlistall.PerformClick()
+            Dim grid = window.MSHFlexGrid1
+            Dim shown As New List(Of String)
+            For r = 0 To grid.Rows - 1
+                shown.Add(grid.get_TextMatrix(r, 0) & "|" & grid.get_TextMatrix(r, 1) & "|" & grid.get_TextMatrix(r, 2))
+            Next
+            Assert.Equal({"Level|Name|Reports To", "ASM|Anil|Ramesh", "DSM|Dinesh|", "MSR|Sohan|Anil", "RSM|Ramesh|Dinesh"}, shown.Take(5))
+            window.Close()
         End Using
         pms.MDIForm1.Close()
     End Sub
