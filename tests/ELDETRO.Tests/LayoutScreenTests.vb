@@ -25,6 +25,9 @@ Public Class LayoutScreenTests
     Private Shared Sub OpenCompany(ParamArray templates As String())
         CompanyFile.Open(CompanyFile.Create(templates))
         pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        ' G_con1 is opened beside G_Con when the program opens a company (several screens write through it).
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (11, 'Ram Medicals', 1, 0, 0)")
         pms.Dbopen(0)
@@ -182,9 +185,6 @@ Public Class LayoutScreenTests
     <Fact>
     Public Sub PropertyOfTheRentalMasterIsBilledForTheMonthByRentalBilling()
         OpenCompany()
-        ' The bills are written through G_con1, which the program opens beside G_Con when a company is opened.
-        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
-        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
         pms.Db.Execute("Insert Into propertyblockmaster (sno, PropertyBlockName) Values ('1', 'A Block')")
         pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, 7, 'Rent')")
         Using answers As New ModalAnswers(DialogResult.Yes)
