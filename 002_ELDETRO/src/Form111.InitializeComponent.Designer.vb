@@ -214,7 +214,7 @@ Partial Class Form111
         Me.Command3.Size = New System.Drawing.Size(110, 20)
         Me.Command3.Name = "Command3"
         Me.Command3.TabIndex = 0
-        Me.Command3.Text = "Command3"
+        Me.Command3.Text = "Tool&Bar"
         '
         'Command2
         '
@@ -222,7 +222,7 @@ Partial Class Form111
         Me.Command2.Size = New System.Drawing.Size(110, 20)
         Me.Command2.Name = "Command2"
         Me.Command2.TabIndex = 1
-        Me.Command2.Text = "Command2"
+        Me.Command2.Text = "&Print / Preview"
         '
         'List1
         '
@@ -237,7 +237,7 @@ Partial Class Form111
         Me.Command7.Size = New System.Drawing.Size(110, 20)
         Me.Command7.Name = "Command7"
         Me.Command7.TabIndex = 3
-        Me.Command7.Text = "Command7"
+        Me.Command7.Text = "Sort"
         '
         'OptionButton2
         '
@@ -245,7 +245,7 @@ Partial Class Form111
         Me.OptionButton2.Size = New System.Drawing.Size(110, 20)
         Me.OptionButton2.Name = "OptionButton2"
         Me.OptionButton2.TabIndex = 4
-        Me.OptionButton2.Text = "OptionButton2"
+        Me.OptionButton2.Text = "DES"
         '
         'OptionButton1
         '
@@ -253,7 +253,7 @@ Partial Class Form111
         Me.OptionButton1.Size = New System.Drawing.Size(110, 20)
         Me.OptionButton1.Name = "OptionButton1"
         Me.OptionButton1.TabIndex = 5
-        Me.OptionButton1.Text = "OptionButton1"
+        Me.OptionButton1.Text = "ASC"
         '
         'Frame2
         '
@@ -275,7 +275,7 @@ Partial Class Form111
         Me.Command1.Size = New System.Drawing.Size(110, 20)
         Me.Command1.Name = "Command1"
         Me.Command1.TabIndex = 7
-        Me.Command1.Text = "Command1"
+        Me.Command1.Text = "Re&Ject"
         '
         'UseDate2
         '
@@ -296,35 +296,35 @@ Partial Class Form111
         Me.Label4.Location = New System.Drawing.Point(132, 86)
         Me.Label4.Size = New System.Drawing.Size(110, 20)
         Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
+        Me.Label4.Visible = False
         '
         'Label3
         '
         Me.Label3.Location = New System.Drawing.Point(252, 86)
         Me.Label3.Size = New System.Drawing.Size(110, 20)
         Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
+        Me.Label3.Text = ""
         '
         'Label2
         '
         Me.Label2.Location = New System.Drawing.Point(372, 86)
         Me.Label2.Size = New System.Drawing.Size(110, 20)
         Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
+        Me.Label2.Visible = False
         '
         'Label1
         '
         Me.Label1.Location = New System.Drawing.Point(492, 86)
         Me.Label1.Size = New System.Drawing.Size(110, 20)
         Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
+        Me.Label1.Visible = False
         '
         'Label5
         '
         Me.Label5.Location = New System.Drawing.Point(612, 86)
         Me.Label5.Size = New System.Drawing.Size(110, 20)
         Me.Label5.Name = "Label5"
-        Me.Label5.Text = "Label5"
+        Me.Label5.Text = ""
         '
         'ComboBox1
         '

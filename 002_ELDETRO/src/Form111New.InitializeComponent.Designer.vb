@@ -308,7 +308,7 @@ Partial Class Form111New
         Me.Command7.Size = New System.Drawing.Size(110, 20)
         Me.Command7.Name = "Command7"
         Me.Command7.TabIndex = 4
-        Me.Command7.Text = "Command7"
+        Me.Command7.Text = "Sort"
         '
         'OptionButton2
         '
@@ -316,7 +316,7 @@ Partial Class Form111New
         Me.OptionButton2.Size = New System.Drawing.Size(110, 20)
         Me.OptionButton2.Name = "OptionButton2"
         Me.OptionButton2.TabIndex = 5
-        Me.OptionButton2.Text = "OptionButton2"
+        Me.OptionButton2.Text = "DES"
         '
         'OptionButton1
         '
@@ -324,7 +324,7 @@ Partial Class Form111New
         Me.OptionButton1.Size = New System.Drawing.Size(110, 20)
         Me.OptionButton1.Name = "OptionButton1"
         Me.OptionButton1.TabIndex = 6
-        Me.OptionButton1.Text = "OptionButton1"
+        Me.OptionButton1.Text = "ASC"
         '
         'Frame2
         '
@@ -386,7 +386,7 @@ Partial Class Form111New
         Me.Label3.Location = New System.Drawing.Point(492, 86)
         Me.Label3.Size = New System.Drawing.Size(110, 20)
         Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
+        Me.Label3.Text = ""
         '
         'Label2
         '
@@ -424,7 +424,7 @@ Partial Class Form111New
         Me.Label5.Location = New System.Drawing.Point(132, 114)
         Me.Label5.Size = New System.Drawing.Size(110, 20)
         Me.Label5.Name = "Label5"
-        Me.Label5.Text = "Label5"
+        Me.Label5.Text = ""
         '
         'ComboBox1
         '

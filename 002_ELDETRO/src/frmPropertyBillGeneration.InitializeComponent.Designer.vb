@@ -349,7 +349,7 @@ Partial Public Class frmPropertyBillGeneration
         Me.Column11.Name = "Column11"
         Me.QtyValue.HeaderText = "Qty/Amount"
         Me.QtyValue.Name = "QtyValue"
-        Me.Column12.HeaderText = "Column12"
+        Me.Column12.HeaderText = "Billing On"
         Me.Column12.Name = "Column12"
         Me.Column13.HeaderText = "Rate"
         Me.Column13.Name = "Column13"
