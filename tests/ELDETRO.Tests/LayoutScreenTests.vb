@@ -11,13 +11,23 @@ Imports ELDETRO
 ' Utility > Other Utility > Custom Forms & Reports > Form Master (mnuutlcustomformmaster_Click → Sk_FrmPartyQCmaster, a text
 ' box drawn with Command8 and a click on the canvas Picture7, Accept = Command2 → SK_AcceptQCmasterno);
 ' … > Custom Form Entry (mnuutlcustomformentry_Click → Sk_FrmPartyQCEntry on a saved design, Accept = Command2 →
-' Sk_AcceptQCentrySno).
+' Sk_AcceptQCentrySno);
+' Master Creation > Monthly Rental > Rental Master (PropertyMasterToolStripMenuItem_Click → frmPropertyMaster, Save =
+' cmdSave) and > Rental Billing (PropertyBillingToolStripMenuItem_Click → frmPropertyBillGeneration: a charge by btnOk,
+' the block's properties listed by btnshowrecord, invoice numbers by btnGeneratebill, Save = btnsavebill);
+' Services > Print Control Panel, style Old (mnuservicesdpara_Click → PmsFrmDistributionPara, Accept = ButtonAccept →
+' RK_BillControlAdd, RK_BillHeaderAdd …);
+' the old main window's Reports > Territory / Management Reports (MDIFormOld.mnuutlrptanamanagement → Form111) >
+' Mgtlist > All (mnumgtlistall_Click → PmsMGTReportNet4.listing_Main).
 Public Class LayoutScreenTests
     ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
     ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
     Private Shared Sub OpenCompany(ParamArray templates As String())
         CompanyFile.Open(CompanyFile.Create(templates))
         pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        ' G_con1 is opened beside G_Con when the program opens a company (several screens write through it).
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, prodid) Values ('Test Traders', #" & Today.AddMonths(-6).ToString("MM/dd/yyyy") & "#, #" & Today.AddMonths(6).ToString("MM/dd/yyyy") & "#, 1)")
         pms.Db.Execute("Insert Into party (pcode, pname, accounttype, debit, credit) Values (11, 'Ram Medicals', 1, 0, 0)")
         pms.Dbopen(0)
@@ -169,6 +179,99 @@ Public Class LayoutScreenTests
             screen.Close()
             Assert.Equal({number & "|1|11"}, Rows("Select sno, qctype, pcode From qcentry"))
             Assert.Equal({number & "|TXT|1|12.5"}, Rows("Select sno, type, indno, indvalue From qcentrydetail"))
+        End Using
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub PropertyOfTheRentalMasterIsBilledForTheMonthByRentalBilling()
+        OpenCompany()
+        pms.Db.Execute("Insert Into propertyblockmaster (sno, PropertyBlockName) Values ('1', 'A Block')")
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, 7, 'Rent')")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim master As New frmPropertyMaster With {.MdiParent = pms.MDIForm1}
+            master.Show()
+            Application.DoEvents()
+            Dim properties = DirectCast(master.dgMaster.DataSource, Data.DataTable)
+            Dim flat = properties.NewRow()
+            flat("sno") = "1" : flat("propertyname") = "Flat A-1" : flat("propertysize") = "100"
+            flat("onwercode") = "11" : flat("rentercode") = "0" : flat("BILLTO") = 11 : flat("blockno") = 1
+            properties.Rows.Add(flat)
+            Press(master.cmdSave)
+            master.Close()
+
+            Dim screen As New frmPropertyBillGeneration With {.MdiParent = pms.MDIForm1}
+            screen.Show()
+            Application.DoEvents()
+            Assert.Equal("1", screen.txtSno.Text)
+            screen.txtBlock.Text = "A Block" : screen.txtBlockno.Text = "1"
+            screen.txtInvdate.Text = Format(Today, "dd/MM/yyyy")
+            screen.txtpno1.Text = "7" : screen.txtitem.Text = "Rent"
+            screen.txtQty.Text = "PROPERTY SIZE" : screen.txtRate.Text = "2.00"
+            Press(screen.btnOk)
+            Press(screen.btnshowrecord)
+            Assert.Equal(1, screen.DGrid1.RowCount)
+            Assert.Equal("Flat A-1|Ram Medicals|200.00", screen.DGrid1(1, 0).Value & "|" & screen.DGrid1(2, 0).Value & "|" & screen.DGrid1(8, 0).Value)
+            Press(screen.btnGeneratebill)
+            Dim invno = CStr(screen.DGrid1(9, 0).Value)
+            Assert.NotEqual("", invno)
+
+            Press(screen.btnsavebill)
+            screen.Close()
+
+            Assert.Equal({"1|1"}, Rows("Select sno, blockno From propertybill"))
+            Assert.Equal({"1|1|11|200|" & invno}, Rows("Select sno, PropertyNo, BillTo, Gross, InvNo From propertybilldetails"))
+            Assert.Equal({invno & "|11|200|Flat A-1"}, Rows("Select invno, pcode, gross, remarks From sale"))
+            Assert.Equal({invno & "|7|100|200"}, Rows("Select invno, pno1, quantity, amount From saledetail"))
+        End Using
+        pms.MDIForm1.Close()
+    End Sub
+    <Fact>
+    Public Sub PrintParametersOfTheOldPrintControlPanelAreSavedUnderTheirRecordName()
+        OpenCompany()
+        ' The menu's "Old" choice opens the panel in the main window.
+        Dim screen As New PmsFrmDistributionPara With {.MdiParent = pms.MDIForm1}
+        screen.Show()
+        Application.DoEvents()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            screen.TextInvoiceType.Text = "SALE"
+            screen.TextReCordName.Text = "MYSALE"
+            screen.TextPageLength.Text = "66"
+            screen.TextHeaderSize.Text = "14"
+            screen.TextQtyFormat.Text = "0.00"
+            Press(screen.ButtonAccept)
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Are You Sure"))
+            screen.Close()
+        End Using
+        Assert.Equal({"MYSALE|11|4444|66|14|True"}, Rows("Select recordname, RemarksStyle, invoiceprintno, pagelength, headersize, Customhead From distributionparameter"))
+        Assert.Equal({"MYSALE|0.00"}, Rows("Select recordname, QtyFormat From distributionpara"))
+        pms.MDIForm1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OldTerritoryReportWindowListsTheStaffFromItsMgtlistMenu()
+        OpenCompany()
+        pms.UseReportDateUniv = True
+        pms.cdt1 = Today.AddDays(-30) : pms.cdt2 = Today
+        pms.DispStack = -1
+        pms.DispRecord = New Object(100, 40) {}
+        pms.Db.Execute("Insert Into dsm (dsmno, dsmname) Values (1, 'Dinesh')")
+        pms.Db.Execute("Insert Into rsm (rsmno, rsmname, dsmno) Values (1, 'Ramesh', 1)")
+        pms.Db.Execute("Insert Into asm (asmno, asmname, rsmno) Values (1, 'Anil', 1)")
+        pms.Db.Execute("Insert Into msr (msrno, msrname, asmno) Values (1, 'Sohan', 1)")
+        Dim oldMain As New MDIFormOld
+        Using answers As New ModalAnswers(DialogResult.OK)
+            oldMain.mnuutlrptanamanagement.PerformClick()
+            Application.DoEvents()
+            Dim window = Application.OpenForms.OfType(Of Form111)().Single()
+            Assert.Same(oldMain, window.Owner)
+            window.mnumgtlistall.PerformClick()
+            Dim grid = window.MSHFlexGrid1
+            Dim shown As New List(Of String)
+            For r = 0 To grid.Rows - 1
+                shown.Add(grid.get_TextMatrix(r, 0) & "|" & grid.get_TextMatrix(r, 1) & "|" & grid.get_TextMatrix(r, 2))
+            Next
+            Assert.Equal({"Level|Name|Reports To", "ASM|Anil|Ramesh", "DSM|Dinesh|", "MSR|Sohan|Anil", "RSM|Ramesh|Dinesh"}, shown.Take(5))
+            window.Close()
         End Using
         pms.MDIForm1.Close()
     End Sub
