@@ -24,7 +24,7 @@ CREATE TABLE appactivities (
 CREATE TABLE challaninvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -34,7 +34,7 @@ CREATE TABLE challaninvnolist (
 CREATE TABLE creditinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -44,7 +44,7 @@ CREATE TABLE creditinvnolist (
 CREATE TABLE debitinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -54,7 +54,7 @@ CREATE TABLE debitinvnolist (
 CREATE TABLE invnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -64,7 +64,7 @@ CREATE TABLE invnolist (
 CREATE TABLE journalinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -74,7 +74,7 @@ CREATE TABLE journalinvnolist (
 CREATE TABLE moneyinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -84,7 +84,7 @@ CREATE TABLE moneyinvnolist (
 CREATE TABLE packinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -94,7 +94,7 @@ CREATE TABLE packinvnolist (
 CREATE TABLE purchaseinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -104,7 +104,7 @@ CREATE TABLE purchaseinvnolist (
 CREATE TABLE quotationinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -114,7 +114,7 @@ CREATE TABLE quotationinvnolist (
 CREATE TABLE salesinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -124,7 +124,7 @@ CREATE TABLE salesinvnolist (
 CREATE TABLE transferininvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -134,7 +134,7 @@ CREATE TABLE transferininvnolist (
 CREATE TABLE transferoutinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -144,7 +144,7 @@ CREATE TABLE transferoutinvnolist (
 CREATE TABLE voucherinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -154,7 +154,7 @@ CREATE TABLE voucherinvnolist (
 CREATE TABLE billadjustmentinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -164,7 +164,7 @@ CREATE TABLE billadjustmentinvnolist (
 CREATE TABLE breakageinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -174,7 +174,7 @@ CREATE TABLE breakageinvnolist (
 CREATE TABLE companyorderinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -184,7 +184,7 @@ CREATE TABLE companyorderinvnolist (
 CREATE TABLE mjournalinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -194,7 +194,7 @@ CREATE TABLE mjournalinvnolist (
 CREATE TABLE productinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -204,7 +204,7 @@ CREATE TABLE productinvnolist (
 CREATE TABLE sampleinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,
@@ -214,7 +214,37 @@ CREATE TABLE sampleinvnolist (
 CREATE TABLE surplusinvnolist (
   invno TEXT COLLATE NOCASE,
   SeriesName TEXT COLLATE NOCASE,
-  csno TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE replaceininvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE shortageinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno DOUBLE,
+  usingstatus DOUBLE DEFAULT 0,
+  windowid TEXT COLLATE NOCASE,
+  CL TEXT COLLATE NOCASE,
+  invdate DATETIME
+);
+
+CREATE TABLE stocktransferinvnolist (
+  invno TEXT COLLATE NOCASE,
+  SeriesName TEXT COLLATE NOCASE,
+  csno DOUBLE,
   usingstatus DOUBLE DEFAULT 0,
   windowid TEXT COLLATE NOCASE,
   CL TEXT COLLATE NOCASE,

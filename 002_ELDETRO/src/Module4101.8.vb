@@ -2,7 +2,8 @@ Option Strict Off
 Option Explicit On
 Partial Module Module4101
     ''' <summary>
-    ''' Opens the replacement in screen. Menu4101 picks the mode (8401 new, 8402 modify, 8403 delete).
+    ''' Opens the replacement in screen. Menu4101 picks the mode (8401 new, 8402 modify, 8403 delete); a new note
+    ''' gets the next number.
     ''' </summary>
     Public Sub ReplaceInLoad(ByVal frm As Object)
         On Error Resume Next
@@ -20,6 +21,12 @@ Partial Module Module4101
         End If
         frm.Show()
         frm.BringToFront()
+        ' A new note is proposed the next replacement in number (Text6, creditno), as the other settlement screens
+        ' number theirs through their numbering object.
+        If Menu4101 <> 8402 And Menu4101 <> 8403 Then
+            pmsessgballReplacein.Main(ADOStrcnn, ADOStrcnn3, loginoperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
+            pmsessgballReplacein.JK_NewMultiSeriesNo_All(frm.Text6, "", frm.Text1.Text, "", "replacein", "creditno", "creditdate", False, 0, frm.Handle.ToInt32, 0)
+        End If
         frm.TextParty.Focus()
     End Sub
 End Module
