@@ -491,20 +491,33 @@ Partial Friend Class Form1201
         Me.PmsUCMultiUnit1.Visible = False
         Me.PmsUCMultiUnit2.Visible = False
         Me._Frame1_3.Visible = False
-        ' Plain layout: the entry controls six to a row, the grids full width below them.
+        ' Plain usable layout: the boxes a user fills, each under the caption of what the module reads it as (header,
+        ' the line over the item grid, the totals); the boxes only the code fills or reads are kept on the form hidden.
         Dim entry() As System.Windows.Forms.Control = {Me.Check1, Me.Check2, Me.cmdAddlInfo, Me.Combo8, Me.Combo11, Me.Combo13, Me.Combo15, Me.Command1, Me.Command2, Me.Command4, Me.Command5, Me.LabelAdj, Me.lblPack, Me.lblQtyDesc, Me.lblUnitf5, Me.lblUnitNo, Me.List26, Me.List27, Me.MaskEdBox1, Me.MaskEdBox2, Me.Option1, Me.Option2, Me.PmsUCMultiUnit1, Me.PmsUCMultiUnit2, Me.Text1, Me.Text2, Me.Text3, Me.Text4, Me.Text5, Me.Text6, Me.Text8, Me.Text9, Me.Text10, Me.Text11, Me.Text12, Me.Text13, Me.Text14, Me.Text15, Me.Text16, Me.Text18, Me.Text19, Me.Text20, Me.Text21, Me.Text22, Me.Text23, Me.Text24, Me.Text25, Me.Text26, Me.Text28, Me.Text29, Me.Text33, Me.Text35, Me.Text36, Me.Text37, Me.Text38, Me.Text39, Me.Text40, Me.Text41, Me.Text42, Me.Text43, Me.Text44, Me.Text45, Me.Text46, Me.Text47, Me.Text48, Me.Text49, Me.Text51, Me.Text52, Me.Text53, Me.Text54, Me.Text63, Me.Text66, Me.Text67, Me.Text68, Me.Text69, Me.Text70, Me.Text71, Me.Text72, Me.Text73, Me.Text74, Me.Text75, Me.Text76, Me.Text77, Me.Text78, Me.Text79, Me.Text81, Me.Text82, Me.Text83, Me.Text84, Me.Text85, Me.Text88, Me.Text89, Me.Text90, Me.Text95, Me.Text96, Me.Text188, Me.Text222, Me.Text223, Me.Text666, Me.TextOrd, Me.TextPPlan, Me.TextPrd, Me.TextPType, Me.txtBatchTo, Me.txtCstSuff, Me.txtDisOn, Me.txtExcise, Me.txtExciseAmt, Me.txtFalseScheme, Me.txtKmas, Me.txtKOT, Me.txtKOTAmt, Me.txtlessExForDisc, Me.txtOrgMrp, Me.txtPrdDisc, Me.txtProdPack, Me.txtProdPos, Me.txtProdPosReturn, Me.txtStripBoxLocation, Me.txtTinCode, Me._CmbTax_0, Me._CmbTax_1, Me._Label23_16, Me._Label23_17, Me._LabelShow_39, Me._txtDiscCommon_0, Me._txtDiscCommon_1, Me._txtDiscCommon_2, Me._txtDiscCommon_3, Me._txtDiscCommon_4, Me._txtDiscCommon_5, Me._txtDiscCommon_6, Me._txtDiscCommon_7, Me._txtDiscCommon_8, Me._txtDiscCommon_9, Me._txtDiscCommon_10, Me._txtDiscCommon_11, Me._txtDiscCommon_12, Me._txtDiscCommon_13, Me._txtDiscCommon_14, Me._txtDiscCommon_15}
+        Dim shown() As System.Windows.Forms.Control = {Me.Text26, Me.Text6, Me.Text5, Me.Text29, Me.Text48, Me.Text45, Me.Text47, Me.TextPrd, Me.Text13, Me.MaskEdBox2, Me.Text3, Me.Text23, Me.Text8, Me.Text22, Me.Text21, Me.Text37, Me.Text9, Me.Command1, Me.Text20, Me.Text12, Me.Text43, Me.Text42, Me.Text14, Me.Command2}
+        Dim captions() As String = {"Entry No.", "Date", "Invoice No.", "Invoice Date", "Cash/Credit", "Party", "Party Code", "Product", "Batch No.", "Mfg.", "Exp.", "MRP", "Pur.Rate", "Qty.", "Free", "Disc%", "Amount", "", "No. of Items", "Total", "Discount", "Tax", "Gross", ""}
+        Dim lefts() As Integer = {8, 118, 228, 368, 478, 8, 318, 8, 258, 368, 448, 538, 618, 698, 768, 838, 908, 998, 8, 118, 228, 338, 448, 568}
+        Dim widths() As Integer = {100, 100, 130, 100, 100, 300, 80, 240, 100, 70, 80, 70, 70, 60, 60, 60, 80, 70, 100, 100, 100, 100, 110, 90}
+        Dim tops() As Integer = {24, 24, 24, 24, 24, 70, 70, 116, 116, 116, 116, 116, 116, 116, 116, 116, 116, 116, 520, 520, 520, 520, 520, 520}
         For i As Integer = 0 To entry.Length - 1
-            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
-            entry(i).TabIndex = i
+            entry(i).Visible = False
+            entry(i).TabStop = False
         Next
-        Me.Grid2.SetBounds(8, 632, 890, 180)
-        Me.Grid2.TabIndex = 141
-        Me.ListGrid2.SetBounds(8, 818, 890, 180)
-        Me.ListGrid2.TabIndex = 142
-        Me.MSHFlexItemList.SetBounds(8, 1004, 890, 180)
-        Me.MSHFlexItemList.TabIndex = 143
-        Me.Sk_AdjustGrid.SetBounds(8, 1190, 890, 180)
-        Me.Sk_AdjustGrid.TabIndex = 144
+        For i As Integer = 0 To shown.Length - 1
+            shown(i).SetBounds(lefts(i), tops(i), widths(i), 22)
+            shown(i).TabIndex = i
+            shown(i).TabStop = True
+            shown(i).Visible = True
+            If captions(i) <> "" Then Me.Controls.Add(New System.Windows.Forms.Label With {.Text = captions(i), .AutoSize = False, .Left = lefts(i), .Top = tops(i) - 17, .Width = widths(i), .Height = 16})
+        Next
+        Me.Command1.Text = "&Add"
+        Me.MSHFlexItemList.SetBounds(8, 146, 1060, 350)
+        Me.MSHFlexItemList.TabIndex = shown.Length
+        Me.MSHFlexItemList.TabStop = False
+        For Each grid As System.Windows.Forms.Control In {Me.Grid2, Me.ListGrid2, Me.Sk_AdjustGrid}
+            grid.SetBounds(8, 146, 1060, 350)
+            grid.Visible = False
+        Next
         Me.CmbTax.SetIndex(Me._CmbTax_0, CType(0, Short))
         Me.CmbTax.SetIndex(Me._CmbTax_1, CType(1, Short))
         Me.Frame1.SetIndex(Me._Frame1_3, CType(3, Short))
@@ -528,7 +541,7 @@ Partial Friend Class Form1201
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_14, CType(14, Short))
         Me.txtDiscCommon.SetIndex(Me._txtDiscCommon_15, CType(15, Short))
         Me.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(910, 1386)
+        Me.ClientSize = New System.Drawing.Size(1080, 560)
         Me.Controls.AddRange(entry)
         Me.Controls.Add(Me.Grid2)
         Me.Controls.Add(Me.ListGrid2)

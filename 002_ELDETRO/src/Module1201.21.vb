@@ -3,7 +3,7 @@ Option Explicit On
 Partial Module Module1201
     ''' <summary>
     ''' Opens the transfer in screen for a new entry (an empty entType) or an edit ("Modify"); P_CompAdd
-    ''' fills the cash/credit list.
+    ''' fills the cash/credit list; a new entry gets the next number.
     ''' </summary>
     Public Sub TransferInLoad(ByVal frm As Object, Optional ByVal entType As String = "")
         On Error Resume Next
@@ -20,6 +20,11 @@ Partial Module Module1201
         End If
         frm.Show()
         frm.BringToFront()
+        ' A new entry is proposed the next entry number (Text26, sno) through the module's numbering object.
+        If entType.Trim <> "Modify" Then
+            pmsessgballTransferin.Main(ADOStrcnn, ADOStrcnn3, loginoperator, asLoginDate, asLoginTime, RunFromNode, NOMISSINGINVONCLIENT)
+            pmsessgballTransferin.JK_NewMultiSeriesNo_All(frm.Text26, "", frm.Text6.Text, "", "transferin", "sno", "sdate", False, 0, frm.Handle.ToInt32, 0)
+        End If
         frm.Text6.Focus()
     End Sub
 End Module

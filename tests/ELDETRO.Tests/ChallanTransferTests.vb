@@ -10,9 +10,12 @@ Imports ELDETRO
 '   DistributionAdd → RK_ReturnF5_Add "SALE"; F5 on the saved invoice reads its returns back, Rk_ReturnRead)
 '  Settlement > Transfer Out, reopening a saved transfer for edit (mnusetttraoutent_Click → Form1101, TransferOutLoad;
 '   its number typed in → Text5_TextChanged → TransferOutEditRead)
-'  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad; Accept = Command2 → ShortageAdd)
-'  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad; Accept = Command2 → TransferInAdd;
-'   edit: TransferInLoad "Modify" + TransferInEditRead)
+'  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad proposes the number; Accept = Command2 →
+'   ShortageAdd)
+'  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad proposes the number; product box Down
+'   → its list; Enter on the amount → Add = Command1 → dm_TINAddProductItemInGrid; Accept = Command2 → TransferInAdd;
+'   edit: the number + Enter → TransferInEditRead)
+'  Settlement > Replacement In / Godown Stock Transfer: the proposed number (ReplaceInLoad, StockTraLoad)
 Public Class ChallanTransferTests
     ' A company in its financial year with a party (pcode 11) and two products, each with one batch in stock.
     Private Shared Sub OpenCompany()
@@ -20,6 +23,11 @@ Public Class ChallanTransferTests
         CompanyFile.Open(file)
         pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
         pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        ' The OleDb connections the program opens with the company: the company file and the number pools.
+        pms.G_OleCon = Activator.CreateInstance(GetType(pms).GetField("G_OleCon").FieldType, pms.ADOStrcnn)
+        pms.G_OleCon.Open()
+        pms.G_OleCon2 = Activator.CreateInstance(GetType(pms).GetField("G_OleCon2").FieldType, pms.ADOStrcnn3)
+        pms.G_OleCon2.Open()
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #" & Format(Today.AddYears(-1), "MM/dd/yyyy") & "#, #" & Format(Today.AddYears(1), "MM/dd/yyyy") & "#, '09')")
         pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling, showcurrencybox) Values (0, 0, 0, 0)")
         pms.Db.Execute("Insert Into party (pcode, pname, city, statecode, accounttype, debit, credit) Values (11, 'Ram Medicals', 'Agra', '09', 1, 0, 0)")
@@ -45,6 +53,16 @@ Public Class ChallanTransferTests
         Return found
     End Function
 
+    ' A new document's number is proposed by a worker thread (pmsEssGbNetAll) that writes it into the screen's number
+    ' box through the window; the window has to be pumped until it arrives (and before it closes).
+    Private Shared Function ProposedNumber(box As Control, Optional before As String = "") As String
+        Dim waited = Stopwatch.StartNew()
+        Do While (box.Text = "" OrElse box.Text = before) AndAlso waited.ElapsedMilliseconds < 20000
+            Application.DoEvents()
+        Loop
+        Return box.Text
+    End Function
+
     ' The screens size themselves to the main window and become its children.
     Private Shared Function MainWindow() As Form
         Dim main As New Form With {.IsMdiContainer = True}
@@ -63,7 +81,7 @@ Public Class ChallanTransferTests
             frm.Text6.Text = Format(Now, "dd/MM/yyyy")
             pms.Menu3105 = 201
             ShortageLoad(frm)
-            frm.Text5.Text = "1"
+            Assert.Equal("1", ProposedNumber(frm.Text5))
             For Each item In {({"Alpha Tab", "1", "A1", "3", "8"}), ({"Beta Syrup", "2", "B1", "2", "40"})}
                 frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text13.Text = item(2)
                 frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
@@ -76,7 +94,9 @@ Public Class ChallanTransferTests
             Assert.Equal({"1|2|104|104"}, Rows("Select invno, noitem, total, gross From shortage"))
             Assert.Equal({"1|1|A1|3|8|24|1", "1|2|B1|2|40|80|1"}, Rows("Select invno, pno1, batchno, quantity, rate, amount, pno2 From shortagedetail Order By pno1"))
             Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
-            ' Typing the number again brings the voucher back for edit.
+            ' The screen is ready for the next voucher, numbered after the saved one; typing the number again brings the
+            ' voucher back for edit.
+            Assert.Equal("2", ProposedNumber(frm.Text5, "1"))
             frm.Text5.Text = ""
             frm.Text5.Text = "1"
             Assert.Equal("&Modify|2", frm.Command2.Text & "|" & frm.List1.Items.Count)
@@ -89,19 +109,32 @@ Public Class ChallanTransferTests
     Public Sub TransferInSavesHeaderDetailsAddsStockCreditsThePartyAndOpensForEdit()
         OpenCompany()
         Dim main = MainWindow()
+        Dim frm As New Form1201
+        frm.MdiParent = main
+        TransferInLoad(frm, "")
+        ' Down in the product box opens the product list; Enter there keeps its first row.
+        Using pick As New Timer With {.Interval = 50}
+            AddHandler pick.Tick, Sub()
+                                      For Each shown In Application.OpenForms.OfType(Of SK_FrmMulticolSelection)().Where(Function(f) f.Modal).ToList()
+                                          shown.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New KeyEventArgs(Keys.Return)})
+                                      Next
+                                  End Sub
+            pick.Start()
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.TextPrd, {New KeyEventArgs(Keys.Down)})
+        End Using
+        Assert.Equal("Alpha Tab|1", frm.TextPrd.Text & "|" & frm.TextPrd.AccessibleDescription)
+        Assert.Equal("1", ProposedNumber(frm.Text26))
         Using answers As New ModalAnswers(DialogResult.Yes)
-            Dim frm As New Form1201
-            frm.MdiParent = main
-            TransferInLoad(frm, "")
-            frm.Text26.Text = "1" : frm.Text5.Text = "BR-77"
+            frm.Text5.Text = "BR-77"
             frm.Text47.Text = "11" : frm.Text45.Text = "Ram Medicals" : frm.Text48.Text = "Credit"
-            ' The item boxes as the product and batch pickers leave them; dm_TINAddProductItemInGrid puts them in the grid.
-            For Each item In {({"Alpha Tab", "1", "A1", "12", "8", "5", "40"}), ({"Beta Syrup", "2", "N9", "60", "40", "2", "80"})}
+            ' The line's boxes typed, Enter on the amount (left empty: quantity times rate) adds the line (Add); the items
+            ' and the gross are counted.
+            For Each item In {({"Alpha Tab", "1", "A1", "12", "8", "5"}), ({"Beta Syrup", "2", "N9", "60", "40", "2"})}
                 frm.TextPrd.Text = item(0) : frm.TextPrd.AccessibleDescription = item(1) : frm.Text13.Text = item(2)
-                frm.Text23.Text = item(3) : frm.Text8.Text = item(4) : frm.Text22.Text = item(5) : frm.Text9.Text = item(6)
-                dm_TINAddProductItemInGrid(frm)
+                frm.Text23.Text = item(3) : frm.Text8.Text = item(4) : frm.Text22.Text = item(5)
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.Text9, {New KeyEventArgs(Keys.Return)})
             Next
-            frm.Text20.Text = "2" : frm.Text14.Text = "120"
+            Assert.Equal("2|120.00", frm.Text20.Text & "|" & frm.Text14.Text)
             frm.Command2.PerformClick()
             Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
 
@@ -110,17 +143,37 @@ Public Class ChallanTransferTests
             Assert.Equal({"1|A1|15", "2|B1|5", "2|N9|2"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno"))
             Assert.Equal({"120"}, Rows("Select credit From party Where pcode = 11"))
 
-            ' Settlement > Transfer In, edit: the entry number read back fills the party and the grid.
+            ' The screen is ready for the next entry, numbered after the saved one; Settlement > Transfer In, edit: the
+            ' entry number typed in and Enter read it back (party and grid).
+            Assert.Equal("2", ProposedNumber(frm.Text26, "1"))
             Dim edit As New Form1201
             edit.MdiParent = main
             TransferInLoad(edit, "Modify")
             edit.Text26.Text = "1"
-            TransferInEditRead(edit, New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
-            Assert.Equal("11|Ram Medicals|A1|N9", edit.Text47.Text & "|" & edit.Text45.Text & "|" & edit.MSHFlexItemList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexItemList.get_TextMatrix(2, 1))
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(edit.Text26, {New KeyEventArgs(Keys.Return)})
+            Assert.Equal("&Modify|11|Ram Medicals|A1|N9", edit.Command2.Text & "|" & edit.Text47.Text & "|" & edit.Text45.Text & "|" & edit.MSHFlexItemList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexItemList.get_TextMatrix(2, 1))
             frm.Close() : edit.Close()
         End Using
         main.Close()
     End Sub
+    ' Settlement > Replacement In and Settlement > Godown Stock Transfer open on the number after the last one saved
+    ' (ReplaceInLoad / StockTraLoad through their modules' numbering objects and number pools).
+    <Fact>
+    Public Sub ReplacementInAndGodownTransferOpenOnTheNextNumber()
+        OpenCompany()
+        pms.Db.Execute("Insert Into replacein (creditno, pcode, creditdate) Values ('1', '11', #" & Format(Today, "MM/dd/yyyy") & "#)")
+        pms.Db.Execute("Insert Into stocktransfer (transferno, pno1, batchno, quantity, sdate) Values (4, 1, 'A1', 1, #" & Format(Today, "MM/dd/yyyy") & "#)")
+        Dim main = MainWindow()
+        pms.Menu4101 = 8401
+        Dim replaceIn As New Form4101 With {.MdiParent = main}
+        ReplaceInLoad(replaceIn)
+        Dim transfer As New strans With {.MdiParent = main}
+        StockTraLoad(transfer, 0)
+        Assert.Equal("2|5", ProposedNumber(replaceIn.Text6) & "|" & ProposedNumber(transfer.txttno))
+        replaceIn.Close() : transfer.Close()
+        main.Close()
+    End Sub
+
     <Fact>
     Public Sub SaleChallanSavesHeaderDetailsTakesStockAndOpensForEdit()
         OpenCompany()
