@@ -4347,7 +4347,8 @@ CREATE TABLE StockTransfer (
   lbJrlNo TEXT COLLATE NOCASE,
   lrno TEXT COLLATE NOCASE,
   Remarks TEXT COLLATE NOCASE,
-  TotalFarechargeperqtyamt DOUBLE
+  TotalFarechargeperqtyamt DOUBLE,
+  lbtamt DOUBLE
 );
 
 CREATE TABLE surplus (

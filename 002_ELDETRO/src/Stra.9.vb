@@ -9,6 +9,8 @@ Partial Module Stra
     Public Sub StockTraLoad(Optional ByVal frm As Object = Nothing, Optional ByVal mode As Integer = 0)
         On Error Resume Next
         If frm Is Nothing Then frm = strans
+        ' The lines of the transfer just saved go (Rows = 2 alone kept the first one, saved again with the next transfer).
+        frm.MSHFlexGrid1.Clear()
         Call Sk_ResizeStockTfrDtlGrid(frm)
         Call TextClear(frm)
         frm.Text = "Godown Stock Transfer"

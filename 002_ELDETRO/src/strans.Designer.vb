@@ -118,20 +118,33 @@ Partial Friend Class strans
         Me.txtqtyG.Name = "txtqtyG"
         Me.txtRemarks.Name = "txtRemarks"
         Me.txttno.Name = "txttno"
-        Me.Command2.Text = "Command2"
         Me.PmsUCMultiUnit1.Visible = False
-        ' Plain layout: the entry controls six to a row, the grids full width below them.
+        ' Plain usable layout: the boxes a user fills, each under the caption of what Stra reads it as (header, the line
+        ' over the transfer grid, the batch list of the from godown beside it); the boxes only the code fills are hidden.
         Dim entry() As System.Windows.Forms.Control = {Me.Command2, Me.Label8, Me.LblAmount, Me.lblPack, Me.MaskEdBox1, Me.PmsUCMultiUnit1, Me.Text1, Me.Text2, Me.Text4, Me.Text6, Me.Text8, Me.Text10, Me.Text11, Me.Text14, Me.txtcharge, Me.txtDrivername, Me.txtFarechargeQty, Me.txtJrnlNo, Me.txtlbamt, Me.txtlbcharge, Me.txtlbdrpcode, Me.txtlbjrno, Me.txtLorryNo, Me.txtlrpcode, Me.txtpcode, Me.txtProdPos, Me.txtqtyfarechargeperqtyamt, Me.txtqtyG, Me.txtRemarks, Me.txttno}
+        Dim shown() As System.Windows.Forms.Control = {Me.txttno, Me.MaskEdBox1, Me.txtRemarks, Me.txtLorryNo, Me.txtDrivername, Me.Text10, Me.Text11, Me.Text6, Me.Text1, Me.Text8, Me.txtqtyG, Me.Command2}
+        Dim captions() As String = {"Transfer No.", "Date", "Remarks", "Lorry No.", "Driver Name", "Product", "P.Code", "From Godown", "Batch No.", "To Godown", "Quantity", ""}
+        Dim lefts() As Integer = {8, 118, 228, 478, 588, 8, 258, 328, 458, 568, 698, 798}
+        Dim widths() As Integer = {100, 100, 240, 100, 140, 240, 60, 120, 100, 120, 90, 90}
+        Dim tops() As Integer = {24, 24, 24, 24, 24, 70, 70, 70, 70, 70, 70, 70}
         For i As Integer = 0 To entry.Length - 1
-            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
-            entry(i).TabIndex = i
+            entry(i).Visible = False
+            entry(i).TabStop = False
         Next
-        Me.MsFlexGrid2.SetBounds(8, 138, 890, 180)
-        Me.MsFlexGrid2.TabIndex = 30
-        Me.MSHFlexGrid1.SetBounds(8, 324, 890, 180)
-        Me.MSHFlexGrid1.TabIndex = 31
+        For i As Integer = 0 To shown.Length - 1
+            shown(i).SetBounds(lefts(i), tops(i), widths(i), 22)
+            shown(i).TabIndex = i
+            shown(i).TabStop = True
+            shown(i).Visible = True
+            If captions(i) <> "" Then Me.Controls.Add(New System.Windows.Forms.Label With {.Text = captions(i), .AutoSize = False, .Left = lefts(i), .Top = tops(i) - 17, .Width = widths(i), .Height = 16})
+        Next
+        Me.Command2.Text = "&Accept"
+        Me.MSHFlexGrid1.SetBounds(8, 104, 890, 300)
+        Me.MSHFlexGrid1.TabIndex = shown.Length + 1
+        Me.MsFlexGrid2.SetBounds(908, 104, 300, 300)
+        Me.MsFlexGrid2.TabIndex = shown.Length
         Me.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(910, 520)
+        Me.ClientSize = New System.Drawing.Size(1216, 420)
         Me.Controls.AddRange(entry)
         Me.Controls.Add(Me.MsFlexGrid2)
         Me.Controls.Add(Me.MSHFlexGrid1)
