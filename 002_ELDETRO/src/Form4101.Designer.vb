@@ -135,19 +135,32 @@ Partial Friend Class Form4101
         Me.Check1.Text = "Check1"
         Me.Command2.Text = "Command2"
         Me.Command4.Text = "Command4"
-        ' Plain layout: the entry controls six to a row, the grids full width below them.
+        ' Plain usable layout: the boxes a user fills, each under the caption of what Module4101 reads it as (header, the
+        ' line over dg, the totals ReplaceInGridCalculation fills); the boxes only the code fills are hidden.
         Dim entry() As System.Windows.Forms.Control = {Me.Check1, Me.Combo5, Me.Combo8, Me.Command2, Me.Command4, Me.Label40, Me.Text1, Me.Text2, Me.Text5, Me.Text6, Me.Text7, Me.Text9, Me.Text10, Me.text11, Me.Text12, Me.Text13, Me.text14, Me.Text16, Me.Text17, Me.Text18, Me.Text19, Me.text21, Me.Text22, Me.Text25, Me.Text28, Me.Text29, Me.Text30, Me.Text31, Me.Text32, Me.Text33, Me.TextParty, Me.textprd, Me.Text23, Me.Text24, Me.Command1}
+        Dim shown() As System.Windows.Forms.Control = {Me.Text6, Me.Text1, Me.TextParty, Me.Text29, Me.Text31, Me.Combo5, Me.textprd, Me.Text13, Me.Text12, Me.text21, Me.Text10, Me.text14, Me.Text23, Me.Text24, Me.Command1, Me.Text7, Me.Text5, Me.Text16, Me.Command2}
+        Dim captions() As String = {"Credit No.", "Date", "Party", "L.R. No.", "Transport", "Kind", "Product", "Batch No. (F11)", "Exp.", "MRP", "Rate", "Disc%", "Qty.", "Free", "", "No. of Items", "Amount", "Gross", ""}
+        Dim lefts() As Integer = {8, 118, 228, 538, 648, 8, 118, 348, 458, 538, 608, 678, 738, 798, 858, 8, 118, 228, 348}
+        Dim widths() As Integer = {100, 100, 300, 100, 160, 100, 220, 100, 70, 60, 60, 50, 50, 50, 70, 100, 100, 110, 90}
+        Dim tops() As Integer = {24, 24, 24, 24, 24, 70, 70, 70, 70, 70, 70, 70, 70, 70, 70, 420, 420, 420, 420}
         For i As Integer = 0 To entry.Length - 1
-            entry(i).SetBounds(8 + (i Mod 6) * 150, 8 + (i \ 6) * 26, 144, 22)
-            entry(i).TabIndex = i
+            entry(i).Visible = False
+            entry(i).TabStop = False
         Next
-        Me.dg.SetBounds(8, 164, 890, 180)
-        Me.dg.TabIndex = entry.Length
+        For i As Integer = 0 To shown.Length - 1
+            shown(i).SetBounds(lefts(i), tops(i), widths(i), 22)
+            shown(i).TabIndex = i
+            shown(i).TabStop = True
+            shown(i).Visible = True
+            If captions(i) <> "" Then Me.Controls.Add(New System.Windows.Forms.Label With {.Text = captions(i), .AutoSize = False, .Left = lefts(i), .Top = tops(i) - 17, .Width = widths(i), .Height = 16})
+        Next
+        Me.dg.SetBounds(8, 104, 920, 290)
+        Me.dg.TabIndex = shown.Length
         ' Lines come only from Command1 and ReplaceInEditRead (which fills the last row after Rows.Add).
         Me.dg.AllowUserToAddRows = False
         Me.dg.ColumnCount = 21
         Me.AutoScroll = True
-        Me.ClientSize = New System.Drawing.Size(910, 360)
+        Me.ClientSize = New System.Drawing.Size(940, 460)
         Me.Controls.AddRange(entry)
         Me.Controls.Add(Me.dg)
         Me.KeyPreview = True

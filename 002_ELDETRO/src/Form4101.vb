@@ -30,6 +30,56 @@ Partial Friend Class Form4101
     End Function
 
     ''' <summary>
+    ''' Enter on a credit number reads that note back for edit (ReplaceInEditRead: Modify when it is saved, Accept
+    ''' when not), and the totals are counted from its lines.
+    ''' </summary>
+    Private Sub Text6_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text6.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return Or Text6.Text.Trim = "" Then Exit Sub
+        eventArgs.SuppressKeyPress = True
+        Call ReplaceInEditRead(Me)
+        Call ReplaceInGridCalculation(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Enter or Down in the party box lists the parties; the name picked goes into TextParty and its code into
+    ''' TextParty.Tag, the code ReplaceInGridAdd lists the party's sales by and ReplaceInAdd saves.
+    ''' </summary>
+    Private Sub TextParty_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TextParty.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return And eventArgs.KeyCode <> Keys.Down Then Exit Sub
+        Dim code As New TextBox
+        Sk_MultiColSelectionWindow(code, "Select pname, pcode, city From party Order By pname", G_Con, Combo5, "PARTY NAME,P.CODE,CITY", "3500,800,1500", "1,7,1", 0, 1, Nothing, "PARTY SELECTION WINDOW")
+        If code.Text.Trim = "" Then Exit Sub
+        TextParty.Tag = code.Text.Trim
+        TextParty.Text = SK_CodeStr("pname", "pcode", code.Text.Trim, "party", G_Con)
+    End Sub
+
+    ''' <summary>
+    ''' Enter or Down in the product box lists the products (as the replacement out screen's product box does); the
+    ''' name picked goes into textprd and its number into textprd.Tag, the product of the line.
+    ''' </summary>
+    Private Sub textprd_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles textprd.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return And eventArgs.KeyCode <> Keys.Down Then Exit Sub
+        If eventArgs.KeyCode = Keys.Return And Val(textprd.Tag) > 0 Then Text13.Focus() : Exit Sub
+        If Sk_ModSelection.asBrowsProduct("REPLACE IN", Nothing, textprd, Nothing, Nothing, Text13, 0, 1, True) <> 0 Then Exit Sub
+        textprd.Tag = textprd.AccessibleDescription
+        Text13.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Enter on a box of the line moves to the next one; on the free quantity, the line's last box, it adds the line
+    ''' (Command1).
+    ''' </summary>
+    Private Sub LineBox_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Combo5.KeyDown, Text13.KeyDown, Text12.KeyDown, text21.KeyDown, Text10.KeyDown, Text23.KeyDown, Text24.KeyDown, text14.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return Then Exit Sub
+        eventArgs.SuppressKeyPress = True
+        If eventSender Is Text24 Then Command1.PerformClick() Else SelectNextControl(eventSender, True, True, False, True)
+    End Sub
+
+    ''' <summary>
     ''' Ctrl+D or F11 in the batch box lists the product's batches (what the party was sold, else the stock) and takes
     ''' the chosen one's batch, expiry, rate, scheme and MRP into the line (ReplaceInGridAdd, which nothing called),
     ''' as the replacement out screen lists its batches from its batch box.
@@ -61,11 +111,13 @@ Partial Friend Class Form4101
     End Sub
 
     ''' <summary>
-    ''' Accept / Modify / Delete: ReplaceInAdd saves the lines of dg, and the screen is reloaded.
+    ''' Accept / Modify / Delete: a new note's proposed number is taken (JK_AcceptAll), ReplaceInAdd saves the lines
+    ''' of dg, and the screen is reloaded.
     ''' </summary>
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         On Error Resume Next
         If Not ConfirmSave() Then Exit Sub
+        If Command2.Text = "&Accept" Then pmsessgballReplacein.JK_AcceptAll(Text6.Text, "replacein", Me.Handle.ToInt32)
         Call ReplaceInAdd(Me)
         Call ReplaceInLoad(Me)
     End Sub

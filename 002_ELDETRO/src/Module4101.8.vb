@@ -18,6 +18,9 @@ Partial Module Module4101
             frm.Text = "Replacement In Entry"
             frm.Command2.Text = "&Accept"
             frm.Text1.Text = Format(Today, "dd/MM/yyyy")
+            ' The lines of the note just saved go, and the totals with them (they stayed and were saved again).
+            frm.dg.Rows.Clear()
+            Call ReplaceInGridCalculation(frm)
         End If
         frm.Show()
         frm.BringToFront()

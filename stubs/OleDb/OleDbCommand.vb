@@ -279,6 +279,8 @@ Namespace Global.System.Data.OleDb
         Friend Function BindValue() As Object
             Dim v = Value
             If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
+            ' A number bound as a whole-number type is stored as one (Val's 1.0 under OleDbType.Integer went in as "1.0").
+            If _typeSet AndAlso (TypeOf v Is Double OrElse TypeOf v Is Single OrElse TypeOf v Is Decimal) AndAlso (_type = OleDbType.Integer OrElse _type = OleDbType.SmallInt OrElse _type = OleDbType.BigInt) Then Return CLng(v)
             If _typeSet AndAlso TypeOf v Is String Then
                 Dim s = CStr(v)
                 Try
