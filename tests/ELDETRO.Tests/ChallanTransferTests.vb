@@ -15,7 +15,8 @@ Imports ELDETRO
 '  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad proposes the number; product box Down
 '   → its list; Enter on the amount → Add = Command1 → dm_TINAddProductItemInGrid; Accept = Command2 → TransferInAdd;
 '   edit: the number + Enter → TransferInEditRead)
-'  Settlement > Replacement In / Godown Stock Transfer: the proposed number (ReplaceInLoad, StockTraLoad)
+'  Settlement > Replacement In / Godown Stock Transfer: the proposed number (ReplaceInLoad, StockTraLoad), the screen
+'   emptied after Accept, reopening by the number (Text6 → ReplaceInEditRead, txttno → Sk_GetStockProductItem)
 Public Class ChallanTransferTests
     ' A company in its financial year with a party (pcode 11) and two products, each with one batch in stock.
     Private Shared Sub OpenCompany()
@@ -156,20 +157,42 @@ Public Class ChallanTransferTests
         End Using
         main.Close()
     End Sub
-    ' Settlement > Replacement In and Settlement > Godown Stock Transfer open on the number after the last one saved
-    ' (ReplaceInLoad / StockTraLoad through their modules' numbering objects and number pools).
+    ' Settlement > Replacement In and Settlement > Godown Stock Transfer: each opens on the next number (ReplaceInLoad /
+    ' StockTraLoad through their modules' numbering objects and number pools), a line entered and accepted leaves the
+    ' screen empty on the number after it, and the saved number typed in + Enter reads it back for edit
+    ' (Text6 → ReplaceInEditRead, txttno → Sk_GetStockProductItem).
     <Fact>
-    Public Sub ReplacementInAndGodownTransferOpenOnTheNextNumber()
+    Public Sub ReplacementInAndGodownTransferAreNumberedClearedAfterAcceptAndReopenByNumber()
         OpenCompany()
-        pms.Db.Execute("Insert Into replacein (creditno, pcode, creditdate) Values ('1', '11', #" & Format(Today, "MM/dd/yyyy") & "#)")
-        pms.Db.Execute("Insert Into stocktransfer (transferno, pno1, batchno, quantity, sdate) Values (4, 1, 'A1', 1, #" & Format(Today, "MM/dd/yyyy") & "#)")
+        Dim field = GetType(KbModCommonForAll).GetField("G_con1")   ' ReplaceInAdd writes through it
+        field.SetValue(Nothing, Activator.CreateInstance(field.FieldType, pms.ADOStrcnn))
         Dim main = MainWindow()
+        Dim enter = Sub(box As Control) GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Return)})
         pms.Menu4101 = 8401
         Dim replaceIn As New Form4101 With {.MdiParent = main}
         ReplaceInLoad(replaceIn)
         Dim transfer As New strans With {.MdiParent = main}
         StockTraLoad(transfer, 0)
-        Assert.Equal("2|5", ProposedNumber(replaceIn.Text6) & "|" & ProposedNumber(transfer.txttno))
+        Assert.Equal("1|1", ProposedNumber(replaceIn.Text6) & "|" & ProposedNumber(transfer.txttno))
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            replaceIn.TextParty.Text = "Ram Medicals" : replaceIn.TextParty.Tag = "11" : replaceIn.Combo5.Text = "Sale Return"
+            replaceIn.textprd.Text = "Alpha Tab" : replaceIn.textprd.Tag = "1" : replaceIn.Text13.Text = "A1"
+            replaceIn.Text10.Text = "10" : replaceIn.Text23.Text = "3"
+            enter(replaceIn.Text24)
+            replaceIn.Command2.PerformClick()
+            transfer.Text10.Text = "Alpha Tab" : transfer.Text11.Text = "1" : transfer.Text1.Text = "A1"
+            transfer.Text6.Text = "MAIN" : transfer.Text8.Text = "SHOP" : transfer.txtqtyG.Text = "4"
+            enter(transfer.txtqtyG)
+            transfer.Command2.PerformClick()
+            Assert.Equal("2|0|2|", ProposedNumber(replaceIn.Text6, "1") & "|" & replaceIn.dg.RowCount & "|" & ProposedNumber(transfer.txttno, "1") & "|" & transfer.MSHFlexGrid1.get_TextMatrix(1, 0))
+            Assert.Equal({"1|11|1"}, Rows("Select creditno, pcode, noofitem From replacein"))
+            Assert.Equal({"1|1|A1|4"}, Rows("Select transferno, pno1, batchno, quantity From stocktransfer"))
+
+            replaceIn.Text6.Text = "1" : enter(replaceIn.Text6)
+            transfer.txttno.Text = "1" : enter(transfer.txttno)
+            Assert.Equal("&Modify|Ram Medicals|1|&Modify|Alpha Tab|4", replaceIn.Command2.Text & "|" & replaceIn.TextParty.Text & "|" & replaceIn.dg.RowCount & "|" &
+                         transfer.Command2.Text & "|" & transfer.MSHFlexGrid1.get_TextMatrix(1, 0) & "|" & transfer.MSHFlexGrid1.get_TextMatrix(1, 4))
+        End Using
         replaceIn.Close() : transfer.Close()
         main.Close()
     End Sub
