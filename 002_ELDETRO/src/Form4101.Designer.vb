@@ -159,6 +159,11 @@ Partial Friend Class Form4101
         ' Lines come only from Command1 and ReplaceInEditRead (which fills the last row after Rows.Add).
         Me.dg.AllowUserToAddRows = False
         Me.dg.ColumnCount = 21
+        ' Headings of the columns Command1 fills and ReplaceInAdd saves.
+        Dim headings() As String = {"Kind", "Product", "Batch No.", "Exp.", "MRP", "Qty.", "Free", "Scheme", "Rate", "Disc%", "Amount", "Rate 2", "Packing", "Discount", "Tax Type", "Tax", "Batch To Print", "Godown", "P.No.", "Detail", "Pos."}
+        For i As Integer = 0 To headings.Length - 1
+            Me.dg.Columns(i).HeaderText = headings(i)
+        Next
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(940, 460)
         Me.Controls.AddRange(entry)
