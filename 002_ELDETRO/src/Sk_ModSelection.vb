@@ -364,17 +364,19 @@ Module Sk_ModSelection
     ''' without one.
     ''' </summary>
     Public Function asBrowsProduct(ByVal P_InvType As Object, ByVal P_Form As Object, ByVal P_Nbox As Object, ByVal P_Cbox As Object, Optional ByVal P_Bbox1 As Object = Nothing, Optional ByVal P_Bbox As Object = Nothing, Optional ByRef P_PrdCount As Object = 0, Optional ByVal P_Mode As Object = 1, Optional ByVal P_ShowForm As Object = True, Optional ByVal P_BillSeries As Object = "", Optional ByVal P_CallFrom As Object = "", Optional ByVal P_Composition As Object = "", Optional ByVal P_PartyCode As Object = 0, Optional ByVal P_GridForm As Object = Nothing, Optional ByVal P_Filter As Object = "") As Integer
-        Dim rows As List(Of String()) = Nothing
+        Dim rows As List(Of String()) = Nothing, heads As String = ""
         Try
             Dim invType As String = SelText(P_InvType), series As String = SelText(P_BillSeries)
             Dim callFrom As String = SelText(P_CallFrom), composition As String = SelText(P_Composition)
             Dim partyCode As Integer = CInt(Val(SelText(P_PartyCode)))
             Dim rs As ADODB.Recordset = pms.objSaleRsd.asBrowsProduct(invType, 0, 0, False, series, callFrom, composition, partyCode)
-            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rows = ReadSelectionRows(rs)
+            ' The headings the product-list settings give (KbSetColWidthAndColAlign "Product").
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rows = ReadSelectionRows(rs) : heads = KbModCommonForAll.ColHeaderText
         Catch
             rows = Nothing
         End Try
         If rows Is Nothing OrElse rows.Count = 0 Then
+            heads = ""
             rows = OpenSelectionRows("Select Product.Pname, Product.Pno1, Ltrim(Rtrim(Str(Product.Pack1)))+' X '+Ltrim(Rtrim(Str(Product.Pack2))) As Packing, Product.Groupname, Party.Pname As Company From Product Left Join Party On Product.Company = Party.Pcode Order By Product.Pname", pms.G_Con)
         End If
         Dim nameCol As Integer = Array.FindIndex(rows(0), Function(h) String.Equals(h, "pname", StringComparison.OrdinalIgnoreCase))
@@ -388,7 +390,7 @@ Module Sk_ModSelection
         Dim frm As SK_FrmMulticolSelection = TryCast(P_Form, SK_FrmProdSelectionUnv)
         If frm Is Nothing OrElse frm.IsDisposed Then frm = New SK_FrmProdSelectionUnv
         PrepareSelectionForm(frm, P_Nbox, SelText(P_InvType) & " PRODUCT SELECTION", "", Nothing)
-        LoadSelectionGrid(frm.MSHFlexGrid1, rows, True, "", "", "", 1200)
+        LoadSelectionGrid(frm.MSHFlexGrid1, rows, True, heads, "", "", 1200)
         frm.MSHFlexGrid1.ColWidth(nameCol) = 3500
         Dim picked As Object = RunSelectionForm(frm, Nothing, Nothing, Nothing, nameCol, nameCol, False, False, False,
             Sub(f)

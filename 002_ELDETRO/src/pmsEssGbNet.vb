@@ -709,6 +709,7 @@ L0:
         Call KbCreateDataTableForAllQueries(dmTextboxesDT, "PRODUCT", "", 1, "", 0, Nothing, "")
 
 
+        KbSetColWidthAndColAlign("Product", asFld, asHelpColType, asColmnWidth)
         Dim rsPrdct As New ADODB.Recordset
         rsPrdct.Open(asSQLstr, G_Con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
 

@@ -21,6 +21,8 @@ Imports ELDETRO
 ' - Sale > Invoice (Form3) with USECOMPOUNDUNIT on: entering the quantity box opens the multi-unit panel
 '   (pmsClsMultiUnit_UC.dmLoadMultiUnitPanelForRetail → pmsUCMultiUnit) over the product's units; Enter on the last
 '   unit puts the total in the primary unit into the quantity box.
+' - Sale > Invoice (Form3): a double click on the empty product box opens the product list (asBrowsProduct) under
+'   the headings pmsEssGbNet.asBrowsProduct works out from the product-list settings.
 Public Class SelectionDialogTests
     <Fact>
     Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
@@ -275,6 +277,28 @@ Public Class SelectionDialogTests
             Assert.Equal("23", sale.Text23.Text)
             Assert.Equal("1=2:2=3:", panel.txtQty.Text)
         End Using
+        sale.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ProductListOfTheSaleScreenShowsTheHeadingsOfTheProductListSettings()
+        CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, groupname, status) Values (101, 'Paracetamol 500', 'P1', 10, 10, 1, 'GENERAL', 'Continue')")
+        KbModCommonForAll.Product = Nothing
+        Dim sale As New Form3
+        Dim heads As New List(Of String)
+        Dim look As Action(Of Form) = Sub(shown)
+                                          Dim grid = CType(shown, SK_FrmMulticolSelection).MSHFlexGrid1
+                                          For c = 0 To 4
+                                              heads.Add(grid.get_TextMatrix(0, c))
+                                          Next
+                                          Press(shown, Keys.Escape)
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmProdSelectionUnv, look)
+            DoubleClick(sale.TextPrd)
+        End Using
+        ' pmsEssGbNet.asBrowsProduct's default columns (no SALEPRODSETTING): headings, not field names.
+        Assert.Equal({"NO", "PRODUCT NAME", "PNO", "PACKING", "COMPANY"}, heads)
         sale.Dispose()
     End Sub
 
