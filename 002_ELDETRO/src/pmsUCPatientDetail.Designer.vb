@@ -17,15 +17,15 @@ Partial Class pmsUCPatientDetail
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 	Friend WithEvents lblPName As System.Windows.Forms.Label
-	Friend WithEvents txtPatientName As System.Windows.Forms.TextBox
+	Public WithEvents txtPatientName As System.Windows.Forms.TextBox
 	Friend WithEvents lblPDetail As System.Windows.Forms.Label
-	Friend WithEvents txtPatientDetail As System.Windows.Forms.TextBox
+	Public WithEvents txtPatientDetail As System.Windows.Forms.TextBox
 	Friend WithEvents lblRefBy As System.Windows.Forms.Label
-	Friend WithEvents txtRefBy As System.Windows.Forms.TextBox
+	Public WithEvents txtRefBy As System.Windows.Forms.TextBox
 	Friend WithEvents lblHName As System.Windows.Forms.Label
-	Friend WithEvents txtHospitalName As System.Windows.Forms.TextBox
+	Public WithEvents txtHospitalName As System.Windows.Forms.TextBox
 	Friend WithEvents lblWard As System.Windows.Forms.Label
-	Friend WithEvents txtWard As System.Windows.Forms.TextBox
+	Public WithEvents txtWard As System.Windows.Forms.TextBox
 	Friend WithEvents lblPageUp As System.Windows.Forms.Label
 	Friend WithEvents lblPageDown As System.Windows.Forms.Label
 
