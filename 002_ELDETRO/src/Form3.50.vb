@@ -390,7 +390,7 @@ L0:
 
 #End Region
 
-    Private Async Sub tmfQtyF2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Async Sub tmfQtyF2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmfQtyF2.Tick
         Dim partyCode As Long
         Dim productCode As Long
         Dim multiDiscountLevel As Integer

@@ -475,7 +475,7 @@ Partial Friend Class Form3
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
     Public dtMUnitSale As DataTable
     Public frmSaleF5 As PmsfrmSaleReturn
-    Dim objQtyF2 As PmsClsPrevDetailF2F3
+    Dim objQtyF2 As New PmsClsPrevDetailF2F3
     ''' <summary>
     ''' Code on these threads runs off the UI thread, so it has to reach controls through Invoke or
     ''' BeginInvoke.

@@ -6,6 +6,9 @@ Imports ELDETRO
 '   company: the patient panel pmsUCPatientDetail shows at Load; Enter walks its boxes and hides it after the
 '   last; Accept (Command2 → TransferOutAdd, late bound) saves the hospital, ward, detail and doctor with the
 '   transfer.
+' - Sale > Invoice (Form3) with "auto show quantity F2" on (parameter saleautoshowqtyf2): choosing a product for a
+'   party (TextPrd_TextChanged → dmScheduleAutomaticQtyF2, then the timer tmfQtyF2) fills the history panel
+'   pmsSaleQuantityF2F3Detail with that party's last sale of the product, read from the company's archive copy.
 Public Class EntryDialogTests
     <Fact>
     Public Sub PatientDetailsTypedInTheTransferOutPanelAreSavedWithTheTransfer()
@@ -56,5 +59,52 @@ Public Class EntryDialogTests
         Assert.False(rs.EOF)
         Assert.Equal("1|HospitalName|Ward|PatientDetail|RefBy", rs.Fields("invno").Value & "|" & rs.Fields("HName").Value & "|" & rs.Fields("Ward").Value & "|" & rs.Fields("Pdetail").Value & "|" & rs.Fields("refbyname").Value)
         rs.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LastSaleOfTheProductToThePartyShowsInTheSaleScreensHistoryPanel()
+        ' The company file pms7 and its archive copy PmsArAi7 (where the history is read) in one data folder.
+        Dim area = IO.Path.Combine(IO.Path.GetTempPath(), "eldetro-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(area)
+        IO.File.Move(CompanyFile.Create("st_pmsw", "pms"), IO.Path.Combine(area, "pms7.accdb"))
+        IO.File.Move(CompanyFile.Create(), IO.Path.Combine(area, "PmsArAi7.accdb"))
+        CompanyFile.Open(IO.Path.Combine(area, "pms7.accdb"))
+        pms.Db.Execute("Insert Into parameter (saleautoshowqtyf2, multidiscount, nonpharma) Values (True, False, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype, status) Values (11, 'Ram Medicals', 'Agra', 1, 'Continue')")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, groupname, status) Values (101, 'Paracetamol 500', 'P1', 10, 10, 11, 'GENERAL', 'Continue')")
+        Dim archive As New ADODB.Connection
+        archive.Open(pms.JK_BuildAccdbConnectionString(IO.Path.Combine(area, "PmsArAi7.accdb"), "", ""))
+        archive.Execute("Insert Into sale (invno, invdate, invtime, pcode) Values ('42', #05/02/2026#, #10:00:00#, 11)")
+        archive.Execute("Insert Into saledetail (invno, pno1, quantity, freequantity, rate, orgrate, mrp, taxper, scheme, recpos, discountper, discount1, discount2, discount3, discount4, disqty, discountrs, disfornet, netrate, batchtoprint) " &
+                        "Values ('42', 101, 10, 2, 18, 18, 20, '12', '', 1, 0, 0, 0, 0, 0, 0, 0, 0, 18, 'B1')")
+        archive.Close()
+        Dim keepArea = Module1.WArea, keepName = pms.fileName
+        Module1.WArea = area
+        pms.fileName = IO.Path.Combine(area, "pms7")
+        pms.Dbopen()
+        Dim sale As New Form3
+        Dim shown As String = "", loaded As Boolean
+        Using New ModalAnswers(DialogResult.Yes)
+            sale.Show()
+            Application.DoEvents()
+            ' The party and the product as their lists leave them; the product's name starts the history look-up.
+            sale.TextParty.AccessibleDescription = "11"
+            sale.TextPrd.AccessibleDescription = "101"
+            sale.TextPrd.Text = "Paracetamol 500"
+            Dim panel = sale.PmsSaleQuantityF2F3
+            Dim waited = Stopwatch.StartNew()
+            Do Until panel.AccessibleDescription = "1" OrElse waited.ElapsedMilliseconds > 10000
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            loaded = panel.AccessibleDescription = "1"
+            shown = panel.lblQty.Text & "|" & panel.lblInv.Text & "|" & panel.lblScheme.Text & "|" & panel.Visible
+        End Using
+        sale.Dispose()
+        Module1.WArea = keepArea
+        pms.fileName = keepName
+
+        Assert.True(loaded)
+        Assert.Equal("10+2|(S) 42 02/05/26|5+1|True", shown)
     End Sub
 End Class
