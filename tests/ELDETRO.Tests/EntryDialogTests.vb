@@ -9,6 +9,10 @@ Imports ELDETRO
 ' - Sale > Invoice (Form3) with "auto show quantity F2" on (parameter saleautoshowqtyf2): choosing a product for a
 '   party (TextPrd_TextChanged → dmScheduleAutomaticQtyF2, then the timer tmfQtyF2) fills the history panel
 '   pmsSaleQuantityF2F3Detail with that party's last sale of the product, read from the company's archive copy.
+' - Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad): Insert in the order grid
+'   (Sk_AddOtherProductToOrderGrid → Sk_MultiColMultiSelectionWindowPurOrder) offers the products in the tick list
+'   SK_FrmMulticolMultiSelection; a quantity typed in its QTY column ticks the row, Enter hands the ticked
+'   products and their quantities back to the order screen's boxes Text9 / txtQty.
 Public Class EntryDialogTests
     <Fact>
     Public Sub PatientDetailsTypedInTheTransferOutPanelAreSavedWithTheTransfer()
@@ -107,4 +111,86 @@ Public Class EntryDialogTests
         Assert.True(loaded)
         Assert.Equal("10+2|(S) 42 02/05/26|5+1|True", shown)
     End Sub
+
+    <Fact>
+    Public Sub OtherProductsTickedInTheMultiPickListJoinThePurchaseOrderWithTheirQuantities()
+        Dim file = CompanyFile.Create()
+        CompanyFile.Open(file)
+        pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
+        pms.ADOStrcnn3 = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmswt"), "", "")
+        pms.G_OleCon = Activator.CreateInstance(GetType(pms).GetField("G_OleCon").FieldType, pms.ADOStrcnn)
+        pms.G_OleCon.Open()
+        pms.Db.Execute("Insert Into company (name, yearfrom, yearto, statecode) Values ('Main Branch', #04/01/" & (Today.Year - 1) & "#, #03/31/" & (Today.Year + 1) & "#, '09')")
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, city, statecode, debit, credit) Values (21, 'Shyam Pharma', 2, 'Agra', '09', 0, 0)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (1, 'Alpha Tab', '1', 10, 1, 5)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (2, 'Beta Syrup', '2', 1, 1, 5)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (3, 'Cough Drops', '3', 1, 1, 5)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp, salerate, purchaserate) Values (1, 1, 'A1', 10, 12, 10, 8)")
+        pms.Dbopen()
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()
+        Dim offered As New List(Of String)
+        Dim screen As New SK_FrmOrder
+        screen.MdiParent = pms.MDIForm1
+        Using New ModalAnswers(DialogResult.Yes)
+            OrderLoad(screen)
+        End Using
+        screen.Text2.Text = "Shyam Pharma" : screen.Text6.Text = "21"
+        screen.MSHFlexGrid1.Rows = 1
+        ' The list: 7 typed in the QTY column of Cough Drops ticks it; Enter hands the ticked rows back.
+        Dim pick As Action(Of Form) = Sub(shown)
+                                          Dim grid = CType(shown, SK_FrmMulticolMultiSelection).MSHFlexGrid1
+                                          For r = 1 To grid.Rows - 1
+                                              offered.Add(grid.get_TextMatrix(r, 3))
+                                          Next
+                                          grid.Row = offered.IndexOf("Cough Drops") + 1
+                                          grid.Col = 4
+                                          TypeKey(grid, "7"c)
+                                          shown.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New KeyEventArgs(Keys.Return)})
+                                      End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolMultiSelection, pick)
+            screen.MSHFlexGrid1.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(screen.MSHFlexGrid1, {New KeyEventArgs(Keys.Insert)})
+        End Using
+        ' What the list hands back, as Sk_AddOtherProductToOrderGrid reads it: the product numbers and the
+        ' quantities, comma lists in the same order.
+        Dim handedBack = screen.Text9.Text & "|" & screen.txtQty.Text
+        Using New ModalAnswers(DialogResult.Yes)
+            screen.Close()
+        End Using
+        pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow
+
+        Assert.Equal({"Alpha Tab", "Beta Syrup", "Cough Drops"}, offered)
+        Assert.Equal("3|7", handedBack)
+    End Sub
+
+    Private Shared Sub TypeKey(target As Control, ch As Char)
+        target.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New KeyPressEventArgs(ch)})
+    End Sub
+
+    ' From inside the modal loop: acts once on each showing of a modal form that matches; any other modal box
+    ' is closed with Cancel (so an unexpected question fails the test instead of hanging it).
+    Private NotInheritable Class WhenShown
+        Implements IDisposable
+        Private ReadOnly ticker As New Timer With {.Interval = 50}
+        Private ReadOnly acted As New HashSet(Of Form)
+
+        Friend Sub New(match As Func(Of Form, Boolean), act As Action(Of Form))
+            AddHandler ticker.Tick, Sub()
+                                        acted.RemoveWhere(Function(f) Not f.Visible)
+                                        For Each shown As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If Not shown.Visible OrElse Not shown.Modal OrElse acted.Contains(shown) Then Continue For
+                                            acted.Add(shown)
+                                            If match(shown) Then act(shown) Else shown.DialogResult = DialogResult.Cancel
+                                        Next
+                                    End Sub
+            ticker.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ticker.Dispose()
+        End Sub
+    End Class
 End Class
