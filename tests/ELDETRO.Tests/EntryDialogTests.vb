@@ -13,6 +13,11 @@ Imports ELDETRO
 '   (Sk_AddOtherProductToOrderGrid → Sk_MultiColMultiSelectionWindowPurOrder) offers the products in the tick list
 '   SK_FrmMulticolMultiSelection; a quantity typed in its QTY column ticks the row, Enter hands the ticked
 '   products and their quantities back to the order screen's boxes Text9 / txtQty.
+' - Reports (Form11New) > Grid > Editable (Toolbar_Click → Sk_ShowGridEditWnd): the in-cell editor Sk_FrmEditGrid
+'   starts with the current cell's text; Enter stores the text typed in the cell and moves on (Sk_MoveToGridEditWnd).
+' - Utility > Godown Stock Verification (MDIFormNew.mnuStockGodownVerification_Click → PmsUtl.asVerifyStockGodown):
+'   the progress window Wait shows in the main window while stockgodown is rebuilt, and is closed before the
+'   completion message.
 Public Class EntryDialogTests
     <Fact>
     Public Sub PatientDetailsTypedInTheTransferOutPanelAreSavedWithTheTransfer()
@@ -164,6 +169,59 @@ Public Class EntryDialogTests
 
         Assert.Equal({"Alpha Tab", "Beta Syrup", "Cough Drops"}, offered)
         Assert.Equal("3|7", handedBack)
+    End Sub
+
+    <Fact>
+    Public Sub TextTypedInTheGridEditorOfTheReportWindowLandsInTheCell()
+        CompanyFile.Open(CompanyFile.Create())
+        Dim window As New Form11New
+        window.Show()
+        Dim grid = window.MSHFlexGrid1
+        grid.Rows = 3 : grid.Cols = 3 : grid.FixedRows = 1 : grid.FixedCols = 0
+        grid.set_TextMatrix(1, 0, "Ram Medicals") : grid.set_TextMatrix(1, 1, "100.00") : grid.set_TextMatrix(1, 2, "Agra")
+        grid.Row = 1 : grid.Col = 1
+        ' Grid > Editable lays the editor over the current cell with the cell's text; Enter stores the text typed
+        ' there and moves to the next cell.
+        window.EditableToolStripMenuItem.PerformClick()
+        Dim editor = Global.ELDETRO.My.MyProject.Forms.Sk_FrmEditGrid
+        Dim offered = editor.Text1.Text
+        editor.Text1.Text = "125.50"
+        editor.Text1.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor.Text1, {New KeyEventArgs(Keys.Return)})
+        Dim cell = grid.get_TextMatrix(1, 1) & "|" & grid.Row & "," & grid.Col
+        window.Close()
+
+        Assert.Equal("100.00", offered)
+        Assert.Equal("125.50|1,2", cell)
+    End Sub
+
+    <Fact>
+    Public Sub GodownStockVerificationShowsTheWaitWindowWhileItRebuildsTheGodownStock()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.Db.Execute("Insert Into product (pno1, pname, pack1, pack2) Values (1, 'Alpha Tab', 10, 1)")
+        pms.Db.Execute("Insert Into stock (pno1, pno2, batchno, quantity, mrp) Values (1, 1, 'A1', 7, 12)")
+        pms.Db.Execute("Insert Into purchasedetail (sno, pno1, batchno, qtybilled, qtyfree, qtyrepl, godownname) Values ('1', 1, 'A1', 10, 0, 0, 'MAIN')")
+        pms.Db.Execute("Insert Into saledetail (invno, pno1, batchno, quantity, freequantity, repqty, godownname) Values ('1', 1, 'A1', 3, 0, 0, 'MAIN')")
+        Dim mainWindow = pms.MDIForm1
+        pms.MDIForm1 = New Form With {.IsMdiContainer = True}
+        pms.MDIForm1.Show()
+        ' The progress window as the verification shows it (the program's default instance).
+        Dim wait = Global.ELDETRO.My.MyProject.Forms.Wait
+        Dim shown As New List(Of String)
+        AddHandler wait.VisibleChanged, Sub() If wait.Visible Then shown.Add(wait.Command1.Text & "|" & (wait.MdiParent Is pms.MDIForm1))
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            ' Utility > Godown Stock Verification after its Old/New popup (mnuStockGodownVerification_Click).
+            PmsUtl.asVerifyStockGodown(0, "", False)
+            Assert.Contains(answers.Seen, Function(seen) seen.Contains("Godown Stock Verification completed successfully."))
+        End Using
+        pms.MDIForm1.Close()
+        pms.MDIForm1 = mainWindow
+
+        Assert.Equal({"PROCESSING ! PLEASE WAIT ..........|True"}, shown)
+        Assert.True(wait.IsDisposed)
+        Dim rs = pms.Db.OpenRecordset("Select pno1, batchno, godownname From stockgodown")
+        Assert.False(rs.EOF)
+        Assert.Equal("1|A1|MAIN", rs.Fields("pno1").Value & "|" & rs.Fields("batchno").Value & "|" & rs.Fields("godownname").Value)
+        rs.Close()
     End Sub
 
     Private Shared Sub TypeKey(target As Control, ch As Char)
