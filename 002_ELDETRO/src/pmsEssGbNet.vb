@@ -381,6 +381,7 @@ L0:
         Dim recCount As Int16
         rsPrdctSetting = GetParameter2DataTable("fieldname1='" & asPrdType & "'", False, 0, False)
         recCount = rsPrdctSetting.Length
+        Dim asPrdSettingRow As DataRow = If(recCount > 0, rsPrdctSetting(0), Nothing)
         If recCount = 0 Then
         Else
 
@@ -509,8 +510,8 @@ L0:
             AsSno = String.Empty
 
             If recCount > 0 Then
-                If IsDBNull(asRs.Fields("FieldValue3").Value) = False Then
-                    asPassedFldVal = Trim(Left(asRs.Fields("FieldValue3").Value, 2000))
+                If IsDBNull(asPrdSettingRow("FieldValue3")) = False Then
+                    asPassedFldVal = Trim(Left(asPrdSettingRow("FieldValue3"), 2000))
                 End If
 
                 If asPassedFldVal = "" Then
@@ -528,7 +529,7 @@ L0:
         asHelpColType = ""
         asHelpFld = ""
 
-        asPassedFldVal = asRs.Fields("FieldValue3").Value
+        asPassedFldVal = asPrdSettingRow("FieldValue3")
 
         Dim astring As String()
         Dim asHelpFld1 As String = String.Empty

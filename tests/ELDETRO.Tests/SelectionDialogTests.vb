@@ -22,7 +22,7 @@ Imports ELDETRO
 '   (pmsClsMultiUnit_UC.dmLoadMultiUnitPanelForRetail → pmsUCMultiUnit) over the product's units; Enter on the last
 '   unit puts the total in the primary unit into the quantity box.
 ' - Sale > Invoice (Form3): a double click on the empty product box opens the product list (asBrowsProduct) under
-'   the headings pmsEssGbNet.asBrowsProduct works out from the product-list settings.
+'   the headings pmsEssGbNet.asBrowsProduct works out, by default or from the sale's product-list setting.
 Public Class SelectionDialogTests
     <Fact>
     Public Sub ClearOfMessageAndRemarksDeletesTheMeetingsPickedInTheListDialog()
@@ -281,7 +281,7 @@ Public Class SelectionDialogTests
     End Sub
 
     <Fact>
-    Public Sub ProductListOfTheSaleScreenShowsTheHeadingsOfTheProductListSettings()
+    Public Sub ProductListOfTheSaleScreenShowsTheColumnsAndHeadingsOfItsProductListSetting()
         CompanyFile.Open(CompanyFile.Create("st_pmsw", "pms"))
         pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company, groupname, status) Values (101, 'Paracetamol 500', 'P1', 10, 10, 1, 'GENERAL', 'Continue')")
         KbModCommonForAll.Product = Nothing
@@ -299,6 +299,22 @@ Public Class SelectionDialogTests
         End Using
         ' pmsEssGbNet.asBrowsProduct's default columns (no SALEPRODSETTING): headings, not field names.
         Assert.Equal({"NO", "PRODUCT NAME", "PNO", "PACKING", "COMPANY"}, heads)
+
+        ' The sale's product-list setting (as asFrmProductListSetting saves it): its columns, headings and order.
+        pms.Db.Execute("Insert Into parameter2 (fieldname1, fieldvalue3) Values ('SALEPRODSETTING', 'asFld1,asFld0,asFld3|PMS|ITEM,CODE,PACK|PMS|30,6,10|PMS|1,1,1|PMS|PRODUCT NAME|PMS|0')")
+        KbModCommonForAll.dtParameter2 = New DataTable
+        heads.Clear()
+        Dim lookAll As Action(Of Form) = Sub(shown)
+                                             Dim grid = CType(shown, SK_FrmMulticolSelection).MSHFlexGrid1
+                                             For c = 0 To grid.Cols - 1
+                                                 heads.Add(grid.get_TextMatrix(0, c) & "=" & grid.get_TextMatrix(1, c))
+                                             Next
+                                             Press(shown, Keys.Escape)
+                                         End Sub
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmProdSelectionUnv, lookAll)
+            DoubleClick(sale.TextPrd)
+        End Using
+        Assert.Equal({"ITEM=Paracetamol 500", "CODE=101", "PACK=10 X 10"}, heads)
         sale.Dispose()
     End Sub
 
