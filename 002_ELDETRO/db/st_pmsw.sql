@@ -4111,7 +4111,8 @@ CREATE TABLE sample (
   cashdiscount DOUBLE,
   cashdiscountper DOUBLE,
   prodwisediscount DOUBLE,
-  prodwisetax DOUBLE
+  prodwisetax DOUBLE,
+  postinginreport BOOLEAN
 );
 CREATE INDEX "sample_sale1" ON sample (invno);
 
@@ -4850,7 +4851,6 @@ CREATE TABLE transferout (
   HName TEXT COLLATE NOCASE,
   Pdetail TEXT COLLATE NOCASE,
   pname TEXT COLLATE NOCASE,
-  pno1 DOUBLE,
   refbyname TEXT COLLATE NOCASE,
   refundamt DOUBLE,
   Ward TEXT COLLATE NOCASE,

@@ -143,6 +143,7 @@ Public Class PurchaseEntryTests
     <Fact>
     Public Sub PurchaseOrderScreenOpensAndSavesTheSuppliersOrder()
         OpenCompanyWithSupplierAndProducts()
+        pms.Db.Execute("Insert Into prodstockopening (pno1, batchno, quantity, quantityfree) Values (1, 'A0', 15, 0)")
         Dim mainWindow = pms.MDIForm1
         pms.MDIForm1 = New Form With {.IsMdiContainer = True}
         pms.MDIForm1.Show()
@@ -161,6 +162,9 @@ Public Class PurchaseEntryTests
                 screen.MSHFlexGrid1.set_TextMatrix(r, 0, item(1)) : screen.MSHFlexGrid1.set_TextMatrix(r, 4, item(3))
                 screen.MSHFlexGrid1.set_TextMatrix(r, 16, item(4)) : screen.MSHFlexGrid1.set_TextMatrix(r, 18, item(5))
             Next
+            ' Moving onto a line flashes the product's figures; its opening stock reads every stock table at once.
+            screen.txtTmp.Text = "1"
+            Assert.Equal("15", screen.Label29.Text)
             screen.Command2.PerformClick()
             Application.DoEvents()
 
