@@ -10,7 +10,7 @@
 
 CREATE TABLE backupinfo (
   sno TEXT COLLATE NOCASE,
-  CheckRealTimeBackup BOOLEAN,
+  CheckRealTimeBackup BOOLEAN DEFAULT 0,
   TotalFile DOUBLE,
   RealTime TEXT COLLATE NOCASE,
   backupreminderdays DOUBLE,
@@ -33,7 +33,7 @@ CREATE TABLE master (
   name TEXT COLLATE NOCASE,
   companyno TEXT COLLATE NOCASE,
   datafile TEXT COLLATE NOCASE,
-  DefaultCompany BOOLEAN,
+  DefaultCompany BOOLEAN DEFAULT 0,
   appstyle DOUBLE,
   cstno TEXT COLLATE NOCASE,
   agtrpreyear DOUBLE,

@@ -19,7 +19,7 @@ CREATE TABLE batchtable (
   BatchSizeUnit TEXT COLLATE NOCASE,
   BatchSizeLt TEXT COLLATE NOCASE,
   fnoofitems TEXT COLLATE NOCASE,
-  finout BOOLEAN,
+  finout BOOLEAN DEFAULT 0,
   snoofitems DOUBLE,
   convchargeperunit DOUBLE,
   aa TEXT COLLATE NOCASE,

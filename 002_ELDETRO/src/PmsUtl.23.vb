@@ -154,8 +154,6 @@ Partial Module PmsUtl
                 pL_Rs_Al_1.AddNew()
                 pL_Rs_Al_1.Fields("pno1").Value = pL_Rs_Al.Fields("pno1").Value
                 pL_Rs_Al_1.Fields("batchno").Value = pL_Rs_Al.Fields("batchno").Value
-                ' A new row starts at 0 (Format of its empty quantity threw, so no batch could be refreshed).
-                pL_Rs_Al_1.Fields("quantity").Value = 0
                 If pL_Rs_Al.Fields("tp").Value = "A" Then
                     ' Both sides are formatted to two decimals before Val, so the running total
                     ' only ever adds or subtracts values rounded to two places. Example: 12.5 +
