@@ -110,7 +110,7 @@ Partial Class MDIFormOld
 
 #Region "Menu-Account"
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupurprintlabel.Click
         On Error Resume Next
         Dim Answer As Integer
         ' Answer 1 prints with the old label routine and answer 2 with PmsBarcode. Any other

@@ -380,7 +380,7 @@ RETRY:
                "to display the menu in favorite menu", MsgBoxStyle.Information, "PMS")
     End Sub
 
-    Private Sub RefByToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles RefByToolStripMenuItem1.Click
+    Private Sub RefByToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles RefByToolStripMenuItem1.Click, RefByToolStripMenuItem.Click
         On Error Resume Next
         CK_RefBy_230509.Show()
         CK_RefBy_230509.MdiParent = Me
