@@ -7,7 +7,7 @@ Imports PmsGstValidation
 Partial Public Class JK_FrmCloudBackupAndRestore
   Inherits Form
 
-  Private Async Sub JK_FrmCloudBackupAndRestore_Load(sender As Object, e As EventArgs)
+  Private Async Sub JK_FrmCloudBackupAndRestore_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     Call InstallLocalSyncBackupTab()
     Try
       ' Fresh Load — hide stale panels so only the correct one is shown below.
@@ -282,7 +282,7 @@ Partial Public Class JK_FrmCloudBackupAndRestore
 
   End Sub
 
-  Private Async Sub Timer1_Tick(sender As Object, e As EventArgs)
+  Private Async Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
     ' Stop first so no second tick starts while the probe is still awaited. The timer is started
     ' again only on the failure paths.
     Timer1.Stop()

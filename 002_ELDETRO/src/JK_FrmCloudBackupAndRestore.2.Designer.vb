@@ -643,7 +643,7 @@ Partial Class JK_FrmCloudBackupAndRestore
         Me.dg1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dg1.Size = New System.Drawing.Size(936, 239)
         Me.dg1.TabIndex = 2
-        Me.DataGridViewCheckBoxColumn1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.DataGridViewCheckBoxColumn1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.DataGridViewCheckBoxColumn1.Frozen = True
         Me.DataGridViewCheckBoxColumn1.HeaderText = ""
         Me.DataGridViewCheckBoxColumn1.Name = "DataGridViewCheckBoxColumn1"

@@ -232,7 +232,7 @@ Partial Class JK_FrmCloudBackupAndRestore
         '
         'Column1
         '
-        Me.Column1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Column1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Column1.Frozen = True
         Me.Column1.HeaderText = ""
         Me.Column1.Name = "Column1"
@@ -794,7 +794,7 @@ Partial Class JK_FrmCloudBackupAndRestore
         '
         'DataGridViewCheckBoxColumn2
         '
-        Me.DataGridViewCheckBoxColumn2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.DataGridViewCheckBoxColumn2.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.DataGridViewCheckBoxColumn2.Frozen = True
         Me.DataGridViewCheckBoxColumn2.HeaderText = ""
         Me.DataGridViewCheckBoxColumn2.Name = "DataGridViewCheckBoxColumn2"
