@@ -338,7 +338,7 @@ Partial Public Class pmsFrmServiceAndSupportMain
             cmsCrit.Show(lblCrit, e.Location)
         End If
     End Sub
-    Private Sub dorlelioFrmServiceAndSupportMain_Load(sender As Object, e As EventArgs)
+    Private Sub dorlelioFrmServiceAndSupportMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error Resume Next
 
         Dim asGetQry As String = String.Empty
