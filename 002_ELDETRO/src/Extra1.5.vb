@@ -29,7 +29,9 @@ Partial Friend Class Extra1
         contentstr = String.Empty
         a = pms.cdt1
         F1 = pms.cdt2
-        Dim objSmsess2 As Object = New PmsSmEssNet.PmsSmEssNet
+        ' The six GST other reports below are the report library's (ReportEssNet, as Form11New's GST items reach
+        ' them); PmsSmEssNet has none of them.
+        Dim objSmsess2 As Object = New PmsEssReportNet.ReportEssNet
 
         ' The order of the names after "|SL|" fixes the picker row numbers tested below: row 1 is
         ' Tax Structure List and row 6 is Inter/Intra State.

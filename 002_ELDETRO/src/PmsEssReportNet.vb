@@ -243,6 +243,14 @@ Namespace Global.PmsEssReportNet
             Add("MR_Advpayment_Main#3", Define("Advance Payment Report", advPayments & " ORDER BY voucher.mdate, voucher.mno", "FT", advHeads, advWidths, "4,5,6"))
             Add("RG_PurchaseHSNSummary_Main", Grouped("Purchase HSN Summary", "product.prodpack|purchasedetail.taxper", "HSN|Tax %", PurLines, "purchase.sdate", "SUM(purchasedetail.qtybilled)|SUM(" & PurAmt & ")|SUM(purchasedetail.tax)", "Qty|Taxable Amount|Tax"))
             Add("RG_HSNPurcahseCopyDateWise_Main", Lines("HSN Purchase Copy Date Wise", "purchase.sdate|purchase.sno|party.pname|product.prodpack|product.pname|purchasedetail.qtybilled|purchasedetail.taxper|" & PurAmt & "|purchasedetail.tax", "Date|Entry No|Supplier|HSN|Product|Qty|Tax %|Amount|Tax", PurLines, "purchase.sdate", "", "purchase.sdate, purchase.sno", "", "5,7,8"))
+            ' Inter / intra-state sales (out) and purchases (in): a bill is inter-state when the state code saved on it
+            ' (the party's, sale.statecode / purchase.STATECODE, written by the sale and purchase saves) differs from the
+            ' company's; blank counts as the company's own state, as the sale entry decides it (Form3 Intra-/Inter-State
+            ' Supply, FindRetailTaxTax). Taxable value and tax as the registers show them (total, product-wise tax).
+            Dim homeState As String = "(SELECT TOP 1 Trim(company.statecode) FROM company)"
+            Dim saleSupply As String = "IIf(sale.statecode Is Null OR Trim(sale.statecode) = '' OR Trim(sale.statecode) = " & homeState & ", 'Intra State', 'Inter State')"
+            Dim purSupply As String = "IIf(purchase.STATECODE Is Null OR Trim(purchase.STATECODE) = '' OR Trim(purchase.STATECODE) = " & homeState & ", 'Intra State', 'Inter State')"
+            Add("MR_InterstateInOut_Main", Define("Inter / Intra State In / Out Report", "SELECT 'Out', " & saleSupply & ", sale.invno, sale.invdate, party.pname, party.bstno, sale.statecode, sale.total, sale.prodwisetax, sale.gross FROM " & SaleBills & " WHERE sale.invdate BETWEEN ? AND ? UNION ALL SELECT 'In', " & purSupply & ", purchase.sno, purchase.sdate, party.pname, party.bstno, purchase.STATECODE, purchase.total, purchase.prodtax, purchase.Gross FROM " & PurBills & " WHERE purchase.sdate BETWEEN ? AND ? ORDER BY 1 DESC, 2, 4, 3", "FTFT", "In/Out|Supply|No|Date|Party|GSTIN|State Code|Taxable|Tax|Amount", "800|1200|1000|1100|3000|1700|1000|1400|1200|1400", "7,8,9"))
             ' Expiry day first when the program's date setting asks for it (setUseDateInDMY).
             Add("StockStatusBatAll#DMY", Define("Stock Status Batch Wise", "SELECT product.pname, stock.batchno, Format(stock.expdate, 'dd/MM/yy'), stock.quantity, stock.mrp, stock.purchaserate, " & StockValue & " FROM " & StockLines & " ORDER BY product.pname, stock.batchno", "", "Product|Batch|Expiry|Stock|MRP|Purchase Rate|Value", "3000|1200|1100|1200|1200|1200|1400", "3,6"))
         End Sub
@@ -1308,6 +1316,10 @@ Namespace Global.PmsEssReportNet
 
         Public Function MR_Advpayment_Main(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal arptname As Object = 3) As Object
             Return Run("MR_Advpayment_Main#" & If(Val(arptname) = 1 OrElse Val(arptname) = 2, CStr(Val(arptname)), "3"), myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
+        End Function
+
+        Public Function MR_InterstateInOut_Main(ByVal myform As Object, ByVal constring As String, ByVal UseReportDateUniv As Boolean, ByVal cddt1 As Date, ByVal cddt2 As Date, ByVal DispStack As Object, ByVal DispRecord(,) As Object, ByVal LoginOperator As String, Optional ByVal RptMenuPath As Object = "", Optional ByVal RptLegend As Object = "", Optional ByVal letterformat As Object = 0, Optional ByVal Option4 As Object = Nothing, Optional ByVal Option5 As Object = Nothing, Optional ByVal Option6 As Object = Nothing) As Object
+            Return Run("MR_InterstateInOut_Main", myform, constring, UseReportDateUniv, cddt1, cddt2, DispStack, DispRecord, LoginOperator)
         End Function
 
         ' The fast forms Form11New calls by name (CallByName): the same reports.

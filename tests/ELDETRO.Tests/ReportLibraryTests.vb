@@ -5,6 +5,7 @@ Imports ELDETRO
 '   Reports > Territory / Management (Form111New) > Critical Bill MSR → PmsMGTReportNet4.MsrReport_Main
 '   Reports > Inventory / Stock & Account (Form11New) > Breakage/Expiry Product Company → PmsEssReport2Net.AS_PartyWiseCompanyWiseCreditNoteRegister_090411_main
 '   same > Account Books > Sales Date Wise → PmsEssacNet.PmsEssac4.SalesRegisterDateWise_Main
+'   same > GST Report > Other Report > Inter/Intra State I/O Report → PmsEssReportNet.ReportEssNet.MR_InterstateInOut_Main
 '   Reports > Production Section (pmsdisplayMfgNew) > Daily Mfg Register → PmsEssReportMNet4v2.ReportEssMfg.K_Report_DailyMFGRegister
 '   same > Test Frequency List → ReportEssMfg.K_ReportFreqMaster_List
 ' Each report is computed from rows put into a fresh company file, for the period in cdt1/cdt2 (universal report
@@ -121,6 +122,28 @@ Public Class ReportLibraryTests
         Assert.Equal({"Party|Company|Product|Qty|Free|Amount",
                       "Ram Medicals|Cipla|Crocin|4.00|1.00|42.00",
                       "Total|||4.00|1.00|42.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    ' A bill is inter-state when the state code saved on it differs from the company's (blank is the company's own).
+    <Fact>
+    Public Sub InterIntraStateReportSplitsThePeriodsSalesAndPurchasesByTheBillsState()
+        OpenCompanyForPeriod()
+        pms.Db.Execute("Insert Into company (name, statecode) Values ('Main Branch', '09')")
+        pms.Db.Execute("Insert Into party (pcode, pname, bstno, statecode) Values (15, 'Ram Medicals', '09AAACR1234A1Z5', '09')")
+        pms.Db.Execute("Insert Into party (pcode, pname, bstno, statecode) Values (16, 'Delhi Pharma', '07AAACD1234A1Z5', '07')")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, statecode, total, prodwisetax, gross) Values ('1', #04/02/2026#, 15, '09', 100, 12, 112)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, statecode, total, prodwisetax, gross) Values ('2', #04/05/2026#, 16, '07', 200, 36, 236)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, statecode, total, prodwisetax, gross) Values ('3', #05/01/2026#, 16, '07', 50, 9, 59)")
+        pms.Db.Execute("Insert Into purchase (sno, sdate, pcode, STATECODE, total, prodtax, Gross) Values ('7', #04/10/2026#, 16, '07', 80, 4, 84)")
+        Dim window As New Form11New
+
+        window.InterIntraStateIOReportToolStripMenuItem.PerformClick()
+
+        Assert.Equal({"In/Out|Supply|No|Date|Party|GSTIN|State Code|Taxable|Tax|Amount",
+                      "Out|Inter State|2|05/04/2026|Delhi Pharma|07AAACD1234A1Z5|07|200.00|36.00|236.00",
+                      "Out|Intra State|1|02/04/2026|Ram Medicals|09AAACR1234A1Z5|09|100.00|12.00|112.00",
+                      "In|Inter State|7|10/04/2026|Delhi Pharma|07AAACD1234A1Z5|07|80.00|4.00|84.00",
+                      "Total|||||||380.00|52.00|432.00"}, FlexRows(window.MSHFlexGrid1))
     End Sub
 
     <Fact>
