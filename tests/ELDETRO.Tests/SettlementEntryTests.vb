@@ -144,4 +144,58 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|1|A1|3", "1|2|B1|2"}, Rows("Select invno, pno1, batchno, quantity From transferoutdetail Order By pno1"))
         Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
     End Sub
+
+    ' Settlement > Stock Shortage, lines typed: entering the product box opens the product list, the product taken
+    ' (Return) opens its batch list, the batch taken (Return) leaves the cursor in the quantity box; PageDown there adds
+    ' the line (Command1). Two lines so, then Accept (Command2 → ShortageAdd).
+    <Fact>
+    Public Sub StockShortageLinesEnteredByKeyboardAreSaved()
+        OpenCompanyWithTwoProducts()
+        Dim main As New Form With {.IsMdiContainer = True}
+        main.Show()
+        pms.MDIForm1 = main
+        Dim frm As New Form3105
+        frm.Text6.Text = Format(Now, "dd/MM/yyyy")
+        pms.Menu3105 = 201
+        ShortageLoad(frm)
+        frm.Show()
+        Dim productRow As Integer
+        Using pick As New Timer With {.Interval = 50}
+            AddHandler pick.Tick, Sub()
+                                      For Each shown As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+                                          If TypeOf shown Is SK_FrmMulticolSelection Then
+                                              CType(shown, SK_FrmMulticolSelection).MSHFlexGrid1.Row = productRow
+                                              shown.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New KeyEventArgs(Keys.Return)})
+                                          ElseIf TypeOf shown Is asFrmBatchList Then
+                                              shown.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(shown, {New Message(), Keys.Return})
+                                          End If
+                                      Next
+                                  End Sub
+            pick.Start()
+            Using answers As New ModalAnswers(DialogResult.Yes)
+                frm.Text5.Text = "1"
+                For Each item In {({"1", "Alpha Tab", "A1", "3", "8"}), ({"2", "Beta Syrup", "B1", "2", "40"})}
+                    productRow = CInt(item(0))
+                    If frm.ActiveControl Is frm.TextPrd Then
+                        frm.TextPrd.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.TextPrd, {New KeyPressEventArgs(ChrW(13))})
+                    Else
+                        frm.TextPrd.Focus()
+                    End If
+                    Application.DoEvents()
+                    Assert.Equal(item(1) & "|" & item(2) & "|" & frm.Text23.Name, frm.TextPrd.Text & "|" & frm.Text13.Text & "|" & frm.ActiveControl.Name)
+                    frm.Text23.Text = item(3) : frm.Text8.Text = item(4)
+                    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.Text23, {New KeyEventArgs(Keys.PageDown)})
+                Next
+                frm.Text14.Text = frm.Text12.Text
+                frm.Command2.PerformClick()
+                Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+                frm.Close()
+            End Using
+        End Using
+        main.Close()
+
+        Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From shortage"))
+        Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From shortagedetail Order By pno1"))
+        Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+    End Sub
 End Class
