@@ -318,10 +318,10 @@ Partial Friend Class Form3105
                 TextPrd.Text = str
             End If
             str = ""
-            L_Ret = asBrowsProduct("SHORTAGE", P_ProdForm, TextPrd, Text70, Text13, Text13, P_PrdCount, 1, True, "", "SHORTAGE", "", 0, P_ProdFormNet, "")
-            If L_Ret = 0 Then
-                Call asBatchBrowsing(Me, "SHORTAGE", Val(Text70.Text), TextPrd, Trim(Combo3.Text), Text13, Text23, Text43, Nothing, Nothing, Nothing, TextPrd, Label59.Text)
-            End If
+            ' The product and batch lists (the double click's browse) open once this Enter is over: under Mono a click
+            ' runs Enter from inside the box's mouse-down and selects the box again afterwards, which took the cursor
+            ' back from the quantity the batch list had moved it to and ran this Enter again, emptying the line.
+            BeginInvoke(New EventHandler(AddressOf TextPrd_DoubleClick), TextPrd, System.EventArgs.Empty)
 
             Check9.CheckState = System.Windows.Forms.CheckState.Checked
         End If

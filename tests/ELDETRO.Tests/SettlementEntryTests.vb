@@ -145,9 +145,10 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
     End Sub
 
-    ' Settlement > Stock Shortage, lines typed: entering the product box opens the product list, the product taken
-    ' (Return) opens its batch list, the batch taken (Return) leaves the cursor in the quantity box; PageDown there adds
-    ' the line (Command1). Two lines so, then Accept (Command2 → ShortageAdd).
+    ' Settlement > Stock Shortage, lines typed: a click on the product box (the first line) or Enter in it (the next)
+    ' opens the product list, the product taken (Return) opens its batch list, the batch taken (Return) leaves the
+    ' cursor in the quantity box with the batch; PageDown there adds the line (Command1). Then Accept (Command2 →
+    ' ShortageAdd).
     <Fact>
     Public Sub StockShortageLinesEnteredByKeyboardAreSaved()
         OpenCompanyWithTwoProducts()
@@ -179,7 +180,10 @@ Public Class SettlementEntryTests
                     If frm.ActiveControl Is frm.TextPrd Then
                         frm.TextPrd.GetType().GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.TextPrd, {New KeyPressEventArgs(ChrW(13))})
                     Else
-                        frm.TextPrd.Focus()
+                        ' A click on the product box (its mouse button pressed and let go).
+                        For Each msg In {&H201, &H202}
+                            frm.TextPrd.GetType().GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.TextPrd, {Message.Create(frm.TextPrd.Handle, msg, New IntPtr(If(msg = &H201, 1, 0)), New IntPtr(&H50005))})
+                        Next
                     End If
                     Application.DoEvents()
                     Assert.Equal(item(1) & "|" & item(2) & "|" & frm.Text23.Name, frm.TextPrd.Text & "|" & frm.Text13.Text & "|" & frm.ActiveControl.Name)
