@@ -7,11 +7,17 @@ Imports ELDETRO
 '     menu lacks, shared/JOBS.md §5)
 '   Utility > Data Backup & Restore > PMS Cloud Drive (MDIFormNew.mnupmsclouddrive_Click → JK_FrmCloudBackupAndRestore):
 '     its Load and its retry timer (Timer1)
+'   Old design Utility > Other > Voucher Clear Date (MDIFormOld.mnuutlcleardate_Click → kfrmclear; the new menu's
+'     Account > Banking > Voucher Clear Date opens the same form): Enter on the To date lists the bank's uncleared
+'     cheque vouchers, Accept stamps the dated rows' cleardate
 '   Home dashboard > Service & Support (ManagedHomeDashboard → pmsFrmServiceAndSupportMain): its Load draws the sales
 '     chart (the chart stand-in, stubs/DataVisualization), the chart-type labels redraw it and keep the style
 Public Class WorkerEventTests
     Private Shared Sub OpenCompany()
-        CompanyFile.Open(CompanyFile.Create())
+        Dim file = CompanyFile.Create()
+        CompanyFile.Open(file)
+        ' The old design's Load reopens the company file by this name (pms.Dbopen); without it pms.Db is left Nothing.
+        pms.fileName = file.Substring(0, file.Length - ".accdb".Length)
         pms.Db.Execute("Insert Into company (name, yearfrom, yearto) Values ('Test Traders', #04/01/2026#, #03/31/2027#)")
         pms.Dbopen(0)
         pms.LoginOperator = "Administrator"
@@ -125,6 +131,42 @@ Public Class WorkerEventTests
             Dim style = pms.Db.OpenRecordset("Select FiledValue2 From parameter2 Where fieldname1 = 'DASHBOARDSTYLE'")
             Assert.Equal("Sales;Daily;Spline;BrightPastel", style.Fields(0).Value)
             board.Close()
+        End Using
+    End Sub
+
+    ' A cheque voucher paid through bank 21 in April is listed for that bank and period; a clear date typed into its row
+    ' and Accept save entry 1 (clear, cleardetail) and stamp the voucher's cleardate.
+    <Fact>
+    Public Sub OldDesignsVoucherClearDateStampsTheChequeVoucher()
+        OpenCompany()
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, status) Values (21, 'STATE BANK', 17, 'Continue')")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, status) Values (22, 'RAVI TRADERS', 2, 'Continue')")
+        pms.Db.Execute("Insert Into voucher (mno, mdate, mop, mopno, mopdate, mopbank) Values ('7', #04/10/2026#, 'H', '445566', #04/10/2026#, 'SBI')")
+        pms.Db.Execute("Insert Into voucherdetail (mno, mdate, acctype, pcode, cramount, dramount) Values ('7', #04/10/2026#, 'Cr', 21, 1500, 0)")
+        pms.Db.Execute("Insert Into voucherdetail (mno, mdate, acctype, pcode, cramount, dramount) Values ('7', #04/10/2026#, 'Dr', 22, 0, 1500)")
+        Dim old As MDIFormOld
+        Using answers As New ModalAnswers(DialogResult.Cancel)
+            old = OpenOldDesign()
+        End Using
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            old.mnuutlcleardate.PerformClick()
+            Dim frm = Global.ELDETRO.My.MyProject.Forms.kfrmclear
+            Assert.Same(old, frm.MdiParent)
+            Assert.Equal("1", frm.Text1.Text)
+            Assert.Contains("STATE BANK     21", frm.Combo2.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            frm.Combo2.Text = "STATE BANK     21"
+            frm.MaskEdBox2.Text = "01/04/2026" : frm.MaskEdBox3.Text = "30/04/2026"
+            frm.Combo1.SetItemChecked(1, True)
+            frm.GetType().GetMethod("MaskEdBox3_KeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {frm.MaskEdBox3, New KeyPressEventArgs(ChrW(13))})
+            Assert.Equal("Voucher|7|445566|1500.00|RAVI TRADERS", String.Join("|", {0, 1, 3, 6, 7}.Select(Function(c) frm.MSHFlexGrid1.TextMatrix(1, c))))
+            frm.MSHFlexGrid1.TextMatrix(1, 4) = "15/04/2026"
+            frm.Command1.PerformClick()
+            Dim voucher = pms.Db.OpenRecordset("Select cleardate From voucher Where mno = '7'")
+            Assert.Equal(#4/15/2026#, CDate(voucher.Fields(0).Value))
+            Dim entry = pms.Db.OpenRecordset("Select clear.pcode, cleardetail.selection, cleardetail.[no] From clear Inner Join cleardetail On clear.sno = cleardetail.sno Where clear.sno = 1")
+            Assert.Equal("21|Voucher|7", entry.Fields(0).Value & "|" & entry.Fields(1).Value & "|" & entry.Fields(2).Value)
+            frm.Close()
+            old.Hide()
         End Using
     End Sub
 End Class
