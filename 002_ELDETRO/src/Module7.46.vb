@@ -112,7 +112,7 @@ Partial Module Module7
     ''' </summary>
     Public Sub DistributionCalTotal(ByVal asFrm As Object)
         On Error Resume Next
-        Dim grossAmount, discountAmt, taxAmount, billTotal, cashDis, netRate, deficit, billedQty As Double
+        Dim grossAmount, discountAmt, taxAmount, netRate, deficit, billedQty As Double
         Dim inclusiveRate As Double
         asCalculateSaleListGrid(asFrm)
         ' A positive MRP-inclusive rate replaces the typed rate.
@@ -134,22 +134,7 @@ Partial Module Module7
                                Val(asFrm.Text32.Text), asFrm.Combo10.Text, 0, 0, 0, Val(asFrm.Text59.Text), Val(asFrm.Text41.Text), 0, 0, "", False)
         asFrm.Text35.Text = Format(taxAmount, "########0.00")
 
-        ' Bill: amount + tax - discount, less the cash discount (Text11 percent of Text55 when
-        ' given, else of that total), plus freight in Text31.
-        billTotal = Val(asFrm.Text12.Text) + Val(asFrm.Text40.Text) - Val(asFrm.Text4.Text)
-        If Val(asFrm.Text55.Text) = 0 Then
-            cashDis = billTotal * Val(asFrm.Text11.Text) / 100
-        Else
-            cashDis = Val(asFrm.Text55.Text) * Val(asFrm.Text11.Text) / 100
-        End If
-        asFrm.Text10.Text = Format(cashDis, "########0.00")
-        billTotal = billTotal - cashDis + Val(asFrm.Text31.Text)
-        If GetParameterDataTable("RoundedValue", False, 0) = 1 Or GetParameterDataTable("RoundedValue", False, 0) = 2 Then
-            asFrm.Text52.Text = Format(Math.Round(billTotal) - billTotal, "########0.00")
-        Else
-            asFrm.Text52.Text = "0.00"
-        End If
-        asFrm.Text14.Text = Format(RoundT(billTotal, "RoundedValue"), "########0.00")
+        DistributionBillTotal(asFrm)
 
         ' A negative bill with freight in Text31 becomes a refund and the bill shows 0.00.
         If useRefundAmountSale = True Then
@@ -173,6 +158,31 @@ Partial Module Module7
         netRate = Val(Format((grossAmount + taxAmount - discountAmt) / billedQty, "########0.00##"))
         asFrm.Text16.Text = Format(netRate, "#######0.00##")
         asFrm.Text17.Text = Format(netRate * billedQty, "#######0.00")
+    End Sub
+
+    ''' <summary>
+    ''' The bill of the sale screen (and of the packing slip, which keeps its total fields) from its amount,
+    ''' tax and discount totals (Text12, Text40, Text4): round-off into Text52 and the bill into Text14.
+    ''' </summary>
+    Public Sub DistributionBillTotal(ByVal asFrm As Object)
+        On Error Resume Next
+        Dim billTotal, cashDis As Double
+        ' Bill: amount + tax - discount, less the cash discount (Text11 percent of Text55 when
+        ' given, else of that total), plus freight in Text31.
+        billTotal = Val(asFrm.Text12.Text) + Val(asFrm.Text40.Text) - Val(asFrm.Text4.Text)
+        If Val(asFrm.Text55.Text) = 0 Then
+            cashDis = billTotal * Val(asFrm.Text11.Text) / 100
+        Else
+            cashDis = Val(asFrm.Text55.Text) * Val(asFrm.Text11.Text) / 100
+        End If
+        asFrm.Text10.Text = Format(cashDis, "########0.00")
+        billTotal = billTotal - cashDis + Val(asFrm.Text31.Text)
+        If GetParameterDataTable("RoundedValue", False, 0) = 1 Or GetParameterDataTable("RoundedValue", False, 0) = 2 Then
+            asFrm.Text52.Text = Format(Math.Round(billTotal) - billTotal, "########0.00")
+        Else
+            asFrm.Text52.Text = "0.00"
+        End If
+        asFrm.Text14.Text = Format(RoundT(billTotal, "RoundedValue"), "########0.00")
     End Sub
 
     ''' <summary>
