@@ -188,10 +188,10 @@ Partial Class Form1001
         '
         'lblgrdSearch
         '
-        Me.lblgrdSearch.Location = New System.Drawing.Point(12, 12)
-        Me.lblgrdSearch.Size = New System.Drawing.Size(110, 20)
+        Me.lblgrdSearch.Location = New System.Drawing.Point(414, 1042)
+        Me.lblgrdSearch.Size = New System.Drawing.Size(120, 18)
         Me.lblgrdSearch.Name = "lblgrdSearch"
-        Me.lblgrdSearch.Text = "lblgrdSearch"
+        Me.lblgrdSearch.Text = ""
         '
         'MSHFlexGrid1
         '
@@ -206,11 +206,11 @@ Partial Class Form1001
         '
         'Command9
         '
-        Me.Command9.Location = New System.Drawing.Point(132, 12)
-        Me.Command9.Size = New System.Drawing.Size(110, 20)
+        Me.Command9.Location = New System.Drawing.Point(398, 452)
+        Me.Command9.Size = New System.Drawing.Size(70, 24)
         Me.Command9.Name = "Command9"
         Me.Command9.TabIndex = 3
-        Me.Command9.Text = "Command9"
+        Me.Command9.Text = "Show"
         '
         'MSHPrevOrd
         '
@@ -219,57 +219,57 @@ Partial Class Form1001
         '
         'MaskEdBox4
         '
-        Me.MaskEdBox4.Location = New System.Drawing.Point(252, 12)
-        Me.MaskEdBox4.Size = New System.Drawing.Size(110, 20)
+        Me.MaskEdBox4.Location = New System.Drawing.Point(220, 454)
+        Me.MaskEdBox4.Size = New System.Drawing.Size(85, 20)
         Me.MaskEdBox4.Name = "MaskEdBox4"
         Me.MaskEdBox4.TabIndex = 5
         '
         'MaskEdBox5
         '
-        Me.MaskEdBox5.Location = New System.Drawing.Point(372, 12)
-        Me.MaskEdBox5.Size = New System.Drawing.Size(110, 20)
+        Me.MaskEdBox5.Location = New System.Drawing.Point(309, 454)
+        Me.MaskEdBox5.Size = New System.Drawing.Size(85, 20)
         Me.MaskEdBox5.Name = "MaskEdBox5"
         Me.MaskEdBox5.TabIndex = 6
         '
         'Label40
         '
-        Me.Label40.Location = New System.Drawing.Point(492, 12)
-        Me.Label40.Size = New System.Drawing.Size(110, 20)
+        Me.Label40.Location = New System.Drawing.Point(10, 1108)
+        Me.Label40.Size = New System.Drawing.Size(56, 16)
         Me.Label40.Name = "Label40"
-        Me.Label40.Text = "Label40"
+        Me.Label40.Text = ""
         '
         'Label38
         '
-        Me.Label38.Location = New System.Drawing.Point(612, 12)
-        Me.Label38.Size = New System.Drawing.Size(110, 20)
+        Me.Label38.Location = New System.Drawing.Point(70, 1108)
+        Me.Label38.Size = New System.Drawing.Size(56, 16)
         Me.Label38.Name = "Label38"
-        Me.Label38.Text = "Label38"
+        Me.Label38.Text = ""
         '
         '_lblPrdNameaa_3
         '
-        Me._lblPrdNameaa_3.Location = New System.Drawing.Point(12, 40)
-        Me._lblPrdNameaa_3.Size = New System.Drawing.Size(110, 20)
+        Me._lblPrdNameaa_3.Location = New System.Drawing.Point(474, 456)
+        Me._lblPrdNameaa_3.Size = New System.Drawing.Size(60, 18)
         Me._lblPrdNameaa_3.Name = "_lblPrdNameaa_3"
-        Me._lblPrdNameaa_3.Text = "_lblPrdNameaa_3"
+        Me._lblPrdNameaa_3.Text = "Excel"
         '
         '_lblPrdName_2
         '
-        Me._lblPrdName_2.Location = New System.Drawing.Point(132, 40)
-        Me._lblPrdName_2.Size = New System.Drawing.Size(110, 20)
+        Me._lblPrdName_2.Location = New System.Drawing.Point(540, 456)
+        Me._lblPrdName_2.Size = New System.Drawing.Size(60, 18)
         Me._lblPrdName_2.Name = "_lblPrdName_2"
-        Me._lblPrdName_2.Text = "_lblPrdName_2"
+        Me._lblPrdName_2.Text = "Close"
         '
         'Label39
         '
-        Me.Label39.Location = New System.Drawing.Point(252, 40)
-        Me.Label39.Size = New System.Drawing.Size(110, 20)
+        Me.Label39.Location = New System.Drawing.Point(12, 456)
+        Me.Label39.Size = New System.Drawing.Size(200, 18)
         Me.Label39.Name = "Label39"
-        Me.Label39.Text = "Label39"
+        Me.Label39.Text = ""
         '
         'framePrvOrd
         '
-        Me.framePrvOrd.Location = New System.Drawing.Point(372, 40)
-        Me.framePrvOrd.Size = New System.Drawing.Size(110, 60)
+        Me.framePrvOrd.Location = New System.Drawing.Point(6, 450)
+        Me.framePrvOrd.Size = New System.Drawing.Size(984, 200)
         Me.framePrvOrd.Name = "framePrvOrd"
         '
         'asGridQtyF2
@@ -279,1087 +279,1087 @@ Partial Class Form1001
         '
         'lblLogo
         '
-        Me.lblLogo.Location = New System.Drawing.Point(492, 40)
-        Me.lblLogo.Size = New System.Drawing.Size(110, 20)
+        Me.lblLogo.Location = New System.Drawing.Point(130, 1108)
+        Me.lblLogo.Size = New System.Drawing.Size(56, 16)
         Me.lblLogo.Name = "lblLogo"
-        Me.lblLogo.Text = "lblLogo"
+        Me.lblLogo.Text = ""
         '
         'Label45
         '
-        Me.Label45.Location = New System.Drawing.Point(612, 40)
-        Me.Label45.Size = New System.Drawing.Size(110, 20)
+        Me.Label45.Location = New System.Drawing.Point(190, 1108)
+        Me.Label45.Size = New System.Drawing.Size(56, 16)
         Me.Label45.Name = "Label45"
-        Me.Label45.Text = "Label45"
+        Me.Label45.Text = ""
         '
         'lblTitle
         '
-        Me.lblTitle.Location = New System.Drawing.Point(12, 68)
-        Me.lblTitle.Size = New System.Drawing.Size(110, 20)
+        Me.lblTitle.Location = New System.Drawing.Point(250, 1108)
+        Me.lblTitle.Size = New System.Drawing.Size(56, 16)
         Me.lblTitle.Name = "lblTitle"
-        Me.lblTitle.Text = "lblTitle"
+        Me.lblTitle.Text = ""
         '
         'Shape2
         '
-        Me.Shape2.Location = New System.Drawing.Point(132, 68)
-        Me.Shape2.Size = New System.Drawing.Size(110, 20)
+        Me.Shape2.Location = New System.Drawing.Point(310, 1108)
+        Me.Shape2.Size = New System.Drawing.Size(56, 16)
         Me.Shape2.Name = "Shape2"
-        Me.Shape2.Text = "Shape2"
+        Me.Shape2.Text = ""
         '
         'asFrameF2
         '
-        Me.asFrameF2.Location = New System.Drawing.Point(252, 68)
-        Me.asFrameF2.Size = New System.Drawing.Size(110, 60)
+        Me.asFrameF2.Location = New System.Drawing.Point(6, 876)
+        Me.asFrameF2.Size = New System.Drawing.Size(490, 160)
         Me.asFrameF2.Name = "asFrameF2"
         '
         'chkFltr
         '
-        Me.chkFltr.Location = New System.Drawing.Point(372, 68)
-        Me.chkFltr.Size = New System.Drawing.Size(110, 20)
+        Me.chkFltr.Location = New System.Drawing.Point(216, 1042)
+        Me.chkFltr.Size = New System.Drawing.Size(20, 20)
         Me.chkFltr.Name = "chkFltr"
         Me.chkFltr.TabIndex = 8
-        Me.chkFltr.Text = "chkFltr"
+        Me.chkFltr.Text = ""
         '
         'chkTmp
         '
-        Me.chkTmp.Location = New System.Drawing.Point(492, 68)
-        Me.chkTmp.Size = New System.Drawing.Size(110, 20)
+        Me.chkTmp.Location = New System.Drawing.Point(240, 1042)
+        Me.chkTmp.Size = New System.Drawing.Size(20, 20)
         Me.chkTmp.Name = "chkTmp"
         Me.chkTmp.TabIndex = 9
-        Me.chkTmp.Text = "chkTmp"
+        Me.chkTmp.Text = ""
         '
         'Check8
         '
-        Me.Check8.Location = New System.Drawing.Point(612, 68)
-        Me.Check8.Size = New System.Drawing.Size(110, 20)
+        Me.Check8.Location = New System.Drawing.Point(264, 1042)
+        Me.Check8.Size = New System.Drawing.Size(20, 20)
         Me.Check8.Name = "Check8"
         Me.Check8.TabIndex = 10
-        Me.Check8.Text = "Check8"
+        Me.Check8.Text = ""
         '
         'Text21
         '
-        Me.Text21.Location = New System.Drawing.Point(12, 96)
-        Me.Text21.Size = New System.Drawing.Size(110, 20)
+        Me.Text21.Location = New System.Drawing.Point(84, 10)
+        Me.Text21.Size = New System.Drawing.Size(40, 20)
         Me.Text21.Name = "Text21"
         Me.Text21.TabIndex = 11
         '
         'Option3
         '
-        Me.Option3.Location = New System.Drawing.Point(132, 96)
-        Me.Option3.Size = New System.Drawing.Size(110, 20)
+        Me.Option3.Location = New System.Drawing.Point(176, 42)
+        Me.Option3.Size = New System.Drawing.Size(80, 20)
         Me.Option3.Name = "Option3"
         Me.Option3.TabIndex = 12
-        Me.Option3.Text = "Option3"
+        Me.Option3.Text = "By Max"
         '
         'Option2
         '
-        Me.Option2.Location = New System.Drawing.Point(252, 96)
-        Me.Option2.Size = New System.Drawing.Size(110, 20)
+        Me.Option2.Location = New System.Drawing.Point(94, 42)
+        Me.Option2.Size = New System.Drawing.Size(80, 20)
         Me.Option2.Name = "Option2"
         Me.Option2.TabIndex = 13
-        Me.Option2.Text = "Option2"
+        Me.Option2.Text = "By Sale"
         '
         'Option1
         '
-        Me.Option1.Location = New System.Drawing.Point(372, 96)
-        Me.Option1.Size = New System.Drawing.Size(110, 20)
+        Me.Option1.Location = New System.Drawing.Point(12, 42)
+        Me.Option1.Size = New System.Drawing.Size(80, 20)
         Me.Option1.Name = "Option1"
         Me.Option1.TabIndex = 14
-        Me.Option1.Text = "Option1"
+        Me.Option1.Text = "By Force"
         '
         'PCommand5
         '
-        Me.PCommand5.Location = New System.Drawing.Point(492, 96)
-        Me.PCommand5.Size = New System.Drawing.Size(110, 20)
+        Me.PCommand5.Location = New System.Drawing.Point(640, 39)
+        Me.PCommand5.Size = New System.Drawing.Size(90, 25)
         Me.PCommand5.Name = "PCommand5"
         Me.PCommand5.TabIndex = 15
-        Me.PCommand5.Text = "PCommand5"
+        Me.PCommand5.Text = "Generate"
         '
         'MaskEdBox2
         '
-        Me.MaskEdBox2.Location = New System.Drawing.Point(612, 96)
-        Me.MaskEdBox2.Size = New System.Drawing.Size(110, 20)
+        Me.MaskEdBox2.Location = New System.Drawing.Point(262, 42)
+        Me.MaskEdBox2.Size = New System.Drawing.Size(85, 20)
         Me.MaskEdBox2.Name = "MaskEdBox2"
         Me.MaskEdBox2.TabIndex = 16
         '
         'MaskEdBox3
         '
-        Me.MaskEdBox3.Location = New System.Drawing.Point(12, 124)
-        Me.MaskEdBox3.Size = New System.Drawing.Size(110, 20)
+        Me.MaskEdBox3.Location = New System.Drawing.Point(351, 42)
+        Me.MaskEdBox3.Size = New System.Drawing.Size(85, 20)
         Me.MaskEdBox3.Name = "MaskEdBox3"
         Me.MaskEdBox3.TabIndex = 17
         '
         'Label34
         '
-        Me.Label34.Location = New System.Drawing.Point(132, 124)
-        Me.Label34.Size = New System.Drawing.Size(110, 20)
+        Me.Label34.Location = New System.Drawing.Point(370, 1108)
+        Me.Label34.Size = New System.Drawing.Size(56, 16)
         Me.Label34.Name = "Label34"
-        Me.Label34.Text = "Label34"
+        Me.Label34.Text = ""
         '
         'Label33
         '
-        Me.Label33.Location = New System.Drawing.Point(252, 124)
-        Me.Label33.Size = New System.Drawing.Size(110, 20)
+        Me.Label33.Location = New System.Drawing.Point(430, 1108)
+        Me.Label33.Size = New System.Drawing.Size(56, 16)
         Me.Label33.Name = "Label33"
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = ""
         '
         'PFrame5
         '
-        Me.PFrame5.Location = New System.Drawing.Point(372, 124)
-        Me.PFrame5.Size = New System.Drawing.Size(110, 60)
+        Me.PFrame5.Location = New System.Drawing.Point(6, 34)
+        Me.PFrame5.Size = New System.Drawing.Size(984, 32)
         Me.PFrame5.Name = "PFrame5"
-        Me.PFrame5.Text = "PFrame5"
+        Me.PFrame5.Text = ""
         '
         'Text17
         '
-        Me.Text17.Location = New System.Drawing.Point(492, 124)
-        Me.Text17.Size = New System.Drawing.Size(110, 20)
+        Me.Text17.Location = New System.Drawing.Point(583, 42)
+        Me.Text17.Size = New System.Drawing.Size(50, 20)
         Me.Text17.Name = "Text17"
         Me.Text17.TabIndex = 18
         '
         'Text16
         '
-        Me.Text16.Location = New System.Drawing.Point(612, 124)
-        Me.Text16.Size = New System.Drawing.Size(110, 20)
+        Me.Text16.Location = New System.Drawing.Point(529, 42)
+        Me.Text16.Size = New System.Drawing.Size(50, 20)
         Me.Text16.Name = "Text16"
         Me.Text16.TabIndex = 19
         '
         'MaskEdBox1
         '
-        Me.MaskEdBox1.Location = New System.Drawing.Point(12, 152)
-        Me.MaskEdBox1.Size = New System.Drawing.Size(110, 20)
+        Me.MaskEdBox1.Location = New System.Drawing.Point(440, 42)
+        Me.MaskEdBox1.Size = New System.Drawing.Size(85, 20)
         Me.MaskEdBox1.Name = "MaskEdBox1"
         Me.MaskEdBox1.TabIndex = 20
         '
         'Label26
         '
-        Me.Label26.Location = New System.Drawing.Point(132, 152)
-        Me.Label26.Size = New System.Drawing.Size(110, 20)
+        Me.Label26.Location = New System.Drawing.Point(490, 1108)
+        Me.Label26.Size = New System.Drawing.Size(56, 16)
         Me.Label26.Name = "Label26"
-        Me.Label26.Text = "Label26"
+        Me.Label26.Text = ""
         '
         'Label25
         '
-        Me.Label25.Location = New System.Drawing.Point(252, 152)
-        Me.Label25.Size = New System.Drawing.Size(110, 20)
+        Me.Label25.Location = New System.Drawing.Point(550, 1108)
+        Me.Label25.Size = New System.Drawing.Size(56, 16)
         Me.Label25.Name = "Label25"
-        Me.Label25.Text = "Label25"
+        Me.Label25.Text = ""
         '
         'Label4
         '
-        Me.Label4.Location = New System.Drawing.Point(372, 152)
-        Me.Label4.Size = New System.Drawing.Size(110, 20)
+        Me.Label4.Location = New System.Drawing.Point(610, 1108)
+        Me.Label4.Size = New System.Drawing.Size(56, 16)
         Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
+        Me.Label4.Text = ""
         '
         'Frame7
         '
-        Me.Frame7.Location = New System.Drawing.Point(492, 152)
-        Me.Frame7.Size = New System.Drawing.Size(110, 60)
+        Me.Frame7.Location = New System.Drawing.Point(670, 1108)
+        Me.Frame7.Size = New System.Drawing.Size(56, 16)
         Me.Frame7.Name = "Frame7"
-        Me.Frame7.Text = "Frame7"
+        Me.Frame7.Text = ""
         '
         'Command5
         '
-        Me.Command5.Location = New System.Drawing.Point(612, 152)
-        Me.Command5.Size = New System.Drawing.Size(110, 20)
+        Me.Command5.Location = New System.Drawing.Point(228, 410)
+        Me.Command5.Size = New System.Drawing.Size(90, 28)
         Me.Command5.Name = "Command5"
         Me.Command5.TabIndex = 21
-        Me.Command5.Text = "Command5"
+        Me.Command5.Text = "&Delete"
         '
         'Command4
         '
-        Me.Command4.Location = New System.Drawing.Point(12, 180)
-        Me.Command4.Size = New System.Drawing.Size(110, 20)
+        Me.Command4.Location = New System.Drawing.Point(322, 410)
+        Me.Command4.Size = New System.Drawing.Size(90, 28)
         Me.Command4.Name = "Command4"
         Me.Command4.TabIndex = 22
-        Me.Command4.Text = "Command4"
+        Me.Command4.Text = "&Close"
         '
         'Command3
         '
-        Me.Command3.Location = New System.Drawing.Point(132, 180)
-        Me.Command3.Size = New System.Drawing.Size(110, 20)
+        Me.Command3.Location = New System.Drawing.Point(104, 410)
+        Me.Command3.Size = New System.Drawing.Size(120, 28)
         Me.Command3.Name = "Command3"
         Me.Command3.TabIndex = 23
-        Me.Command3.Text = "Command3"
+        Me.Command3.Text = "Accept &Print"
         '
         'Command2
         '
-        Me.Command2.Location = New System.Drawing.Point(252, 180)
-        Me.Command2.Size = New System.Drawing.Size(110, 20)
+        Me.Command2.Location = New System.Drawing.Point(10, 410)
+        Me.Command2.Size = New System.Drawing.Size(90, 28)
         Me.Command2.Name = "Command2"
         Me.Command2.TabIndex = 24
-        Me.Command2.Text = "Command2"
+        Me.Command2.Text = "&Accept"
         '
         'Frame5
         '
-        Me.Frame5.Location = New System.Drawing.Point(372, 180)
-        Me.Frame5.Size = New System.Drawing.Size(110, 60)
+        Me.Frame5.Location = New System.Drawing.Point(730, 1108)
+        Me.Frame5.Size = New System.Drawing.Size(56, 16)
         Me.Frame5.Name = "Frame5"
         '
         'Text14
         '
-        Me.Text14.Location = New System.Drawing.Point(492, 180)
-        Me.Text14.Size = New System.Drawing.Size(110, 20)
+        Me.Text14.Location = New System.Drawing.Point(346, 382)
+        Me.Text14.Size = New System.Drawing.Size(300, 20)
         Me.Text14.Name = "Text14"
         Me.Text14.TabIndex = 25
         '
         'Label18
         '
-        Me.Label18.Location = New System.Drawing.Point(612, 180)
-        Me.Label18.Size = New System.Drawing.Size(110, 20)
+        Me.Label18.Location = New System.Drawing.Point(790, 1108)
+        Me.Label18.Size = New System.Drawing.Size(56, 16)
         Me.Label18.Name = "Label18"
-        Me.Label18.Text = "Label18"
+        Me.Label18.Text = ""
         '
         'Frame4
         '
-        Me.Frame4.Location = New System.Drawing.Point(12, 208)
-        Me.Frame4.Size = New System.Drawing.Size(110, 60)
+        Me.Frame4.Location = New System.Drawing.Point(850, 1108)
+        Me.Frame4.Size = New System.Drawing.Size(56, 16)
         Me.Frame4.Name = "Frame4"
-        Me.Frame4.Text = "Frame4"
+        Me.Frame4.Text = ""
         '
         'cmdAddlInfo
         '
-        Me.cmdAddlInfo.Location = New System.Drawing.Point(132, 208)
-        Me.cmdAddlInfo.Size = New System.Drawing.Size(110, 20)
+        Me.cmdAddlInfo.Location = New System.Drawing.Point(890, 39)
+        Me.cmdAddlInfo.Size = New System.Drawing.Size(94, 25)
         Me.cmdAddlInfo.Name = "cmdAddlInfo"
         Me.cmdAddlInfo.TabIndex = 26
-        Me.cmdAddlInfo.Text = "cmdAddlInfo"
+        Me.cmdAddlInfo.Text = "Addl Info"
         '
         'txtParty
         '
-        Me.txtParty.Location = New System.Drawing.Point(252, 208)
-        Me.txtParty.Size = New System.Drawing.Size(110, 20)
+        Me.txtParty.Location = New System.Drawing.Point(222, 10)
+        Me.txtParty.Size = New System.Drawing.Size(230, 20)
         Me.txtParty.Name = "txtParty"
         Me.txtParty.TabIndex = 27
         '
         'txtPartyNo
         '
-        Me.txtPartyNo.Location = New System.Drawing.Point(372, 208)
-        Me.txtPartyNo.Size = New System.Drawing.Size(110, 20)
+        Me.txtPartyNo.Location = New System.Drawing.Point(456, 10)
+        Me.txtPartyNo.Size = New System.Drawing.Size(50, 20)
         Me.txtPartyNo.Name = "txtPartyNo"
         Me.txtPartyNo.TabIndex = 28
         '
         'Command7
         '
-        Me.Command7.Location = New System.Drawing.Point(492, 208)
-        Me.Command7.Size = New System.Drawing.Size(110, 20)
+        Me.Command7.Location = New System.Drawing.Point(510, 8)
+        Me.Command7.Size = New System.Drawing.Size(100, 24)
         Me.Command7.Name = "Command7"
         Me.Command7.TabIndex = 29
-        Me.Command7.Text = "Command7"
+        Me.Command7.Text = "Party Master"
         '
         'Combo5
         '
-        Me.Combo5.Location = New System.Drawing.Point(612, 208)
-        Me.Combo5.Size = New System.Drawing.Size(110, 20)
+        Me.Combo5.Location = New System.Drawing.Point(856, 10)
+        Me.Combo5.Size = New System.Drawing.Size(134, 21)
         Me.Combo5.Name = "Combo5"
         Me.Combo5.TabIndex = 30
         '
         'Text13
         '
-        Me.Text13.Location = New System.Drawing.Point(12, 236)
-        Me.Text13.Size = New System.Drawing.Size(110, 20)
+        Me.Text13.Location = New System.Drawing.Point(346, 360)
+        Me.Text13.Size = New System.Drawing.Size(300, 20)
         Me.Text13.Name = "Text13"
         Me.Text13.TabIndex = 31
         '
         'Combo3
         '
-        Me.Combo3.Location = New System.Drawing.Point(132, 236)
-        Me.Combo3.Size = New System.Drawing.Size(110, 20)
+        Me.Combo3.Location = New System.Drawing.Point(618, 10)
+        Me.Combo3.Size = New System.Drawing.Size(120, 21)
         Me.Combo3.Name = "Combo3"
         Me.Combo3.TabIndex = 32
         '
         'Label24
         '
-        Me.Label24.Location = New System.Drawing.Point(252, 236)
-        Me.Label24.Size = New System.Drawing.Size(110, 20)
+        Me.Label24.Location = New System.Drawing.Point(910, 1108)
+        Me.Label24.Size = New System.Drawing.Size(56, 16)
         Me.Label24.Name = "Label24"
-        Me.Label24.Text = "Label24"
+        Me.Label24.Text = ""
         '
         'Label17
         '
-        Me.Label17.Location = New System.Drawing.Point(372, 236)
-        Me.Label17.Size = New System.Drawing.Size(110, 20)
+        Me.Label17.Location = New System.Drawing.Point(10, 1128)
+        Me.Label17.Size = New System.Drawing.Size(56, 16)
         Me.Label17.Name = "Label17"
-        Me.Label17.Text = "Label17"
+        Me.Label17.Text = ""
         '
         'Label5
         '
-        Me.Label5.Location = New System.Drawing.Point(492, 236)
-        Me.Label5.Size = New System.Drawing.Size(110, 20)
+        Me.Label5.Location = New System.Drawing.Point(70, 1128)
+        Me.Label5.Size = New System.Drawing.Size(56, 16)
         Me.Label5.Name = "Label5"
-        Me.Label5.Text = "Label5"
+        Me.Label5.Text = ""
         '
         'Label3
         '
-        Me.Label3.Location = New System.Drawing.Point(612, 236)
-        Me.Label3.Size = New System.Drawing.Size(110, 20)
+        Me.Label3.Location = New System.Drawing.Point(130, 1128)
+        Me.Label3.Size = New System.Drawing.Size(56, 16)
         Me.Label3.Name = "Label3"
-        Me.Label3.Text = "Label3"
+        Me.Label3.Text = ""
         '
         'Frame2
         '
-        Me.Frame2.Location = New System.Drawing.Point(12, 264)
-        Me.Frame2.Size = New System.Drawing.Size(110, 60)
+        Me.Frame2.Location = New System.Drawing.Point(190, 1128)
+        Me.Frame2.Size = New System.Drawing.Size(56, 16)
         Me.Frame2.Name = "Frame2"
-        Me.Frame2.Text = "Frame2"
+        Me.Frame2.Text = ""
         '
         'Text2
         '
-        Me.Text2.Location = New System.Drawing.Point(132, 264)
-        Me.Text2.Size = New System.Drawing.Size(110, 20)
+        Me.Text2.Location = New System.Drawing.Point(128, 10)
+        Me.Text2.Size = New System.Drawing.Size(85, 20)
         Me.Text2.Name = "Text2"
         Me.Text2.TabIndex = 33
         '
         'Combo1
         '
-        Me.Combo1.Location = New System.Drawing.Point(252, 264)
-        Me.Combo1.Size = New System.Drawing.Size(110, 20)
+        Me.Combo1.Location = New System.Drawing.Point(742, 10)
+        Me.Combo1.Size = New System.Drawing.Size(110, 21)
         Me.Combo1.Name = "Combo1"
         Me.Combo1.TabIndex = 34
         '
         'Text1
         '
-        Me.Text1.Location = New System.Drawing.Point(372, 264)
-        Me.Text1.Size = New System.Drawing.Size(110, 20)
+        Me.Text1.Location = New System.Drawing.Point(10, 10)
+        Me.Text1.Size = New System.Drawing.Size(70, 20)
         Me.Text1.Name = "Text1"
         Me.Text1.TabIndex = 35
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(492, 264)
-        Me.Label2.Size = New System.Drawing.Size(110, 20)
+        Me.Label2.Location = New System.Drawing.Point(250, 1128)
+        Me.Label2.Size = New System.Drawing.Size(56, 16)
         Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
+        Me.Label2.Text = ""
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(612, 264)
-        Me.Label1.Size = New System.Drawing.Size(110, 20)
+        Me.Label1.Location = New System.Drawing.Point(310, 1128)
+        Me.Label1.Size = New System.Drawing.Size(56, 16)
         Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
+        Me.Label1.Text = ""
         '
         'Frame1
         '
-        Me.Frame1.Location = New System.Drawing.Point(12, 292)
-        Me.Frame1.Size = New System.Drawing.Size(110, 60)
+        Me.Frame1.Location = New System.Drawing.Point(370, 1128)
+        Me.Frame1.Size = New System.Drawing.Size(56, 16)
         Me.Frame1.Name = "Frame1"
-        Me.Frame1.Text = "Frame1"
+        Me.Frame1.Text = ""
         '
         'txtDisc
         '
-        Me.txtDisc.Location = New System.Drawing.Point(132, 292)
-        Me.txtDisc.Size = New System.Drawing.Size(110, 20)
+        Me.txtDisc.Location = New System.Drawing.Point(796, 76)
+        Me.txtDisc.Size = New System.Drawing.Size(45, 20)
         Me.txtDisc.Name = "txtDisc"
         Me.txtDisc.TabIndex = 36
         '
         'txtRounded
         '
-        Me.txtRounded.Location = New System.Drawing.Point(252, 292)
-        Me.txtRounded.Size = New System.Drawing.Size(110, 20)
+        Me.txtRounded.Location = New System.Drawing.Point(380, 334)
+        Me.txtRounded.Size = New System.Drawing.Size(70, 20)
         Me.txtRounded.Name = "txtRounded"
         Me.txtRounded.TabIndex = 37
         '
         'txtpdisc
         '
-        Me.txtpdisc.Location = New System.Drawing.Point(372, 292)
-        Me.txtpdisc.Size = New System.Drawing.Size(110, 20)
+        Me.txtpdisc.Location = New System.Drawing.Point(232, 334)
+        Me.txtpdisc.Size = New System.Drawing.Size(70, 20)
         Me.txtpdisc.Name = "txtpdisc"
         Me.txtpdisc.TabIndex = 38
         '
         'txtPTax
         '
-        Me.txtPTax.Location = New System.Drawing.Point(492, 292)
-        Me.txtPTax.Size = New System.Drawing.Size(110, 20)
+        Me.txtPTax.Location = New System.Drawing.Point(306, 334)
+        Me.txtPTax.Size = New System.Drawing.Size(70, 20)
         Me.txtPTax.Name = "txtPTax"
         Me.txtPTax.TabIndex = 39
         '
         'txtDiscAmt
         '
-        Me.txtDiscAmt.Location = New System.Drawing.Point(612, 292)
-        Me.txtDiscAmt.Size = New System.Drawing.Size(110, 20)
+        Me.txtDiscAmt.Location = New System.Drawing.Point(67, 102)
+        Me.txtDiscAmt.Size = New System.Drawing.Size(54, 20)
         Me.txtDiscAmt.Name = "txtDiscAmt"
         Me.txtDiscAmt.TabIndex = 40
         '
         'txtTaxAmt
         '
-        Me.txtTaxAmt.Location = New System.Drawing.Point(12, 320)
-        Me.txtTaxAmt.Size = New System.Drawing.Size(110, 20)
+        Me.txtTaxAmt.Location = New System.Drawing.Point(10, 102)
+        Me.txtTaxAmt.Size = New System.Drawing.Size(54, 20)
         Me.txtTaxAmt.Name = "txtTaxAmt"
         Me.txtTaxAmt.TabIndex = 41
         '
         'txtNetAmt
         '
-        Me.txtNetAmt.Location = New System.Drawing.Point(132, 320)
-        Me.txtNetAmt.Size = New System.Drawing.Size(110, 20)
+        Me.txtNetAmt.Location = New System.Drawing.Point(124, 102)
+        Me.txtNetAmt.Size = New System.Drawing.Size(54, 20)
         Me.txtNetAmt.Name = "txtNetAmt"
         Me.txtNetAmt.TabIndex = 42
         '
         'txtNetRate
         '
-        Me.txtNetRate.Location = New System.Drawing.Point(252, 320)
-        Me.txtNetRate.Size = New System.Drawing.Size(110, 20)
+        Me.txtNetRate.Location = New System.Drawing.Point(181, 102)
+        Me.txtNetRate.Size = New System.Drawing.Size(54, 20)
         Me.txtNetRate.Name = "txtNetRate"
         Me.txtNetRate.TabIndex = 43
         '
         'CmbTax
         '
-        Me.CmbTax.Location = New System.Drawing.Point(372, 320)
-        Me.CmbTax.Size = New System.Drawing.Size(110, 20)
+        Me.CmbTax.Location = New System.Drawing.Point(738, 76)
+        Me.CmbTax.Size = New System.Drawing.Size(55, 21)
         Me.CmbTax.Name = "CmbTax"
         Me.CmbTax.TabIndex = 44
         '
         'frameBatch
         '
-        Me.frameBatch.Location = New System.Drawing.Point(492, 320)
-        Me.frameBatch.Size = New System.Drawing.Size(110, 60)
+        Me.frameBatch.Location = New System.Drawing.Point(500, 876)
+        Me.frameBatch.Size = New System.Drawing.Size(490, 160)
         Me.frameBatch.Name = "frameBatch"
         '
         'txtBatchno
         '
-        Me.txtBatchno.Location = New System.Drawing.Point(612, 320)
-        Me.txtBatchno.Size = New System.Drawing.Size(110, 20)
+        Me.txtBatchno.Location = New System.Drawing.Point(380, 76)
+        Me.txtBatchno.Size = New System.Drawing.Size(70, 20)
         Me.txtBatchno.Name = "txtBatchno"
         Me.txtBatchno.TabIndex = 45
         '
         'Label31
         '
-        Me.Label31.Location = New System.Drawing.Point(12, 348)
-        Me.Label31.Size = New System.Drawing.Size(110, 20)
+        Me.Label31.Location = New System.Drawing.Point(860, 678)
+        Me.Label31.Size = New System.Drawing.Size(100, 18)
         Me.Label31.Name = "Label31"
-        Me.Label31.Text = "Label31"
+        Me.Label31.Text = ""
         '
         'Label30
         '
-        Me.Label30.Location = New System.Drawing.Point(132, 348)
-        Me.Label30.Size = New System.Drawing.Size(110, 20)
+        Me.Label30.Location = New System.Drawing.Point(754, 678)
+        Me.Label30.Size = New System.Drawing.Size(100, 18)
         Me.Label30.Name = "Label30"
-        Me.Label30.Text = "Label30"
+        Me.Label30.Text = ""
         '
         'Label29
         '
-        Me.Label29.Location = New System.Drawing.Point(252, 348)
-        Me.Label29.Size = New System.Drawing.Size(110, 20)
+        Me.Label29.Location = New System.Drawing.Point(648, 678)
+        Me.Label29.Size = New System.Drawing.Size(100, 18)
         Me.Label29.Name = "Label29"
-        Me.Label29.Text = "Label29"
+        Me.Label29.Text = ""
         '
         'Label28
         '
-        Me.Label28.Location = New System.Drawing.Point(372, 348)
-        Me.Label28.Size = New System.Drawing.Size(110, 20)
+        Me.Label28.Location = New System.Drawing.Point(542, 678)
+        Me.Label28.Size = New System.Drawing.Size(100, 18)
         Me.Label28.Name = "Label28"
-        Me.Label28.Text = "Label28"
+        Me.Label28.Text = ""
         '
         'Label27
         '
-        Me.Label27.Location = New System.Drawing.Point(492, 348)
-        Me.Label27.Size = New System.Drawing.Size(110, 20)
+        Me.Label27.Location = New System.Drawing.Point(436, 678)
+        Me.Label27.Size = New System.Drawing.Size(100, 18)
         Me.Label27.Name = "Label27"
-        Me.Label27.Text = "Label27"
+        Me.Label27.Text = ""
         '
         'Label23
         '
-        Me.Label23.Location = New System.Drawing.Point(612, 348)
-        Me.Label23.Size = New System.Drawing.Size(110, 20)
+        Me.Label23.Location = New System.Drawing.Point(330, 678)
+        Me.Label23.Size = New System.Drawing.Size(100, 18)
         Me.Label23.Name = "Label23"
-        Me.Label23.Text = "Label23"
+        Me.Label23.Text = ""
         '
         'Label22
         '
-        Me.Label22.Location = New System.Drawing.Point(12, 376)
-        Me.Label22.Size = New System.Drawing.Size(110, 20)
+        Me.Label22.Location = New System.Drawing.Point(224, 678)
+        Me.Label22.Size = New System.Drawing.Size(100, 18)
         Me.Label22.Name = "Label22"
-        Me.Label22.Text = "Label22"
+        Me.Label22.Text = ""
         '
         'Label21
         '
-        Me.Label21.Location = New System.Drawing.Point(132, 376)
-        Me.Label21.Size = New System.Drawing.Size(110, 20)
+        Me.Label21.Location = New System.Drawing.Point(118, 678)
+        Me.Label21.Size = New System.Drawing.Size(100, 18)
         Me.Label21.Name = "Label21"
-        Me.Label21.Text = "Label21"
+        Me.Label21.Text = ""
         '
         'Label20
         '
-        Me.Label20.Location = New System.Drawing.Point(252, 376)
-        Me.Label20.Size = New System.Drawing.Size(110, 20)
+        Me.Label20.Location = New System.Drawing.Point(12, 678)
+        Me.Label20.Size = New System.Drawing.Size(100, 18)
         Me.Label20.Name = "Label20"
-        Me.Label20.Text = "Label20"
+        Me.Label20.Text = ""
         '
         'Frame6
         '
-        Me.Frame6.Location = New System.Drawing.Point(372, 376)
-        Me.Frame6.Size = New System.Drawing.Size(110, 60)
+        Me.Frame6.Location = New System.Drawing.Point(6, 660)
+        Me.Frame6.Size = New System.Drawing.Size(984, 52)
         Me.Frame6.Name = "Frame6"
-        Me.Frame6.Text = "Frame6"
+        Me.Frame6.Text = ""
         '
         'Command6
         '
-        Me.Command6.Location = New System.Drawing.Point(492, 376)
-        Me.Command6.Size = New System.Drawing.Size(110, 20)
+        Me.Command6.Location = New System.Drawing.Point(276, 74)
+        Me.Command6.Size = New System.Drawing.Size(100, 24)
         Me.Command6.Name = "Command6"
         Me.Command6.TabIndex = 46
-        Me.Command6.Text = "Command6"
+        Me.Command6.Text = "Product Master"
         '
         'chkF9
         '
-        Me.chkF9.Location = New System.Drawing.Point(612, 376)
-        Me.chkF9.Size = New System.Drawing.Size(110, 20)
+        Me.chkF9.Location = New System.Drawing.Point(312, 1042)
+        Me.chkF9.Size = New System.Drawing.Size(20, 20)
         Me.chkF9.Name = "chkF9"
         Me.chkF9.TabIndex = 47
-        Me.chkF9.Text = "chkF9"
+        Me.chkF9.Text = ""
         '
         'txtCind
         '
-        Me.txtCind.Location = New System.Drawing.Point(12, 404)
-        Me.txtCind.Size = New System.Drawing.Size(110, 20)
+        Me.txtCind.Location = New System.Drawing.Point(751, 102)
+        Me.txtCind.Size = New System.Drawing.Size(54, 20)
         Me.txtCind.Name = "txtCind"
         Me.txtCind.TabIndex = 48
         '
         'txtPrdName
         '
-        Me.txtPrdName.Location = New System.Drawing.Point(132, 404)
-        Me.txtPrdName.Size = New System.Drawing.Size(110, 20)
+        Me.txtPrdName.Location = New System.Drawing.Point(10, 76)
+        Me.txtPrdName.Size = New System.Drawing.Size(220, 20)
         Me.txtPrdName.Name = "txtPrdName"
         Me.txtPrdName.TabIndex = 49
         '
         'txtpno
         '
-        Me.txtpno.Location = New System.Drawing.Point(252, 404)
-        Me.txtpno.Size = New System.Drawing.Size(110, 20)
+        Me.txtpno.Location = New System.Drawing.Point(232, 76)
+        Me.txtpno.Size = New System.Drawing.Size(40, 20)
         Me.txtpno.Name = "txtpno"
         Me.txtpno.TabIndex = 50
         '
         'Text20
         '
-        Me.Text20.Location = New System.Drawing.Point(372, 404)
-        Me.Text20.Size = New System.Drawing.Size(110, 20)
+        Me.Text20.Location = New System.Drawing.Point(523, 102)
+        Me.Text20.Size = New System.Drawing.Size(54, 20)
         Me.Text20.Name = "Text20"
         Me.Text20.TabIndex = 51
         '
         'Text19
         '
-        Me.Text19.Location = New System.Drawing.Point(492, 404)
-        Me.Text19.Size = New System.Drawing.Size(110, 20)
+        Me.Text19.Location = New System.Drawing.Point(917, 76)
+        Me.Text19.Size = New System.Drawing.Size(75, 20)
         Me.Text19.Name = "Text19"
         Me.Text19.TabIndex = 52
         '
         'Text18
         '
-        Me.Text18.Location = New System.Drawing.Point(612, 404)
-        Me.Text18.Size = New System.Drawing.Size(110, 20)
+        Me.Text18.Location = New System.Drawing.Point(580, 102)
+        Me.Text18.Size = New System.Drawing.Size(54, 20)
         Me.Text18.Name = "Text18"
         Me.Text18.TabIndex = 53
         '
         'Text15
         '
-        Me.Text15.Location = New System.Drawing.Point(12, 432)
-        Me.Text15.Size = New System.Drawing.Size(110, 20)
+        Me.Text15.Location = New System.Drawing.Point(453, 76)
+        Me.Text15.Size = New System.Drawing.Size(60, 20)
         Me.Text15.Name = "Text15"
         Me.Text15.TabIndex = 54
         '
         'Text12
         '
-        Me.Text12.Location = New System.Drawing.Point(132, 432)
-        Me.Text12.Size = New System.Drawing.Size(110, 20)
+        Me.Text12.Location = New System.Drawing.Point(454, 334)
+        Me.Text12.Size = New System.Drawing.Size(70, 20)
         Me.Text12.Name = "Text12"
         Me.Text12.TabIndex = 55
         '
         'Text11
         '
-        Me.Text11.Location = New System.Drawing.Point(252, 432)
-        Me.Text11.Size = New System.Drawing.Size(110, 20)
+        Me.Text11.Location = New System.Drawing.Point(158, 334)
+        Me.Text11.Size = New System.Drawing.Size(70, 20)
         Me.Text11.Name = "Text11"
         Me.Text11.TabIndex = 56
         '
         'Text10
         '
-        Me.Text10.Location = New System.Drawing.Point(372, 432)
-        Me.Text10.Size = New System.Drawing.Size(110, 20)
+        Me.Text10.Location = New System.Drawing.Point(84, 334)
+        Me.Text10.Size = New System.Drawing.Size(70, 20)
         Me.Text10.Name = "Text10"
         Me.Text10.TabIndex = 57
         '
         'Text9
         '
-        Me.Text9.Location = New System.Drawing.Point(492, 432)
-        Me.Text9.Size = New System.Drawing.Size(110, 20)
+        Me.Text9.Location = New System.Drawing.Point(637, 102)
+        Me.Text9.Size = New System.Drawing.Size(54, 20)
         Me.Text9.Name = "Text9"
         Me.Text9.TabIndex = 58
         '
         'Text8
         '
-        Me.Text8.Location = New System.Drawing.Point(612, 432)
-        Me.Text8.Size = New System.Drawing.Size(110, 20)
+        Me.Text8.Location = New System.Drawing.Point(10, 334)
+        Me.Text8.Size = New System.Drawing.Size(70, 20)
         Me.Text8.Name = "Text8"
         Me.Text8.TabIndex = 59
         '
         'Text7
         '
-        Me.Text7.Location = New System.Drawing.Point(12, 460)
-        Me.Text7.Size = New System.Drawing.Size(110, 20)
+        Me.Text7.Location = New System.Drawing.Point(844, 76)
+        Me.Text7.Size = New System.Drawing.Size(70, 20)
         Me.Text7.Name = "Text7"
         Me.Text7.TabIndex = 60
         '
         'Command1
         '
-        Me.Command1.Location = New System.Drawing.Point(132, 460)
-        Me.Command1.Size = New System.Drawing.Size(110, 20)
+        Me.Command1.Location = New System.Drawing.Point(995, 74)
+        Me.Command1.Size = New System.Drawing.Size(40, 24)
         Me.Command1.Name = "Command1"
         Me.Command1.TabIndex = 61
-        Me.Command1.Text = "Command1"
+        Me.Command1.Text = "&Ok"
         '
         'Text6
         '
-        Me.Text6.Location = New System.Drawing.Point(252, 460)
-        Me.Text6.Size = New System.Drawing.Size(110, 20)
+        Me.Text6.Location = New System.Drawing.Point(617, 76)
+        Me.Text6.Size = New System.Drawing.Size(60, 20)
         Me.Text6.Name = "Text6"
         Me.Text6.TabIndex = 62
         '
         'Text5
         '
-        Me.Text5.Location = New System.Drawing.Point(372, 460)
-        Me.Text5.Size = New System.Drawing.Size(110, 20)
+        Me.Text5.Location = New System.Drawing.Point(569, 76)
+        Me.Text5.Size = New System.Drawing.Size(45, 20)
         Me.Text5.Name = "Text5"
         Me.Text5.TabIndex = 63
         '
         'Text4
         '
-        Me.Text4.Location = New System.Drawing.Point(492, 460)
-        Me.Text4.Size = New System.Drawing.Size(110, 20)
+        Me.Text4.Location = New System.Drawing.Point(516, 76)
+        Me.Text4.Size = New System.Drawing.Size(50, 20)
         Me.Text4.Name = "Text4"
         Me.Text4.TabIndex = 64
         '
         'Combo44
         '
-        Me.Combo44.Location = New System.Drawing.Point(612, 460)
-        Me.Combo44.Size = New System.Drawing.Size(110, 20)
+        Me.Combo44.Location = New System.Drawing.Point(694, 102)
+        Me.Combo44.Size = New System.Drawing.Size(54, 21)
         Me.Combo44.Name = "Combo44"
         Me.Combo44.TabIndex = 65
         '
         'Text3
         '
-        Me.Text3.Location = New System.Drawing.Point(12, 488)
-        Me.Text3.Size = New System.Drawing.Size(200, 60)
+        Me.Text3.Location = New System.Drawing.Point(10, 360)
+        Me.Text3.Size = New System.Drawing.Size(330, 42)
         Me.Text3.Name = "Text3"
         Me.Text3.TabIndex = 66
         '
         'Label50
         '
-        Me.Label50.Location = New System.Drawing.Point(222, 488)
-        Me.Label50.Size = New System.Drawing.Size(110, 20)
+        Me.Label50.Location = New System.Drawing.Point(430, 1128)
+        Me.Label50.Size = New System.Drawing.Size(56, 16)
         Me.Label50.Name = "Label50"
-        Me.Label50.Text = "Label50"
+        Me.Label50.Text = ""
         '
         'Label49
         '
-        Me.Label49.Location = New System.Drawing.Point(342, 488)
-        Me.Label49.Size = New System.Drawing.Size(110, 20)
+        Me.Label49.Location = New System.Drawing.Point(490, 1128)
+        Me.Label49.Size = New System.Drawing.Size(56, 16)
         Me.Label49.Name = "Label49"
-        Me.Label49.Text = "Label49"
+        Me.Label49.Text = ""
         '
         'Label48
         '
-        Me.Label48.Location = New System.Drawing.Point(462, 488)
-        Me.Label48.Size = New System.Drawing.Size(110, 20)
+        Me.Label48.Location = New System.Drawing.Point(550, 1128)
+        Me.Label48.Size = New System.Drawing.Size(56, 16)
         Me.Label48.Name = "Label48"
-        Me.Label48.Text = "Label48"
+        Me.Label48.Text = ""
         '
         'Label47
         '
-        Me.Label47.Location = New System.Drawing.Point(582, 488)
-        Me.Label47.Size = New System.Drawing.Size(110, 20)
+        Me.Label47.Location = New System.Drawing.Point(610, 1128)
+        Me.Label47.Size = New System.Drawing.Size(56, 16)
         Me.Label47.Name = "Label47"
-        Me.Label47.Text = "Label47"
+        Me.Label47.Text = ""
         '
         'Label46
         '
-        Me.Label46.Location = New System.Drawing.Point(12, 516)
-        Me.Label46.Size = New System.Drawing.Size(110, 20)
+        Me.Label46.Location = New System.Drawing.Point(670, 1128)
+        Me.Label46.Size = New System.Drawing.Size(56, 16)
         Me.Label46.Name = "Label46"
-        Me.Label46.Text = "Label46"
+        Me.Label46.Text = ""
         '
         'Label43
         '
-        Me.Label43.Location = New System.Drawing.Point(132, 516)
-        Me.Label43.Size = New System.Drawing.Size(110, 20)
+        Me.Label43.Location = New System.Drawing.Point(730, 1128)
+        Me.Label43.Size = New System.Drawing.Size(56, 16)
         Me.Label43.Name = "Label43"
-        Me.Label43.Text = "Label43"
+        Me.Label43.Text = ""
         '
         'Label44
         '
-        Me.Label44.Location = New System.Drawing.Point(252, 516)
-        Me.Label44.Size = New System.Drawing.Size(110, 20)
+        Me.Label44.Location = New System.Drawing.Point(790, 1128)
+        Me.Label44.Size = New System.Drawing.Size(56, 16)
         Me.Label44.Name = "Label44"
-        Me.Label44.Text = "Label44"
+        Me.Label44.Text = ""
         '
         'Label42
         '
-        Me.Label42.Location = New System.Drawing.Point(372, 516)
-        Me.Label42.Size = New System.Drawing.Size(110, 20)
+        Me.Label42.Location = New System.Drawing.Point(850, 1128)
+        Me.Label42.Size = New System.Drawing.Size(56, 16)
         Me.Label42.Name = "Label42"
-        Me.Label42.Text = "Label42"
+        Me.Label42.Text = ""
         '
         'Label41
         '
-        Me.Label41.Location = New System.Drawing.Point(492, 516)
-        Me.Label41.Size = New System.Drawing.Size(110, 20)
+        Me.Label41.Location = New System.Drawing.Point(910, 1128)
+        Me.Label41.Size = New System.Drawing.Size(56, 16)
         Me.Label41.Name = "Label41"
-        Me.Label41.Text = "Label41"
+        Me.Label41.Text = ""
         '
         'lblBatch
         '
-        Me.lblBatch.Location = New System.Drawing.Point(612, 516)
-        Me.lblBatch.Size = New System.Drawing.Size(110, 20)
+        Me.lblBatch.Location = New System.Drawing.Point(10, 1148)
+        Me.lblBatch.Size = New System.Drawing.Size(56, 16)
         Me.lblBatch.Name = "lblBatch"
-        Me.lblBatch.Text = "lblBatch"
+        Me.lblBatch.Text = ""
         '
         'Label37
         '
-        Me.Label37.Location = New System.Drawing.Point(12, 544)
-        Me.Label37.Size = New System.Drawing.Size(110, 20)
+        Me.Label37.Location = New System.Drawing.Point(70, 1148)
+        Me.Label37.Size = New System.Drawing.Size(56, 16)
         Me.Label37.Name = "Label37"
-        Me.Label37.Text = "Label37"
+        Me.Label37.Text = ""
         '
         'Label36
         '
-        Me.Label36.Location = New System.Drawing.Point(132, 544)
-        Me.Label36.Size = New System.Drawing.Size(110, 20)
+        Me.Label36.Location = New System.Drawing.Point(130, 1148)
+        Me.Label36.Size = New System.Drawing.Size(56, 16)
         Me.Label36.Name = "Label36"
-        Me.Label36.Text = "Label36"
+        Me.Label36.Text = ""
         '
         'Label32
         '
-        Me.Label32.Location = New System.Drawing.Point(252, 544)
-        Me.Label32.Size = New System.Drawing.Size(110, 20)
+        Me.Label32.Location = New System.Drawing.Point(190, 1148)
+        Me.Label32.Size = New System.Drawing.Size(56, 16)
         Me.Label32.Name = "Label32"
-        Me.Label32.Text = "Label32"
+        Me.Label32.Text = ""
         '
         'Label6
         '
-        Me.Label6.Location = New System.Drawing.Point(372, 544)
-        Me.Label6.Size = New System.Drawing.Size(110, 20)
+        Me.Label6.Location = New System.Drawing.Point(250, 1148)
+        Me.Label6.Size = New System.Drawing.Size(56, 16)
         Me.Label6.Name = "Label6"
-        Me.Label6.Text = "Label6"
+        Me.Label6.Text = ""
         '
         'Label19
         '
-        Me.Label19.Location = New System.Drawing.Point(492, 544)
-        Me.Label19.Size = New System.Drawing.Size(110, 20)
+        Me.Label19.Location = New System.Drawing.Point(310, 1148)
+        Me.Label19.Size = New System.Drawing.Size(56, 16)
         Me.Label19.Name = "Label19"
-        Me.Label19.Text = "Label19"
+        Me.Label19.Text = ""
         '
         'Label16
         '
-        Me.Label16.Location = New System.Drawing.Point(612, 544)
-        Me.Label16.Size = New System.Drawing.Size(110, 20)
+        Me.Label16.Location = New System.Drawing.Point(370, 1148)
+        Me.Label16.Size = New System.Drawing.Size(56, 16)
         Me.Label16.Name = "Label16"
-        Me.Label16.Text = "Label16"
+        Me.Label16.Text = ""
         '
         'Label15
         '
-        Me.Label15.Location = New System.Drawing.Point(12, 12)
-        Me.Label15.Size = New System.Drawing.Size(110, 20)
+        Me.Label15.Location = New System.Drawing.Point(430, 1148)
+        Me.Label15.Size = New System.Drawing.Size(56, 16)
         Me.Label15.Name = "Label15"
-        Me.Label15.Text = "Label15"
+        Me.Label15.Text = ""
         '
         'Label14
         '
-        Me.Label14.Location = New System.Drawing.Point(132, 12)
-        Me.Label14.Size = New System.Drawing.Size(110, 20)
+        Me.Label14.Location = New System.Drawing.Point(490, 1148)
+        Me.Label14.Size = New System.Drawing.Size(56, 16)
         Me.Label14.Name = "Label14"
-        Me.Label14.Text = "Label14"
+        Me.Label14.Text = ""
         '
         'Label13
         '
-        Me.Label13.Location = New System.Drawing.Point(252, 12)
-        Me.Label13.Size = New System.Drawing.Size(110, 20)
+        Me.Label13.Location = New System.Drawing.Point(528, 336)
+        Me.Label13.Size = New System.Drawing.Size(60, 18)
         Me.Label13.Name = "Label13"
-        Me.Label13.Text = "Label13"
+        Me.Label13.Text = ""
         '
         'Label12
         '
-        Me.Label12.Location = New System.Drawing.Point(372, 12)
-        Me.Label12.Size = New System.Drawing.Size(110, 20)
+        Me.Label12.Location = New System.Drawing.Point(550, 1148)
+        Me.Label12.Size = New System.Drawing.Size(56, 16)
         Me.Label12.Name = "Label12"
-        Me.Label12.Text = "Label12"
+        Me.Label12.Text = ""
         '
         'Label11
         '
-        Me.Label11.Location = New System.Drawing.Point(492, 12)
-        Me.Label11.Size = New System.Drawing.Size(110, 20)
+        Me.Label11.Location = New System.Drawing.Point(610, 1148)
+        Me.Label11.Size = New System.Drawing.Size(56, 16)
         Me.Label11.Name = "Label11"
-        Me.Label11.Text = "Label11"
+        Me.Label11.Text = ""
         '
         'Label10
         '
-        Me.Label10.Location = New System.Drawing.Point(612, 12)
-        Me.Label10.Size = New System.Drawing.Size(110, 20)
+        Me.Label10.Location = New System.Drawing.Point(670, 1148)
+        Me.Label10.Size = New System.Drawing.Size(56, 16)
         Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Label10"
+        Me.Label10.Text = ""
         '
         'Label9
         '
-        Me.Label9.Location = New System.Drawing.Point(12, 40)
-        Me.Label9.Size = New System.Drawing.Size(110, 20)
+        Me.Label9.Location = New System.Drawing.Point(730, 1148)
+        Me.Label9.Size = New System.Drawing.Size(56, 16)
         Me.Label9.Name = "Label9"
-        Me.Label9.Text = "Label9"
+        Me.Label9.Text = ""
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(132, 40)
-        Me.Label8.Size = New System.Drawing.Size(110, 20)
+        Me.Label8.Location = New System.Drawing.Point(790, 1148)
+        Me.Label8.Size = New System.Drawing.Size(56, 16)
         Me.Label8.Name = "Label8"
-        Me.Label8.Text = "Label8"
+        Me.Label8.Text = ""
         '
         'Label7
         '
-        Me.Label7.Location = New System.Drawing.Point(252, 40)
-        Me.Label7.Size = New System.Drawing.Size(110, 20)
+        Me.Label7.Location = New System.Drawing.Point(850, 1148)
+        Me.Label7.Size = New System.Drawing.Size(56, 16)
         Me.Label7.Name = "Label7"
-        Me.Label7.Text = "Label7"
+        Me.Label7.Text = ""
         '
         'Frame3
         '
-        Me.Frame3.Location = New System.Drawing.Point(372, 40)
-        Me.Frame3.Size = New System.Drawing.Size(110, 60)
+        Me.Frame3.Location = New System.Drawing.Point(910, 1148)
+        Me.Frame3.Size = New System.Drawing.Size(56, 16)
         Me.Frame3.Name = "Frame3"
-        Me.Frame3.Text = "Frame3"
+        Me.Frame3.Text = ""
         '
         'Label35
         '
-        Me.Label35.Location = New System.Drawing.Point(492, 40)
-        Me.Label35.Size = New System.Drawing.Size(110, 20)
+        Me.Label35.Location = New System.Drawing.Point(868, 336)
+        Me.Label35.Size = New System.Drawing.Size(90, 18)
         Me.Label35.Name = "Label35"
-        Me.Label35.Text = "Label35"
+        Me.Label35.Text = ""
         '
         'CheckBox1
         '
-        Me.CheckBox1.Location = New System.Drawing.Point(612, 40)
-        Me.CheckBox1.Size = New System.Drawing.Size(110, 20)
+        Me.CheckBox1.Location = New System.Drawing.Point(288, 1042)
+        Me.CheckBox1.Size = New System.Drawing.Size(20, 20)
         Me.CheckBox1.Name = "CheckBox1"
         Me.CheckBox1.TabIndex = 67
-        Me.CheckBox1.Text = "CheckBox1"
+        Me.CheckBox1.Text = ""
         '
         'Reject
         '
-        Me.Reject.Location = New System.Drawing.Point(12, 68)
-        Me.Reject.Size = New System.Drawing.Size(110, 20)
+        Me.Reject.Location = New System.Drawing.Point(416, 410)
+        Me.Reject.Size = New System.Drawing.Size(90, 28)
         Me.Reject.Name = "Reject"
         Me.Reject.TabIndex = 68
-        Me.Reject.Text = "Reject"
+        Me.Reject.Text = "&Reject"
         '
         'Label51
         '
-        Me.Label51.Location = New System.Drawing.Point(132, 68)
-        Me.Label51.Size = New System.Drawing.Size(110, 20)
+        Me.Label51.Location = New System.Drawing.Point(592, 336)
+        Me.Label51.Size = New System.Drawing.Size(70, 18)
         Me.Label51.Name = "Label51"
-        Me.Label51.Text = "Label51"
+        Me.Label51.Text = "Company"
         '
         'Label52
         '
-        Me.Label52.Location = New System.Drawing.Point(252, 68)
-        Me.Label52.Size = New System.Drawing.Size(110, 20)
+        Me.Label52.Location = New System.Drawing.Point(664, 336)
+        Me.Label52.Size = New System.Drawing.Size(200, 18)
         Me.Label52.Name = "Label52"
-        Me.Label52.Text = "Label52"
+        Me.Label52.Text = ""
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(372, 68)
-        Me.TextBox2.Size = New System.Drawing.Size(110, 20)
+        Me.TextBox2.Location = New System.Drawing.Point(295, 102)
+        Me.TextBox2.Size = New System.Drawing.Size(54, 20)
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.TabIndex = 69
         '
         'Label54
         '
-        Me.Label54.Location = New System.Drawing.Point(492, 68)
-        Me.Label54.Size = New System.Drawing.Size(110, 20)
+        Me.Label54.Location = New System.Drawing.Point(10, 1168)
+        Me.Label54.Size = New System.Drawing.Size(56, 16)
         Me.Label54.Name = "Label54"
-        Me.Label54.Text = "Label54"
+        Me.Label54.Text = ""
         '
         'TextBox1
         '
-        Me.TextBox1.Location = New System.Drawing.Point(612, 68)
-        Me.TextBox1.Size = New System.Drawing.Size(110, 20)
+        Me.TextBox1.Location = New System.Drawing.Point(238, 102)
+        Me.TextBox1.Size = New System.Drawing.Size(54, 20)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.TabIndex = 70
         '
         'Label53
         '
-        Me.Label53.Location = New System.Drawing.Point(12, 96)
-        Me.Label53.Size = New System.Drawing.Size(110, 20)
+        Me.Label53.Location = New System.Drawing.Point(70, 1168)
+        Me.Label53.Size = New System.Drawing.Size(56, 16)
         Me.Label53.Name = "Label53"
-        Me.Label53.Text = "Label53"
+        Me.Label53.Text = ""
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(132, 96)
-        Me.TextBox3.Size = New System.Drawing.Size(110, 20)
+        Me.TextBox3.Location = New System.Drawing.Point(352, 102)
+        Me.TextBox3.Size = New System.Drawing.Size(54, 20)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.TabIndex = 71
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(252, 96)
-        Me.TextBox4.Size = New System.Drawing.Size(110, 20)
+        Me.TextBox4.Location = New System.Drawing.Point(409, 102)
+        Me.TextBox4.Size = New System.Drawing.Size(54, 20)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.TabIndex = 72
         '
         'chkOpenFromSale
         '
-        Me.chkOpenFromSale.Location = New System.Drawing.Point(372, 96)
-        Me.chkOpenFromSale.Size = New System.Drawing.Size(110, 20)
+        Me.chkOpenFromSale.Location = New System.Drawing.Point(336, 1042)
+        Me.chkOpenFromSale.Size = New System.Drawing.Size(20, 20)
         Me.chkOpenFromSale.Name = "chkOpenFromSale"
         Me.chkOpenFromSale.TabIndex = 73
-        Me.chkOpenFromSale.Text = "chkOpenFromSale"
+        Me.chkOpenFromSale.Text = ""
         '
         'TextBox5
         '
-        Me.TextBox5.Location = New System.Drawing.Point(492, 96)
-        Me.TextBox5.Size = New System.Drawing.Size(110, 20)
+        Me.TextBox5.Location = New System.Drawing.Point(466, 102)
+        Me.TextBox5.Size = New System.Drawing.Size(54, 20)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.TabIndex = 74
         '
         'Label63
         '
-        Me.Label63.Location = New System.Drawing.Point(612, 96)
-        Me.Label63.Size = New System.Drawing.Size(110, 20)
+        Me.Label63.Location = New System.Drawing.Point(130, 1168)
+        Me.Label63.Size = New System.Drawing.Size(56, 16)
         Me.Label63.Name = "Label63"
-        Me.Label63.Text = "Label63"
+        Me.Label63.Text = ""
         '
         'Label62
         '
-        Me.Label62.Location = New System.Drawing.Point(12, 124)
-        Me.Label62.Size = New System.Drawing.Size(110, 20)
+        Me.Label62.Location = New System.Drawing.Point(190, 1168)
+        Me.Label62.Size = New System.Drawing.Size(56, 16)
         Me.Label62.Name = "Label62"
-        Me.Label62.Text = "Label62"
+        Me.Label62.Text = ""
         '
         'Label61
         '
-        Me.Label61.Location = New System.Drawing.Point(132, 124)
-        Me.Label61.Size = New System.Drawing.Size(110, 20)
+        Me.Label61.Location = New System.Drawing.Point(250, 1168)
+        Me.Label61.Size = New System.Drawing.Size(56, 16)
         Me.Label61.Name = "Label61"
-        Me.Label61.Text = "Label61"
+        Me.Label61.Text = ""
         '
         'Label60
         '
-        Me.Label60.Location = New System.Drawing.Point(252, 124)
-        Me.Label60.Size = New System.Drawing.Size(110, 20)
+        Me.Label60.Location = New System.Drawing.Point(310, 1168)
+        Me.Label60.Size = New System.Drawing.Size(56, 16)
         Me.Label60.Name = "Label60"
-        Me.Label60.Text = "Label60"
+        Me.Label60.Text = ""
         '
         'Label59
         '
-        Me.Label59.Location = New System.Drawing.Point(372, 124)
-        Me.Label59.Size = New System.Drawing.Size(110, 20)
+        Me.Label59.Location = New System.Drawing.Point(370, 1168)
+        Me.Label59.Size = New System.Drawing.Size(56, 16)
         Me.Label59.Name = "Label59"
-        Me.Label59.Text = "Label59"
+        Me.Label59.Text = ""
         '
         'Label58
         '
-        Me.Label58.Location = New System.Drawing.Point(492, 124)
-        Me.Label58.Size = New System.Drawing.Size(110, 20)
+        Me.Label58.Location = New System.Drawing.Point(430, 1168)
+        Me.Label58.Size = New System.Drawing.Size(56, 16)
         Me.Label58.Name = "Label58"
-        Me.Label58.Text = "Label58"
+        Me.Label58.Text = ""
         '
         'Label57
         '
-        Me.Label57.Location = New System.Drawing.Point(612, 124)
-        Me.Label57.Size = New System.Drawing.Size(110, 20)
+        Me.Label57.Location = New System.Drawing.Point(490, 1168)
+        Me.Label57.Size = New System.Drawing.Size(56, 16)
         Me.Label57.Name = "Label57"
-        Me.Label57.Text = "Label57"
+        Me.Label57.Text = ""
         '
         'Label56
         '
-        Me.Label56.Location = New System.Drawing.Point(12, 152)
-        Me.Label56.Size = New System.Drawing.Size(110, 20)
+        Me.Label56.Location = New System.Drawing.Point(550, 1168)
+        Me.Label56.Size = New System.Drawing.Size(56, 16)
         Me.Label56.Name = "Label56"
-        Me.Label56.Text = "Label56"
+        Me.Label56.Text = ""
         '
         'Label55
         '
-        Me.Label55.Location = New System.Drawing.Point(132, 152)
-        Me.Label55.Size = New System.Drawing.Size(110, 20)
+        Me.Label55.Location = New System.Drawing.Point(610, 1168)
+        Me.Label55.Size = New System.Drawing.Size(56, 16)
         Me.Label55.Name = "Label55"
-        Me.Label55.Text = "Label55"
+        Me.Label55.Text = ""
         '
         'Label64
         '
-        Me.Label64.Location = New System.Drawing.Point(252, 152)
-        Me.Label64.Size = New System.Drawing.Size(110, 20)
+        Me.Label64.Location = New System.Drawing.Point(670, 1168)
+        Me.Label64.Size = New System.Drawing.Size(56, 16)
         Me.Label64.Name = "Label64"
-        Me.Label64.Text = "Label64"
+        Me.Label64.Text = ""
         '
         'TxtMrp
         '
-        Me.TxtMrp.Location = New System.Drawing.Point(372, 152)
-        Me.TxtMrp.Size = New System.Drawing.Size(110, 20)
+        Me.TxtMrp.Location = New System.Drawing.Point(680, 76)
+        Me.TxtMrp.Size = New System.Drawing.Size(55, 20)
         Me.TxtMrp.Name = "TxtMrp"
         Me.TxtMrp.TabIndex = 75
         '
         'Label65
         '
-        Me.Label65.Location = New System.Drawing.Point(492, 152)
-        Me.Label65.Size = New System.Drawing.Size(110, 20)
+        Me.Label65.Location = New System.Drawing.Point(730, 1168)
+        Me.Label65.Size = New System.Drawing.Size(56, 16)
         Me.Label65.Name = "Label65"
-        Me.Label65.Text = "Label65"
+        Me.Label65.Text = ""
         '
         'txtProdPos
         '
-        Me.txtProdPos.Location = New System.Drawing.Point(612, 152)
-        Me.txtProdPos.Size = New System.Drawing.Size(110, 20)
+        Me.txtProdPos.Location = New System.Drawing.Point(808, 102)
+        Me.txtProdPos.Size = New System.Drawing.Size(54, 20)
         Me.txtProdPos.Name = "txtProdPos"
         Me.txtProdPos.TabIndex = 76
         '
         'lblUnitNo
         '
-        Me.lblUnitNo.Location = New System.Drawing.Point(12, 180)
-        Me.lblUnitNo.Size = New System.Drawing.Size(110, 20)
+        Me.lblUnitNo.Location = New System.Drawing.Point(360, 1042)
+        Me.lblUnitNo.Size = New System.Drawing.Size(50, 18)
         Me.lblUnitNo.Name = "lblUnitNo"
-        Me.lblUnitNo.Text = "lblUnitNo"
+        Me.lblUnitNo.Text = "0"
         '
         'PmsUCMultiUnit1
         '
-        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(132, 180)
+        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(10, 1042)
         Me.PmsUCMultiUnit1.Size = New System.Drawing.Size(200, 60)
         Me.PmsUCMultiUnit1.Name = "PmsUCMultiUnit1"
         Me.PmsUCMultiUnit1.TabIndex = 77
         '
         'txtStripBoxLocation
         '
-        Me.txtStripBoxLocation.Location = New System.Drawing.Point(342, 180)
-        Me.txtStripBoxLocation.Size = New System.Drawing.Size(110, 20)
+        Me.txtStripBoxLocation.Location = New System.Drawing.Point(922, 102)
+        Me.txtStripBoxLocation.Size = New System.Drawing.Size(54, 20)
         Me.txtStripBoxLocation.Name = "txtStripBoxLocation"
         Me.txtStripBoxLocation.TabIndex = 78
         '
         'txtMUnitShow
         '
-        Me.txtMUnitShow.Location = New System.Drawing.Point(462, 180)
-        Me.txtMUnitShow.Size = New System.Drawing.Size(110, 20)
+        Me.txtMUnitShow.Location = New System.Drawing.Point(865, 102)
+        Me.txtMUnitShow.Size = New System.Drawing.Size(54, 20)
         Me.txtMUnitShow.Name = "txtMUnitShow"
         Me.txtMUnitShow.TabIndex = 79
         '
         'MSHFLEXBATCH
         '
-        Me.MSHFLEXBATCH.Location = New System.Drawing.Point(12, 220)
-        Me.MSHFLEXBATCH.Size = New System.Drawing.Size(760, 180)
+        Me.MSHFLEXBATCH.Location = New System.Drawing.Point(506, 882)
+        Me.MSHFLEXBATCH.Size = New System.Drawing.Size(478, 148)
         '
         'MSHFlexGrid1
         '
-        Me.MSHFlexGrid1.Location = New System.Drawing.Point(12, 410)
-        Me.MSHFlexGrid1.Size = New System.Drawing.Size(760, 180)
+        Me.MSHFlexGrid1.Location = New System.Drawing.Point(10, 720)
+        Me.MSHFlexGrid1.Size = New System.Drawing.Size(980, 150)
         '
         'MSHFlexList
         '
-        Me.MSHFlexList.Location = New System.Drawing.Point(12, 600)
-        Me.MSHFlexList.Size = New System.Drawing.Size(760, 180)
+        Me.MSHFlexList.Location = New System.Drawing.Point(10, 128)
+        Me.MSHFlexList.Size = New System.Drawing.Size(980, 200)
         '
         'MSHPrevOrd
         '
-        Me.MSHPrevOrd.Location = New System.Drawing.Point(12, 790)
-        Me.MSHPrevOrd.Size = New System.Drawing.Size(760, 180)
+        Me.MSHPrevOrd.Location = New System.Drawing.Point(12, 480)
+        Me.MSHPrevOrd.Size = New System.Drawing.Size(970, 160)
         '
         'asGridQtyF2
         '
-        Me.asGridQtyF2.Location = New System.Drawing.Point(12, 980)
-        Me.asGridQtyF2.Size = New System.Drawing.Size(760, 180)
+        Me.asGridQtyF2.Location = New System.Drawing.Point(12, 882)
+        Me.asGridQtyF2.Size = New System.Drawing.Size(478, 148)
         Me.lblPrdName.SetIndex(Me._lblPrdName_2, CType(2, Short))
         Me.lblPrdNameaa.SetIndex(Me._lblPrdNameaa_3, CType(3, Short))
         '
@@ -1367,7 +1367,7 @@ Partial Class Form1001
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(790, 1180)
+        Me.ClientSize = New System.Drawing.Size(1000, 450)
         Me.Controls.Add(Me.asGridQtyF2)
         Me.Controls.Add(Me.MSHPrevOrd)
         Me.Controls.Add(Me.MSHFlexList)
@@ -1450,7 +1450,6 @@ Partial Class Form1001
         Me.Controls.Add(Me.txtCind)
         Me.Controls.Add(Me.chkF9)
         Me.Controls.Add(Me.Command6)
-        Me.Controls.Add(Me.Frame6)
         Me.Controls.Add(Me.Label20)
         Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.Label22)
@@ -1461,7 +1460,6 @@ Partial Class Form1001
         Me.Controls.Add(Me.Label30)
         Me.Controls.Add(Me.Label31)
         Me.Controls.Add(Me.txtBatchno)
-        Me.Controls.Add(Me.frameBatch)
         Me.Controls.Add(Me.CmbTax)
         Me.Controls.Add(Me.txtNetRate)
         Me.Controls.Add(Me.txtNetAmt)
@@ -1504,7 +1502,6 @@ Partial Class Form1001
         Me.Controls.Add(Me.MaskEdBox1)
         Me.Controls.Add(Me.Text16)
         Me.Controls.Add(Me.Text17)
-        Me.Controls.Add(Me.PFrame5)
         Me.Controls.Add(Me.Label33)
         Me.Controls.Add(Me.Label34)
         Me.Controls.Add(Me.MaskEdBox3)
@@ -1517,12 +1514,10 @@ Partial Class Form1001
         Me.Controls.Add(Me.Check8)
         Me.Controls.Add(Me.chkTmp)
         Me.Controls.Add(Me.chkFltr)
-        Me.Controls.Add(Me.asFrameF2)
         Me.Controls.Add(Me.Shape2)
         Me.Controls.Add(Me.lblTitle)
         Me.Controls.Add(Me.Label45)
         Me.Controls.Add(Me.lblLogo)
-        Me.Controls.Add(Me.framePrvOrd)
         Me.Controls.Add(Me.Label39)
         Me.Controls.Add(Me._lblPrdName_2)
         Me.Controls.Add(Me._lblPrdNameaa_3)
@@ -1532,6 +1527,11 @@ Partial Class Form1001
         Me.Controls.Add(Me.MaskEdBox4)
         Me.Controls.Add(Me.Command9)
         Me.Controls.Add(Me.lblgrdSearch)
+        Me.Controls.Add(Me.PFrame5)
+        Me.Controls.Add(Me.framePrvOrd)
+        Me.Controls.Add(Me.Frame6)
+        Me.Controls.Add(Me.asFrameF2)
+        Me.Controls.Add(Me.frameBatch)
         Me.AutoScroll = True
         Me.Name = "Form1001"
         Me.Text = "Purchase Order"

@@ -90,36 +90,36 @@ Partial Class Form3107
         '
         'Text8
         '
-        Me.Text8.Location = New System.Drawing.Point(12, 12)
-        Me.Text8.Size = New System.Drawing.Size(110, 20)
+        Me.Text8.Location = New System.Drawing.Point(638, 180)
+        Me.Text8.Size = New System.Drawing.Size(67, 20)
         Me.Text8.Name = "Text8"
         Me.Text8.TabIndex = 0
         '
         'Text43
         '
-        Me.Text43.Location = New System.Drawing.Point(132, 12)
-        Me.Text43.Size = New System.Drawing.Size(110, 20)
+        Me.Text43.Location = New System.Drawing.Point(450, 180)
+        Me.Text43.Size = New System.Drawing.Size(67, 20)
         Me.Text43.Name = "Text43"
         Me.Text43.TabIndex = 1
         '
         'Text19
         '
-        Me.Text19.Location = New System.Drawing.Point(252, 12)
-        Me.Text19.Size = New System.Drawing.Size(110, 20)
+        Me.Text19.Location = New System.Drawing.Point(587, 180)
+        Me.Text19.Size = New System.Drawing.Size(49, 20)
         Me.Text19.Name = "Text19"
         Me.Text19.TabIndex = 2
         '
         'Text13
         '
-        Me.Text13.Location = New System.Drawing.Point(372, 12)
-        Me.Text13.Size = New System.Drawing.Size(110, 20)
+        Me.Text13.Location = New System.Drawing.Point(293, 180)
+        Me.Text13.Size = New System.Drawing.Size(75, 20)
         Me.Text13.Name = "Text13"
         Me.Text13.TabIndex = 3
         '
         'Text23
         '
-        Me.Text23.Location = New System.Drawing.Point(492, 12)
-        Me.Text23.Size = New System.Drawing.Size(110, 20)
+        Me.Text23.Location = New System.Drawing.Point(518, 180)
+        Me.Text23.Size = New System.Drawing.Size(68, 20)
         Me.Text23.Name = "Text23"
         Me.Text23.TabIndex = 4
         '
@@ -136,245 +136,245 @@ Partial Class Form3107
         '
         'Text7
         '
-        Me.Text7.Location = New System.Drawing.Point(612, 12)
-        Me.Text7.Size = New System.Drawing.Size(110, 20)
+        Me.Text7.Location = New System.Drawing.Point(789, 180)
+        Me.Text7.Size = New System.Drawing.Size(80, 20)
         Me.Text7.Name = "Text7"
         Me.Text7.TabIndex = 7
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(12, 40)
-        Me.Label2.Size = New System.Drawing.Size(110, 20)
+        Me.Label2.Location = New System.Drawing.Point(789, 159)
+        Me.Label2.Size = New System.Drawing.Size(80, 19)
         Me.Label2.Name = "Label2"
-        Me.Label2.Text = "Label2"
+        Me.Label2.Text = "Godown"
         '
         'Label46
         '
-        Me.Label46.Location = New System.Drawing.Point(132, 40)
-        Me.Label46.Size = New System.Drawing.Size(110, 20)
+        Me.Label46.Location = New System.Drawing.Point(252, 370)
+        Me.Label46.Size = New System.Drawing.Size(76, 19)
         Me.Label46.Name = "Label46"
-        Me.Label46.Text = "Label46"
+        Me.Label46.Text = ""
         '
         'Label44
         '
-        Me.Label44.Location = New System.Drawing.Point(252, 40)
-        Me.Label44.Size = New System.Drawing.Size(110, 20)
+        Me.Label44.Location = New System.Drawing.Point(168, 370)
+        Me.Label44.Size = New System.Drawing.Size(76, 19)
         Me.Label44.Name = "Label44"
         Me.Label44.Text = ""
         '
         'Label53
         '
-        Me.Label53.Location = New System.Drawing.Point(372, 40)
-        Me.Label53.Size = New System.Drawing.Size(110, 20)
+        Me.Label53.Location = New System.Drawing.Point(225, 159)
+        Me.Label53.Size = New System.Drawing.Size(66, 19)
         Me.Label53.Name = "Label53"
-        Me.Label53.Text = "Label53"
+        Me.Label53.Text = "Case Qty"
         '
         'Label47
         '
-        Me.Label47.Location = New System.Drawing.Point(492, 40)
-        Me.Label47.Size = New System.Drawing.Size(110, 20)
+        Me.Label47.Location = New System.Drawing.Point(345, 370)
+        Me.Label47.Size = New System.Drawing.Size(94, 19)
         Me.Label47.Name = "Label47"
-        Me.Label47.Text = "Label47"
+        Me.Label47.Text = "Batch Print"
         '
         'Label27
         '
-        Me.Label27.Location = New System.Drawing.Point(612, 40)
-        Me.Label27.Size = New System.Drawing.Size(110, 20)
+        Me.Label27.Location = New System.Drawing.Point(620, 394)
+        Me.Label27.Size = New System.Drawing.Size(62, 19)
         Me.Label27.Name = "Label27"
-        Me.Label27.Text = "Label27"
+        Me.Label27.Text = "G Total"
         '
         'Label23
         '
-        Me.Label23.Location = New System.Drawing.Point(12, 68)
-        Me.Label23.Size = New System.Drawing.Size(110, 20)
+        Me.Label23.Location = New System.Drawing.Point(620, 370)
+        Me.Label23.Size = New System.Drawing.Size(62, 19)
         Me.Label23.Name = "Label23"
-        Me.Label23.Text = "Label23"
+        Me.Label23.Text = "Amt"
         '
         'Label10
         '
-        Me.Label10.Location = New System.Drawing.Point(132, 68)
-        Me.Label10.Size = New System.Drawing.Size(110, 20)
+        Me.Label10.Location = New System.Drawing.Point(14, 370)
+        Me.Label10.Size = New System.Drawing.Size(85, 19)
         Me.Label10.Name = "Label10"
-        Me.Label10.Text = "Label10"
+        Me.Label10.Text = "No. of Items"
         '
         'Label18
         '
-        Me.Label18.Location = New System.Drawing.Point(252, 68)
-        Me.Label18.Size = New System.Drawing.Size(110, 20)
+        Me.Label18.Location = New System.Drawing.Point(707, 159)
+        Me.Label18.Size = New System.Drawing.Size(80, 19)
         Me.Label18.Name = "Label18"
-        Me.Label18.Text = "Label18"
+        Me.Label18.Text = "Amt"
         '
         'Label17
         '
-        Me.Label17.Location = New System.Drawing.Point(372, 68)
-        Me.Label17.Size = New System.Drawing.Size(110, 20)
+        Me.Label17.Location = New System.Drawing.Point(638, 159)
+        Me.Label17.Size = New System.Drawing.Size(66, 19)
         Me.Label17.Name = "Label17"
-        Me.Label17.Text = "Label17"
+        Me.Label17.Text = "Rate"
         '
         'Label14
         '
-        Me.Label14.Location = New System.Drawing.Point(492, 68)
-        Me.Label14.Size = New System.Drawing.Size(110, 20)
+        Me.Label14.Location = New System.Drawing.Point(588, 159)
+        Me.Label14.Size = New System.Drawing.Size(48, 19)
         Me.Label14.Name = "Label14"
-        Me.Label14.Text = "Label14"
+        Me.Label14.Text = "Free"
         '
         'Label16
         '
-        Me.Label16.Location = New System.Drawing.Point(612, 68)
-        Me.Label16.Size = New System.Drawing.Size(110, 20)
+        Me.Label16.Location = New System.Drawing.Point(519, 159)
+        Me.Label16.Size = New System.Drawing.Size(66, 19)
         Me.Label16.Name = "Label16"
-        Me.Label16.Text = "Label16"
+        Me.Label16.Text = "Qty"
         '
         'Label28
         '
-        Me.Label28.Location = New System.Drawing.Point(12, 96)
-        Me.Label28.Size = New System.Drawing.Size(110, 20)
+        Me.Label28.Location = New System.Drawing.Point(450, 159)
+        Me.Label28.Size = New System.Drawing.Size(66, 19)
         Me.Label28.Name = "Label28"
-        Me.Label28.Text = "Label28"
+        Me.Label28.Text = "Mrp"
         '
         'Label21
         '
-        Me.Label21.Location = New System.Drawing.Point(132, 96)
-        Me.Label21.Size = New System.Drawing.Size(110, 20)
+        Me.Label21.Location = New System.Drawing.Point(371, 159)
+        Me.Label21.Size = New System.Drawing.Size(76, 19)
         Me.Label21.Name = "Label21"
-        Me.Label21.Text = "Label21"
+        Me.Label21.Text = "Exp. Date"
         '
         'Label15
         '
-        Me.Label15.Location = New System.Drawing.Point(252, 96)
-        Me.Label15.Size = New System.Drawing.Size(110, 20)
+        Me.Label15.Location = New System.Drawing.Point(295, 159)
+        Me.Label15.Size = New System.Drawing.Size(73, 19)
         Me.Label15.Name = "Label15"
-        Me.Label15.Text = "Label15"
+        Me.Label15.Text = "Batch No."
         '
         'Label13
         '
-        Me.Label13.Location = New System.Drawing.Point(372, 96)
-        Me.Label13.Size = New System.Drawing.Size(110, 20)
+        Me.Label13.Location = New System.Drawing.Point(12, 159)
+        Me.Label13.Size = New System.Drawing.Size(190, 19)
         Me.Label13.Name = "Label13"
-        Me.Label13.Text = "Label13"
+        Me.Label13.Text = "Description"
         '
         'Frame5
         '
-        Me.Frame5.Location = New System.Drawing.Point(492, 96)
-        Me.Frame5.Size = New System.Drawing.Size(110, 60)
+        Me.Frame5.Location = New System.Drawing.Point(9, 141)
+        Me.Frame5.Size = New System.Drawing.Size(907, 218)
         Me.Frame5.Name = "Frame5"
-        Me.Frame5.Text = "Frame5"
+        Me.Frame5.Text = "Product Information"
         '
         'Check1
         '
-        Me.Check1.Location = New System.Drawing.Point(612, 96)
-        Me.Check1.Size = New System.Drawing.Size(110, 20)
+        Me.Check1.Location = New System.Drawing.Point(450, 370)
+        Me.Check1.Size = New System.Drawing.Size(100, 19)
         Me.Check1.Name = "Check1"
         Me.Check1.TabIndex = 8
-        Me.Check1.Text = "Check1"
+        Me.Check1.Text = "Posting In A/C"
         '
         'Check2
         '
-        Me.Check2.Location = New System.Drawing.Point(12, 124)
-        Me.Check2.Size = New System.Drawing.Size(110, 20)
+        Me.Check2.Location = New System.Drawing.Point(450, 394)
+        Me.Check2.Size = New System.Drawing.Size(100, 19)
         Me.Check2.Name = "Check2"
         Me.Check2.TabIndex = 9
-        Me.Check2.Text = "Check2"
+        Me.Check2.Text = "In Report"
         '
         'Frame7
         '
-        Me.Frame7.Location = New System.Drawing.Point(132, 124)
+        Me.Frame7.Location = New System.Drawing.Point(445, 362)
         Me.Frame7.Size = New System.Drawing.Size(110, 60)
         Me.Frame7.Name = "Frame7"
-        Me.Frame7.Text = "Frame7"
+        Me.Frame7.Text = ""
         '
         'Command5
         '
-        Me.Command5.Location = New System.Drawing.Point(252, 124)
-        Me.Command5.Size = New System.Drawing.Size(110, 20)
+        Me.Command5.Location = New System.Drawing.Point(737, 434)
+        Me.Command5.Size = New System.Drawing.Size(85, 29)
         Me.Command5.Name = "Command5"
         Me.Command5.TabIndex = 10
         Me.Command5.Text = "&Delete"
         '
         'Command3
         '
-        Me.Command3.Location = New System.Drawing.Point(372, 124)
-        Me.Command3.Size = New System.Drawing.Size(110, 20)
+        Me.Command3.Location = New System.Drawing.Point(831, 434)
+        Me.Command3.Size = New System.Drawing.Size(76, 29)
         Me.Command3.Name = "Command3"
         Me.Command3.TabIndex = 11
         Me.Command3.Text = "&Close"
         '
         'Command4
         '
-        Me.Command4.Location = New System.Drawing.Point(492, 124)
-        Me.Command4.Size = New System.Drawing.Size(110, 20)
+        Me.Command4.Location = New System.Drawing.Point(596, 434)
+        Me.Command4.Size = New System.Drawing.Size(132, 29)
         Me.Command4.Name = "Command4"
         Me.Command4.TabIndex = 12
         Me.Command4.Text = "Accept &Print"
         '
         'Command2
         '
-        Me.Command2.Location = New System.Drawing.Point(612, 124)
-        Me.Command2.Size = New System.Drawing.Size(110, 20)
+        Me.Command2.Location = New System.Drawing.Point(502, 434)
+        Me.Command2.Size = New System.Drawing.Size(85, 29)
         Me.Command2.Name = "Command2"
         Me.Command2.TabIndex = 13
-        Me.Command2.Text = "Command2"
+        Me.Command2.Text = "&Accept"
         '
         'Frame6
         '
-        Me.Frame6.Location = New System.Drawing.Point(12, 152)
-        Me.Frame6.Size = New System.Drawing.Size(110, 60)
+        Me.Frame6.Location = New System.Drawing.Point(495, 425)
+        Me.Frame6.Size = New System.Drawing.Size(421, 47)
         Me.Frame6.Name = "Frame6"
         '
         'cmdAddlInfo
         '
-        Me.cmdAddlInfo.Location = New System.Drawing.Point(132, 152)
-        Me.cmdAddlInfo.Size = New System.Drawing.Size(110, 20)
+        Me.cmdAddlInfo.Location = New System.Drawing.Point(662, 72)
+        Me.cmdAddlInfo.Size = New System.Drawing.Size(94, 26)
         Me.cmdAddlInfo.Name = "cmdAddlInfo"
         Me.cmdAddlInfo.TabIndex = 14
-        Me.cmdAddlInfo.Text = "cmdAddlInfo"
+        Me.cmdAddlInfo.Text = "Addl Info"
         '
         'Text4
         '
-        Me.Text4.Location = New System.Drawing.Point(252, 152)
-        Me.Text4.Size = New System.Drawing.Size(110, 20)
+        Me.Text4.Location = New System.Drawing.Point(606, 73)
+        Me.Text4.Size = New System.Drawing.Size(50, 22)
         Me.Text4.Name = "Text4"
         Me.Text4.TabIndex = 15
         '
         'Text3
         '
-        Me.Text3.Location = New System.Drawing.Point(372, 152)
-        Me.Text3.Size = New System.Drawing.Size(110, 20)
+        Me.Text3.Location = New System.Drawing.Point(432, 73)
+        Me.Text3.Size = New System.Drawing.Size(170, 22)
         Me.Text3.Name = "Text3"
         Me.Text3.TabIndex = 16
         '
         'Text37
         '
-        Me.Text37.Location = New System.Drawing.Point(492, 152)
-        Me.Text37.Size = New System.Drawing.Size(200, 60)
+        Me.Text37.Location = New System.Drawing.Point(431, 17)
+        Me.Text37.Size = New System.Drawing.Size(476, 52)
         Me.Text37.Name = "Text37"
         Me.Text37.TabIndex = 17
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(12, 220)
-        Me.Label1.Size = New System.Drawing.Size(110, 20)
+        Me.Label1.Location = New System.Drawing.Point(328, 74)
+        Me.Label1.Size = New System.Drawing.Size(101, 23)
         Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Label1"
+        Me.Label1.Text = "Calculation On"
         '
         'Label11
         '
-        Me.Label11.Location = New System.Drawing.Point(132, 220)
-        Me.Label11.Size = New System.Drawing.Size(110, 20)
+        Me.Label11.Location = New System.Drawing.Point(328, 18)
+        Me.Label11.Size = New System.Drawing.Size(101, 26)
         Me.Label11.Name = "Label11"
-        Me.Label11.Text = "Label11"
+        Me.Label11.Text = "Remarks"
         '
         'Frame2
         '
-        Me.Frame2.Location = New System.Drawing.Point(252, 220)
-        Me.Frame2.Size = New System.Drawing.Size(110, 60)
+        Me.Frame2.Location = New System.Drawing.Point(319, 0)
+        Me.Frame2.Size = New System.Drawing.Size(595, 142)
         Me.Frame2.Name = "Frame2"
-        Me.Frame2.Text = "Frame2"
+        Me.Frame2.Text = ""
         '
         'Text11
         '
-        Me.Text11.Location = New System.Drawing.Point(372, 220)
-        Me.Text11.Size = New System.Drawing.Size(110, 20)
+        Me.Text11.Location = New System.Drawing.Point(372, 484)
+        Me.Text11.Size = New System.Drawing.Size(50, 20)
         Me.Text11.Name = "Text11"
         Me.Text11.TabIndex = 18
         '
@@ -385,179 +385,179 @@ Partial Class Form3107
         '
         'Command7
         '
-        Me.Command7.Location = New System.Drawing.Point(492, 220)
-        Me.Command7.Size = New System.Drawing.Size(110, 20)
+        Me.Command7.Location = New System.Drawing.Point(125, 434)
+        Me.Command7.Size = New System.Drawing.Size(110, 29)
         Me.Command7.Name = "Command7"
         Me.Command7.TabIndex = 20
-        Me.Command7.Text = "Command7"
+        Me.Command7.Text = "Godown Master"
         '
         'Command6
         '
-        Me.Command6.Location = New System.Drawing.Point(612, 220)
-        Me.Command6.Size = New System.Drawing.Size(110, 20)
+        Me.Command6.Location = New System.Drawing.Point(9, 434)
+        Me.Command6.Size = New System.Drawing.Size(110, 29)
         Me.Command6.Name = "Command6"
         Me.Command6.TabIndex = 21
-        Me.Command6.Text = "Command6"
+        Me.Command6.Text = "Product Master"
         '
         'Text10
         '
-        Me.Text10.Location = New System.Drawing.Point(12, 248)
-        Me.Text10.Size = New System.Drawing.Size(110, 20)
+        Me.Text10.Location = New System.Drawing.Point(316, 484)
+        Me.Text10.Size = New System.Drawing.Size(50, 20)
         Me.Text10.Name = "Text10"
         Me.Text10.TabIndex = 22
         '
         'Check9
         '
-        Me.Check9.Location = New System.Drawing.Point(132, 248)
-        Me.Check9.Size = New System.Drawing.Size(110, 20)
+        Me.Check9.Location = New System.Drawing.Point(130, 484)
+        Me.Check9.Size = New System.Drawing.Size(20, 20)
         Me.Check9.Name = "Check9"
         Me.Check9.TabIndex = 23
-        Me.Check9.Text = "Check9"
+        Me.Check9.Text = ""
         '
         'Text70
         '
-        Me.Text70.Location = New System.Drawing.Point(252, 248)
-        Me.Text70.Size = New System.Drawing.Size(110, 20)
+        Me.Text70.Location = New System.Drawing.Point(428, 484)
+        Me.Text70.Size = New System.Drawing.Size(50, 20)
         Me.Text70.Name = "Text70"
         Me.Text70.TabIndex = 24
         '
         'TextPrd
         '
-        Me.TextPrd.Location = New System.Drawing.Point(372, 248)
-        Me.TextPrd.Size = New System.Drawing.Size(110, 20)
+        Me.TextPrd.Location = New System.Drawing.Point(10, 180)
+        Me.TextPrd.Size = New System.Drawing.Size(190, 22)
         Me.TextPrd.Name = "TextPrd"
         Me.TextPrd.TabIndex = 25
         '
         'Check8
         '
-        Me.Check8.Location = New System.Drawing.Point(492, 248)
-        Me.Check8.Size = New System.Drawing.Size(110, 20)
+        Me.Check8.Location = New System.Drawing.Point(106, 484)
+        Me.Check8.Size = New System.Drawing.Size(20, 20)
         Me.Check8.Name = "Check8"
         Me.Check8.TabIndex = 26
-        Me.Check8.Text = "Check8"
+        Me.Check8.Text = ""
         '
         'Text21
         '
-        Me.Text21.Location = New System.Drawing.Point(612, 248)
-        Me.Text21.Size = New System.Drawing.Size(110, 20)
+        Me.Text21.Location = New System.Drawing.Point(370, 180)
+        Me.Text21.Size = New System.Drawing.Size(78, 20)
         Me.Text21.Name = "Text21"
         Me.Text21.TabIndex = 27
         '
         'Text51
         '
-        Me.Text51.Location = New System.Drawing.Point(12, 276)
-        Me.Text51.Size = New System.Drawing.Size(110, 20)
+        Me.Text51.Location = New System.Drawing.Point(226, 180)
+        Me.Text51.Size = New System.Drawing.Size(65, 20)
         Me.Text51.Name = "Text51"
         Me.Text51.TabIndex = 28
         '
         'List12
         '
-        Me.List12.Location = New System.Drawing.Point(132, 276)
-        Me.List12.Size = New System.Drawing.Size(200, 60)
+        Me.List12.Location = New System.Drawing.Point(220, 512)
+        Me.List12.Size = New System.Drawing.Size(94, 88)
         Me.List12.Name = "List12"
         Me.List12.TabIndex = 29
         '
         'Text1
         '
-        Me.Text1.Location = New System.Drawing.Point(342, 276)
-        Me.Text1.Size = New System.Drawing.Size(110, 20)
+        Me.Text1.Location = New System.Drawing.Point(345, 392)
+        Me.Text1.Size = New System.Drawing.Size(94, 20)
         Me.Text1.Name = "Text1"
         Me.Text1.TabIndex = 30
         '
         'Text14
         '
-        Me.Text14.Location = New System.Drawing.Point(462, 276)
-        Me.Text14.Size = New System.Drawing.Size(110, 20)
+        Me.Text14.Location = New System.Drawing.Point(686, 392)
+        Me.Text14.Size = New System.Drawing.Size(103, 20)
         Me.Text14.Name = "Text14"
         Me.Text14.TabIndex = 31
         '
         'Text12
         '
-        Me.Text12.Location = New System.Drawing.Point(582, 276)
-        Me.Text12.Size = New System.Drawing.Size(110, 20)
+        Me.Text12.Location = New System.Drawing.Point(686, 368)
+        Me.Text12.Size = New System.Drawing.Size(103, 20)
         Me.Text12.Name = "Text12"
         Me.Text12.TabIndex = 32
         '
         'Text20
         '
-        Me.Text20.Location = New System.Drawing.Point(12, 304)
-        Me.Text20.Size = New System.Drawing.Size(110, 20)
+        Me.Text20.Location = New System.Drawing.Point(102, 368)
+        Me.Text20.Size = New System.Drawing.Size(56, 20)
         Me.Text20.Name = "Text20"
         Me.Text20.TabIndex = 33
         '
         'Command1
         '
-        Me.Command1.Location = New System.Drawing.Point(132, 304)
-        Me.Command1.Size = New System.Drawing.Size(110, 20)
+        Me.Command1.Location = New System.Drawing.Point(874, 178)
+        Me.Command1.Size = New System.Drawing.Size(33, 25)
         Me.Command1.Name = "Command1"
         Me.Command1.TabIndex = 34
-        Me.Command1.Text = "Command1"
+        Me.Command1.Text = "&Ok"
         '
         'Text9
         '
-        Me.Text9.Location = New System.Drawing.Point(252, 304)
-        Me.Text9.Size = New System.Drawing.Size(110, 20)
+        Me.Text9.Location = New System.Drawing.Point(707, 180)
+        Me.Text9.Size = New System.Drawing.Size(81, 20)
         Me.Text9.Name = "Text9"
         Me.Text9.TabIndex = 35
         '
         'Check5
         '
-        Me.Check5.Location = New System.Drawing.Point(372, 304)
-        Me.Check5.Size = New System.Drawing.Size(110, 20)
+        Me.Check5.Location = New System.Drawing.Point(58, 484)
+        Me.Check5.Size = New System.Drawing.Size(20, 20)
         Me.Check5.Name = "Check5"
         Me.Check5.TabIndex = 36
-        Me.Check5.Text = "Check5"
+        Me.Check5.Text = ""
         '
         'Check10
         '
-        Me.Check10.Location = New System.Drawing.Point(492, 304)
-        Me.Check10.Size = New System.Drawing.Size(110, 20)
+        Me.Check10.Location = New System.Drawing.Point(154, 484)
+        Me.Check10.Size = New System.Drawing.Size(20, 20)
         Me.Check10.Name = "Check10"
         Me.Check10.TabIndex = 37
-        Me.Check10.Text = "Check10"
+        Me.Check10.Text = ""
         '
         'Check7
         '
-        Me.Check7.Location = New System.Drawing.Point(612, 304)
-        Me.Check7.Size = New System.Drawing.Size(110, 20)
+        Me.Check7.Location = New System.Drawing.Point(82, 484)
+        Me.Check7.Size = New System.Drawing.Size(20, 20)
         Me.Check7.Name = "Check7"
         Me.Check7.TabIndex = 38
-        Me.Check7.Text = "Check7"
+        Me.Check7.Text = ""
         '
         'Check4
         '
-        Me.Check4.Location = New System.Drawing.Point(12, 332)
-        Me.Check4.Size = New System.Drawing.Size(110, 20)
+        Me.Check4.Location = New System.Drawing.Point(34, 484)
+        Me.Check4.Size = New System.Drawing.Size(20, 20)
         Me.Check4.Name = "Check4"
         Me.Check4.TabIndex = 39
-        Me.Check4.Text = "Check4"
+        Me.Check4.Text = ""
         '
         'Check3
         '
-        Me.Check3.Location = New System.Drawing.Point(132, 332)
-        Me.Check3.Size = New System.Drawing.Size(110, 20)
+        Me.Check3.Location = New System.Drawing.Point(10, 484)
+        Me.Check3.Size = New System.Drawing.Size(20, 20)
         Me.Check3.Name = "Check3"
         Me.Check3.TabIndex = 40
-        Me.Check3.Text = "Check3"
+        Me.Check3.Text = ""
         '
         'Text6
         '
-        Me.Text6.Location = New System.Drawing.Point(252, 332)
-        Me.Text6.Size = New System.Drawing.Size(110, 20)
+        Me.Text6.Location = New System.Drawing.Point(209, 16)
+        Me.Text6.Size = New System.Drawing.Size(103, 22)
         Me.Text6.Name = "Text6"
         Me.Text6.TabIndex = 41
         '
         'Text78
         '
-        Me.Text78.Location = New System.Drawing.Point(372, 332)
-        Me.Text78.Size = New System.Drawing.Size(110, 20)
+        Me.Text78.Location = New System.Drawing.Point(484, 484)
+        Me.Text78.Size = New System.Drawing.Size(50, 20)
         Me.Text78.Name = "Text78"
         Me.Text78.TabIndex = 42
         '
         'Text5
         '
-        Me.Text5.Location = New System.Drawing.Point(492, 332)
-        Me.Text5.Size = New System.Drawing.Size(110, 20)
+        Me.Text5.Location = New System.Drawing.Point(68, 17)
+        Me.Text5.Size = New System.Drawing.Size(75, 20)
         Me.Text5.Name = "Text5"
         Me.Text5.TabIndex = 43
         '
@@ -570,85 +570,85 @@ Partial Class Form3107
         '
         'Label4
         '
-        Me.Label4.Location = New System.Drawing.Point(12, 360)
-        Me.Label4.Size = New System.Drawing.Size(110, 20)
+        Me.Label4.Location = New System.Drawing.Point(18, 18)
+        Me.Label4.Size = New System.Drawing.Size(48, 20)
         Me.Label4.Name = "Label4"
-        Me.Label4.Text = "Label4"
+        Me.Label4.Text = "No."
         '
         'Label5
         '
-        Me.Label5.Location = New System.Drawing.Point(132, 360)
-        Me.Label5.Size = New System.Drawing.Size(110, 20)
+        Me.Label5.Location = New System.Drawing.Point(159, 18)
+        Me.Label5.Size = New System.Drawing.Size(48, 20)
         Me.Label5.Name = "Label5"
-        Me.Label5.Text = "Label5"
+        Me.Label5.Text = "Date"
         '
         'Frame9
         '
-        Me.Frame9.Location = New System.Drawing.Point(252, 360)
-        Me.Frame9.Size = New System.Drawing.Size(110, 60)
+        Me.Frame9.Location = New System.Drawing.Point(9, 0)
+        Me.Frame9.Size = New System.Drawing.Size(308, 47)
         Me.Frame9.Name = "Frame9"
-        Me.Frame9.Text = "Frame9"
+        Me.Frame9.Text = ""
         '
         'PmsUCMultiUnit1
         '
-        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(372, 360)
+        Me.PmsUCMultiUnit1.Location = New System.Drawing.Point(10, 512)
         Me.PmsUCMultiUnit1.Size = New System.Drawing.Size(200, 60)
         Me.PmsUCMultiUnit1.Name = "PmsUCMultiUnit1"
         Me.PmsUCMultiUnit1.TabIndex = 45
         '
         'lblUnitNo
         '
-        Me.lblUnitNo.Location = New System.Drawing.Point(582, 360)
-        Me.lblUnitNo.Size = New System.Drawing.Size(110, 20)
+        Me.lblUnitNo.Location = New System.Drawing.Point(184, 484)
+        Me.lblUnitNo.Size = New System.Drawing.Size(60, 20)
         Me.lblUnitNo.Name = "lblUnitNo"
-        Me.lblUnitNo.Text = "lblUnitNo"
+        Me.lblUnitNo.Text = "0"
         '
         'lblPack
         '
-        Me.lblPack.Location = New System.Drawing.Point(12, 388)
-        Me.lblPack.Size = New System.Drawing.Size(110, 20)
+        Me.lblPack.Location = New System.Drawing.Point(250, 484)
+        Me.lblPack.Size = New System.Drawing.Size(60, 20)
         Me.lblPack.Name = "lblPack"
-        Me.lblPack.Text = "lblPack"
+        Me.lblPack.Text = ""
         '
         'txtStripBoxLocation
         '
-        Me.txtStripBoxLocation.Location = New System.Drawing.Point(132, 388)
-        Me.txtStripBoxLocation.Size = New System.Drawing.Size(110, 20)
+        Me.txtStripBoxLocation.Location = New System.Drawing.Point(540, 484)
+        Me.txtStripBoxLocation.Size = New System.Drawing.Size(50, 20)
         Me.txtStripBoxLocation.Name = "txtStripBoxLocation"
         Me.txtStripBoxLocation.TabIndex = 46
         '
         'txtProdPos
         '
-        Me.txtProdPos.Location = New System.Drawing.Point(252, 388)
-        Me.txtProdPos.Size = New System.Drawing.Size(110, 20)
+        Me.txtProdPos.Location = New System.Drawing.Point(596, 484)
+        Me.txtProdPos.Size = New System.Drawing.Size(50, 20)
         Me.txtProdPos.Name = "txtProdPos"
         Me.txtProdPos.TabIndex = 47
         '
         'MSHFlexGrid1
         '
-        Me.MSHFlexGrid1.Location = New System.Drawing.Point(12, 428)
-        Me.MSHFlexGrid1.Size = New System.Drawing.Size(760, 180)
+        Me.MSHFlexGrid1.Location = New System.Drawing.Point(12, 208)
+        Me.MSHFlexGrid1.Size = New System.Drawing.Size(713, 97)
         '
         'ListGrid
         '
-        Me.ListGrid.Location = New System.Drawing.Point(12, 618)
-        Me.ListGrid.Size = New System.Drawing.Size(760, 180)
+        Me.ListGrid.Location = New System.Drawing.Point(12, 208)
+        Me.ListGrid.Size = New System.Drawing.Size(892, 146)
         '
         'MSHFlexGrid2
         '
-        Me.MSHFlexGrid2.Location = New System.Drawing.Point(12, 808)
-        Me.MSHFlexGrid2.Size = New System.Drawing.Size(760, 180)
+        Me.MSHFlexGrid2.Location = New System.Drawing.Point(12, 208)
+        Me.MSHFlexGrid2.Size = New System.Drawing.Size(713, 97)
         '
         'DTPicker1
         '
-        Me.DTPicker1.Location = New System.Drawing.Point(12, 998)
+        Me.DTPicker1.Location = New System.Drawing.Point(652, 484)
         Me.DTPicker1.Size = New System.Drawing.Size(110, 20)
         '
         'Form3107
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(790, 1036)
+        Me.ClientSize = New System.Drawing.Size(925, 480)
         Me.Controls.Add(Me.DTPicker1)
         Me.Controls.Add(Me.MSHFlexGrid2)
         Me.Controls.Add(Me.ListGrid)
@@ -658,7 +658,6 @@ Partial Class Form3107
         Me.Controls.Add(Me.lblPack)
         Me.Controls.Add(Me.lblUnitNo)
         Me.Controls.Add(Me.PmsUCMultiUnit1)
-        Me.Controls.Add(Me.Frame9)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Text5)
@@ -686,22 +685,18 @@ Partial Class Form3107
         Me.Controls.Add(Me.Command6)
         Me.Controls.Add(Me.Command7)
         Me.Controls.Add(Me.Text11)
-        Me.Controls.Add(Me.Frame2)
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Text37)
         Me.Controls.Add(Me.Text3)
         Me.Controls.Add(Me.Text4)
         Me.Controls.Add(Me.cmdAddlInfo)
-        Me.Controls.Add(Me.Frame6)
         Me.Controls.Add(Me.Command2)
         Me.Controls.Add(Me.Command4)
         Me.Controls.Add(Me.Command3)
         Me.Controls.Add(Me.Command5)
-        Me.Controls.Add(Me.Frame7)
         Me.Controls.Add(Me.Check2)
         Me.Controls.Add(Me.Check1)
-        Me.Controls.Add(Me.Frame5)
         Me.Controls.Add(Me.Label13)
         Me.Controls.Add(Me.Label15)
         Me.Controls.Add(Me.Label21)
@@ -724,6 +719,11 @@ Partial Class Form3107
         Me.Controls.Add(Me.Text19)
         Me.Controls.Add(Me.Text43)
         Me.Controls.Add(Me.Text8)
+        Me.Controls.Add(Me.Frame9)
+        Me.Controls.Add(Me.Frame2)
+        Me.Controls.Add(Me.Frame5)
+        Me.Controls.Add(Me.Frame7)
+        Me.Controls.Add(Me.Frame6)
         Me.AutoScroll = True
         Me.Name = "Form3107"
         Me.Text = "Hold"
