@@ -32,18 +32,18 @@ Partial Class PmsFrmDistributionPara
         'Label13
         '
         Me.Label13.BackColor = System.Drawing.Color.LightGray
-        Me.Label13.Location = New System.Drawing.Point(297, -8)
+        Me.Label13.Location = New System.Drawing.Point(297, 0)
         Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(2, 404)
+        Me.Label13.Size = New System.Drawing.Size(2, 371)
         Me.Label13.TabIndex = 65
         Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'Label14
         '
         Me.Label14.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Label14.Location = New System.Drawing.Point(282, -1)
+        Me.Label14.Location = New System.Drawing.Point(300, 0)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(518, 16)
+        Me.Label14.Size = New System.Drawing.Size(477, 16)
         Me.Label14.TabIndex = 67
         Me.Label14.Text = "Bill Middle Control"
         Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -51,9 +51,9 @@ Partial Class PmsFrmDistributionPara
         'Label10
         '
         Me.Label10.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.Label10.Location = New System.Drawing.Point(-25, -1)
+        Me.Label10.Location = New System.Drawing.Point(0, 0)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(324, 16)
+        Me.Label10.Size = New System.Drawing.Size(296, 16)
         Me.Label10.TabIndex = 66
         Me.Label10.Text = "Bill Header Control"
         Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

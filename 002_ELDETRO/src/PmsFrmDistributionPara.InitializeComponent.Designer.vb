@@ -822,23 +822,25 @@ Partial Class PmsFrmDistributionPara
         Me.Frame16.SuspendLayout()
         Me.SuspendLayout()
         Me.TabPage3.Controls.Add(Me.TabControl2)
+        Me.TabPage3.Controls.Add(Me.PnlDosNewRec)
+        Me.TabPage3.Controls.Add(Me.ButtonPreview)
+        Me.TabPage3.Controls.Add(Me.Label34)
+        Me.TabPage3.Controls.Add(Me.Label33)
+        Me.TabPage3.Controls.Add(Me.PicRecName)
+        Me.TabPage3.Controls.Add(Me.TextReCordName)
+        Me.TabPage3.Controls.Add(Me.TextInvoiceType)
+        Me.TabPage3.Controls.Add(Me.Label30)
+        Me.TabPage3.Controls.Add(Me.Label27)
         Me.TabPage3.Name = "TabPage3"
         Me.TabPage3.TabIndex = 0
         Me.TabControl2.Controls.AddRange(New System.Windows.Forms.Control() {Me.TabPage4, Me.TabPage5, Me.TabPage6, Me.TabPage7, Me.TabPage1, Me.TabPage8, Me.TabPage9})
-        Me.TabControl2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl2.Location = New System.Drawing.Point(2, 106)
+        Me.TabControl2.Size = New System.Drawing.Size(785, 400)
         Me.TabControl2.Name = "TabControl2"
         Me.TabControl2.SelectedIndex = 0
         Me.TabControl2.TabIndex = 0
         Me.TabPage4.Controls.Add(Me.Label41)
         Me.TabPage4.Controls.Add(Me.CheckBoxProductHeader)
-        Me.TabPage4.Controls.Add(Me.ButtonPreview)
-        Me.TabPage4.Controls.Add(Me.Label34)
-        Me.TabPage4.Controls.Add(Me.Label33)
-        Me.TabPage4.Controls.Add(Me.PnlDosNewRec)
-        Me.TabPage4.Controls.Add(Me.TextReCordName)
-        Me.TabPage4.Controls.Add(Me.TextInvoiceType)
-        Me.TabPage4.Controls.Add(Me.Label30)
-        Me.TabPage4.Controls.Add(Me.Label27)
         Me.TabPage4.Controls.Add(Me.Label13)
         Me.TabPage4.Controls.Add(Me.ChkboxProductMultiLine)
         Me.TabPage4.Controls.Add(Me.ChkboxNetTotal)
@@ -859,92 +861,91 @@ Partial Class PmsFrmDistributionPara
         Me.TabPage4.Controls.Add(Me.TextProductOrder)
         Me.TabPage4.Controls.Add(Me.TextInvoicePrintNo)
         Me.TabPage4.Controls.Add(Me.Label46)
-        Me.ChkboxPrintTaxType.Location = New System.Drawing.Point(560, 12)
+        Me.ChkboxPrintTaxType.Location = New System.Drawing.Point(9, 143)
         Me.ChkboxPrintTaxType.Name = "ChkboxPrintTaxType"
         Me.ChkboxPrintTaxType.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxPrintTaxType.Text = "ChkboxPrintTaxType"
         Me.TabPage4.Controls.Add(Me.ChkboxPrintTaxType)
         Me.TabPage4.Controls.Add(Me.ChkboxQtyWithPack)
-        Me.ChkboxEOE.Location = New System.Drawing.Point(560, 31)
+        Me.ChkboxEOE.Location = New System.Drawing.Point(9, 162)
         Me.ChkboxEOE.Name = "ChkboxEOE"
         Me.ChkboxEOE.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxEOE.Text = "ChkboxEOE"
         Me.TabPage4.Controls.Add(Me.ChkboxEOE)
-        Me.ChkboxActualCases.Location = New System.Drawing.Point(560, 50)
+        Me.ChkboxActualCases.Location = New System.Drawing.Point(9, 181)
         Me.ChkboxActualCases.Name = "ChkboxActualCases"
         Me.ChkboxActualCases.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxActualCases.Text = "ChkboxActualCases"
         Me.TabPage4.Controls.Add(Me.ChkboxActualCases)
-        Me.ChkboxFullAddress.Location = New System.Drawing.Point(560, 69)
+        Me.ChkboxFullAddress.Location = New System.Drawing.Point(9, 200)
         Me.ChkboxFullAddress.Name = "ChkboxFullAddress"
         Me.ChkboxFullAddress.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxFullAddress.Text = "ChkboxFullAddress"
         Me.TabPage4.Controls.Add(Me.ChkboxFullAddress)
-        Me.ChkboxPrintOutstandings.Location = New System.Drawing.Point(560, 88)
+        Me.ChkboxPrintOutstandings.Location = New System.Drawing.Point(9, 219)
         Me.ChkboxPrintOutstandings.Name = "ChkboxPrintOutstandings"
         Me.ChkboxPrintOutstandings.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxPrintOutstandings.Text = "ChkboxPrintOutstandings"
         Me.TabPage4.Controls.Add(Me.ChkboxPrintOutstandings)
-        Me.ChkboxDiscountBeforeTax.Location = New System.Drawing.Point(560, 107)
+        Me.ChkboxDiscountBeforeTax.Location = New System.Drawing.Point(9, 238)
         Me.ChkboxDiscountBeforeTax.Name = "ChkboxDiscountBeforeTax"
         Me.ChkboxDiscountBeforeTax.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxDiscountBeforeTax.Text = "ChkboxDiscountBeforeTax"
         Me.TabPage4.Controls.Add(Me.ChkboxDiscountBeforeTax)
-        Me.ChkBoxCaseCalculation.Location = New System.Drawing.Point(560, 126)
+        Me.ChkBoxCaseCalculation.Location = New System.Drawing.Point(9, 257)
         Me.ChkBoxCaseCalculation.Name = "ChkBoxCaseCalculation"
         Me.ChkBoxCaseCalculation.Size = New System.Drawing.Size(200, 18)
         Me.ChkBoxCaseCalculation.Text = "ChkBoxCaseCalculation"
         Me.TabPage4.Controls.Add(Me.ChkBoxCaseCalculation)
-        Me.ChkboxTotalcases.Location = New System.Drawing.Point(560, 145)
+        Me.ChkboxTotalcases.Location = New System.Drawing.Point(9, 276)
         Me.ChkboxTotalcases.Name = "ChkboxTotalcases"
         Me.ChkboxTotalcases.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxTotalcases.Text = "ChkboxTotalcases"
         Me.TabPage4.Controls.Add(Me.ChkboxTotalcases)
-        Me.ChkboxTotalQty.Location = New System.Drawing.Point(560, 164)
+        Me.ChkboxTotalQty.Location = New System.Drawing.Point(9, 295)
         Me.ChkboxTotalQty.Name = "ChkboxTotalQty"
         Me.ChkboxTotalQty.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxTotalQty.Text = "ChkboxTotalQty"
         Me.TabPage4.Controls.Add(Me.ChkboxTotalQty)
-        Me.ChkboxTotalFree.Location = New System.Drawing.Point(560, 183)
+        Me.ChkboxTotalFree.Location = New System.Drawing.Point(9, 314)
         Me.ChkboxTotalFree.Name = "ChkboxTotalFree"
         Me.ChkboxTotalFree.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxTotalFree.Text = "ChkboxTotalFree"
         Me.TabPage4.Controls.Add(Me.ChkboxTotalFree)
-        Me.ChkboxPrintCreditAdjustment.Location = New System.Drawing.Point(560, 202)
+        Me.ChkboxPrintCreditAdjustment.Location = New System.Drawing.Point(9, 333)
         Me.ChkboxPrintCreditAdjustment.Name = "ChkboxPrintCreditAdjustment"
         Me.ChkboxPrintCreditAdjustment.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxPrintCreditAdjustment.Text = "ChkboxPrintCreditAdjustment"
         Me.TabPage4.Controls.Add(Me.ChkboxPrintCreditAdjustment)
-        Me.ChkPrintPaymentAdjustment.Location = New System.Drawing.Point(560, 221)
+        Me.ChkPrintPaymentAdjustment.Location = New System.Drawing.Point(9, 352)
         Me.ChkPrintPaymentAdjustment.Name = "ChkPrintPaymentAdjustment"
         Me.ChkPrintPaymentAdjustment.Size = New System.Drawing.Size(200, 18)
         Me.ChkPrintPaymentAdjustment.Text = "ChkPrintPaymentAdjustment"
         Me.TabPage4.Controls.Add(Me.ChkPrintPaymentAdjustment)
-        Me.ChkboxPrivateMarkAuto.Location = New System.Drawing.Point(560, 240)
+        Me.ChkboxPrivateMarkAuto.Location = New System.Drawing.Point(317, 316)
         Me.ChkboxPrivateMarkAuto.Name = "ChkboxPrivateMarkAuto"
         Me.ChkboxPrivateMarkAuto.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxPrivateMarkAuto.Text = "ChkboxPrivateMarkAuto"
         Me.TabPage4.Controls.Add(Me.ChkboxPrivateMarkAuto)
-        Me.ChkboxForCompany.Location = New System.Drawing.Point(560, 259)
+        Me.ChkboxForCompany.Location = New System.Drawing.Point(595, 316)
         Me.ChkboxForCompany.Name = "ChkboxForCompany"
-        Me.ChkboxForCompany.Size = New System.Drawing.Size(200, 18)
+        Me.ChkboxForCompany.Size = New System.Drawing.Size(140, 18)
         Me.ChkboxForCompany.Text = "ChkboxForCompany"
         Me.TabPage4.Controls.Add(Me.ChkboxForCompany)
-        Me.ChkboxCompanyHead.Location = New System.Drawing.Point(560, 278)
+        Me.ChkboxCompanyHead.Location = New System.Drawing.Point(317, 335)
         Me.ChkboxCompanyHead.Name = "ChkboxCompanyHead"
         Me.ChkboxCompanyHead.Size = New System.Drawing.Size(200, 18)
         Me.ChkboxCompanyHead.Text = "ChkboxCompanyHead"
         Me.TabPage4.Controls.Add(Me.ChkboxCompanyHead)
-        Me.ChkboxCompHeadApp.Location = New System.Drawing.Point(560, 297)
+        Me.ChkboxCompHeadApp.Location = New System.Drawing.Point(595, 335)
         Me.ChkboxCompHeadApp.Name = "ChkboxCompHeadApp"
-        Me.ChkboxCompHeadApp.Size = New System.Drawing.Size(200, 18)
+        Me.ChkboxCompHeadApp.Size = New System.Drawing.Size(140, 18)
         Me.ChkboxCompHeadApp.Text = "ChkboxCompHeadApp"
         Me.TabPage4.Controls.Add(Me.ChkboxCompHeadApp)
         Me.TabPage4.Controls.Add(Me.Label45)
         Me.TabPage4.Controls.Add(Me.Label44)
         Me.TabPage4.Controls.Add(Me.Label43)
         Me.TabPage4.Controls.Add(Me.Label42)
-        Me.PnlDosNewRec.Controls.Add(Me.PicRecName)
         Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tssMsg})
         Me.StatusStrip1.Name = "StatusStrip1"
         Me.tssMsg.Name = "tssMsg"
