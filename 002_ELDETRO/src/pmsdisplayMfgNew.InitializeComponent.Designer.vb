@@ -1111,7 +1111,7 @@ Partial Friend Class pmsdisplayMfgNew
         Me.DMWaterReportToolStripMenuItem.Name = "DMWaterReportToolStripMenuItem"
         Me.DMWaterReportToolStripMenuItem.Text = "DMWater Report"
         Me.UnToolStripMenuItem.Name = "UnToolStripMenuItem"
-        Me.UnToolStripMenuItem.Text = "Un"
+        Me.UnToolStripMenuItem.Text = "Untested"
         Me.ProductionToolStripMenuItem3.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DatePlanWiseToolStripMenuItem, Me.PlanProductWiseToolStripMenuItem, Me.ProductionReportToolStripMenuItem})
         Me.ProductionToolStripMenuItem3.Name = "ProductionToolStripMenuItem3"
         Me.ProductionToolStripMenuItem3.Text = "Production"
@@ -1198,7 +1198,7 @@ Partial Friend Class pmsdisplayMfgNew
         Me.ProductionDetailToolStripMenuItem.Name = "ProductionDetailToolStripMenuItem"
         Me.ProductionDetailToolStripMenuItem.Text = "Production Detail"
         Me.QCRegisterToolStripMenuItem.Name = "QCRegisterToolStripMenuItem"
-        Me.QCRegisterToolStripMenuItem.Text = "QCRegister"
+        Me.QCRegisterToolStripMenuItem.Text = "QC Register"
         Me.IntimationSlipTypeToolStripMenuItem.Name = "IntimationSlipTypeToolStripMenuItem"
         Me.IntimationSlipTypeToolStripMenuItem.Text = "Intimation Slip Type"
         Me.ReleaseOrderTypeToolStripMenuItem.Name = "ReleaseOrderTypeToolStripMenuItem"
