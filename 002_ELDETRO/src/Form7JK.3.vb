@@ -234,6 +234,14 @@ Partial Friend Class Form7JK
             End If
         End If
     End Sub
+    ' The line's OK, as the journal's: the shared VoucherLineAdd.
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+        VoucherLineAdd(Me)
+    End Sub
+    ' DR ADJUST is Ctrl+D's adjustment of the first Dr party above (as the multi voucher's DR/CR ADJUST buttons).
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
+        Form7_KeyDown(Me, New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.D))
+    End Sub
     Private Sub Form7_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         On Error Resume Next
         Dim Button As Integer = eventArgs.Button \ &H100000

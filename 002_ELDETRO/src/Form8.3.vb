@@ -19,8 +19,8 @@ Partial Friend Class Form8
     Public WithEvents Text7 As System.Windows.Forms.TextBox
     Public WithEvents Text5 As System.Windows.Forms.TextBox
     Public WithEvents Text4 As System.Windows.Forms.TextBox
-    Friend WithEvents Text6 As System.Windows.Forms.TextBox
-    Friend WithEvents Text8 As System.Windows.Forms.TextBox
+    Public WithEvents Text6 As System.Windows.Forms.TextBox
+    Public WithEvents Text8 As System.Windows.Forms.TextBox
     Public WithEvents Text3 As System.Windows.Forms.TextBox
     Public WithEvents Combo3 As System.Windows.Forms.ComboBox
     Public WithEvents Frame8 As System.Windows.Forms.GroupBox
@@ -274,6 +274,21 @@ Partial Friend Class Form8
         K = Nothing
         Sales = Nothing
         Exit Sub
+    End Sub
+    ' The line's OK, as the journal's: the shared VoucherLineAdd.
+    Private Sub Command4_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command4.Click
+        VoucherLineAdd(Me)
+    End Sub
+
+    ' CR ADJUST is Ctrl+D's adjustment above (as the multi voucher's Ctrl+D clicks its CR ADJUST).
+    Private Sub Command5_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command5.Click
+        Form8_KeyDown(Me, New System.Windows.Forms.KeyEventArgs(System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.D))
+    End Sub
+
+    ' M.Receipt No: the collector and manual receipt dialog, which writes Label16 and Label20 (saved as
+    ' Collectedby and MRecno).
+    Private Sub Command7_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles Command7.Click
+        Sk_MoneyCollbydetail(Text2.Text, Label16, Label20)
     End Sub
 
     Private Sub Form8_Load(eventSender As System.Object, eventArgs As System.EventArgs) Handles Me.Load

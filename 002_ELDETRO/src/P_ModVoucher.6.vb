@@ -2,6 +2,29 @@ Imports System.Reflection
 Imports Microsoft.Office.Interop.Access
 
 Partial Module P_ModVoucher
+    ' The line entry's OK on the money receipt (Form8) and the payment voucher (Form7JK), as the journal's Command4:
+    ' side, account and amount go into a new last grid row (the columns their save reads), the count in Text7 goes
+    ' up, and the entry clears; clearing Text3 recounts the totals through the form's Text3_TextChanged, and the
+    ' next line's side is the short one. A line without an account or with its amount off its side is refused.
+    Public Sub VoucherLineAdd(ByVal frm As Object)
+        If frm.Text3.Text = "" Or Not ((frm.Combo3.Text = "Dr" And Val(frm.Text4.Text) > 0 And Val(frm.Text5.Text) = 0) Or (frm.Combo3.Text = "Cr" And Val(frm.Text5.Text) > 0 And Val(frm.Text4.Text) = 0)) Then
+            MsgBox("Invalid Entry")
+            Return
+        End If
+        Dim row As Integer = frm.MSHFlexGrid1.Rows
+        frm.MSHFlexGrid1.Rows = row + 1
+        frm.MSHFlexGrid1.set_TextMatrix(row, 0, frm.Combo3.Text)
+        frm.MSHFlexGrid1.set_TextMatrix(row, 1, frm.Text3.Text)
+        frm.MSHFlexGrid1.set_TextMatrix(row, 2, frm.Text4.Text)
+        frm.MSHFlexGrid1.set_TextMatrix(row, 3, frm.Text5.Text)
+        frm.Text7.Text = CStr(Val(frm.Text7.Text) + 1)
+        frm.Text4.Text = ""
+        frm.Text5.Text = ""
+        frm.Text3.Text = ""
+        frm.Combo3.Text = If(Val(frm.Text6.Text) > Val(frm.Text8.Text), "Cr", "Dr")
+        frm.Combo3.Focus()
+    End Sub
+
     Public Function SetBalanceV(ByRef frmVhr As Object) As Object
         On Error Resume Next
         Dim mRs As Dao.Recordset

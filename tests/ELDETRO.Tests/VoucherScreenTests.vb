@@ -3,7 +3,8 @@ Imports ELDETRO
 
 ' The account screens whose layout was rebuilt (issue 12), each opened as its menu handler opens it, filled and
 ' accepted through its own button, and read back from the company file:
-' Account > Money Receipt (mnuaccmoneyent_Click → P_ModMoney.ShowMoney → Form8, Accept = Command1 → MoneyReceiptAdd);
+' Account > Money Receipt (mnuaccmoneyent_Click → P_ModMoney.ShowMoney → Form8, lines by Command4, Accept = Command1 →
+' MoneyReceiptAdd);
 ' Account > Payment Voucher (mnumonvocmain_Click → P_ModVoucher.jkShowVoucherEntry → Form7JK, Command1 → VoucherAdd);
 ' Account > Journal / Contra (mnuaccjouent_Click → P_ModJournal.JournalLoad → Form888, lines by Command4, Command1 →
 ' JournalReceiptAdd).
@@ -55,17 +56,17 @@ Public Class VoucherScreenTests
             screen.Text2.Text = Format(Now, "dd/MM/yyyy")
             P_ModMoney.ShowMoney(screen, 0, "")
             Dim number = ProposedNumber(screen.Text1)
-            screen.MSHFlexGrid1.Rows = 2
-            screen.MSHFlexGrid1.set_TextMatrix(0, 0, "Dr") : screen.MSHFlexGrid1.set_TextMatrix(0, 1, "Cash") : screen.MSHFlexGrid1.set_TextMatrix(0, 2, "150.00")
-            screen.MSHFlexGrid1.set_TextMatrix(1, 0, "Cr") : screen.MSHFlexGrid1.set_TextMatrix(1, 1, "Ram Medicals") : screen.MSHFlexGrid1.set_TextMatrix(1, 3, "150.00")
-            P_ModMoney.SetBalance(screen)
+            screen.Combo3.Text = "Cr" : screen.Text3.Text = "Ram Medicals" : screen.Text5.Text = "150.00"
+            Press(screen.Command4)
+            screen.Text3.Text = "Cash"   ' the next line's side is Dr, and the account brings the balance into Text4
+            Press(screen.Command4)
             screen.Combo1.Text = "Cash"
 
             Press(screen.Command1)
 
             Assert.Equal("1", number)
             Assert.Equal({"1|C"}, Rows("Select mno, mop From [money]"))
-            Assert.Equal({"Dr|1|150|0", "Cr|5|0|150"}, Rows("Select acctype, pcode, dramount, cramount From moneydetail Order By mno2"))
+            Assert.Equal({"Cr|5|0|150", "Dr|1|150|0"}, Rows("Select acctype, pcode, dramount, cramount From moneydetail Order By mno2"))
             Assert.Equal({"1|150|0", "5|0|150"}, Rows("Select pcode, debit, credit From party Where debit <> 0 Or credit <> 0 Order By pcode"))
             Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
             screen.Close()
