@@ -114,6 +114,7 @@ Partial Friend Class Form7JK
         Me.LblGstinNo.Size = New System.Drawing.Size(150, 20)
         Me.LblGstinNo.TabIndex = 7
         Me.Combo1.Location = New System.Drawing.Point(280, 14)
+        Me.Combo1.Items.AddRange(New Object() {"Cash", "Cheque", "D.Draft", "ECS", "CARD"})
         Me.Combo1.Name = "Combo1"
         Me.Combo1.Size = New System.Drawing.Size(110, 22)
         Me.Combo1.TabIndex = 8
@@ -214,6 +215,7 @@ Partial Friend Class Form7JK
         Me.Text3.Size = New System.Drawing.Size(300, 22)
         Me.Text3.TabIndex = 30
         Me.Combo3.Location = New System.Drawing.Point(18, 120)
+        Me.Combo3.Items.AddRange(New Object() {"Dr", "Cr"})
         Me.Combo3.Name = "Combo3"
         Me.Combo3.Size = New System.Drawing.Size(50, 22)
         Me.Combo3.TabIndex = 31
