@@ -2733,8 +2733,7 @@ CREATE TABLE party (
   compNameYesNo TEXT COLLATE NOCASE,
   extraAdjYesNo TEXT COLLATE NOCASE,
   groupProdTaxYesNo DOUBLE,
-  oprCreditLimitYesNo TEXT COLLATE NOCASE,
-  sno TEXT COLLATE NOCASE
+  oprCreditLimitYesNo TEXT COLLATE NOCASE
 );
 CREATE INDEX "party_party1" ON party (pcode);
 CREATE INDEX "party_party2" ON party (pname);

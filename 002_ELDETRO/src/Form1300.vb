@@ -39,4 +39,14 @@ Partial Friend Class Form1300
         Call DebitAdd(Me, Nothing, Nothing)
         Call DebitLoad(Me, "")
     End Sub
+
+    ''' <summary>
+    ''' Enter in the note number box (Text6) reads that note into the screen (DebitEditRead: Modify when
+    ''' it is saved, Accept when not).
+    ''' </summary>
+    Private Sub Text6_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text6.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return Then Exit Sub
+        Call DebitEditRead(Me, New JK_FrmSaleOtherInfo, Nothing)
+    End Sub
 End Class

@@ -56,11 +56,12 @@ Partial Friend Class Form21
     End Sub
 
     ''' <summary>
-    ''' In modify mode, Enter in the challan number box (Text26) reads that challan into the form.
+    ''' Enter in the challan number box (Text26) reads that challan into the form (PurEditReadCha: Modify
+    ''' when it is saved, Accept when not).
     ''' </summary>
     Private Sub Text26_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text26.KeyDown
         On Error Resume Next
-        If eventArgs.KeyCode <> Keys.Return Or Command2.Text = "&Accept" Then Exit Sub
+        If eventArgs.KeyCode <> Keys.Return Then Exit Sub
         If Text26.Text.Trim = "" Then Exit Sub
         Call PurEditReadCha(Me, Text26.Text.Trim, pmsFrmOInfoPurCha, pmsFrmPURChaAddlInfo)
     End Sub

@@ -36,4 +36,15 @@ Partial Friend Class Form33
         Call DistributionAddQ(Nothing, Nothing, Me)
         Call DistributionLoadQ(Me)
     End Sub
+
+    ''' <summary>
+    ''' Enter in the quotation number box (Text5) reads that quotation into the screen
+    ''' (DistributionEditReadQ: Modify when it is saved, Accept when not).
+    ''' </summary>
+    Private Sub Text5_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text5.KeyDown
+        On Error Resume Next
+        If eventArgs.KeyCode <> Keys.Return Then Exit Sub
+        Call Rk_ResizeListGrid3(Me)
+        Call DistributionEditReadQ(Nothing, Nothing, Me)
+    End Sub
 End Class

@@ -52,12 +52,12 @@ Partial Friend Class Form6001
     End Sub
 
     ''' <summary>
-    ''' In modify or delete mode (Menu6001 1002 / 1003), Enter in the serial box (Text1) reads that
-    ''' order into the form (OrderINRead).
+    ''' Enter in the serial box (Text1) reads that order into the form (OrderINRead: Modify when it is
+    ''' saved, Accept when not).
     ''' </summary>
     Private Sub Text1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
         On Error Resume Next
-        If eventArgs.KeyCode <> Keys.Return Or Menu6001 = 1001 Then Exit Sub
+        If eventArgs.KeyCode <> Keys.Return Then Exit Sub
         If Text1.Text.Trim = "" Then Exit Sub
         Call OrderINRead(Me, pmsFrmOInfoSorder)
     End Sub

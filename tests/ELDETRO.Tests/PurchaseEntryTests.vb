@@ -7,7 +7,7 @@ Imports ELDETRO
 '    box → its list, in the product box → asBrowsProduct, Enter through the line boxes, on the amount →
 '    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
-'    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
+'    Sk_AcceptOrderSNoMultiSpl, one order per supplier; edit: the number typed in → Sk_GetOrderSNo)
 '  Settlement > Replacement In (N.7:414 → Form4101, ReplaceInLoad; F11 / Ctrl+D in the batch box → ReplaceInGridAdd;
 '    Add = Command1 puts the line into dg; Accept = Command2 → ReplaceInAdd)
 '  Settlement > Godown Stock Transfer (N.7:244 → strans, StockTraLoad; Enter on the quantity → GridAdd;
@@ -140,7 +140,14 @@ Public Class PurchaseEntryTests
             Assert.Equal({"1|21|2|360"}, Rows("Select sno, pcode, noofitem, total From companyorder").ToArray())
             Assert.Equal({"1|20|8|160", "2|5|40|200"}, Rows("Select pno1, quantity, rate, amount From companyorderdetail Order By pno1").ToArray())
             Assert.Contains(answers.Seen, Function(seen) seen.Contains("Accept !!!"))
-            screen.Close()
+            ' Opened again, the order number typed over the proposed one reads it back (Text1_TextChanged →
+            ' Sk_GetOrderSNo).
+            Dim edit As New SK_FrmOrder With {.MdiParent = pms.MDIForm1}
+            OrderLoad(edit)
+            ProposedNumber(edit.Text1)
+            edit.Text1.Text = number
+            Assert.Equal("&Modify|21|Shyam Pharma|Alpha Tab|Beta Syrup", edit.Command2.Text & "|" & edit.Text6.Text & "|" & edit.Text2.Text & "|" & edit.MSHFlexGrid1.get_TextMatrix(1, 0) & "|" & edit.MSHFlexGrid1.get_TextMatrix(2, 0))
+            screen.Close() : edit.Close()
         End Using
         pms.MDIForm1.Close()
         pms.MDIForm1 = mainWindow  ' a shown window is gone once closed; later screens must not take it as parent

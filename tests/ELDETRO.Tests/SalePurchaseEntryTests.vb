@@ -2,7 +2,8 @@ Imports System.Windows.Forms
 Imports ELDETRO
 
 ' Sale and purchase documents (issue 10): each screen opened the way its menu handler opens it (the …Load
-' routine), a party and two items entered, its own Accept pressed, and the rows read back from the company file.
+' routine), a party and two items entered, its own Accept pressed, and the rows read back from the company file;
+' the saved number entered in a freshly opened screen reads the document back for edit.
 '  Sale > Sale Order (N.6:190 → Form6001, OrderINLoad; Accept → OrderINAdd)
 '  Sale > Quotation (N.7:329 → Form33, DistributionLoadQ; Accept → DistributionAddQ)
 '  Sale > Lorry Entry (N.12:73 → SK_frmSInvLrNo; Accept → Sk_AcceptSinvLrSno)
@@ -69,13 +70,12 @@ Public Class SalePurchaseEntryTests
 
         Assert.Equal({orderNo & "|5|2|270"}, Rows("Select sno, pcode, noofitem, total From orderin").ToArray())
         Assert.Equal({"1|B1|10|150", "2|B2|4|120"}, Rows("Select pno1, batchno, quantity, amount From orderindetail Order By pno1").ToArray())
-        ' Sale > Sale Order > Edit reads it back (Text1 + Enter → OrderINRead).
-        Menu6001 = 1002
+        ' Sale > Sale Order again, the order number + Enter reads it back (Text1_KeyDown → OrderINRead).
         Dim edit As New Form6001
         OrderINLoad(edit)
         edit.Text1.Text = orderNo
-        OrderINRead(edit, New JK_FrmSaleOtherInfo)
-        Assert.Equal("5", edit.txtPartyNo.Text)
+        Press(edit.Text1, Keys.Return)
+        Assert.Equal("&Modify|5", edit.Command2.Text & "|" & edit.txtPartyNo.Text)
         Assert.Equal(3, edit.MSHFlexList.Rows)
         frm.Close() : edit.Close()
     End Sub
@@ -106,13 +106,12 @@ Public Class SalePurchaseEntryTests
 
         Assert.Equal({"Q1|5|2|270"}, Rows("Select invno, pcode, noitem, gross From quotation").ToArray())
         Assert.Equal({"1|B1|10|150", "2|B2|4|120"}, Rows("Select pno1, batchno, quantity, amount From quotationdetail Where invno = 'Q1' Order By pno1").ToArray())
-        ' Opened again, the quotation number brings it back for edit (DistributionEditReadQ).
+        ' Opened again, the quotation number + Enter brings it back for edit (Text5_KeyDown → DistributionEditReadQ).
         Dim edit As New Form33
         DistributionLoadQ(edit)
         edit.Text5.Text = "Q1"
-        Rk_ResizeListGrid3(edit)
-        DistributionEditReadQ(Nothing, Nothing, edit)
-        Assert.Equal("&Modify|B1|B2", edit.Command2.Text & "|" & edit.ListGrid3.get_TextMatrix(1, 1) & "|" & edit.ListGrid3.get_TextMatrix(2, 1))
+        Press(edit.Text5, Keys.Return)
+        Assert.Equal("&Modify|5|B1|B2", edit.Command2.Text & "|" & edit.Text28.Text & "|" & edit.ListGrid3.get_TextMatrix(1, 1) & "|" & edit.ListGrid3.get_TextMatrix(2, 1))
         frm.Close() : edit.Close()
     End Sub
 
@@ -143,12 +142,12 @@ Public Class SalePurchaseEntryTests
         Assert.Equal({"D1|5|2|190"}, Rows("Select creditno, pcode, noofitem, gross From debit").ToArray())
         Assert.Equal({"1|B1|5|F", "2|B2|7|F"}, Rows("Select pno1, batchno, quantity, status From debitdetail Order By pno1").ToArray())
         Assert.Equal({"1|95", "2|43"}, Rows("Select pno1, quantity From stock Order By pno1").ToArray())
-        ' Opened again for edit, the note number brings back its party and lines (DebitEditRead).
+        ' Opened again, the note number + Enter brings back its party and lines (Text6_KeyDown → DebitEditRead).
         Dim edit As New Form1300
-        DebitLoad(edit, "Modify")
+        DebitLoad(edit, "")
         edit.Text6.Text = "D1"
-        DebitEditRead(edit, New JK_FrmSaleOtherInfo, Nothing)
-        Assert.Equal("5|ALPHA TRADERS|2", edit.Text40.Text & "|" & edit.Text33.Text & "|" & edit.ListGrid3.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Val(r.Cells(18).Value & "") > 0))
+        Press(edit.Text6, Keys.Return)
+        Assert.Equal("&Modify|5|ALPHA TRADERS|2", edit.Command2.Text & "|" & edit.Text40.Text & "|" & edit.Text33.Text & "|" & edit.ListGrid3.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Val(r.Cells(18).Value & "") > 0))
         frm.Close() : edit.Close()
     End Sub
     <Fact>
@@ -179,7 +178,15 @@ Public Class SalePurchaseEntryTests
 
         Assert.Equal({"1|5|2|180"}, Rows("Select sno, pcode, noofitem, total From companyorder").ToArray())
         Assert.Equal({"1|B1|10|100", "2|B2|4|80"}, Rows("Select pno1, batchno, quantity, amount From companyorderdetail Order By pno1").ToArray())
-        frm.Close()
+        ' Opened again, the order number typed in reads it back (Text1_TextChanged → CompanyOrderRead).
+        Dim edit As New Form1001
+        Using answers As New ModalAnswers(DialogResult.Cancel)
+            CompanyOrderLoad(1, edit)
+            Application.DoEvents()
+            edit.Text1.Text = "1"
+            Assert.Equal("&Modify|5|B1|B2", edit.Command2.Text & "|" & edit.txtPartyNo.Text & "|" & edit.MSHFlexList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexList.get_TextMatrix(2, 1))
+            frm.Close() : edit.Close()
+        End Using
     End Sub
     <Fact>
     Public Sub PurchaseChallanIsSavedWithItsTwoItemsAndAddsThemToStock()
@@ -212,11 +219,12 @@ Public Class SalePurchaseEntryTests
         Assert.Equal({"C1|INV-77|5"}, Rows("Select sno, invno, pcode From challan").ToArray())
         Assert.Equal({"1|B1|10|2|100", "2|N9|4|0|80"}, Rows("Select pno1, batchno, qtybilled, qtyfree, total From challandetail Where sno = 'C1' Order By pno1").ToArray())
         Assert.Equal({"1|B1|112", "2|B2|50", "2|N9|4"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno").ToArray())
-        ' Purchase > Purchase Challan, edit: the challan number read back fills the grid (PurEditReadCha).
+        ' Purchase > Purchase Challan again, the challan number + Enter reads it back (Text26_KeyDown → PurEditReadCha).
         Dim edit As New Form21
-        PurchaseChaLoad(edit, "Modify", False)
-        PurEditReadCha(edit, "C1", New JK_FrmSaleOtherInfo, New pmsFrmDistributionObj)
-        Assert.Equal("B1|N9", edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
+        PurchaseChaLoad(edit, "", False)
+        edit.Text26.Text = "C1"
+        Press(edit.Text26, Keys.Return)
+        Assert.Equal("&Modify|5|ALPHA TRADERS|B1|N9", edit.Command2.Text & "|" & edit.txtPcode.Text & "|" & edit.txtPname.Text & "|" & edit.ListGrid.get_TextMatrix(0, 1) & "|" & edit.ListGrid.get_TextMatrix(1, 1))
         frm.Close() : edit.Close()
     End Sub
     <Fact>
@@ -243,6 +251,10 @@ Public Class SalePurchaseEntryTests
 
             Assert.Equal({serial & "|S1|LR-1|20|SALE", serial & "|S2|LR-2|10|SALE"}, Rows("Select Sno, Invno, LRno, Frieght, Type From lrdetail Order By Invno").ToArray())
             Assert.Equal({"S1|LR-1|ROADWAYS|20|520", "S2|LR-2|ROADWAYS|10|310"}, Rows("Select invno, lrno, transport, frieght, gross From sale Order By invno").ToArray())
+            ' The serial + Enter reads the entry back for edit (Text1_KeyDown → Sk_GetSInvLrsno).
+            frm.Text1.Text = serial
+            Press(frm.Text1, Keys.Return)
+            Assert.Equal("&Modify|S1|LR-1|S2|LR-2", frm.Command2.Text & "|" & frm.MSHFlexGrid1.get_TextMatrix(1, 1) & "|" & frm.MSHFlexGrid1.get_TextMatrix(1, 5) & "|" & frm.MSHFlexGrid1.get_TextMatrix(2, 1) & "|" & frm.MSHFlexGrid1.get_TextMatrix(2, 5))
             frm.Close()
         End Using
     End Sub

@@ -3,7 +3,9 @@ Imports ELDETRO
 
 ' Settlement entries (issue 10, JOBS.md §2 D): each screen is opened the way its menu handler opens it (the …Load
 ' routine after the menu code), two items are added with the screen's own Add button, the screen's Accept button
-' saves, and the header, detail and stock rows are read back from the company file.
+' saves, and the header, detail and stock rows are read back from the company file; the saved number typed into
+' the number box of a freshly opened screen reads it back for edit (Text5_TextChanged → HoldEditRead /
+' ReleaseEditRead / ReplaceOutEditRead).
 ' - Settlement > Stock Hold (mnusethold_Click → Form3107, HoldLoad; Command2 → HoldAdd)
 ' - Settlement > Stock Release (mnurptstockrelease_Click → Form3109, ReleaseLoad; Command2 → ReleaseAdd)
 ' - Settlement > Replacement Out (mnusetreplout_Click → Form4103, ReplaceOutLoad; Command2 → ReplaceOutAdd)
@@ -40,6 +42,21 @@ Public Class SettlementEntryTests
         Return found
     End Function
 
+    ' A fresh screen (opened by load) with the saved number typed in: its button caption and the batch column of
+    ' its item grid (rows 1 on). Closing it asks about the number's reservation.
+    Private Shared Function Reopened(frm As Object, load As Action(Of Object)) As String
+        Using New ModalAnswers()
+            load(frm)
+            frm.Text5.Text = "1"
+            Dim found = frm.Command2.Text
+            For r = 1 To frm.ListGrid.Rows - 1
+                found &= "|" & frm.ListGrid.get_TextMatrix(r, 2)
+            Next
+            frm.Close()
+            Return found
+        End Using
+    End Function
+
     ' The item boxes as the product and batch pickers leave them, then the screen's Add button.
     Private Shared Sub AddItems(frm As Object, ParamArray items As String()())
         For Each item In items
@@ -67,6 +84,7 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From hold"))
         Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From holddetail Order By pno1"))
         Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+        Assert.Equal("&Modify|A1|B1", Reopened(New Form3107, Sub(f) HoldLoad(f)))
     End Sub
 
     <Fact>
@@ -86,6 +104,7 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|2|104"}, Rows("Select invno, noitem, total From [release]"))
         Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From releasedetail Order By pno1"))
         Assert.Equal({"1|A1|13", "2|B1|7"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
+        Assert.Equal("&Modify|A1|B1", Reopened(New Form3109, Sub(f) ReleaseLoad(f)))
     End Sub
 
     <Fact>
@@ -115,6 +134,13 @@ Public Class SettlementEntryTests
         Assert.Equal({"1|1|A1|3|8|24", "1|2|B1|2|40|80"}, Rows("Select invno, pno1, batchno, quantity, rate, amount From replaceoutdetail Order By pno1"))
         Assert.Equal({"1|A1|7", "2|B1|3"}, Rows("Select pno1, batchno, quantity From stock Order By pno1"))
         Assert.Equal({"104"}, Rows("Select debit From party Where pcode = 5"))
+        Using New ModalAnswers()
+            Dim edit As New Form4103
+            ReplaceOutLoad(edit, 0)
+            edit.Text5.Text = "1"
+            Assert.Equal("&Modify|Ram Medicals|A1|B1", edit.Command2.Text & "|" & edit.txtParty.Text & "|" & String.Join("|", edit.List3.Items.Cast(Of Object)()))
+            edit.Close()
+        End Using
     End Sub
 
     <Fact>
