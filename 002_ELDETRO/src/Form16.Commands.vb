@@ -61,4 +61,28 @@ Partial Friend Class Form16
         pms.globalPrdCtr = TxtPartyWiseProduct
         pms.MDIForm1.mnuprdent_Click(Nothing, New System.EventArgs())
     End Sub
+    ' A click on a setting's caption opens the inline editor over it for the admin group or the Programmer
+    ' (as Form4's captions do); TxtEditable_KeyPress saves the caption MasCtrlName names.
+    Private Sub Caption_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Label10.Click, Label11.Click,
+            Label12.Click, Label13.Click, Label19.Click, Label26.Click, Label28.Click, Label29.Click, Label33.Click, Label39.Click,
+            Label41.Click, Label46.Click
+        On Error Resume Next
+        Dim Lbl As Label = CType(eventSender, Label)
+        If CStr(K_Return_Group(LoginOperator)).Trim.ToLower = "admin" Or LoginOperator = "Programmer" Then
+            If Not TxtEditable.Visible = True Then
+                MasCtrlName = Lbl.Name
+                TxtEditable.Parent = Lbl.Parent
+                TxtEditable.SetBounds(Lbl.Left, Lbl.Top, Lbl.Width, Lbl.Height)
+                TxtEditable.Visible = True
+                TxtEditable.BringToFront()
+                TxtEditable.Focus()
+                TxtEditable.Text = Lbl.Text
+            End If
+        End If
+    End Sub
+    ' The "2" beside Head Qtr. opens the State / Area / District master, where head quarters are made.
+    Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+        On Error Resume Next
+        SK_G_Mod_Globalfunction.SK_MasterForm(TxtHeadQtr, SK_FrmSADRM, 1)
+    End Sub
 End Class

@@ -373,6 +373,22 @@ L0:
         Call Sk_AcceptcommissionSno()
         dorlelioShowPrintDialog("COMMISSION", "", "COMMISSION", Sno, "00", "", "", False)
     End Sub
+    ' The footer's other buttons: Add puts the line typed above into the grid, Delete removes the scheme
+    ' in Text1 (after the question the screens ask before a delete), Close shuts the window.
+    Private Sub Command4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command4.Click
+        On Error Resume Next
+        Call Sk_FillCommissiondetailgrid()
+    End Sub
+    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
+        On Error Resume Next
+        If MsgBox(Space(4) & "Delete !!! " & vbCr & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            Call Sk_DeleteCommissionSno()
+        End If
+    End Sub
+    Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
+        On Error Resume Next
+        Me.Close()
+    End Sub
     Private Sub SK_FrmPrdComission_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error Resume Next
         Call Sk_PrepareCommissionform()

@@ -254,7 +254,7 @@ Partial Friend Class SK_FrmPrdComission
         Me.Command4.Name = "Command4"
         Me.Command4.Size = New System.Drawing.Size(100, 28)
         Me.Command4.TabIndex = 37
-        Me.Command4.Text = ""
+        Me.Command4.Text = "A&dd"
         Me.Command4.UseVisualStyleBackColor = True
         Me.Command2.Location = New System.Drawing.Point(118, 16)
         Me.Command2.Name = "Command2"
@@ -272,13 +272,13 @@ Partial Friend Class SK_FrmPrdComission
         Me.Command1.Name = "Command1"
         Me.Command1.Size = New System.Drawing.Size(100, 28)
         Me.Command1.TabIndex = 40
-        Me.Command1.Text = ""
+        Me.Command1.Text = "D&elete"
         Me.Command1.UseVisualStyleBackColor = True
         Me.Command3.Location = New System.Drawing.Point(442, 16)
         Me.Command3.Name = "Command3"
         Me.Command3.Size = New System.Drawing.Size(100, 28)
         Me.Command3.TabIndex = 41
-        Me.Command3.Text = ""
+        Me.Command3.Text = "&Close"
         Me.Command3.UseVisualStyleBackColor = True
         Me.Frame6.Location = New System.Drawing.Point(80, 40)
         Me.Frame6.Name = "Frame6"

@@ -121,7 +121,7 @@ Partial Friend Class Sk_FrmHolidayManagement
 	Private Sub Command8_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Command8.MouseMove
 		On Error Resume Next
 	End Sub
-	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click, Command10.Click
+	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click, Command10.Click, Command3.Click
 		On Error Resume Next
 		Dim MyAns As MsgBoxResult
 		Dim MyMsg As String = String.Empty

@@ -685,6 +685,38 @@ Partial Friend Class Sk_FrmPara
         Label5.Text = "STOPONMASTER:->" & vbCr & "(-1) DURING SALE ENTRY IN STOP ON DIS IN %  COLUMN."
     End Sub
 
+    ' The help the other options show on Enter, as the same options of Sk_FrmParaNew show it.
+    Private Sub ChkOption_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkChallanshowbillslipoption.Enter,
+            ChkGodNegative.Enter, ChkGodown.Enter,
+            ChkInvoiceFormatSelection.Enter, ChkPageejectReport.Enter, Chkcomboascdec.Enter,
+            Chkdefaultmboxcancel.Enter, Chkdiffmarginamount.Enter, Chkfreecalculationinfraction.Enter,
+            ChkmessageboxonschemeRNI.Enter, chkDefCcredit.Enter, chkDifSaleNetPurNet.Enter, chkDiffMrpTrade.Enter,
+            chkDisTotal.Enter, chkFree.Enter, chkHotInfo.Enter, chkMstTax.Enter, chkOrderQty.Enter,
+            chknegativebilling.Enter
+        On Error Resume Next
+        Select Case CType(eventSender, Control).Name
+            Case "ChkChallanshowbillslipoption" : Label5.Text = "CHALLAN SHOW BILL SLIP OPTION:->" & vbCr & "Check True The CheckBox To Dislay BillSlip in  Purchase Challan Entry"
+            Case "ChkGodNegative" : Label5.Text = "GOD NEGATIVE:->" & vbCr & "CHECK TRUE THE CHECKBOX TO ALLOW NEGATIVE BILLING GODOWN WISE." & vbCr & "UNCHECK THE CHECK BOX TO STOP NEGATIVE BILLING GODOWN WISE "
+            Case "ChkGodown" : Label5.Text = "GODOWN:->" & vbCr & "CHECK TRUE THE CHECKBOX TO SHOW THE GODOWN NAME IN ALL ENTRY SECTION." & vbCr & "UNCHECK THE CHECKBOX FOR NOT SHOW THE GODOWN NAME IN ENTRY SECTION"
+            Case "ChkInvoiceFormatSelection" : Label5.Text = "INVOICE FORMATE SELECTION:->" & vbCr & "CHECK TRUE THE CHECKBOX FOR SHOW INVOICE FORMAT SELECTION."
+            Case "ChkPageejectReport" : Label5.Text = "PAGE EJECT REPORT:->" & vbCr & "(O) FOR ALL REPORT SECTION FULL PAGE PRINT OUT (-1) FOR LIMITED PRINT."
+            Case "Chkcomboascdec" : Label5.Text = "COMBOASCDSC:->" & vbCr & "IF YOU CHECK TRUE THE CHECKBOX THEN RECORD SHOW IN ASCENDING ORDER IN ALL ENTRY." & vbCr & "IF YOU UNCHECKED THE CHECKBOX THEN RECORD SHOW IN DECENDING ORDER IN ALL ENTRY."
+            Case "Chkdefaultmboxcancel" : Label5.Text = "DEFAULT MBOX CANCEL:->" & vbCr & "IF YOU CHECK TRUE THE CHECKBOX THEN ALL ENTRY MESSAGE BOX DEFAULT SELECT FOR CANCEL COLUMN"
+            Case "Chkdiffmarginamount" : Label5.Text = "VVI MARGIN AMOUNT:->" & vbCr & "Check True The CheckBox To Display MARGIN AMOUNT  For VVI MENU During Sale Entry."
+            Case "Chkfreecalculationinfraction" : Label5.Text = "FREE CALCULATION IN FRACTION:->" & vbCr & "IF YOU CHECK TRUE THE CHECKBOX THEN FREE QTY CALCULATE IN FRACTION." & vbCr & "IF YOU UNCHECK THE CHECKBOX THEN FREE QTY NOT  CALCULATE IN FRACTION."
+            Case "ChkmessageboxonschemeRNI" : Label5.Text = "MESSAGEBOX ON SCHEMERNI:->" & vbCr & "IF YOU CHECK TRUE THE CHECKBOX THEN MESSAGE DISPLAY IN SCHEME."
+            Case "chkDefCcredit" : Label5.Text = "DEFAULT CASH CREDIT:->" & vbCr & "Check True The Checkbox For bydefault CASH in Inv.Type." & vbCr & "Uncheck The CheckBox For Bydefault CREDIT in Inv.Type."
+            Case "chkDifSaleNetPurNet" : Label5.Text = "VVI DIFF SALENET TO PURCHASENET:->" & vbCr & "Check True The CheckBox To Display SALENET TO PURCHASENET  For VVI MENU During Sale Entry."
+            Case "chkDiffMrpTrade" : Label5.Text = "VVI DIFF MRP TO TRADE:->" & vbCr & "Check True The CheckBox To Display MRP TO TRADERATE  For VVI MENU During Sale Entry."
+            Case "chkDisTotal" : Label5.Text = "DISCOUNT ON TOTAL:->" & vbCr & "BILL SETTING IN THREE DISCOUNT CALL FOR (-1)."
+            Case "chkFree" : Label5.Text = "STOP ON FREE:->" & vbCr & "Check true the Checkbox for Stop On FREE Column in Sale Entry"
+            Case "chkHotInfo" : Label5.Text = "HOT INFO:->" & vbCr & "(-1) FOR MASTER IN VVI MENU DISPLAY (0) FOR NO DISPLAY IN SALE ENTRY."
+            Case "chkMstTax" : Label5.Text = "STOP ON MASTER TAX:->" & vbCr & "Check true the Checkbox for Stop On Master Tax Column in Sale Entry"
+            Case "chkOrderQty" : Label5.Text = "STOPONORDERQTY:->" & vbCr & "(-1) DURING DISTRIBUTION SALE ENTRY IN STOP ON ORDER COLUMN."
+            Case "chknegativebilling" : Label5.Text = "NEGATIVEBILLING:->" & vbCr & "Check True CheckBox to Allow to Sale The Product which have Zero Stock"
+        End Select
+    End Sub
+
     ''' <summary>
     ''' The shared key and Leave handling of the options above, for the options that have no
     ''' handlers of their own: KeyDown goes to Keyb, KeyPress to KeyF, and Leave blanks the help.

@@ -79,6 +79,35 @@ Public Class EntryFormEventTests
         Assert.Equal({"7|2.5"}, Rows("Select pno1, Commissionper From commissiondetail"))
     End Sub
 
+    ' Commission Entry's footer: Delete (Command1), answered Yes, removes the scheme read back into the screen;
+    ' Close (Command3) shuts it.
+    <Fact>
+    Public Sub CommissionDeleteRemovesTheSchemeAndCloseShutsTheScreen()
+        OpenCompany()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen = Global.ELDETRO.My.MyProject.Forms.SK_FrmPrdComission
+            screen.Show()
+            Application.DoEvents()
+            Dim number = screen.Text1.Text
+            screen.Text11.Text = "Ram Medicals"
+            screen.Text5.Text = "5"
+            screen.MSHFlexGrid1.Rows = 2
+            screen.MSHFlexGrid1.Cols = 16
+            screen.MSHFlexGrid1.set_TextMatrix(1, 5, "2.5")
+            screen.MSHFlexGrid1.set_TextMatrix(1, 8, "7")
+            Press(screen.Command2)
+            Assert.Single(Rows("Select Sno From commission"))
+            screen.Text1.Text = number                              ' the saved scheme is read back for Modify
+            Assert.Equal("&Modify", screen.Command2.Text)
+            Press(screen.Command1)
+            Assert.Contains(answers.Seen, Function(s) s.Contains("Delete !!!"))
+            Assert.Empty(Rows("Select Sno From commission"))
+            Assert.Empty(Rows("Select Sno From commissiondetail"))
+            Press(screen.Command3)
+            Assert.False(screen.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EnterOnTheJournalsInvoiceBoxMovesToTheNextField()
         CompanyFile.Open(CompanyFile.Create())

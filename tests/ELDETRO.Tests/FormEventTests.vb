@@ -166,6 +166,38 @@ Public Class FormEventTests
         End Using
     End Sub
 
+    ' Utility > Message / Reminder: the Holidays tab's National Ok (Command2) saves the holiday typed above it and
+    ' lists it in the national holiday grid; + Contact Book (Command12) opens the contact card of the special date's row.
+    <Fact>
+    Public Sub NationalHolidayOkSavesAndListsTheHoliday()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.LoginOperator = "Administrator"
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form = ELDETRO.My.MyProject.Forms.Sk_FrmHolidayManagement
+            form.Show()
+            form.SSTab1.SelectedIndex = 1
+            form.MaskEdBox4.Text = "01/04/2026"
+            form.MaskEdBox5.Text = "31/03/2027"
+            form.MaskEdBox3.Text = "15/08/2026"
+            form.Text5.Text = "Independence Day"
+            form.Command2.PerformClick()
+            Dim saved = pms.Db.OpenRecordset("Select Type, Remarks From weeklyholidaydetail Where Type = 'N'")
+            Assert.Equal("N|Independence Day", saved.Fields("Type").Value & "|" & saved.Fields("Remarks").Value)
+            Assert.Equal("15/08/2026|Independence Day", form.MSHFlexGrid4.get_TextMatrix(1, 0) & "|" & form.MSHFlexGrid4.get_TextMatrix(1, 1))
+            Assert.Equal("", form.Text5.Text)
+
+            form.SSTab1.SelectedIndex = 2
+            form.MSHFlexGrid5.Rows = 2
+            form.MSHFlexGrid5.Cols = 7
+            form.MSHFlexGrid5.Row = 1
+            form.MSHFlexGrid5.set_TextMatrix(1, 2, "Ram")
+            form.Command12.PerformClick()
+            Assert.True(form.Frame16.Visible)
+            Assert.Equal("Ram", form.name_TXT.Text)
+            form.Close()
+        End Using
+    End Sub
+
     ' Reports (old window, Form11) > Purchase > Bill Copy > By Company: the menu item runs the purchase bill-copy
     ' report into the window and pushes its entry onto DispRecord, as Form11New's twin does.
     <Fact>

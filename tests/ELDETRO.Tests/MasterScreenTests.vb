@@ -69,6 +69,42 @@ Public Class MasterScreenTests
         End Try
     End Sub
 
+    ' Account Master: a click on the Fax No caption opens the inline editor over it (for the Programmer); Enter in
+    ' the editor, answered OK, shows the caption and makes its parameter2 row (FAX / PARTY), which a second edit fills.
+    <Fact>
+    Public Sub AccountMasterCaptionClickEditsAndSavesTheCaption()
+        OpenCompany()
+        pms.LoginOperator = "Programmer"
+        pms.Menu16 = 701
+        Dim frm As New Form16
+        Dim fire = Sub(target As Control, method As String, args As EventArgs) GetType(Control).GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {args})
+        Try
+            Using answers As New ModalAnswers(DialogResult.OK)
+                PartyLoad(frm)
+                fire(frm.Label10, "OnClick", EventArgs.Empty)
+                Assert.True(frm.TxtEditable.Visible)
+                Assert.Same(frm.Label10.Parent, frm.TxtEditable.Parent)
+                Assert.Equal("Fax No", frm.TxtEditable.Text)
+                frm.TxtEditable.Text = "Fax / Phone"
+                fire(frm.TxtEditable, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                Assert.Contains(answers.Seen, Function(s) s.Contains("Update the Fax."))
+                Assert.Equal("Fax / Phone", frm.Label10.Text)
+                Assert.Equal("0|PARTY", Row("Select FieldValue1, FiledUsedName From parameter2 Where FieldName1 = 'FAX'"))
+
+                fire(frm.TxtEditable, "OnLeave", EventArgs.Empty)
+                fire(frm.Label10, "OnClick", EventArgs.Empty)
+                frm.TxtEditable.Text = "Fax"
+                fire(frm.TxtEditable, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            End Using
+            Assert.Equal("Fax", frm.Label10.Text)
+            Assert.Equal("1|Fax", Row("Select FieldValue1, FiledValue2 From parameter2 Where FieldName1 = 'FAX' And FiledUsedName = 'PARTY'"))
+        Finally
+            Using New ModalAnswers()
+                frm.Close()
+            End Using
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TaxPlanIsSavedLineByLineAndReadBackIntoTheGrid()
         OpenCompany()

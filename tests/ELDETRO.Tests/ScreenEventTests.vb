@@ -303,6 +303,8 @@ Public Class ScreenEventTests
                          Assert.Equal("", frm.Label5.Text)
                          Fire(frm.chkMaster, "OnEnter", EventArgs.Empty)
                          Assert.StartsWith("STOPONMASTER:->", frm.Label5.Text)
+                         Fire(frm.chkFree, "OnEnter", EventArgs.Empty)
+                         Assert.StartsWith("STOP ON FREE:->", frm.Label5.Text)
                          frm.Dispose()
                      End Sub)
     End Sub
