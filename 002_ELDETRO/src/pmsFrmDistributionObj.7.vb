@@ -88,6 +88,34 @@ Partial Class pmsFrmDistributionObj
 
     ' Ticking "Place of supply and address of delivery is same" copies the supply side to the delivery side,
     ' which the supply boxes' TextChanged then keep in step while it stays ticked.
+    ' "!" opens the field captions (the txtLabel array, now registered in the designer) for editing; "<" stores them
+    ' joined by |PMS| under the caller's _DISTCTRLOBJECT key, which Shown reads back, and locks them again (as the
+    ' purchase plan's caption button does).
+    Private Sub Command5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
+        On Error Resume Next
+        Dim Editing As Boolean = (Command5.Text = "!")
+        Dim Captions As New List(Of String)
+        For i As Integer = 0 To 15
+            txtLabel(i).ReadOnly = Not Editing
+            txtLabel(i).TabStop = Editing
+            Captions.Add(txtLabel(i).Text.Trim)
+        Next
+        If Editing Then
+            txtLabel(0).Focus()
+            Command5.Text = "<"
+        Else
+            Dim Cmd As New ADODB.Command
+            Cmd.ActiveConnection = pms.G_Con
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, lblCallerForm.Text & "_DISTCTRLOBJECT"))
+            Cmd.CommandText = "Delete From parameter2 Where fieldname1 = ?"
+            Cmd.Execute()
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adLongVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 4000, String.Join("|PMS|", Captions)))
+            Cmd.CommandText = "Insert Into parameter2 (fieldname1, FIELDVALUE3) Values (?, ?)"
+            Cmd.Execute()
+            GetParameter2DataTable("fieldname1 = ''", True)
+            Command5.Text = "!"
+        End If
+    End Sub
     Private Sub Check1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Check1.CheckStateChanged
         On Error Resume Next
         If Check1.Checked = True Then

@@ -9,7 +9,7 @@ Imports DAO = Microsoft.Office.Interop.Access.Dao
 '   Master > Product (Form4) > Product Wise Opening Stock; Sale (Form3) / Transfer Out (Form1101) discount boxes
 '   Credit Note (Form12) adjustment bill; Settlement > Replacement Out (Form4103) line list
 '   Replace In/Out (SK_FrmReplaceInOut) out-line OK; Utility > Data Maintenance Manager > Maintenance & Refresh (FrmMultiUtility)
-'   Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR); Parameters (Sk_FrmPara)
+'   Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR); Parameters (Sk_FrmPara); Sale > other information (pmsFrmDistributionObj)
 Public Class ScreenEventTests
     Private Shared Sub Fire(target As Control, method As String, args As EventArgs)
         Dim found = target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {args.GetType()}, Nothing)
@@ -289,6 +289,28 @@ Public Class ScreenEventTests
             screen.Command3.PerformClick()
             Assert.False(screen.Visible)
         End Using
+    End Sub
+
+    ' Sale's other information (pmsFrmDistributionObj): "!" opens the field captions for editing, "<" stores them
+    ' under the caller's key, and the next such window shows them.
+    <Fact>
+    Public Sub OtherInformationCaptionButtonStoresTheCaptionsTheNextWindowShows()
+        OpenCompany()
+        Dim frm As New pmsFrmDistributionObj
+        frm.lblCallerForm.Text = "SALE"
+        Fire(frm.Command5, "OnClick", EventArgs.Empty)
+        Assert.False(frm._txtLabel_0.ReadOnly)
+        frm._txtLabel_0.Text = "LR No."
+        Fire(frm.Command5, "OnClick", EventArgs.Empty)
+        Assert.True(frm._txtLabel_0.ReadOnly)
+        Assert.StartsWith("LR No.|PMS|", Rows("Select FIELDVALUE3 From parameter2 Where fieldname1 = 'SALE_DISTCTRLOBJECT'").Single())
+        frm.Dispose()
+        Dim nextOne As New pmsFrmDistributionObj
+        nextOne.lblCallerForm.Text = "SALE"
+        nextOne.Show()
+        Application.DoEvents()
+        Assert.Equal("LR No.", nextOne._txtLabel_0.Text)
+        nextOne.Dispose()
     End Sub
 
     ' Parameters: entering an option shows its help in Label5, leaving it clears the help.
