@@ -423,7 +423,7 @@ aftererror:
             Text41.Text = "0"
         End If
     End Sub
-    Private Sub Text40_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text40.DoubleClick
+    Private Sub Text40_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text40.DoubleClick, Command6.Click
 
         On Error GoTo aftererror
         Dim dbid As String = String.Empty

@@ -206,7 +206,7 @@ err_handler:
     ''' Double-click always opens the picker, whatever the field holds, and then validates the
     ''' chosen code.
     ''' </summary>
-    Private Sub Text9_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text9.DoubleClick
+    Private Sub Text9_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text9.DoubleClick, Command4.Click
         On Error GoTo err_handler
         Dim tmpstr As String = String.Empty
         Dim Listview1 As String = String.Empty
@@ -371,6 +371,25 @@ err_handler:
 ' still run.
 err_handler:
         Resume Next
+    End Sub
+
+    ' Add: the invoice line typed above (type, invoice no. and date, invoice, paid and outstanding amounts, commitment
+    ' amount and date) goes into the grid's next row, in the columns CommittEditRead fills and CommittAdd saves; the
+    ' item count and the committed amount follow the grid. (The "..." buttons open the MSR and Head Qtr. lists, as a
+    ' double-click on those boxes does.)
+    Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
+        On Error Resume Next
+        Dim R As Integer = MSHFlexGrid1.Rows
+        Dim Cells() As String = {Text11.Text, Text12.Text, Text102.Text, Text3.Text, Text4.Text, Text5.Text, Text6.Text, Text103.Text}
+        MSHFlexGrid1.Cols = 8
+        MSHFlexGrid1.Rows = R + 1
+        For C As Integer = 0 To 7
+            MSHFlexGrid1.set_TextMatrix(R, C, Cells(C).Trim)
+        Next
+        Text7.Text = MSHFlexGrid1.Rows
+        Text8.Text = Format(Val(Text8.Text) + Val(Text6.Text), "########0.00")
+        Text12.Text = ""                                    ' its TextChanged empties the rest of the line
+        Text12.Focus()
     End Sub
 
     ''' <summary>

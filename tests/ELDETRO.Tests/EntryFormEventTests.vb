@@ -2,8 +2,8 @@ Imports System.Windows.Forms
 Imports ELDETRO
 
 ' Buttons and fields of entry screens that nothing attached (issue 13, shared/EVENTS.md):
-' Utility > Reports Analysis > Commitment (mnuutlrptanacommittment_Click → CommittLoad(Form331), Accept = Command1 →
-' CommittAdd); Utility > Commission Entry (mnuutlcommissionent_Click → SK_FrmPrdComission, Load →
+' Utility > Reports Analysis > Commitment (mnuutlrptanacommittment_Click → CommittLoad(Form331), Add = Command3, Accept =
+' Command1 → CommittAdd); Utility > Commission Entry (mnuutlcommissionent_Click → SK_FrmPrdComission, Load →
 ' Sk_PrepareCommissionform, Accept = Command2 → Sk_AcceptcommissionSno); Account > Journal (mnuaccjouent_Click →
 ' JournalLoad → Form888), Enter on the adjusted-invoice box Combo2.
 Public Class EntryFormEventTests
@@ -55,6 +55,33 @@ Public Class EntryFormEventTests
         End Using
         Assert.Equal({"1|1|250"}, Rows("Select commttno, noofitem, amount From commtt"))
         Assert.Equal({"1|12|250"}, Rows("Select commttno, invno, commttamt From commttdetail"))
+    End Sub
+
+    ' Commitment: Add (Command3) puts the invoice line typed above into the grid and counts and totals it; Accept
+    ' saves the commitment with that line.
+    <Fact>
+    Public Sub CommitmentLineAddedWithAddIsSaved()
+        OpenCompany()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim screen As New Form331()
+            pms.Menu331 = 101
+            CommittLoad(screen)
+            screen.Text11.Text = "Distribution"
+            screen.Text12.Text = "12"
+            screen.Text102.Text = Format(Today, "dd/MM/yyyy")
+            screen.Text3.Text = "400"
+            screen.Text4.Text = "100"
+            screen.Text5.Text = "300"
+            screen.Text6.Text = "250"
+            screen.Text103.Text = Format(Today, "dd/MM/yyyy")
+            Press(screen.Command3)
+            Assert.Equal("Distribution|12|400|250", String.Join("|", {0, 1, 3, 6}.Select(Function(c) screen.MSHFlexGrid1.get_TextMatrix(0, c))))
+            Assert.Equal("1|250.00|", screen.Text7.Text & "|" & screen.Text8.Text & "|" & screen.Text12.Text)
+            Press(screen.Command1)
+            screen.Close()
+        End Using
+        Assert.Equal({"1|1|250"}, Rows("Select commttno, noofitem, amount From commtt"))
+        Assert.Equal({"1|12|400|250"}, Rows("Select commttno, invno, invamt, commttamt From commttdetail"))
     End Sub
 
     <Fact>
