@@ -70,9 +70,10 @@ Public Class MasterScreenTests
     End Sub
 
     ' Account Master: a click on the Fax No caption opens the inline editor over it (for the Programmer); Enter in
-    ' the editor, answered OK, shows the caption and makes its parameter2 row (FAX / PARTY), which a second edit fills.
+    ' the editor, answered OK, shows the caption and makes its parameter2 row (FAX / PARTY), which a second edit fills;
+    ' the 2 beside Head Qtr. opens the State / Area / District master.
     <Fact>
-    Public Sub AccountMasterCaptionClickEditsAndSavesTheCaption()
+    Public Sub AccountMasterCaptionClickEditsTheCaptionAndHeadQtrOpensItsMaster()
         OpenCompany()
         pms.LoginOperator = "Programmer"
         pms.Menu16 = 701
@@ -98,6 +99,16 @@ Public Class MasterScreenTests
             End Using
             Assert.Equal("Fax", frm.Label10.Text)
             Assert.Equal("1|Fax", Row("Select FieldValue1, FiledValue2 From parameter2 Where FieldName1 = 'FAX' And FiledUsedName = 'PARTY'"))
+
+            ' The 2 beside Head Qtr. opens the State / Area / District master.
+            Dim master As Form = Nothing
+            Using New WhenShown(Function(f) TypeOf f Is SK_FrmSADRM, Sub(f)
+                                                                      master = f
+                                                                      f.DialogResult = DialogResult.Cancel
+                                                                  End Sub)
+                fire(frm.Command5, "OnClick", EventArgs.Empty)
+            End Using
+            Assert.NotNull(master)
         Finally
             Using New ModalAnswers()
                 frm.Close()
