@@ -345,7 +345,7 @@ eee:
         DateFormatDll.Module1.Keyb(eventArgs)
     End Sub
 
-    Private Sub txtcurrentpath_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtcurrentpath.KeyPress
+    Private Sub txtcurrentpath_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtcurrentpath.KeyPress, drive2.KeyPress
         On Error Resume Next
         ' Each typed character is uppercased before KeyF sees it, so the path is entered in
         ' capitals.

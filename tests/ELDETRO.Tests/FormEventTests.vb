@@ -124,8 +124,8 @@ Public Class FormEventTests
         End Using
     End Sub
 
-    ' Utility > Backup (kfrmnewbackup): the "8" beside the current backup path opens the folder picker, and the
-    ' Cancel shown on the restore tab closes the screen.
+    ' Utility > Backup (kfrmnewbackup): the "8" beside the current backup path opens the folder picker, the restore
+    ' tab's path box takes keys as the backup path box does, and the Cancel shown on the restore tab closes the screen.
     <Fact>
     Public Sub BackupPathPickerOpensAndCancelClosesTheBackupScreen()
         CompanyFile.Open(CompanyFile.Create())
@@ -137,6 +137,9 @@ Public Class FormEventTests
             form.Command9.PerformClick()
             Assert.Single(answers.Seen)
             Assert.Equal("/tmp", form.txtcurrentpath.Text)
+            Dim typed As New KeyPressEventArgs("c"c)
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.drive2, {typed})
+            Assert.Equal("C"c, typed.KeyChar)                   ' the restore tab's path box types as the backup path does
 
             form.SSTab1.SelectedIndex = 1
             form.Commandx.PerformClick()
