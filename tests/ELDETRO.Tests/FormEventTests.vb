@@ -124,8 +124,8 @@ Public Class FormEventTests
         End Using
     End Sub
 
-    ' Utility > Backup (kfrmnewbackup): the "8" beside the current backup path opens the folder picker, and the
-    ' Cancel shown on the restore tab closes the screen.
+    ' Utility > Backup (kfrmnewbackup): the "8" beside the current backup path opens the folder picker, the restore
+    ' tab's path box takes keys as the backup path box does, and the Cancel shown on the restore tab closes the screen.
     <Fact>
     Public Sub BackupPathPickerOpensAndCancelClosesTheBackupScreen()
         CompanyFile.Open(CompanyFile.Create())
@@ -137,6 +137,9 @@ Public Class FormEventTests
             form.Command9.PerformClick()
             Assert.Single(answers.Seen)
             Assert.Equal("/tmp", form.txtcurrentpath.Text)
+            Dim typed As New KeyPressEventArgs("c"c)
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.drive2, {typed})
+            Assert.Equal("C"c, typed.KeyChar)                   ' the restore tab's path box types as the backup path does
 
             form.SSTab1.SelectedIndex = 1
             form.Commandx.PerformClick()
@@ -162,6 +165,38 @@ Public Class FormEventTests
             Dim left = pms.Db.OpenRecordset("Select Name From specialreminderdetail")
             left.MoveLast()
             Assert.Equal("1|Shyam", left.RecordCount & "|" & left.Fields("Name").Value)
+            form.Close()
+        End Using
+    End Sub
+
+    ' Utility > Message / Reminder: the Holidays tab's National Ok (Command2) saves the holiday typed above it and
+    ' lists it in the national holiday grid; + Contact Book (Command12) opens the contact card of the special date's row.
+    <Fact>
+    Public Sub NationalHolidayOkSavesAndListsTheHoliday()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.LoginOperator = "Administrator"
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim form = ELDETRO.My.MyProject.Forms.Sk_FrmHolidayManagement
+            form.Show()
+            form.SSTab1.SelectedIndex = 1
+            form.MaskEdBox4.Text = "01/04/2026"
+            form.MaskEdBox5.Text = "31/03/2027"
+            form.MaskEdBox3.Text = "15/08/2026"
+            form.Text5.Text = "Independence Day"
+            form.Command2.PerformClick()
+            Dim saved = pms.Db.OpenRecordset("Select Type, Remarks From weeklyholidaydetail Where Type = 'N'")
+            Assert.Equal("N|Independence Day", saved.Fields("Type").Value & "|" & saved.Fields("Remarks").Value)
+            Assert.Equal("15/08/2026|Independence Day", form.MSHFlexGrid4.get_TextMatrix(1, 0) & "|" & form.MSHFlexGrid4.get_TextMatrix(1, 1))
+            Assert.Equal("", form.Text5.Text)
+
+            form.SSTab1.SelectedIndex = 2
+            form.MSHFlexGrid5.Rows = 2
+            form.MSHFlexGrid5.Cols = 7
+            form.MSHFlexGrid5.Row = 1
+            form.MSHFlexGrid5.set_TextMatrix(1, 2, "Ram")
+            form.Command12.PerformClick()
+            Assert.True(form.Frame16.Visible)
+            Assert.Equal("Ram", form.name_TXT.Text)
             form.Close()
         End Using
     End Sub
