@@ -105,6 +105,18 @@ Partial Friend Class Form2
     End Sub
 
     ''' <summary>
+    ''' Enter or a double click on a line of the item grid takes it back into the line boxes (dm_UPGridItem, as the
+    ''' sale screen's grid does); Enter on the amount then writes it back into its row (dm_AddProductItemInGrid).
+    ''' </summary>
+    Private Sub MSHFlexItemList_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MSHFlexItemList.DblClick
+        Call dm_UPGridItem(Me)
+    End Sub
+
+    Private Sub MSHFlexItemList_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles MSHFlexItemList.KeyPressEvent
+        If eventArgs.keyAscii = 13 Then Call dm_UPGridItem(Me)
+    End Sub
+
+    ''' <summary>
     ''' Reads the purchase numbered in Text26 into the form (PurEditRead). The edit links of the
     ''' report windows set Text26 and call this with Keys.Up.
     ''' </summary>

@@ -463,6 +463,7 @@ Partial Friend Class Form333
         Me.Grid1.TabIndex = 123
         Me.Grid1.Visible = False
         Me.ListGrid.SetBounds(8, 100, 890, 260)
+        Me.ListGrid.Cols = 46   ' the slip's line columns 0-45 (DistributionEditRead_SP, the line entry, DistributionAdd_SP)
         Me.ListGrid.TabIndex = 124
         Me.Frame1.SetIndex(Me._Frame1_2, CType(2, Short))
         Me.Frame1.SetIndex(Me._Frame1_3, CType(3, Short))

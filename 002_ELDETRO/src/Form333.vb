@@ -100,10 +100,11 @@ Partial Friend Class Form333
     End Sub
 
     ''' <summary>
-    ''' Enter in the amount box ends the line: the line boxes go into a new ListGrid row in the columns
-    ''' DistributionEditRead_SP reads a slip back into (0 name, 1 batch, 2 MRP, 3 rate, 4 qty, 5 free, 7 disc%,
-    ''' 8 amount, 9 discount, 11 tax, 14 position, 16 net rate, 17 net amount, 20 product; as the sale screen's
-    ''' Command1 writes its row), the slip is totalled, the line boxes are emptied and the entry goes back to the product box.
+    ''' Enter in the amount box ends the line: the line boxes go into a new ListGrid row (or the row the line was
+    ''' taken back from) in the columns DistributionEditRead_SP reads a slip back into (0 name, 1 batch, 2 MRP,
+    ''' 3 rate, 4 qty, 5 free, 7 disc%, 8 amount, 9 discount, 11 tax, 14 position, 16 net rate, 17 net amount,
+    ''' 20 product; as the sale screen's Command1 writes its row), the slip is totalled, the line boxes are emptied
+    ''' and the entry goes back to the product box.
     ''' </summary>
     Private Sub Text9_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text9.KeyPress
         On Error Resume Next
@@ -111,9 +112,9 @@ Partial Friend Class Form333
         eventArgs.Handled = True
         ' As the sale screen's Command1: a line without quantity, free or replacement goes back to the quantity.
         If Val(Text23.Text) + Val(Text19.Text) + Val(Text45.Text) <= 0 Then Text23.Focus() : Exit Sub
-        If ListGrid.Cols < 46 Then ListGrid.Cols = 46
-        ListGrid.Rows = ListGrid.Rows + 1
-        Dim iss As Integer = ListGrid.Rows - 1
+        ' A line taken back from the grid goes into its own row again (DistributionListProdAddUp_SP keeps it in Text80).
+        If Text80.Text = "" Then ListGrid.Rows = ListGrid.Rows + 1
+        Dim iss As Integer = If(Text80.Text = "", ListGrid.Rows - 1, Val(Text80.Text))
         ListGrid.set_TextMatrix(iss, 0, TextPrd.Text)
         ListGrid.set_TextMatrix(iss, 1, Text13.Text)
         ListGrid.set_TextMatrix(iss, 2, Format(Val(Text43.Text), "########0.00"))
@@ -142,11 +143,23 @@ Partial Friend Class Form333
         ListGrid.set_TextMatrix(iss, 20, Val(TextPrd.AccessibleDescription))
         ListGrid.set_TextMatrix(iss, 24, "SALE")
         DistributionCalTotal_SP(Me)
-        For Each box As System.Windows.Forms.TextBox In New System.Windows.Forms.TextBox() {TextPrd, Text70, Text13, Text43, Text8, Text23, Text19, Text45, Text32, Text9, Text16, Text17}
+        For Each box As System.Windows.Forms.TextBox In New System.Windows.Forms.TextBox() {TextPrd, Text70, Text13, Text43, Text8, Text23, Text19, Text45, Text32, Text9, Text16, Text17, Text80}
             box.Text = ""
         Next
         TextPrd.AccessibleDescription = ""
         TextPrd.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Enter or a double click on a line of the slip takes it back into the line boxes (DistributionListProdAddUp_SP,
+    ''' as the sale screen's grid does); Enter on the amount then puts it back into its row.
+    ''' </summary>
+    Private Sub ListGrid_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListGrid.DblClick
+        Call DistributionListProdAddUp_SP(Me, pmsFrmPackObj)
+    End Sub
+
+    Private Sub ListGrid_KeyPressEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSHierarchicalFlexGridLib.DMSHFlexGridEvents_KeyPressEvent) Handles ListGrid.KeyPressEvent
+        If eventArgs.keyAscii = 13 Then Call DistributionListProdAddUp_SP(Me, pmsFrmPackObj)
     End Sub
 
     ''' <summary>

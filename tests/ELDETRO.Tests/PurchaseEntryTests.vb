@@ -5,7 +5,8 @@ Imports ELDETRO
 ' and two items entered, its own Accept pressed, and the rows read back from the company file:
 '  Purchase > Purchase Invoice > New / Edit (MDIForm1.mnupurent_Click → Form2, PurchaseLoad; Enter in the supplier
 '    box → its list, in the product box → asBrowsProduct, Enter through the line boxes, on the amount →
-'    dm_AddProductItemInGrid; Accept = Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
+'    dm_AddProductItemInGrid; Enter on a line of the item grid → dm_UPGridItem takes it back for change; Accept =
+'    Command2 → PurchaseAdd; edit: Text26 + Enter → PurEditRead)
 '  Purchase > Purchase Order (mnupurorderform_Click → SK_FrmOrder, OrderLoad; Accept = Command2 →
 '    Sk_AcceptOrderSNoMultiSpl, one order per supplier)
 '  Settlement > Replacement In (N.7:414 → Form4101, ReplaceInLoad; F11 / Ctrl+D in the batch box → ReplaceInGridAdd;
@@ -106,6 +107,41 @@ Public Class PurchaseEntryTests
         edit.Text26_KeyUp(edit.Text26, New KeyEventArgs(Keys.Return))
         Assert.Equal("&Modify|21|Shyam Pharma|A1|B7", edit.Command2.Text & "|" & edit.Text51.Text & "|" & edit.Text52.Text & "|" & edit.MSHFlexItemList.get_TextMatrix(1, 1) & "|" & edit.MSHFlexItemList.get_TextMatrix(2, 1))
         frm.Close() : edit.Close()
+    End Sub
+
+    ' Enter on an entered line of the item grid takes it back into the line boxes (dm_UPGridItem); the quantity changed
+    ' and Enter on the amount put it back into its row, which Accept saves.
+    <Fact>
+    Public Sub PurchaseInvoiceLineTakenBackFromTheGridIsSavedWithItsNewQuantity()
+        OpenCompanyWithSupplierAndProducts()
+        pms.Menu2 = 105
+        Dim frm As New Form2
+        PurchaseLoad(frm, Nothing, "", Nothing)
+        frm.Text26.Text = "P1" : frm.Text5.Text = "INV-9" : frm.Text51.Text = "21" : frm.Text52.Text = "Shyam Pharma" : frm.Combo9.Text = "Credit"
+        Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolSelection, Sub(list) Press(list, Keys.Return))
+            frm.TextPrd.Text = "Alpha"
+            Press(frm.TextPrd, Keys.Return)
+        End Using
+        Dim boxes = {frm.Text13, frm.Text3, frm.Text23, frm.Text8, frm.Text22, frm.Text21}, values = {"A1", "06/2028", "12", "8", "10", "0"}
+        For k = 0 To boxes.Length - 1
+            boxes(k).Text = values(k)
+            Enter(boxes(k))
+        Next
+        Enter(frm.Text9)
+        Dim line = frm.MSHFlexItemList.Rows - 1   ' the grid's last row
+        frm.MSHFlexItemList.Row = line
+        Enter(frm.MSHFlexItemList)
+        Assert.Equal("Alpha Tab|10|", frm.TextPrd.Text & "|" & frm.Text22.Text & "|" & frm.MSHFlexItemList.get_TextMatrix(line, 0))
+        frm.Text22.Text = "6"
+        Enter(frm.Text22) : Enter(frm.Text21) : Enter(frm.Text9)
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            frm.Command2.PerformClick()
+            Application.DoEvents()
+        End Using
+
+        Assert.Equal({"P1|1|48"}, Rows("Select sno, noitem, gross From purchase").ToArray())
+        Assert.Equal({"1|A1|6|48"}, Rows("Select pno1, batchno, qtybilled, total From purchasedetail").ToArray())
+        frm.Close()
     End Sub
 
     <Fact>
