@@ -17,6 +17,10 @@ Partial Module Module1201
             frm.Command2.Text = "&Accept"
             frm.Text6.Text = Format(Today, "dd/MM/yyyy")
             frm.Text29.Text = frm.Text6.Text
+            ' A new entry starts with no totals of the last one (items, total, discount, tax, gross).
+            For Each box As String In New String() {"Text20", "Text12", "Text43", "Text42", "Text14"}
+                CallByName(frm, box, CallType.Get).Text = ""
+            Next
         End If
         frm.Show()
         frm.BringToFront()

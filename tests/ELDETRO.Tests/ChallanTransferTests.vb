@@ -146,9 +146,10 @@ Public Class ChallanTransferTests
             Assert.Equal({"1|A1|15", "2|B1|5", "2|N9|2"}, Rows("Select pno1, batchno, quantity From stock Order By pno1, batchno"))
             Assert.Equal({"120"}, Rows("Select credit From party Where pcode = 11"))
 
-            ' The screen is ready for the next entry, numbered after the saved one; Settlement > Transfer In, edit: the
+            ' The screen is ready for the next entry, numbered after the saved one, with no totals; Settlement > Transfer In, edit: the
             ' entry number typed in and Enter read it back (party and grid).
             Assert.Equal("2", ProposedNumber(frm.Text26, "1"))
+            Assert.Equal("||", frm.Text20.Text & "|" & frm.Text12.Text & "|" & frm.Text14.Text)
             Dim edit As New Form1201
             edit.MdiParent = main
             TransferInLoad(edit, "Modify")
