@@ -87,9 +87,10 @@ Partial Friend Class Form3105
     ''' <summary>
     ''' Accept / Modify, as on the surplus screen: after confirmation a new number is claimed
     ''' (JK_AcceptAll), ShortageAdd saves the voucher and its stock, the user log is written and the
-    ''' screen is made ready for the next voucher (an edited one is shown again).
+    ''' screen is made ready for the next voucher (an edited one is shown again). Accept & Print
+    ''' (Command4) does the same, then prints the voucher, as on the surplus screen.
     ''' </summary>
-    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click, Command4.Click
         On Error Resume Next
         Dim strCommand As String = Command2.Text.Trim
         If MsgBox(Space(4) & Mid(strCommand, 2, strCommand.Length) & " !!! " & vbCr & "Are You Sure ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
@@ -100,6 +101,7 @@ Partial Friend Class Form3105
         ShortageAdd(pmsFrmOtherInfoShortage, Me, _logs)
         PmsUtl.WriteUserlog_Thread(IIf(Command2.Text = "&Accept", "Stock Shortage Entry", "Stock Shortage Edit"), varCalling, "SHORTAGE", Val(Text12.Text), "", "", "", "", _logs,
                                    IIf(Command2.Text = "&Accept", UserLogEntryType.Add, UserLogEntryType.Modify), 3601)
+        If eventSender Is Command4 Then dorlelioShowPrintDialog("SHORTAGE", "", "SHORTAGE", varCalling, "00", "", "", False)
         If Menu3105 = 202 Then
             Text5.Text = varCalling
             Text5_TextChanged(Text5, New System.EventArgs)

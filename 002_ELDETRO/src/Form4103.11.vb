@@ -38,4 +38,15 @@ Partial Friend Class Form4103
         ReplaceOutListProdAddUp(Me)
     End Sub
 
+    ' Entering the line list starts at its first line, the parallel lists with it, as on the
+    ' surplus and shortage screens (Form3103, Form3105).
+    Private Sub List1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles List1.Enter
+        On Error Resume Next
+        If List1.SelectedIndex > 0 Then
+            For Each lst As ListBox In {List1, List2, List3, List4, List5, List6, List7, List8, List9, List10, List11, List12, List13, List15, List16, List17, List21, listposition}
+                lst.SelectedIndex = 0
+            Next
+        End If
+    End Sub
+
 End Class

@@ -201,6 +201,13 @@ Partial Public Class PmsFrmDistributionPara
         BtnAccept.BackColor = Color.Lime
     End Sub
 
+    ' Esc on Accept goes back to the invoice type, as the other layout's ButtonAccept goes to its
+    ' TextInvoiceType.
+    Private Sub BtnAccept_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles BtnAccept.KeyDown
+        On Error Resume Next
+        If e.KeyCode = Keys.Escape Then CmbInvoceType.Focus()
+    End Sub
+
     Private Sub BtnDelete_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnDelete.GotFocus
         BtnDelete.BackColor = Color.Red
     End Sub

@@ -68,8 +68,9 @@ Partial Friend Class SK_FrmDRAMSR
         Me.Close()
     End Sub
 
-    ' Close turns orange on focus and back to green, as Editable (Command10) does.
-    Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter
+    ' Close turns orange on focus and back to green, as Editable (Command10) does; under the mouse
+    ' too, which the tree's and the form's MouseMove take off again.
+    Private Sub Command3_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Enter, Command3.MouseMove
         On Error Resume Next
         Command3.BackColor = System.Drawing.ColorTranslator.FromOle(&H80FF)
     End Sub
@@ -77,6 +78,13 @@ Partial Friend Class SK_FrmDRAMSR
     Private Sub Command3_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Leave
         On Error Resume Next
         Command3.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
+    End Sub
+
+    ' The mouse on the form itself leaves the buttons green, as on the State / Area / District screen (SK_FrmSADRM).
+    Private Sub SK_FrmDRAMSR_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+        On Error Resume Next
+        Command3.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
+        Command10.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF00)
     End Sub
 
     ' The tree's right-click menu (Picture1, opened in TreeView1_MouseUp): 0 Insert New DSM,

@@ -27,6 +27,29 @@ Partial Friend Class SK_FrmOrder
         framePrvOrd.BringToFront()
     End Sub
 
+    ' The previous-order panel is dragged by itself or its captions (From, To, the title).
+    Private Sub framePrvOrd_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles framePrvOrd.MouseDown, Label38.MouseDown, Label39.MouseDown, Label40.MouseDown
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        mPreviousOrderFrameDragging = True
+        mPreviousOrderFrameDragOffset = framePrvOrd.PointToClient(CType(sender, Control).PointToScreen(e.Location))
+    End Sub
+
+    Private Sub framePrvOrd_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles framePrvOrd.MouseMove, Label38.MouseMove, Label39.MouseMove, Label40.MouseMove
+        If Not mPreviousOrderFrameDragging Then Exit Sub
+        Dim p As Point = framePrvOrd.Parent.PointToClient(CType(sender, Control).PointToScreen(e.Location))
+        framePrvOrd.Location = New Point(p.X - mPreviousOrderFrameDragOffset.X, p.Y - mPreviousOrderFrameDragOffset.Y)
+    End Sub
+
+    Private Sub framePrvOrd_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles framePrvOrd.MouseUp, Label38.MouseUp, Label39.MouseUp, Label40.MouseUp
+        mPreviousOrderFrameDragging = False
+    End Sub
+
+    ' Browse Product ("Click here to Add New Products"): the product list the order grid's Insert offers.
+    Private Sub Command6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Command6.Click
+        On Error Resume Next
+        Sk_AddOtherProductToOrderGrid(Me, MSHFlexGrid1, Text9, txtQty, "PMS_PurOrderForm")
+    End Sub
+
     ' True when a product row has no code to compare by (column 28); such rows turn yellow.
     Private Function dmCheckUpcExist() As Boolean
         On Error Resume Next

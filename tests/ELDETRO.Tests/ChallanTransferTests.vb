@@ -13,7 +13,7 @@ Imports ELDETRO
 '  Settlement > Transfer Out, reopening a saved transfer for edit (mnusetttraoutent_Click → Form1101, TransferOutLoad;
 '   its number typed in → Text5_TextChanged → TransferOutEditRead)
 '  Settlement > Stock Shortage (mnusetsht_Click → Form3105, ShortageLoad proposes the number; Accept = Command2 →
-'   ShortageAdd)
+'   ShortageAdd; Accept & Print = Command4 → the same, then the print dialog)
 '  Settlement > Transfer In (mnusetstockinent_Click → Form1201, TransferInLoad proposes the number; product box Down
 '   → its list; Enter on the amount → Add = Command1 → dm_TINAddProductItemInGrid; Accept = Command2 → TransferInAdd;
 '   edit: the number + Enter → TransferInEditRead)
@@ -103,6 +103,31 @@ Public Class ChallanTransferTests
             frm.Text5.Text = ""
             frm.Text5.Text = "1"
             Assert.Equal("&Modify|2", frm.Command2.Text & "|" & frm.List1.Items.Count)
+            frm.Close()
+        End Using
+        main.Close()
+    End Sub
+
+    ' Accept & Print (Command4) saves the shortage as Accept does, then opens the print dialog.
+    <Fact>
+    Public Sub ShortageAcceptAndPrintSavesAndOpensThePrintDialog()
+        OpenCompany()
+        Dim main = MainWindow()
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim frm As New Form3105
+            frm.MdiParent = main
+            frm.Text6.Text = Format(Now, "dd/MM/yyyy")
+            pms.Menu3105 = 201
+            ShortageLoad(frm)
+            Assert.Equal("1", ProposedNumber(frm.Text5))
+            frm.TextPrd.Text = "Alpha Tab" : frm.TextPrd.AccessibleDescription = "1" : frm.Text13.Text = "A1"
+            frm.Text23.Text = "3" : frm.Text8.Text = "8"
+            frm.Command1.PerformClick()
+            frm.Text14.Text = frm.Text12.Text
+            frm.Command4.PerformClick()
+            Assert.Contains(answers.Seen, Function(s) s.EndsWith("Accept !!! " & vbCr & "Are You Sure ?"))
+            Assert.Contains("Print: PrintDialog", answers.Seen)
+            Assert.Equal({"1|1|24"}, Rows("Select invno, noitem, total From shortage"))
             frm.Close()
         End Using
         main.Close()

@@ -10,6 +10,8 @@ Imports DAO = Microsoft.Office.Interop.Access.Dao
 '   Credit Note (Form12) adjustment bill; Settlement > Replacement Out (Form4103) line list
 '   Replace In/Out (SK_FrmReplaceInOut) out-line OK; Utility > Data Maintenance Manager > Maintenance & Refresh (FrmMultiUtility)
 '   Management Utilities > Mgt Heirarchy (SK_FrmDRAMSR); Parameters (Sk_FrmPara); Sale > other information (pmsFrmDistributionObj)
+'   Print Control Panel's Window Print (PmsFrmDistributionPara) Accept
+'   Purchase > Purchase Order (SK_FrmOrder) previous-order panel and Browse Product
 Public Class ScreenEventTests
     Private Shared Sub Fire(target As Control, method As String, args As EventArgs)
         Dim found = target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public, Nothing, {args.GetType()}, Nothing)
@@ -181,7 +183,8 @@ Public Class ScreenEventTests
                      End Sub)
     End Sub
 
-    ' Settlement > Replacement Out: double-clicking a line of the list takes it back into the entry boxes, as Enter does.
+    ' Settlement > Replacement Out: entering the line list starts at its first line, the parallel lists with it;
+    ' double-clicking a line of the list takes it back into the entry boxes, as Enter does.
     <Fact>
     Public Sub ReplacementOutLineDoubleClickTakesTheLineBackForModify()
         Dim file = CompanyFile.Create()
@@ -209,6 +212,9 @@ Public Class ScreenEventTests
                 frm.Command1.PerformClick()
             Next
             Assert.Equal(2, frm.List1.Items.Count)
+            frm.List1.SelectedIndex = 1 : frm.List3.SelectedIndex = 1
+            Fire(frm.List1, "OnEnter", EventArgs.Empty)
+            Assert.Equal("0|0", frm.List1.SelectedIndex & "|" & frm.List3.SelectedIndex)
             frm.List1.SelectedIndex = 1
             Fire(frm.List1, "OnDoubleClick", EventArgs.Empty)
             Assert.Equal("Beta Syrup|B1|2|1", String.Join("|", frm.txtPrd.Text, frm.Text13.Text, frm.Text23.Text, frm.List1.Items.Count))
@@ -328,6 +334,78 @@ Public Class ScreenEventTests
                          Fire(frm.chkFree, "OnEnter", EventArgs.Empty)
                          Assert.StartsWith("STOP ON FREE:->", frm.Label5.Text)
                          frm.Dispose()
+                     End Sub)
+    End Sub
+
+    ' Mgt Heirarchy: Close lights orange under the mouse as on focus; the mouse on the form turns it green again.
+    <Fact>
+    Public Sub MgtHeirarchyCloseLightsUnderTheMouseUntilTheMouseIsOnTheForm()
+        OpenCompany()
+        Dim screen As New SK_FrmDRAMSR
+        Fire(screen.Command3, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+        Assert.Equal(Drawing.ColorTranslator.FromOle(&H80FF).ToArgb(), screen.Command3.BackColor.ToArgb())
+        Fire(screen, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+        Assert.Equal(Drawing.ColorTranslator.FromOle(&HFF00).ToArgb(), screen.Command3.BackColor.ToArgb())
+        screen.Dispose()
+    End Sub
+
+    ' Print Control Panel, Window Print: Esc on Accept goes back to the invoice type.
+    <Fact>
+    Public Sub WindowPrintAcceptEscapeGoesBackToTheInvoiceType()
+        OpenCompany()
+        InMainWindow(Sub()
+                         pms.MDIForm1.Show()
+                         Dim screen As New PmsFrmDistributionPara With {.MdiParent = pms.MDIForm1}
+                         screen.Show()
+                         screen.TabControl1.SelectedTab = screen.TabPage10
+                         Application.DoEvents()
+                         screen.BtnAccept.Focus()
+                         Press(screen.BtnAccept, Keys.Escape)
+                         Assert.Same(screen.CmbInvoceType, screen.ActiveControl)
+                         screen.Dispose()
+                     End Sub)
+    End Sub
+
+    ' Purchase Order: the previous-order panel follows the mouse dragged by its title until the button is let go;
+    ' Browse Product offers the products the grid does not hold, as Insert in the grid does.
+    <Fact>
+    Public Sub PurchaseOrderPreviousOrderPanelDragsAndBrowseProductOffersTheProducts()
+        OpenCompany()
+        pms.Db.Execute("Insert Into parameter (godown, useexpdate, negativebilling) Values (0, 0, 0)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype, city, statecode, debit, credit) Values (21, 'Shyam Pharma', 2, 'Agra', '09', 0, 0)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (1, 'Alpha Tab', '1', 10, 1, 5)")
+        pms.Db.Execute("Insert Into product (pno1, pname, pno, pack1, pack2, company) Values (2, 'Beta Syrup', '2', 1, 1, 5)")
+        pms.Dbopen()
+        InMainWindow(Sub()
+                         pms.MDIForm1.Show()
+                         Dim screen As New SK_FrmOrder With {.MdiParent = pms.MDIForm1}
+                         Using New ModalAnswers(DialogResult.Yes)
+                             OrderLoad(screen)
+                         End Using
+                         screen.framePrvOrd.Visible = True
+                         Dim start = screen.framePrvOrd.Location
+                         Fire(screen.Label39, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+                         Fire(screen.Label39, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 25, 0))
+                         Fire(screen.Label39, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 25, 0))
+                         Fire(screen.framePrvOrd, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 90, 90, 0))
+                         Assert.Equal(New Drawing.Point(start.X + 30, start.Y + 20), screen.framePrvOrd.Location)
+
+                         screen.MSHFlexGrid1.Rows = 1
+                         Dim offered As New List(Of String)
+                         Using New WhenShown(Function(f) TypeOf f Is SK_FrmMulticolMultiSelection,
+                                             Sub(shown)
+                                                 Dim grid = CType(shown, SK_FrmMulticolMultiSelection).MSHFlexGrid1
+                                                 For r = 1 To grid.Rows - 1
+                                                     offered.Add(grid.get_TextMatrix(r, 3))
+                                                 Next
+                                                 shown.DialogResult = DialogResult.Cancel
+                                             End Sub)
+                             Fire(screen.Command6, "OnClick", EventArgs.Empty)
+                         End Using
+                         Assert.Equal({"Alpha Tab", "Beta Syrup"}, offered)
+                         Using New ModalAnswers(DialogResult.Yes)
+                             screen.Close()
+                         End Using
                      End Sub)
     End Sub
 End Class
