@@ -8,6 +8,8 @@ Imports ELDETRO
 '   same > GST Report > Other Report > Inter/Intra State I/O Report → PmsEssReportNet.ReportEssNet.MR_InterstateInOut_Main
 '   Reports > Production Section (pmsdisplayMfgNew) > Daily Mfg Register → PmsEssReportMNet4v2.ReportEssMfg.K_Report_DailyMFGRegister
 '   same > Test Frequency List → ReportEssMfg.K_ReportFreqMaster_List
+'   Reports > Salesman (Extra1New) > Comparative Analysis > Company Wise Investment Analysis → PmsSmEssNet.CompanyWiseInvestment_Main (called by name)
+'   the old design's special report window (Extra1) > GST Input / Output → PmsSmEssNet.RG_GstInputOutput (late bound), passed on to PmsEssac4
 ' Each report is computed from rows put into a fresh company file, for the period in cdt1/cdt2 (universal report
 ' date on, so no period dialog), and shown in the window's grid with a closing Total row.
 Public Class ReportLibraryTests
@@ -180,6 +182,49 @@ Public Class ReportLibraryTests
         window.TestFrequencyListToolStripMenuItem_Click(Nothing, EventArgs.Empty)
 
         Assert.Equal({"1|Daily", "2|Weekly"}, DataGridRows(window.dg, 2))
+    End Sub
+
+    <Fact>
+    Public Sub CompanyInvestmentAnalysisSumsThePeriodsPurchaseAndSaleAndTheStockHeldByCompany()
+        OpenCompanyForPeriod()
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (19, 'Cipla')")
+        pms.Db.Execute("Insert Into party (pcode, pname) Values (20, 'Mankind')")
+        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (11, 'Crocin', 19)")
+        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (12, 'Dolo', 19)")
+        pms.Db.Execute("Insert Into product (pno1, pname, company) Values (13, 'Manforce', 20)")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, quantity, purchaserate) Values (11, 'B1', 10, 5)")
+        pms.Db.Execute("Insert Into stock (pno1, batchno, quantity, purchaserate) Values (13, 'M1', 2, 30)")
+        pms.Db.Execute("Insert Into purchase (sno, sdate, pcode) Values ('7', #04/10/2026#, 19)")
+        pms.Db.Execute("Insert Into purchase (sno, sdate, pcode) Values ('8', #05/02/2026#, 19)")
+        pms.Db.Execute("Insert Into purchasedetail (sno, pno1, qtybilled, purchaserate) Values ('7', 11, 8, 10)")
+        pms.Db.Execute("Insert Into purchasedetail (sno, pno1, qtybilled, purchaserate) Values ('8', 12, 1, 100)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode) Values ('1', #04/02/2026#, 19)")
+        pms.Db.Execute("Insert Into saledetail (invno, pno1, quantity, rate) Values ('1', 12, 3, 20)")
+        Dim window As New Extra1New
+
+        Using answers As New ModalAnswers()
+            window.CompanyWiseInvestmentAnalysisToolStripMenuItem.PerformClick()
+            Assert.Empty(answers.Seen)
+        End Using
+
+        Assert.Equal({"Company|Purchase|Sale|Stock Value",
+                      "Cipla|80.00|60.00|50.00",
+                      "Mankind|||60.00",
+                      "Total|80.00|60.00|110.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub OldSpecialReportWindowsGstInputOutputSetsThePeriodsOutputTaxAgainstItsInputTax()
+        OpenCompanyForPeriod()
+        AddSaleBills()
+        pms.Db.Execute("Insert Into purchase (sno, sdate, pcode, Gross, prodtax) Values ('7', #04/10/2026#, 15, 84, 4)")
+        Dim window As New Extra1
+
+        window.mnugstinputoutput.PerformClick()
+
+        Assert.Equal({"Year|Month|Sale Taxable|Output Tax|Purchase Taxable|Input Tax|Tax Payable",
+                      "2026|4|153.00|17.00|80.00|4.00|13.00",
+                      "Total||153.00|17.00|80.00|4.00|13.00"}, FlexRows(window.MSHFlexGrid1))
     End Sub
 
     Private Shared Function DataGridRows(dg As Windows.Forms.DataGridView, cols As Integer) As String()
