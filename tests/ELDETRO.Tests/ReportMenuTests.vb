@@ -7,7 +7,8 @@ Imports ELDETRO
 ' processing entry (Sk_ModProcess) saves with each batch of the period.
 ' Reports > Inventory / Stock & Account (Form11New): Breakage/Expiry > Party runs ReportEssNet.BreakageReportParty_Fast_Main
 ' (called by name); GST > Advance Receipt Report > Adjust / UnAdjust run MR_Advancepayment_Main (late bound) over the
-' advance receipts of the period, split by whether a sale bill took them.
+' advance receipts of the period, split by whether a sale bill took them; Accounts > Account Books > Sale > Sale Register
+' Account runs Module2.SalesRegisterAccount, a row per bill with its sale under the exempt account and its tax by plan.
 Public Class ReportMenuTests
     Private Shared Function FindItem(items As Windows.Forms.ToolStripItemCollection, ParamArray path() As String) As Windows.Forms.ToolStripMenuItem
         For Each item In items.OfType(Of Windows.Forms.ToolStripMenuItem)()
@@ -157,5 +158,28 @@ Public Class ReportMenuTests
         Assert.Equal({"No|Date|Party|Place Of Supply|Taxable Amount|Tax|Advance Amount",
                       "2|09/04/2026|Ram Medicals|09|50.00|9.00|59.00",
                       "Total||||50.00|9.00|59.00"}, FlexRows(window.MSHFlexGrid1))
+    End Sub
+
+    <Fact>
+    Public Sub StockWindowsSaleRegisterAccountPutsEachBillsTaxUnderItsTaxAccount()
+        CompanyFile.Open(CompanyFile.Create())
+        pms.UseReportDateUniv = True
+        pms.cdt1 = #4/1/2026#
+        pms.cdt2 = #4/30/2026#
+        pms.Db.Execute("Insert Into party (pcode, pname, city, accounttype) Values (15, 'Ram Medicals', 'Agra', 1)")
+        pms.Db.Execute("Insert Into party (pcode, pname, accounttype) Values (21, 'Output GST 12', 20)")
+        pms.Db.Execute("Insert Into taxplan (taxname, orderby, applicablefor, percent, account, taxplanaccount, TaxOnRate, taxsur, CalculateOn, afterbefore, TaxOnFree, LessPerOnAmt) Values ('GST12', 1, 1, 12, 21, 3, 1, 1, 1, 0, 0, 0)")
+        pms.Db.Execute("Insert Into sale (invno, invdate, pcode, frieght, roundedoff, gross) Values ('1', #04/05/2026#, 15, 0, 0, 112)")
+        pms.Db.Execute("Insert Into saledetail (invno, taxper, quantity, freequantity, rate, orgrate, amount, discount, discountper, disfornet, discountrs, mrp, orgmrp) Values ('1', 'GST12', 1, 0, 100, 0, 100, 0, 0, 0, 0, 150, 0)")
+        pms.Mytable3 = pms.Db.OpenRecordset("party", Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenTable)
+        Dim window As New Form11New
+        Try
+            FindItem(window.MainMenu1.Items, "AccountS", "Account Books", "Sale", "Sale Register Account").PerformClick()
+
+            ' Columns: the exempt accounts SALE (3) and CREDIT NOTE (7) of the template, Disc, then the tax account.
+            Assert.Equal("1|05/04/26|Ram Medicals|Agra|100.00|||12.00|0.00|0.00|112.00|0.00|0.00|0.00", FlexRows(window.MSHFlexGrid1)(1))
+        Finally
+            window.Dispose()
+        End Try
     End Sub
 End Class
