@@ -18,7 +18,10 @@ Imports ELDETRO
 ' Services > Print Control Panel, style Old (mnuservicesdpara_Click → PmsFrmDistributionPara, Accept = ButtonAccept →
 ' RK_BillControlAdd, RK_BillHeaderAdd …);
 ' the old main window's Reports > Territory / Management Reports (MDIFormOld.mnuutlrptanamanagement → Form111) >
-' Mgtlist > All (mnumgtlistall_Click → PmsMGTReportNet4.listing_Main).
+' Mgtlist > All (mnumgtlistall_Click → PmsMGTReportNet4.listing_Main);
+' Reports > Production Section (pmsdisplayMfgNew) > Other Master > PRODUCTIONSECTION (→ SK_FrmProtocol, products in
+' and out added by their OK labels Command4/Command5, Accept = Command2 → SK_AcceptBatchtableSno into the
+' manufacturing file).
 Public Class LayoutScreenTests
     ' A company of this financial year (the company row the new-company wizard writes) and its invoice-number
     ' pool file (st_pmswt, reached through ADOStrcnn3), with a party of its own.
@@ -44,8 +47,8 @@ Public Class LayoutScreenTests
         Return box.Text
     End Function
 
-    Private Shared Sub Press(button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+    Private Shared Sub Press(button As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 
@@ -273,6 +276,54 @@ Public Class LayoutScreenTests
             Assert.Equal({"Level|Name|Reports To", "ASM|Anil|Ramesh", "DSM|Dinesh|", "MSR|Sohan|Anil", "RSM|Ramesh|Dinesh"}, shown.Take(5))
             window.Close()
         End Using
+        pms.MDIForm1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProtocolOfTheProductionWindowIsSavedWithItsProductsInAndOut()
+        OpenCompany()
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (7, 7, 'PCM Powder')")
+        pms.Db.Execute("Insert Into product (pno1, pno, pname) Values (8, 8, 'PCM 500 Tab')")
+        Module10.PmsConMfg = pms.JK_BuildAccdbConnectionString(CompanyFile.Create("st_pmsM"), "", "")
+        Using answers As New ModalAnswers(DialogResult.Yes)
+            Dim main As New MDIFormNew
+            main.mnuProductionSection.PerformClick()
+            Dim window = main.MdiChildren.OfType(Of pmsdisplayMfgNew)().Single()
+            window.PRODUCTIONSECTIONToolStripMenuItem1.PerformClick()
+            Dim screen = Application.OpenForms.OfType(Of SK_FrmProtocol)().Single()
+            Application.DoEvents()
+            Assert.Equal("1", screen.Text1.Text)
+            screen.Text2.Text = "PCM 500"
+            screen.Text4.Text = "100" : screen.Text3.Text = "KG"
+            screen.Text6.Text = "PCM Powder" : screen.Text10.Text = "7" : screen.Text7.Text = "50"
+            Press(screen.Command4)
+            screen.Text8.Text = "PCM 500 Tab" : screen.Text11.Text = "8" : screen.Text9.Text = "1000"
+            Press(screen.Command5)
+            Assert.Equal("1|1", screen.txtInProduct.Text & "|" & screen.txtoutproduct.Text)
+
+            Press(screen.Command2)
+            Assert.Equal("2", screen.Text1.Text)
+            screen.Close()
+            Assert.Empty(answers.Seen)
+            window.Dispose()
+        End Using
+        Dim con As New ADODB.Connection
+        con.Open(Module10.PmsConMfg)
+        Dim read = Function(sql As String)
+                       Dim rs As New ADODB.Recordset
+                       rs.Open(sql, con, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
+                       Dim values As New List(Of String)
+                       Do Until rs.EOF
+                           values.Add(String.Join("|", Enumerable.Range(0, rs.Fields.Count).Select(Function(i) CStr(rs.Fields(i).Value))))
+                           rs.MoveNext()
+                       Loop
+                       rs.Close()
+                       Return String.Join(";", values)
+                   End Function
+        Assert.Equal("1|PCM 500|100|KG|1|1|8", read("Select sno, batchtablename, BatchSizeLt, BatchSizeUnit, fnoofitems, snoofitems, ProductNo From batchtable"))
+        Assert.Equal("7|PCM Powder|50", read("Select pno, batchtablename, quantity From batchtabledetail1 Where sno = '1'"))
+        Assert.Equal("8|PCM 500 Tab|1000", read("Select pno, batchtablename, quantity From batchtabledetail2 Where sno = '1'"))
+        con.Close()
         pms.MDIForm1.Close()
     End Sub
 End Class
