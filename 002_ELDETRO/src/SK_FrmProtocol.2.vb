@@ -396,7 +396,7 @@ Partial Friend Class SK_FrmProtocol
 
     Private Sub Text15_GotFocus(sender As Object, e As EventArgs) Handles Text15.GotFocus
         On Error Resume Next
-        Text5.SelectAll()
+        Text15.SelectAll()
         ' Hides Frame7 whenever the cost entry row takes focus.
         Frame7.Visible = False
         Text15.BackColor = System.Drawing.Color.Lime
