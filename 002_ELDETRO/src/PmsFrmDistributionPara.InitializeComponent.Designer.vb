@@ -832,6 +832,7 @@ Partial Class PmsFrmDistributionPara
         Me.TabPage3.Controls.Add(Me.Label30)
         Me.TabPage3.Controls.Add(Me.Label27)
         Me.TabPage3.Name = "TabPage3"
+        Me.TabPage3.Text = " DOS Print "
         Me.TabPage3.TabIndex = 0
         Me.TabControl2.Controls.AddRange(New System.Windows.Forms.Control() {Me.TabPage4, Me.TabPage5, Me.TabPage6, Me.TabPage7, Me.TabPage1, Me.TabPage8, Me.TabPage9})
         Me.TabControl2.Location = New System.Drawing.Point(2, 106)
@@ -864,83 +865,83 @@ Partial Class PmsFrmDistributionPara
         Me.ChkboxPrintTaxType.Location = New System.Drawing.Point(9, 143)
         Me.ChkboxPrintTaxType.Name = "ChkboxPrintTaxType"
         Me.ChkboxPrintTaxType.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxPrintTaxType.Text = "ChkboxPrintTaxType"
+        Me.ChkboxPrintTaxType.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxPrintTaxType)
         Me.TabPage4.Controls.Add(Me.ChkboxQtyWithPack)
         Me.ChkboxEOE.Location = New System.Drawing.Point(9, 162)
         Me.ChkboxEOE.Name = "ChkboxEOE"
         Me.ChkboxEOE.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxEOE.Text = "ChkboxEOE"
+        Me.ChkboxEOE.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxEOE)
         Me.ChkboxActualCases.Location = New System.Drawing.Point(9, 181)
         Me.ChkboxActualCases.Name = "ChkboxActualCases"
         Me.ChkboxActualCases.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxActualCases.Text = "ChkboxActualCases"
+        Me.ChkboxActualCases.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxActualCases)
         Me.ChkboxFullAddress.Location = New System.Drawing.Point(9, 200)
         Me.ChkboxFullAddress.Name = "ChkboxFullAddress"
         Me.ChkboxFullAddress.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxFullAddress.Text = "ChkboxFullAddress"
+        Me.ChkboxFullAddress.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxFullAddress)
         Me.ChkboxPrintOutstandings.Location = New System.Drawing.Point(9, 219)
         Me.ChkboxPrintOutstandings.Name = "ChkboxPrintOutstandings"
         Me.ChkboxPrintOutstandings.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxPrintOutstandings.Text = "ChkboxPrintOutstandings"
+        Me.ChkboxPrintOutstandings.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxPrintOutstandings)
         Me.ChkboxDiscountBeforeTax.Location = New System.Drawing.Point(9, 238)
         Me.ChkboxDiscountBeforeTax.Name = "ChkboxDiscountBeforeTax"
         Me.ChkboxDiscountBeforeTax.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxDiscountBeforeTax.Text = "ChkboxDiscountBeforeTax"
+        Me.ChkboxDiscountBeforeTax.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxDiscountBeforeTax)
         Me.ChkBoxCaseCalculation.Location = New System.Drawing.Point(9, 257)
         Me.ChkBoxCaseCalculation.Name = "ChkBoxCaseCalculation"
         Me.ChkBoxCaseCalculation.Size = New System.Drawing.Size(200, 18)
-        Me.ChkBoxCaseCalculation.Text = "ChkBoxCaseCalculation"
+        Me.ChkBoxCaseCalculation.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkBoxCaseCalculation)
         Me.ChkboxTotalcases.Location = New System.Drawing.Point(9, 276)
         Me.ChkboxTotalcases.Name = "ChkboxTotalcases"
         Me.ChkboxTotalcases.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxTotalcases.Text = "ChkboxTotalcases"
+        Me.ChkboxTotalcases.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxTotalcases)
         Me.ChkboxTotalQty.Location = New System.Drawing.Point(9, 295)
         Me.ChkboxTotalQty.Name = "ChkboxTotalQty"
         Me.ChkboxTotalQty.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxTotalQty.Text = "ChkboxTotalQty"
+        Me.ChkboxTotalQty.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxTotalQty)
         Me.ChkboxTotalFree.Location = New System.Drawing.Point(9, 314)
         Me.ChkboxTotalFree.Name = "ChkboxTotalFree"
         Me.ChkboxTotalFree.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxTotalFree.Text = "ChkboxTotalFree"
+        Me.ChkboxTotalFree.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxTotalFree)
         Me.ChkboxPrintCreditAdjustment.Location = New System.Drawing.Point(9, 333)
         Me.ChkboxPrintCreditAdjustment.Name = "ChkboxPrintCreditAdjustment"
         Me.ChkboxPrintCreditAdjustment.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxPrintCreditAdjustment.Text = "ChkboxPrintCreditAdjustment"
+        Me.ChkboxPrintCreditAdjustment.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxPrintCreditAdjustment)
         Me.ChkPrintPaymentAdjustment.Location = New System.Drawing.Point(9, 352)
         Me.ChkPrintPaymentAdjustment.Name = "ChkPrintPaymentAdjustment"
         Me.ChkPrintPaymentAdjustment.Size = New System.Drawing.Size(200, 18)
-        Me.ChkPrintPaymentAdjustment.Text = "ChkPrintPaymentAdjustment"
+        Me.ChkPrintPaymentAdjustment.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkPrintPaymentAdjustment)
         Me.ChkboxPrivateMarkAuto.Location = New System.Drawing.Point(317, 316)
         Me.ChkboxPrivateMarkAuto.Name = "ChkboxPrivateMarkAuto"
         Me.ChkboxPrivateMarkAuto.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxPrivateMarkAuto.Text = "ChkboxPrivateMarkAuto"
+        Me.ChkboxPrivateMarkAuto.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxPrivateMarkAuto)
         Me.ChkboxForCompany.Location = New System.Drawing.Point(595, 316)
         Me.ChkboxForCompany.Name = "ChkboxForCompany"
         Me.ChkboxForCompany.Size = New System.Drawing.Size(140, 18)
-        Me.ChkboxForCompany.Text = "ChkboxForCompany"
+        Me.ChkboxForCompany.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxForCompany)
         Me.ChkboxCompanyHead.Location = New System.Drawing.Point(317, 335)
         Me.ChkboxCompanyHead.Name = "ChkboxCompanyHead"
         Me.ChkboxCompanyHead.Size = New System.Drawing.Size(200, 18)
-        Me.ChkboxCompanyHead.Text = "ChkboxCompanyHead"
+        Me.ChkboxCompanyHead.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxCompanyHead)
         Me.ChkboxCompHeadApp.Location = New System.Drawing.Point(595, 335)
         Me.ChkboxCompHeadApp.Name = "ChkboxCompHeadApp"
         Me.ChkboxCompHeadApp.Size = New System.Drawing.Size(140, 18)
-        Me.ChkboxCompHeadApp.Text = "ChkboxCompHeadApp"
+        Me.ChkboxCompHeadApp.Text = ""
         Me.TabPage4.Controls.Add(Me.ChkboxCompHeadApp)
         Me.TabPage4.Controls.Add(Me.Label45)
         Me.TabPage4.Controls.Add(Me.Label44)
@@ -968,27 +969,27 @@ Partial Class PmsFrmDistributionPara
         Me.default_checkbox.Size = New System.Drawing.Size(100, 18)
         Me.default_checkbox.TabIndex = 1
         Me.default_checkbox.Text = "default_checkbox"
-        Me.ButtonAccept.Location = New System.Drawing.Point(12, 567)
+        Me.ButtonAccept.Location = New System.Drawing.Point(6, 71)
         Me.ButtonAccept.Name = "ButtonAccept"
         Me.ButtonAccept.Size = New System.Drawing.Size(92, 28)
         Me.ButtonAccept.TabIndex = 40
         Me.ButtonAccept.Text = "&Accept"
         Me.ButtonAccept.UseVisualStyleBackColor = True
-        Me.Controls.Add(Me.ButtonAccept)
-        Me.ButtonDelete.Location = New System.Drawing.Point(110, 567)
+        Me.TabPage3.Controls.Add(Me.ButtonAccept)
+        Me.ButtonDelete.Location = New System.Drawing.Point(102, 71)
         Me.ButtonDelete.Name = "ButtonDelete"
         Me.ButtonDelete.Size = New System.Drawing.Size(92, 28)
         Me.ButtonDelete.TabIndex = 41
-        Me.ButtonDelete.Text = "ButtonDelete"
+        Me.ButtonDelete.Text = "&Delete"
         Me.ButtonDelete.UseVisualStyleBackColor = True
-        Me.Controls.Add(Me.ButtonDelete)
-        Me.Button3Close.Location = New System.Drawing.Point(208, 567)
+        Me.TabPage3.Controls.Add(Me.ButtonDelete)
+        Me.Button3Close.Location = New System.Drawing.Point(198, 71)
         Me.Button3Close.Name = "Button3Close"
         Me.Button3Close.Size = New System.Drawing.Size(92, 28)
         Me.Button3Close.TabIndex = 42
-        Me.Button3Close.Text = "Button3Close"
+        Me.Button3Close.Text = "&Close"
         Me.Button3Close.UseVisualStyleBackColor = True
-        Me.Controls.Add(Me.Button3Close)
+        Me.TabPage3.Controls.Add(Me.Button3Close)
         Me.pnlMenuArrangement.Controls.Add(Me.PictureBox6)
         Me.pnlMenuArrangement.Controls.Add(Me.lblCallHelp)
         Me.pnlMenuArrangement.Location = New System.Drawing.Point(12, 598)
