@@ -2,6 +2,10 @@ Partial Friend Class pmsdisplayMfgNew
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Sub New()
         InitializeComponent()
+        ' Favourite (right-click) and frequent-menu handlers on every report item, as Form111New's New() attaches them.
+        For Each item As ToolStripMenuItem In MainMenu1.Items.OfType(Of ToolStripMenuItem)()
+            AddHandlerForMouseClick(item)
+        Next
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>

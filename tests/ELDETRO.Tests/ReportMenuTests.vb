@@ -174,10 +174,14 @@ Public Class ReportMenuTests
         pms.Mytable3 = pms.Db.OpenRecordset("party", Microsoft.Office.Interop.Access.Dao.RecordsetTypeEnum.dbOpenTable)
         Dim window As New Form11New
         Try
+            Dim frequent = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "OPERATION", "PMSFREQUENTMENU_FORM11NEW_" & pms.LoginOperator.ToUpper & ".TXT")
+            If IO.File.Exists(frequent) Then IO.File.Delete(frequent)
             FindItem(window.MainMenu1.Items, "AccountS", "Account Books", "Sale", "Sale Register Account").PerformClick()
 
             ' Columns: the exempt accounts SALE (3) and CREDIT NOTE (7) of the template, Disc, then the tax account.
             Assert.Equal("1|05/04/26|Ram Medicals|Agra|100.00|||12.00|0.00|0.00|112.00|0.00|0.00|0.00", FlexRows(window.MSHFlexGrid1)(1))
+            ' The item clicked is recorded and listed under Frequent (favourite / frequent handlers attached in New()).
+            Assert.Contains(window.mnuFrequent.DropDownItems.OfType(Of System.Windows.Forms.ToolStripItem)(), Function(i) i.Text.Contains("Sale Register Account"))
         Finally
             window.Dispose()
         End Try
