@@ -86,8 +86,6 @@ Partial Class pmsFrmDistributionObj
         Keyb(e)
     End Sub
 
-    ' Ticking "Place of supply and address of delivery is same" copies the supply side to the delivery side,
-    ' which the supply boxes' TextChanged then keep in step while it stays ticked.
     ' "!" opens the field captions (the txtLabel array, now registered in the designer) for editing; "<" stores them
     ' joined by |PMS| under the caller's _DISTCTRLOBJECT key, which Shown reads back, and locks them again (as the
     ' purchase plan's caption button does).
@@ -104,18 +102,22 @@ Partial Class pmsFrmDistributionObj
             txtLabel(0).Focus()
             Command5.Text = "<"
         Else
+            Dim Key As String = lblCallerForm.Text & "_DISTCTRLOBJECT"
+            Dim Joined As String = String.Join("|PMS|", Captions)
             Dim Cmd As New ADODB.Command
             Cmd.ActiveConnection = pms.G_Con
-            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, lblCallerForm.Text & "_DISTCTRLOBJECT"))
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, Key))
             Cmd.CommandText = "Delete From parameter2 Where fieldname1 = ?"
             Cmd.Execute()
-            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adLongVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 4000, String.Join("|PMS|", Captions)))
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adLongVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 4000, Joined))
             Cmd.CommandText = "Insert Into parameter2 (fieldname1, FIELDVALUE3) Values (?, ?)"
             Cmd.Execute()
-            GetParameter2DataTable("fieldname1 = ''", True)
+            pmsSynchronizeParameter2CacheValue(Key, "FIELDVALUE3", Joined)
             Command5.Text = "!"
         End If
     End Sub
+    ' Ticking "Place of supply and address of delivery is same" copies the supply side to the delivery side,
+    ' which the supply boxes' TextChanged then keep in step while it stays ticked.
     Private Sub Check1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Check1.CheckStateChanged
         On Error Resume Next
         If Check1.Checked = True Then
